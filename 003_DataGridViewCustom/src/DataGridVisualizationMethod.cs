@@ -1,0 +1,23 @@
+using System.Windows.Forms;
+using System.Resources;
+using LogOM.BE;
+using LogOM.Common;
+using LogOM.Resources;
+using LogOM.Storage;
+using Na = LogOM.Storage.Storage;
+using LogOM.BL;
+
+namespace DataGridViewCustom
+{
+    public enum DataGridVisualizationMethod
+    {
+        /// <summary>
+        /// Shows rows taken from the log.
+        /// </summary>
+        UseLog,
+        /// <summary>
+        /// Shows rows found by the query parameters.
+        /// </summary>
+        UseQueryParameters
+    }
+}

@@ -1,0 +1,1546 @@
+namespace AwardControl
+{
+    using DXCCControl;
+    using LogOM.BE;
+    using LogOM.BL;
+    using LogOM.Common;
+    using LogOM.Storage;
+    using System;
+    using System.Collections.Generic;
+    using System.ComponentModel;
+    using System.Diagnostics;
+    using System.Drawing;
+    using System.Text.RegularExpressions;
+    using System.Windows.Forms;
+
+    public class SotaAwardControl : UserControl
+    {
+        private IContainer components;
+        private SotaStatistics statistics = new SotaStatistics(Storage.TheSotaDatabase);
+        private Log CurrentLog = new Log();
+        private Award TheAward = new Award();
+        private Log ExportLog = new Log();
+        private string m_sMapUrl = string.Empty;
+        private TabControl tabControlAwards;
+        private TabPage tabPageAwards;
+        private SplitContainer splitContainerC;
+        private DataGridView dataGridViewMatrix;
+        private GroupBox groupBoxLegend;
+        private Label WaitingConfirmation;
+        private Label Confirmed;
+        private ComboBox cboAwards;
+        private Label label2;
+        private SplitContainer splitContainerB;
+        private ToolStrip toolStrip;
+        private Label labelWaitingQslLotw;
+        private Label labelWaitingQsl;
+        private Label labelAwardProgress;
+        private Label labelWaitingLotw;
+        private Label labelQslLotw;
+        private Label labelQsl;
+        private ToolStripDropDownButton toolStripButtonExport;
+        private ToolStripButton toolStripButtonHideConfirmed;
+        private ToolStripMenuItem toolStripMenuItemCSV;
+        private ToolStripDropDownButton toolStripButtonPrint;
+        private Label label3;
+        private DXCCComboControl dxccComboControl;
+        private ComboBox cboWorkedType;
+        private Label label1;
+        private DateTimePicker dateTimePickerFrom;
+        private Button buttonStartDownload;
+        private ToolStripMenuItem toolStripMenuItemListQsOs;
+        private Label label4;
+        private DateTimePicker dateTimePickerTo;
+        private Label label5;
+        private Label label6;
+        private ToolStripButton importEnumator;
+        private int MatrixCount;
+        private int MatrixConfirmed;
+        private int MatrixWaitingQsl;
+        private int MatrixTotalConfirmed;
+
+        /// <summary>
+        /// A generated SOTA_&lt;band&gt; award is built for each band chosen in the user
+        /// configuration, then the SOTA awards from the saved award list are appended. Any failure
+        /// leaves only the entries added so far.
+        /// </summary>
+        public SotaAwardControl()
+        {
+            this.InitializeComponent();
+            try
+            {
+                this.cboAwards.Items.Clear();
+                foreach (string str in Storage.TheUserConfiguration.SelectedStatisticBand)
+                {
+                    Award item = new Award();
+                    item.AwardCode = @"SOTA_" + str.ToUpper();
+                    item.AwardName = @"SOTA_" + str.ToUpper();
+                    item.AwardSponsor = AwardSponsorEnum.SOTA;
+                    item.Band = str;
+                    item.AwardSearchParameters = new QueryParameters();
+                    // The generated awards filter on WORKED = TRUE for their band; the click
+                    // handlers clone these parameters before adding summit conditions.
+                    item.AwardSearchParameters.Add(new QueryParameter(@"WORKED", @"TRUE", StringLookup.cc(-553673936), item.Band));
+                    this.cboAwards.Items.Add(item);
+                }
+                FileManagement management = new FileManagement();
+                Awards awards = management.LoadAwardList();
+                foreach (Award award2 in awards)
+                {
+                    if (award2.AwardSponsor == AwardSponsorEnum.SOTA)
+                    {
+                        this.cboAwards.Items.Add(award2);
+                    }
+                }
+            }
+            catch
+            {
+            }
+        }
+
+        public event ContextMenuClickHandler ContextMenuClickEvent;
+
+        public event ExportToAdifHandler ExportToAdifEvent;
+
+        public event ExportToCsvHandler ExportToCsvEvent;
+
+        public event ExportToSotaActivatorHandler ExportToSotaActivatorEvent;
+
+        public event ExportToSotaChaserHandler ExportToSotaChaserEvent;
+
+        public void SotaMapsUrl(string url)
+        {
+            this.m_sMapUrl = url;
+        }
+
+        /// <summary>
+        /// Statistics are recalculated from the database before each redraw, so date and
+        /// worked-type changes apply only when this runs. The four named award codes pick a mode
+        /// view, and any other code, such as the generated SOTA_&lt;band&gt; entries, falls through
+        /// to the single-band view.
+        /// </summary>
+        private void ShowStatistics()
+        {
+            try
+            {
+                if (this.TheAward == null)
+                {
+                    return;
+                }
+                this.RecalculateSotaStatistics();
+                // This comparison is case-sensitive, so loaded awards must match these codes
+                // exactly to reach the mode views.
+                switch (this.TheAward.AwardCode)
+                {
+                    case "Sota_Winter_Award":
+                        this.ShowAwardDetailsWinter();
+                        break;
+
+                    case "Sota_Mountain_Goat_Award":
+                        this.ShowAwardDetailsPhone();
+                        break;
+
+                    case "Sota_Hiking_Award":
+                        this.ShowAwardDetailsCw();
+                        break;
+
+                    case "Sota_Leader_Award":
+                        this.ShowAwardDetailsDigital();
+                        break;
+
+                    default:
+                        this.ShowAwardDetailsBand();
+                        break;
+                }
+            }
+            catch (Exception exception)
+            {
+                LogWriter.Write(exception);
+            }
+        }
+
+        /// <summary>
+        /// The type check keeps subclasses of Award and other items out; a null TheAward never
+        /// reaches ShowStatistics from here.
+        /// </summary>
+        private void cboAwards_SelectedIndexChanged(object sender, EventArgs e)
+        {
+            try
+            {
+                // The Hide Confirmed button also calls this handler, so toggling it rebuilds the
+                // grid for the current award.
+                if ((this.cboAwards.SelectedItem != null) && (this.cboAwards.SelectedItem.GetType() == typeof(Award)))
+                {
+                    this.TheAward = (Award) this.cboAwards.SelectedItem;
+                    this.ShowStatistics();
+                }
+            }
+            catch (Exception exception)
+            {
+                LogWriter.Write(exception);
+            }
+        }
+
+        private void dataGridViewMatrix_CellMouseDown(object sender, DataGridViewCellMouseEventArgs e)
+        {
+            try
+            {
+                List<string> stringList = this.dxccComboControl.GetValues();
+                // With no country selected, clicks do nothing, matching the empty grid the views
+                // leave in that state.
+                if (stringList.Count != 0)
+                {
+                    if (((e.RowIndex != -1) && (e.ColumnIndex != -1)) && (e.Button == MouseButtons.Left))
+                    {
+                        DataGridViewCell cell = ((DataGridView) sender).Rows[e.RowIndex].Cells[e.ColumnIndex];
+                        // Clicking a summit code lists every contact for that summit across bands,
+                        // using the current award's search parameters.
+                        if (((DataGridView) sender).Columns[e.ColumnIndex].Name == "SummitCode")
+                        {
+                            QueryParameters parameters2 = this.TheAward.AwardSearchParameters.Clone();
+                            QueryParameter item = new QueryParameter();
+                            // For QSO and SWL the summit is matched on the SOTA_OK column and for
+                            // other types on SOTA_CODE; both searches use the parameter name
+                            // TEMP_VALUE.
+                            if ((this.cboWorkedType.Text == "QSO") || (this.cboWorkedType.Text == "SWL"))
+                            {
+                                item = new QueryParameter
+                                {
+                                    ParamName = @"TEMP_VALUE",
+                                    ParamOperator = StringLookup.cc(-553673936),
+                                    ParamValue = cell.Value.ToString(),
+                                    TableColumn = @"SOTA_OK"
+                                };
+                                parameters2.Add(item);
+                            }
+                            else
+                            {
+                                item = new QueryParameter
+                                {
+                                    ParamName = @"TEMP_VALUE",
+                                    ParamOperator = StringLookup.cc(-553673936),
+                                    ParamValue = cell.Value.ToString(),
+                                    TableColumn = @"SOTA_CODE"
+                                };
+                                parameters2.Add(item);
+                            }
+                            // The selected countries are added as an IN condition on the RSTSENT
+                            // column.
+                            parameters2.Add(new QueryParameter(Functions.ListToInQuery(stringList, "RSTSENT")));
+                            FormShowQsl lsl = new FormShowQsl(parameters2);
+                            try
+                            {
+                                lsl.ContextMenuClickEvent += new FormShowQsl.ContextMenuClickHandler(this.ContextMenuClick);
+                                lsl.ExportToAdifEvent += new FormShowQsl.ExportToAdifHandler(this.ExportToADIF);
+                                lsl.ExportToCSVEvent += new FormShowQsl.ExportToCSVHandler(this.ExportToCSV);
+                                lsl.ShowDialog();
+                            }
+                            finally
+                            {
+                                lsl.Dispose();
+                            }
+                        }
+                        // Only band cells that hold a status carry a Band in their Tag, so
+                        // clicking an empty band cell opens nothing.
+                        if ((cell.Tag != null) && (cell.Tag.GetType() == typeof(Band)))
+                        {
+                            QueryParameters queryParameters = this.TheAward.AwardSearchParameters.Clone();
+                            QueryParameter parameter3 = new QueryParameter();
+                            if ((this.cboWorkedType.Text == "QSO") || (this.cboWorkedType.Text == "SWL"))
+                            {
+                                parameter3 = new QueryParameter
+                                {
+                                    ParamName = "TEMP_VALUE",
+                                    ParamOperator = StringLookup.cc(-553673936),
+                                    ParamValue = ((DataGridView) sender).Rows[e.RowIndex].Cells["SummitCode"].Value.ToString(),
+                                    TableColumn = "SOTA_OK"
+                                };
+                                queryParameters.Add(parameter3);
+                            }
+                            else
+                            {
+                                parameter3 = new QueryParameter
+                                {
+                                    ParamName = "TEMP_VALUE",
+                                    ParamOperator = StringLookup.cc(-553673936),
+                                    ParamValue = ((DataGridView) sender).Rows[e.RowIndex].Cells["SummitCode"].Value.ToString(),
+                                    TableColumn = "SOTA_CODE"
+                                };
+                                queryParameters.Add(parameter3);
+                            }
+                            // The band cell adds a condition on BANDDX so the list shows only
+                            // contacts on that band.
+                            QueryParameter parameter4 = new QueryParameter
+                            {
+                                ParamName = "BAND04",
+                                ParamOperator = StringLookup.cc(-553673936),
+                                ParamValue = ((Band) cell.Tag).BandName,
+                                TableColumn = "BANDDX"
+                            };
+                            queryParameters.Add(parameter4);
+                            queryParameters.Add(new QueryParameter(Functions.ListToInQuery(stringList, "RSTSENT")));
+                            FormShowSOTAQsl lsl2 = new FormShowSOTAQsl(queryParameters);
+                            try
+                            {
+                                lsl2.ContextMenuClickEvent += new FormShowSOTAQsl.ContextMenuClickHandler(this.ContextMenuClick);
+                                lsl2.ExportToAdifEvent += new FormShowSOTAQsl.ExportToAdifHandler(this.ExportToADIF);
+                                lsl2.ExportToCSVEvent += new FormShowSOTAQsl.ExportToCSVHandler(this.ExportToCSV);
+                                lsl2.ExportToSotaActivatorEvent += new FormShowSOTAQsl.ExportToSotaActivatorHandler(this.ExportToSOTAActivator);
+                                lsl2.ExportToSotaChaserEvent += new FormShowSOTAQsl.ExportToSotaChaserHandler(this.ExportToSOTAChaser);
+                                lsl2.ShowDialog();
+                            }
+                            finally
+                            {
+                                lsl2.Dispose();
+                            }
+                        }
+                        if (((DataGridView) sender).Columns[e.ColumnIndex].Name == "Statistics")
+                        {
+                            try
+                            {
+                                // Cells with no URL Tag throw a NullReferenceException here; the
+                                // inner catch logs it so the outer handler is not reached.
+                                if (cell.Tag.GetType() == typeof(string))
+                                {
+                                    Process.Start(cell.Tag.ToString());
+                                }
+                            }
+                            catch (Exception exception)
+                            {
+                                LogWriter.Write(exception);
+                            }
+                        }
+                    }
+                }
+            }
+            catch (Exception exception2)
+            {
+                LogWriter.Write(exception2);
+            }
+        }
+
+        /// <summary>
+        /// Each checked date picker adds its bound, and an unchecked picker passes null, which
+        /// leaves that side of the range open. The worked type text must parse as a SotaStatEnum
+        /// name, or Enum.Parse throws to the caller.
+        /// </summary>
+        private void RecalculateSotaStatistics()
+        {
+            try
+            {
+                if (this.dateTimePickerFrom.Checked)
+                {
+                    if (this.dateTimePickerTo.Checked)
+                    {
+                        this.statistics = DatabaseManagement.CurrentDatabase.RecalculateSotaStatistics((SotaStatEnum)Enum.Parse(typeof(SotaStatEnum), this.cboWorkedType.Text), new DateTime?(this.dateTimePickerFrom.Value), new DateTime?(this.dateTimePickerTo.Value));
+                    }
+                    else
+                    {
+                        this.statistics = DatabaseManagement.CurrentDatabase.RecalculateSotaStatistics((SotaStatEnum)Enum.Parse(typeof(SotaStatEnum), this.cboWorkedType.Text), new DateTime?(this.dateTimePickerFrom.Value), null);
+                    }
+                }
+                else
+                {
+                    if (this.dateTimePickerTo.Checked)
+                    {
+                        this.statistics = DatabaseManagement.CurrentDatabase.RecalculateSotaStatistics((SotaStatEnum)Enum.Parse(typeof(SotaStatEnum), this.cboWorkedType.Text), null, new DateTime?(this.dateTimePickerTo.Value));
+                    }
+                    else
+                    {
+                        this.statistics = DatabaseManagement.CurrentDatabase.RecalculateSotaStatistics((SotaStatEnum)Enum.Parse(typeof(SotaStatEnum), this.cboWorkedType.Text), null, null);
+                    }
+                }
+            }
+            catch (Exception)
+            {
+                // This rethrow passes the error to ShowStatistics, which logs it, and leaves the
+                // previous statistics in place.
+                throw;
+            }
+        }
+
+        /// <summary>
+        /// These forwarders raise the control's public events only when a handler is attached, so
+        /// the export forms work even if the host has not subscribed.
+        /// </summary>
+        private void ExportToADIF(Log tempLog)
+        {
+            try
+            {
+                if (this.ExportToAdifEvent != null)
+                {
+                    this.ExportToAdifEvent(tempLog);
+                }
+            }
+            catch (Exception exception)
+            {
+                LogWriter.Write(exception);
+            }
+        }
+
+        private void ExportToCSV(Log tempLog)
+        {
+            try
+            {
+                if (this.ExportToCsvEvent != null)
+                {
+                    this.ExportToCsvEvent(tempLog);
+                }
+            }
+            catch (Exception exception)
+            {
+                LogWriter.Write(exception);
+            }
+        }
+
+        private void ContextMenuClick(string action, string qsoId)
+        {
+            try
+            {
+                if (this.ContextMenuClickEvent != null)
+                {
+                    this.ContextMenuClickEvent(action, qsoId);
+                }
+            }
+            catch (Exception exception)
+            {
+                LogWriter.Write(exception);
+            }
+        }
+
+        private void ExportToSOTAChaser(Log tempLog)
+        {
+            try
+            {
+                if (this.ExportToSotaChaserEvent != null)
+                {
+                    this.ExportToSotaChaserEvent(tempLog);
+                }
+            }
+            catch (Exception exception)
+            {
+                LogWriter.Write(exception);
+            }
+        }
+
+        private void ExportToSOTAActivator(Log tempLog)
+        {
+            try
+            {
+                if (this.ExportToSotaActivatorEvent != null)
+                {
+                    this.ExportToSotaActivatorEvent(tempLog);
+                }
+            }
+            catch (Exception exception)
+            {
+                LogWriter.Write(exception);
+            }
+        }
+
+        /// <summary>
+        /// TheAward is taken straight from the combo box, and a null selection makes ShowStatistics
+        /// return at its null check. Focus moves to the grid whether or not the redraw succeeds.
+        /// </summary>
+        private void ShowAwardDetails()
+        {
+            try
+            {
+                this.TheAward = (Award) this.cboAwards.SelectedItem;
+                this.ShowStatistics();
+                this.dataGridViewMatrix.Focus();
+            }
+            finally
+            {
+                this.dataGridViewMatrix.Focus();
+            }
+        }
+
+        private void importEnumator_Click(object sender, EventArgs e)
+        {
+            try
+            {
+                FormSotaImport import = new FormSotaImport();
+                import.ShowDialog();
+            }
+            catch (Exception exception)
+            {
+                LogWriter.Write(exception);
+            }
+        }
+
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing && (this.components != null))
+            {
+                this.components.Dispose();
+            }
+            base.Dispose(disposing);
+        }
+
+        private void InitializeComponent()
+        {
+            ComponentResourceManager resources = new ComponentResourceManager(typeof(SotaAwardControl));
+            DataGridViewCellStyle style = new DataGridViewCellStyle();
+            this.splitContainerC = new SplitContainer();
+            this.label6 = new Label();
+            this.label4 = new Label();
+            this.dateTimePickerTo = new DateTimePicker();
+            this.buttonStartDownload = new Button();
+            this.label2 = new Label();
+            this.dateTimePickerFrom = new DateTimePicker();
+            this.cboWorkedType = new ComboBox();
+            this.dxccComboControl = new DXCCComboControl();
+            this.label1 = new Label();
+            this.labelWaitingQslLotw = new Label();
+            this.labelWaitingQsl = new Label();
+            this.labelAwardProgress = new Label();
+            this.labelWaitingLotw = new Label();
+            this.labelQslLotw = new Label();
+            this.labelQsl = new Label();
+            this.label3 = new Label();
+            this.cboAwards = new ComboBox();
+            this.groupBoxLegend = new GroupBox();
+            this.label5 = new Label();
+            this.WaitingConfirmation = new Label();
+            this.Confirmed = new Label();
+            this.dataGridViewMatrix = new DataGridView();
+            this.splitContainerB = new SplitContainer();
+            this.tabControlAwards = new TabControl();
+            this.tabPageAwards = new TabPage();
+            this.toolStrip = new ToolStrip();
+            this.toolStripButtonPrint = new ToolStripDropDownButton();
+            this.toolStripMenuItemListQsOs = new ToolStripMenuItem();
+            this.toolStripButtonHideConfirmed = new ToolStripButton();
+            this.toolStripButtonExport = new ToolStripDropDownButton();
+            this.toolStripMenuItemCSV = new ToolStripMenuItem();
+            this.importEnumator = new ToolStripButton();
+            ((ISupportInitialize)this.splitContainerC).BeginInit();
+            this.splitContainerC.Panel1.SuspendLayout();
+            this.splitContainerC.Panel2.SuspendLayout();
+            this.splitContainerC.SuspendLayout();
+            this.groupBoxLegend.SuspendLayout();
+            ((ISupportInitialize)this.dataGridViewMatrix).BeginInit();
+            ((ISupportInitialize)this.splitContainerB).BeginInit();
+            this.splitContainerB.Panel1.SuspendLayout();
+            this.splitContainerB.Panel2.SuspendLayout();
+            this.splitContainerB.SuspendLayout();
+            this.tabControlAwards.SuspendLayout();
+            this.tabPageAwards.SuspendLayout();
+            this.toolStrip.SuspendLayout();
+            base.SuspendLayout();
+            resources.ApplyResources(this.splitContainerC, "splitContainerC");
+            this.splitContainerC.FixedPanel = FixedPanel.Panel1;
+            this.splitContainerC.MinimumSize = new Size(0x2bf, 370);
+            this.splitContainerC.Name = "splitContainerC";
+            this.splitContainerC.Panel1.Controls.Add(this.label6);
+            this.splitContainerC.Panel1.Controls.Add(this.label4);
+            this.splitContainerC.Panel1.Controls.Add(this.dateTimePickerTo);
+            this.splitContainerC.Panel1.Controls.Add(this.buttonStartDownload);
+            this.splitContainerC.Panel1.Controls.Add(this.label2);
+            this.splitContainerC.Panel1.Controls.Add(this.dateTimePickerFrom);
+            this.splitContainerC.Panel1.Controls.Add(this.cboWorkedType);
+            this.splitContainerC.Panel1.Controls.Add(this.dxccComboControl);
+            this.splitContainerC.Panel1.Controls.Add(this.label1);
+            this.splitContainerC.Panel1.Controls.Add(this.labelWaitingQslLotw);
+            this.splitContainerC.Panel1.Controls.Add(this.labelWaitingQsl);
+            this.splitContainerC.Panel1.Controls.Add(this.labelAwardProgress);
+            this.splitContainerC.Panel1.Controls.Add(this.labelWaitingLotw);
+            this.splitContainerC.Panel1.Controls.Add(this.labelQslLotw);
+            this.splitContainerC.Panel1.Controls.Add(this.labelQsl);
+            this.splitContainerC.Panel1.Controls.Add(this.label3);
+            this.splitContainerC.Panel1.Controls.Add(this.cboAwards);
+            this.splitContainerC.Panel1.Controls.Add(this.groupBoxLegend);
+            this.splitContainerC.Panel2.Controls.Add(this.dataGridViewMatrix);
+            resources.ApplyResources(this.label6, "label6");
+            this.label6.Name = "label6";
+            resources.ApplyResources(this.label4, "label4");
+            this.label4.Name = "label4";
+            this.dateTimePickerTo.Checked = false;
+            this.dateTimePickerTo.Format = DateTimePickerFormat.Short;
+            resources.ApplyResources(this.dateTimePickerTo, "dateTimePickerTo");
+            this.dateTimePickerTo.Name = "dateTimePickerTo";
+            this.dateTimePickerTo.ShowCheckBox = true;
+            resources.ApplyResources(this.buttonStartDownload, "buttonStartDownload");
+            this.buttonStartDownload.Name = "buttonStartDownload";
+            this.buttonStartDownload.UseVisualStyleBackColor = true;
+            this.buttonStartDownload.Click += delegate (object sender, EventArgs e)
+            {
+                try
+                {
+                    this.ShowAwardDetails();
+                }
+                catch (Exception exception)
+                {
+                    LogWriter.Write(exception);
+                }
+            };
+            resources.ApplyResources(this.label2, "label2");
+            this.label2.Name = "label2";
+            this.dateTimePickerFrom.Checked = false;
+            this.dateTimePickerFrom.Format = DateTimePickerFormat.Short;
+            resources.ApplyResources(this.dateTimePickerFrom, "dateTimePickerFrom");
+            this.dateTimePickerFrom.Name = "dateTimePickerFrom";
+            this.dateTimePickerFrom.ShowCheckBox = true;
+            this.cboWorkedType.DropDownStyle = ComboBoxStyle.DropDownList;
+            this.cboWorkedType.FormattingEnabled = true;
+            this.cboWorkedType.Items.AddRange(new object[] { resources.GetString("cboWorkedType.Items"), resources.GetString("cboWorkedType.Items1"), resources.GetString("cboWorkedType.Items2") });
+            resources.ApplyResources(this.cboWorkedType, "cboWorkedType");
+            this.cboWorkedType.Name = "cboWorkedType";
+            this.dxccComboControl.ActiveOnly = true;
+            resources.ApplyResources(this.dxccComboControl, "dxccComboControl");
+            this.dxccComboControl.Name = "dxccComboControl";
+            resources.ApplyResources(this.label1, "label1");
+            this.label1.Name = "label1";
+            resources.ApplyResources(this.labelWaitingQslLotw, "labelWaitingQslLotw");
+            this.labelWaitingQslLotw.Name = "labelWaitingQslLotw";
+            resources.ApplyResources(this.labelWaitingQsl, "labelWaitingQsl");
+            this.labelWaitingQsl.Name = "labelWaitingQsl";
+            resources.ApplyResources(this.labelAwardProgress, "labelAwardProgress");
+            this.labelAwardProgress.Name = "labelAwardProgress";
+            resources.ApplyResources(this.labelWaitingLotw, "labelWaitingLotw");
+            this.labelWaitingLotw.Name = "labelWaitingLotw";
+            resources.ApplyResources(this.labelQslLotw, "labelQslLotw");
+            this.labelQslLotw.Name = "labelQslLotw";
+            resources.ApplyResources(this.labelQsl, "labelQsl");
+            this.labelQsl.Name = "labelQsl";
+            resources.ApplyResources(this.label3, "label3");
+            this.label3.Name = "label3";
+            this.cboAwards.DropDownStyle = ComboBoxStyle.DropDownList;
+            this.cboAwards.FormattingEnabled = true;
+            resources.ApplyResources(this.cboAwards, "cboAwards");
+            this.cboAwards.Name = "cboAwards";
+            resources.ApplyResources(this.groupBoxLegend, "groupBoxLegend");
+            this.groupBoxLegend.Controls.Add(this.label5);
+            this.groupBoxLegend.Controls.Add(this.WaitingConfirmation);
+            this.groupBoxLegend.Controls.Add(this.Confirmed);
+            this.groupBoxLegend.FlatStyle = FlatStyle.Popup;
+            this.groupBoxLegend.Name = "groupBoxLegend";
+            this.groupBoxLegend.TabStop = false;
+            this.label5.BackColor = Color.YellowGreen;
+            this.label5.BorderStyle = BorderStyle.FixedSingle;
+            resources.ApplyResources(this.label5, "label5");
+            this.label5.ForeColor = Color.Black;
+            this.label5.Name = "label5";
+            this.WaitingConfirmation.BackColor = Color.Gray;
+            this.WaitingConfirmation.BorderStyle = BorderStyle.FixedSingle;
+            resources.ApplyResources(this.WaitingConfirmation, "WaitingConfirmation");
+            this.WaitingConfirmation.ForeColor = Color.White;
+            this.WaitingConfirmation.Name = "WaitingConfirmation";
+            this.Confirmed.BackColor = Color.Violet;
+            this.Confirmed.BorderStyle = BorderStyle.FixedSingle;
+            resources.ApplyResources(this.Confirmed, "Confirmed");
+            this.Confirmed.ForeColor = Color.Black;
+            this.Confirmed.Name = "Confirmed";
+            this.dataGridViewMatrix.AllowUserToAddRows = false;
+            this.dataGridViewMatrix.AllowUserToDeleteRows = false;
+            style.BackColor = Color.FromArgb(0xe0, 0xe0, 0xe0);
+            this.dataGridViewMatrix.AlternatingRowsDefaultCellStyle = style;
+            this.dataGridViewMatrix.BackgroundColor = SystemColors.Window;
+            this.dataGridViewMatrix.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.AutoSize;
+            resources.ApplyResources(this.dataGridViewMatrix, "dataGridViewMatrix");
+            this.dataGridViewMatrix.MultiSelect = false;
+            this.dataGridViewMatrix.Name = "dataGridViewMatrix";
+            this.dataGridViewMatrix.ReadOnly = true;
+            this.dataGridViewMatrix.RowHeadersBorderStyle = DataGridViewHeaderBorderStyle.None;
+            this.dataGridViewMatrix.SelectionMode = DataGridViewSelectionMode.CellSelect;
+            this.dataGridViewMatrix.CellMouseDown += new DataGridViewCellMouseEventHandler(this.dataGridViewMatrix_CellMouseDown);
+            resources.ApplyResources(this.splitContainerB, "splitContainerB");
+            this.splitContainerB.FixedPanel = FixedPanel.Panel2;
+            this.splitContainerB.Name = "splitContainerB";
+            this.splitContainerB.Panel1.Controls.Add(this.tabControlAwards);
+            this.splitContainerB.Panel2.Controls.Add(this.toolStrip);
+            this.tabControlAwards.Controls.Add(this.tabPageAwards);
+            resources.ApplyResources(this.tabControlAwards, "tabControlAwards");
+            this.tabControlAwards.Name = "tabControlAwards";
+            this.tabControlAwards.SelectedIndex = 0;
+            this.tabPageAwards.Controls.Add(this.splitContainerC);
+            resources.ApplyResources(this.tabPageAwards, "tabPageAwards");
+            this.tabPageAwards.Name = "tabPageAwards";
+            this.tabPageAwards.UseVisualStyleBackColor = true;
+            this.toolStrip.Items.AddRange(new ToolStripItem[] { this.toolStripButtonPrint, this.toolStripButtonHideConfirmed, this.toolStripButtonExport, this.importEnumator });
+            resources.ApplyResources(this.toolStrip, "toolStrip");
+            this.toolStrip.Name = "toolStrip";
+            this.toolStripButtonPrint.DisplayStyle = ToolStripItemDisplayStyle.Text;
+            this.toolStripButtonPrint.DropDownItems.AddRange(new ToolStripItem[] { this.toolStripMenuItemListQsOs });
+            resources.ApplyResources(this.toolStripButtonPrint, "toolStripButtonPrint");
+            this.toolStripButtonPrint.Name = "toolStripButtonPrint";
+            this.toolStripMenuItemListQsOs.Name = "toolStripMenuItemListQsOs";
+            resources.ApplyResources(this.toolStripMenuItemListQsOs, "toolStripMenuItemListQsOs");
+            this.toolStripMenuItemListQsOs.Click += delegate (object sender, EventArgs e)
+            {
+                try
+                {
+                    this.ShowStatistics();
+                }
+                catch (Exception exception)
+                {
+                    LogWriter.Write(exception);
+                }
+            };
+            this.toolStripButtonHideConfirmed.Checked = true;
+            this.toolStripButtonHideConfirmed.CheckOnClick = true;
+            this.toolStripButtonHideConfirmed.CheckState = CheckState.Checked;
+            this.toolStripButtonHideConfirmed.DisplayStyle = ToolStripItemDisplayStyle.Text;
+            resources.ApplyResources(this.toolStripButtonHideConfirmed, "toolStripButtonHideConfirmed");
+            this.toolStripButtonHideConfirmed.Name = "toolStripButtonHideConfirmed";
+            this.toolStripButtonHideConfirmed.Click += new EventHandler(this.cboAwards_SelectedIndexChanged);
+            this.toolStripButtonExport.DisplayStyle = ToolStripItemDisplayStyle.Text;
+            this.toolStripButtonExport.DropDownItems.AddRange(new ToolStripItem[] { this.toolStripMenuItemCSV });
+            resources.ApplyResources(this.toolStripButtonExport, "toolStripButtonExport");
+            this.toolStripButtonExport.Name = "toolStripButtonExport";
+            this.toolStripMenuItemCSV.Name = "toolStripMenuItemCSV";
+            resources.ApplyResources(this.toolStripMenuItemCSV, "toolStripMenuItemCSV");
+            this.toolStripMenuItemCSV.Click += new EventHandler(this.toolStripMenuItemCSV_Click);
+            this.importEnumator.DisplayStyle = ToolStripItemDisplayStyle.Text;
+            resources.ApplyResources(this.importEnumator, "importEnumator");
+            this.importEnumator.Name = "importEnumator";
+            this.importEnumator.Click += new EventHandler(this.importEnumator_Click);
+            resources.ApplyResources(this, "$this");
+            base.AutoScaleMode = AutoScaleMode.Inherit;
+            base.Controls.Add(this.splitContainerB);
+            base.Name = "SotaAwardControl";
+            base.Load += delegate (object sender, EventArgs e)
+            {
+                try
+                {
+                    List<int> source = new List<int>();
+                    foreach (Summit summit in Storage.TheSotaDatabase)
+                    {
+                        foreach (int num in summit.Dxcc)
+                        {
+                            if (!source.Contains(num))
+                            {
+                                source.Add(num);
+                            }
+                        }
+                    }
+                    this.dxccComboControl.CountriesList = Storage.TheCountries.GetFromDxccList(source);
+                    this.cboWorkedType.SelectedIndex = 0;
+                    this.dateTimePickerFrom.Value = DateTime.Now;
+                    this.dateTimePickerFrom.Checked = false;
+                    this.dateTimePickerTo.Value = DateTime.Now;
+                    this.dateTimePickerTo.Checked = false;
+                }
+                catch (Exception exception)
+                {
+                    LogWriter.Write(exception);
+                }
+            };
+            this.splitContainerC.Panel1.ResumeLayout(false);
+            this.splitContainerC.Panel1.PerformLayout();
+            this.splitContainerC.Panel2.ResumeLayout(false);
+            ((ISupportInitialize)this.splitContainerC).EndInit();
+            this.splitContainerC.ResumeLayout(false);
+            this.groupBoxLegend.ResumeLayout(false);
+            ((ISupportInitialize)this.dataGridViewMatrix).EndInit();
+            this.splitContainerB.Panel1.ResumeLayout(false);
+            this.splitContainerB.Panel2.ResumeLayout(false);
+            this.splitContainerB.Panel2.PerformLayout();
+            ((ISupportInitialize)this.splitContainerB).EndInit();
+            this.splitContainerB.ResumeLayout(false);
+            this.tabControlAwards.ResumeLayout(false);
+            this.tabPageAwards.ResumeLayout(false);
+            this.toolStrip.ResumeLayout(false);
+            this.toolStrip.PerformLayout();
+            base.ResumeLayout(false);
+        }
+
+        private void ShowAwardDetailsWinter()
+        {
+            try
+            {
+                List<string> values = this.dxccComboControl.GetValues();
+                // When no country is selected the method returns before resetting the totals or
+                // clearing the grid, yet the finally block still rewrites the labels, which then
+                // show the totals from the previous run.
+                if (values.Count == 0)
+                {
+                    return;
+                }
+                this.MatrixCount = 0;
+                this.MatrixConfirmed = 0;
+                this.MatrixWaitingQsl = 0;
+                this.MatrixTotalConfirmed = 0;
+                List<string> c = new List<string>();
+                foreach (string str in Storage.TheUserConfiguration.SelectedStatisticBand)
+                {
+                    c.Add(str);
+                }
+                this.dataGridViewMatrix.SuspendLayout();
+                this.dataGridViewMatrix.Rows.Clear();
+                this.dataGridViewMatrix.Columns.Clear();
+                this.dataGridViewMatrix.Columns.Add("Association", "Association");
+                this.dataGridViewMatrix.Columns.Add("Region", "Region");
+                this.dataGridViewMatrix.Columns.Add("Dxcc", "Dxcc");
+                this.dataGridViewMatrix.Columns.Add("SummitCode", "Summit Code");
+                this.dataGridViewMatrix.Columns.Add("Statistics", "Statistics");
+                foreach (string str2 in c)
+                {
+                    this.dataGridViewMatrix.Columns.Add(str2, str2);
+                    // 0x23 is 35 pixels, enough room for a narrow band column.
+                    this.dataGridViewMatrix.Columns[str2].Width = 0x23;
+                    this.dataGridViewMatrix.Columns[str2].DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter;
+                }
+                this.dataGridViewMatrix.AutoResizeRows();
+                List<string> values2 = new List<string>();
+                values2.Add("Sota_Winter_Award");
+                foreach (SotaStatistic statistic in this.statistics)
+                {
+                    bool flag = false;
+                    foreach (string str3 in values)
+                    {
+                        // The country filter keeps a summit when any of its DXCC entities is among
+                        // the selected countries; int.Parse throws on a non-numeric value and the
+                        // catch below then abandons the rest of the table.
+                        if (statistic.Sota.Dxcc.Contains(int.Parse(str3)))
+                        {
+                            flag = true;
+                            break;
+                        }
+                    }
+                    if (flag)
+                    {
+                        this.MatrixCount++;
+                        // MatrixCount is incremented before this filter, so hidden summits still
+                        // count in the denominator of the progress label.
+                        if (!this.toolStripButtonHideConfirmed.Checked || statistic.WorkedStatus.Worked)
+                        {
+                            bool flag2 = false;
+                            int index = this.dataGridViewMatrix.Rows.Add();
+                            this.dataGridViewMatrix.Rows[index].Tag = statistic;
+                            this.dataGridViewMatrix.Rows[index].Cells["Association"].Value = statistic.Sota.AssociationName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Region"].Value = statistic.Sota.RegionName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Dxcc"].Value = Functions.ListToString(statistic.Sota.Dxcc, ';').ToString();
+                            this.dataGridViewMatrix.Rows[index].Cells["SummitCode"].Value = statistic.Sota.SummitCode;
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Value = statistic.Sota.SummitName;
+                            // The cell Tag holds the statistics URL that a left click on the
+                            // Statistics column opens through Process.Start.
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Tag = GetStatisticsURL(statistic.Sota.SummitCode);
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Style.Font = new Font(FontFamily.GenericSansSerif, 8.25f, FontStyle.Underline);
+                            QSO qso = null;
+                            ReceivedStatusEnum enum3 = ReceivedStatusEnum.None;
+                            foreach (string str4 in c)
+                            {
+                                Color color = Color.White;
+                                Color color2 = Color.Black;
+                                string str5 = string.Empty;
+                                Band band = statistic.TheBands.GetBand(str4);
+                                if (band.Worked)
+                                {
+                                    flag2 = true;
+                                    // This view passes the summit name, while the Phone, CW and
+                                    // Digital views pass the summit code; ComputeDetails does not
+                                    // use this argument.
+                                    this.ComputeDetails(band.WorkedStatus.Mixed.QslAndLotwRcvdStatus, false, statistic.Sota.SummitName, str4, values2, index, out color2, out color, out str5, out qso);
+                                    this.dataGridViewMatrix.Rows[index].Cells[str4].Value = str5;
+                                    this.dataGridViewMatrix.Rows[index].Cells[str4].Style.BackColor = color;
+                                    this.dataGridViewMatrix.Rows[index].Cells[str4].Style.ForeColor = color2;
+                                    this.dataGridViewMatrix.Rows[index].Cells[str4].Tag = band;
+                                    if (str5 == "Confirmed")
+                                    {
+                                        // ReceivedStatusEnum.None is the starting value, so this
+                                        // keeps whichever status is lower in the enum's order; the
+                                        // result depends on the numeric values of the enum
+                                        // members, which the order of the band loop cannot change.
+                                        if (ReceivedStatusEnum.LotwRcvd < enum3)
+                                        {
+                                            enum3 = ReceivedStatusEnum.LotwRcvd;
+                                        }
+                                    }
+                                    else if (str5 == "Waiting QSL")
+                                    {
+                                        if (ReceivedStatusEnum.Waiting < enum3)
+                                        {
+                                            enum3 = ReceivedStatusEnum.Waiting;
+                                        }
+                                    }
+                                }
+                            }
+                            // A summit counts toward the progress total once if any selected band
+                            // was worked, however many bands were worked.
+                            if (flag2)
+                            {
+                                this.MatrixTotalConfirmed++;
+                            }
+                            // Each displayed summit adds to at most one of the confirmed or
+                            // waiting tallies, chosen by the status kept in the band loop.
+                            if (enum3 == ReceivedStatusEnum.LotwRcvd)
+                            {
+                                this.MatrixConfirmed++;
+                            }
+                            else if (enum3 == ReceivedStatusEnum.Waiting)
+                            {
+                                this.MatrixWaitingQsl++;
+                            }
+                        }
+                    }
+                }
+            }
+            catch (Exception exception)
+            {
+                LogWriter.Write(exception);
+            }
+            finally
+            {
+                this.dataGridViewMatrix.ResumeLayout();
+                this.labelAwardProgress.Text = this.MatrixTotalConfirmed.ToString() + " / " + this.MatrixCount.ToString();
+                this.labelWaitingQsl.Text = this.MatrixConfirmed.ToString() + " / " + this.MatrixTotalConfirmed.ToString();
+                this.labelWaitingQslLotw.Text = this.MatrixWaitingQsl.ToString() + " / " + this.MatrixTotalConfirmed.ToString();
+            }
+        }
+
+        private void ShowAwardDetailsPhone()
+        {
+            try
+            {
+                List<string> values = this.dxccComboControl.GetValues();
+                if (values.Count == 0)
+                {
+                    return;
+                }
+                this.MatrixCount = 0;
+                this.MatrixConfirmed = 0;
+                this.MatrixWaitingQsl = 0;
+                this.MatrixTotalConfirmed = 0;
+                List<string> c = new List<string>();
+                foreach (string str in Storage.TheUserConfiguration.SelectedStatisticBand)
+                {
+                    c.Add(str);
+                }
+                this.dataGridViewMatrix.SuspendLayout();
+                this.dataGridViewMatrix.Rows.Clear();
+                this.dataGridViewMatrix.Columns.Clear();
+                this.dataGridViewMatrix.Columns.Add("Association", "Association");
+                this.dataGridViewMatrix.Columns.Add("Region", "Region");
+                this.dataGridViewMatrix.Columns.Add("Dxcc", "Dxcc");
+                this.dataGridViewMatrix.Columns.Add("SummitCode", "Summit Code");
+                this.dataGridViewMatrix.Columns.Add("Statistics", "Statistics");
+                foreach (string str2 in c)
+                {
+                    this.dataGridViewMatrix.Columns.Add(str2, str2);
+                    this.dataGridViewMatrix.Columns[str2].Width = 0x23;
+                    this.dataGridViewMatrix.Columns[str2].DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter;
+                }
+                this.dataGridViewMatrix.AutoResizeRows();
+                List<string> values2 = new List<string>();
+                values2.Add("Sota_Mountain_Goat_Award");
+                foreach (SotaStatistic statistic2 in this.statistics)
+                {
+                    bool flag3 = false;
+                    foreach (string str6 in values)
+                    {
+                        if (statistic2.Sota.Dxcc.Contains(int.Parse(str6)))
+                        {
+                            flag3 = true;
+                            break;
+                        }
+                    }
+                    if (flag3)
+                    {
+                        this.MatrixCount++;
+                        if (!this.toolStripButtonHideConfirmed.Checked || statistic2.WorkedStatus.Phone.Worked)
+                        {
+                            bool flag4 = false;
+                            int index = this.dataGridViewMatrix.Rows.Add();
+                            this.dataGridViewMatrix.Rows[index].Tag = statistic2;
+                            this.dataGridViewMatrix.Rows[index].Cells["Association"].Value = statistic2.Sota.AssociationName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Region"].Value = statistic2.Sota.RegionName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Dxcc"].Value = Functions.ListToString(statistic2.Sota.Dxcc, ';').ToString();
+                            this.dataGridViewMatrix.Rows[index].Cells["SummitCode"].Value = statistic2.Sota.SummitCode;
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Value = statistic2.Sota.SummitName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Tag = GetStatisticsURL(statistic2.Sota.SummitCode);
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Style.Font = new Font(FontFamily.GenericSansSerif, 8.25f, FontStyle.Underline);
+                            QSO qsoTmpLotw = null;
+                            ReceivedStatusEnum enum3 = ReceivedStatusEnum.None;
+                            foreach (string str7 in c)
+                            {
+                                Color color3 = Color.White;
+                                Color color4 = Color.Black;
+                                string str8 = string.Empty;
+                                Band band2 = statistic2.TheBands.GetBand(str7);
+                                if (band2.TheModes.WorkedPhone())
+                                {
+                                    flag4 = true;
+                                    this.ComputeDetails(band2.WorkedStatus.Phone.QslAndLotwRcvdStatus, false, statistic2.Sota.SummitCode, str7, values2, index, out color4, out color3, out str8, out qsoTmpLotw);
+                                    this.dataGridViewMatrix.Rows[index].Cells[str7].Value = str8;
+                                    this.dataGridViewMatrix.Rows[index].Cells[str7].Style.BackColor = color3;
+                                    this.dataGridViewMatrix.Rows[index].Cells[str7].Style.ForeColor = color4;
+                                    this.dataGridViewMatrix.Rows[index].Cells[str7].Tag = band2;
+                                    if (str8 == "Confirmed")
+                                    {
+                                        if (ReceivedStatusEnum.LotwRcvd < enum3)
+                                        {
+                                            enum3 = ReceivedStatusEnum.LotwRcvd;
+                                        }
+                                    }
+                                    else if (str8 == "Waiting QSL")
+                                    {
+                                        if (ReceivedStatusEnum.Waiting < enum3)
+                                        {
+                                            enum3 = ReceivedStatusEnum.Waiting;
+                                        }
+                                    }
+                                }
+                            }
+                            if (flag4)
+                            {
+                                this.MatrixTotalConfirmed++;
+                            }
+                            if (enum3 == ReceivedStatusEnum.LotwRcvd)
+                            {
+                                this.MatrixConfirmed++;
+                            }
+                            else if (enum3 == ReceivedStatusEnum.Waiting)
+                            {
+                                this.MatrixWaitingQsl++;
+                            }
+                        }
+                    }
+                }
+            }
+            catch (Exception exception)
+            {
+                LogWriter.Write(exception);
+            }
+            finally
+            {
+                this.dataGridViewMatrix.ResumeLayout();
+                this.labelAwardProgress.Text = this.MatrixTotalConfirmed.ToString() + " / " + this.MatrixCount.ToString();
+                this.labelWaitingQsl.Text = this.MatrixConfirmed.ToString() + " / " + this.MatrixTotalConfirmed.ToString();
+                this.labelWaitingQslLotw.Text = this.MatrixWaitingQsl.ToString() + " / " + this.MatrixTotalConfirmed.ToString();
+            }
+        }
+
+        private void ShowAwardDetailsCw()
+        {
+            try
+            {
+                List<string> values = this.dxccComboControl.GetValues();
+                if (values.Count == 0)
+                {
+                    return;
+                }
+                this.MatrixCount = 0;
+                this.MatrixConfirmed = 0;
+                this.MatrixWaitingQsl = 0;
+                this.MatrixTotalConfirmed = 0;
+                List<string> c = new List<string>();
+                foreach (string str in Storage.TheUserConfiguration.SelectedStatisticBand)
+                {
+                    c.Add(str);
+                }
+                this.dataGridViewMatrix.SuspendLayout();
+                this.dataGridViewMatrix.Rows.Clear();
+                this.dataGridViewMatrix.Columns.Clear();
+                this.dataGridViewMatrix.Columns.Add("Association", "Association");
+                this.dataGridViewMatrix.Columns.Add("Region", "Region");
+                this.dataGridViewMatrix.Columns.Add("Dxcc", "Dxcc");
+                this.dataGridViewMatrix.Columns.Add("SummitCode", "Summit Code");
+                this.dataGridViewMatrix.Columns.Add("Statistics", "Statistics");
+                foreach (string str2 in c)
+                {
+                    this.dataGridViewMatrix.Columns.Add(str2, str2);
+                    this.dataGridViewMatrix.Columns[str2].Width = 0x23;
+                    this.dataGridViewMatrix.Columns[str2].DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter;
+                }
+                this.dataGridViewMatrix.AutoResizeRows();
+                List<string> values2 = new List<string>();
+                values2.Add("Sota_Hiking_Award");
+                foreach (SotaStatistic statistic3 in this.statistics)
+                {
+                    bool flag5 = false;
+                    foreach (string str10 in values)
+                    {
+                        if (statistic3.Sota.Dxcc.Contains(int.Parse(str10)))
+                        {
+                            flag5 = true;
+                            break;
+                        }
+                    }
+                    if (flag5)
+                    {
+                        this.MatrixCount++;
+                        if (!this.toolStripButtonHideConfirmed.Checked || statistic3.WorkedStatus.Cw.Worked)
+                        {
+                            int index = this.dataGridViewMatrix.Rows.Add();
+                            bool bolQsl = false;
+                            this.dataGridViewMatrix.Rows[index].Tag = statistic3;
+                            this.dataGridViewMatrix.Rows[index].Cells["Association"].Value = statistic3.Sota.AssociationName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Region"].Value = statistic3.Sota.RegionName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Dxcc"].Value = Functions.ListToString(statistic3.Sota.Dxcc, ';').ToString();
+                            this.dataGridViewMatrix.Rows[index].Cells["SummitCode"].Value = statistic3.Sota.SummitCode;
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Value = statistic3.Sota.SummitName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Tag = GetStatisticsURL(statistic3.Sota.SummitCode);
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Style.Font = new Font(FontFamily.GenericSansSerif, 8.25f, FontStyle.Underline);
+                            QSO qsoTmpLotw = null;
+                            ReceivedStatusEnum enum3 = ReceivedStatusEnum.None;
+                            foreach (string str11 in c)
+                            {
+                                Color color5 = Color.White;
+                                Color color6 = Color.Black;
+                                string str12 = string.Empty;
+                                Band band3 = statistic3.TheBands.GetBand(str11);
+                                if (band3.TheModes.WorkedCW())
+                                {
+                                    bolQsl = true;
+                                    this.ComputeDetails(band3.WorkedStatus.Cw.QslAndLotwRcvdStatus, false, statistic3.Sota.SummitCode, str11, values2, index, out color6, out color5, out str12, out qsoTmpLotw);
+                                    this.dataGridViewMatrix.Rows[index].Cells[str11].Value = str12;
+                                    this.dataGridViewMatrix.Rows[index].Cells[str11].Style.BackColor = color5;
+                                    this.dataGridViewMatrix.Rows[index].Cells[str11].Style.ForeColor = color6;
+                                    this.dataGridViewMatrix.Rows[index].Cells[str11].Tag = band3;
+                                    if (str12 == "Confirmed")
+                                    {
+                                        if (ReceivedStatusEnum.LotwRcvd < enum3)
+                                        {
+                                            enum3 = ReceivedStatusEnum.LotwRcvd;
+                                        }
+                                    }
+                                    else if (str12 == "Waiting QSL")
+                                    {
+                                        if (ReceivedStatusEnum.Waiting < enum3)
+                                        {
+                                            enum3 = ReceivedStatusEnum.Waiting;
+                                        }
+                                    }
+                                }
+                            }
+                            if (bolQsl)
+                            {
+                                this.MatrixTotalConfirmed++;
+                            }
+                            if (enum3 == ReceivedStatusEnum.LotwRcvd)
+                            {
+                                this.MatrixConfirmed++;
+                            }
+                            else if (enum3 == ReceivedStatusEnum.Waiting)
+                            {
+                                this.MatrixWaitingQsl++;
+                            }
+                        }
+                    }
+                }
+            }
+            catch (Exception exception)
+            {
+                LogWriter.Write(exception);
+            }
+            finally
+            {
+                this.dataGridViewMatrix.ResumeLayout();
+                this.labelAwardProgress.Text = this.MatrixTotalConfirmed.ToString() + " / " + this.MatrixCount.ToString();
+                this.labelWaitingQsl.Text = this.MatrixConfirmed.ToString() + " / " + this.MatrixTotalConfirmed.ToString();
+                this.labelWaitingQslLotw.Text = this.MatrixWaitingQsl.ToString() + " / " + this.MatrixTotalConfirmed.ToString();
+            }
+        }
+
+        private void ShowAwardDetailsDigital()
+        {
+            try
+            {
+                List<string> values = this.dxccComboControl.GetValues();
+                if (values.Count == 0)
+                {
+                    return;
+                }
+                this.MatrixCount = 0;
+                this.MatrixConfirmed = 0;
+                this.MatrixWaitingQsl = 0;
+                this.MatrixTotalConfirmed = 0;
+                List<string> c = new List<string>();
+                foreach (string str in Storage.TheUserConfiguration.SelectedStatisticBand)
+                {
+                    c.Add(str);
+                }
+                this.dataGridViewMatrix.SuspendLayout();
+                this.dataGridViewMatrix.Rows.Clear();
+                this.dataGridViewMatrix.Columns.Clear();
+                this.dataGridViewMatrix.Columns.Add("Association", "Association");
+                this.dataGridViewMatrix.Columns.Add("Region", "Region");
+                this.dataGridViewMatrix.Columns.Add("Dxcc", "Dxcc");
+                this.dataGridViewMatrix.Columns.Add("SummitCode", "Summit Code");
+                this.dataGridViewMatrix.Columns.Add("Statistics", "Statistics");
+                foreach (string str2 in c)
+                {
+                    this.dataGridViewMatrix.Columns.Add(str2, str2);
+                    this.dataGridViewMatrix.Columns[str2].Width = 0x23;
+                    this.dataGridViewMatrix.Columns[str2].DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter;
+                }
+                this.dataGridViewMatrix.AutoResizeRows();
+                // The Digital view builds its award list once per row, not once per grid as the
+                // other views do; the list holds the same single code in every row.
+                foreach (SotaStatistic statistic4 in this.statistics)
+                {
+                    bool flag6 = false;
+                    foreach (string str14 in values)
+                    {
+                        if (statistic4.Sota.Dxcc.Contains(int.Parse(str14)))
+                        {
+                            flag6 = true;
+                            break;
+                        }
+                    }
+                    if (flag6)
+                    {
+                        this.MatrixCount++;
+                        if (!this.toolStripButtonHideConfirmed.Checked || statistic4.WorkedStatus.Digital.Worked)
+                        {
+                            bool flag7 = false;
+                            int index = this.dataGridViewMatrix.Rows.Add();
+                            this.dataGridViewMatrix.Rows[index].Tag = statistic4;
+                            this.dataGridViewMatrix.Rows[index].Cells["Association"].Value = statistic4.Sota.AssociationName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Region"].Value = statistic4.Sota.RegionName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Dxcc"].Value = Functions.ListToString(statistic4.Sota.Dxcc, ';').ToString();
+                            this.dataGridViewMatrix.Rows[index].Cells["SummitCode"].Value = statistic4.Sota.SummitCode;
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Value = statistic4.Sota.SummitName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Tag = GetStatisticsURL(statistic4.Sota.SummitCode);
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Style.Font = new Font(FontFamily.GenericSansSerif, 8.25f, FontStyle.Underline);
+                            List<string> l4 = new List<string>();
+                            l4.Add("Sota_Leader_Award");
+                            QSO qsoTmpLotw = null;
+                            ReceivedStatusEnum enum3 = ReceivedStatusEnum.None;
+                            foreach (string str15 in c)
+                            {
+                                Color color7 = Color.White;
+                                Color color8 = Color.Black;
+                                string str16 = string.Empty;
+                                Band band4 = statistic4.TheBands.GetBand(str15);
+                                if (band4.TheModes.WorkedDigital())
+                                {
+                                    flag7 = true;
+                                    this.ComputeDetails(band4.WorkedStatus.Digital.QslAndLotwRcvdStatus, false, statistic4.Sota.SummitCode, str15, l4, index, out color8, out color7, out str16, out qsoTmpLotw);
+                                    this.dataGridViewMatrix.Rows[index].Cells[str15].Value = str16;
+                                    this.dataGridViewMatrix.Rows[index].Cells[str15].Style.BackColor = color7;
+                                    this.dataGridViewMatrix.Rows[index].Cells[str15].Style.ForeColor = color8;
+                                    this.dataGridViewMatrix.Rows[index].Cells[str15].Tag = band4;
+                                    if (str16 == "Confirmed")
+                                    {
+                                        if (ReceivedStatusEnum.LotwRcvd < enum3)
+                                        {
+                                            enum3 = ReceivedStatusEnum.LotwRcvd;
+                                        }
+                                    }
+                                    else if (str16 == "Waiting QSL")
+                                    {
+                                        if (ReceivedStatusEnum.Waiting < enum3)
+                                        {
+                                            enum3 = ReceivedStatusEnum.Waiting;
+                                        }
+                                    }
+                                }
+                            }
+                            if (flag7)
+                            {
+                                this.MatrixTotalConfirmed++;
+                            }
+                            if (enum3 == ReceivedStatusEnum.LotwRcvd)
+                            {
+                                this.MatrixConfirmed++;
+                            }
+                            else if (enum3 == ReceivedStatusEnum.Waiting)
+                            {
+                                this.MatrixWaitingQsl++;
+                            }
+                        }
+                    }
+                }
+            }
+            catch (Exception exception)
+            {
+                LogWriter.Write(exception);
+            }
+            finally
+            {
+                this.dataGridViewMatrix.ResumeLayout();
+                this.labelAwardProgress.Text = this.MatrixTotalConfirmed.ToString() + " / " + this.MatrixCount.ToString();
+                this.labelWaitingQsl.Text = this.MatrixConfirmed.ToString() + " / " + this.MatrixTotalConfirmed.ToString();
+                this.labelWaitingQslLotw.Text = this.MatrixWaitingQsl.ToString() + " / " + this.MatrixTotalConfirmed.ToString();
+            }
+        }
+
+        private void ShowAwardDetailsBand()
+        {
+            try
+            {
+                List<string> values = this.dxccComboControl.GetValues();
+                if (values.Count == 0)
+                {
+                    return;
+                }
+                this.MatrixCount = 0;
+                this.MatrixConfirmed = 0;
+                this.MatrixWaitingQsl = 0;
+                this.MatrixTotalConfirmed = 0;
+                this.dataGridViewMatrix.SuspendLayout();
+                this.dataGridViewMatrix.Rows.Clear();
+                this.dataGridViewMatrix.Columns.Clear();
+                this.dataGridViewMatrix.Columns.Add("Association", "Association");
+                this.dataGridViewMatrix.Columns.Add("Region", "Region");
+                this.dataGridViewMatrix.Columns.Add("Dxcc", "Dxcc");
+                this.dataGridViewMatrix.Columns.Add("SummitCode", "Summit Code");
+                this.dataGridViewMatrix.Columns.Add("Statistics", "Statistics");
+                // Only the award's own band gets a column; Award.Band must be set, or adding the
+                // column fails and the catch leaves an empty grid.
+                this.dataGridViewMatrix.Columns.Add(this.TheAward.Band, this.TheAward.Band);
+                this.dataGridViewMatrix.Columns[this.TheAward.Band].Width = 0x23;
+                this.dataGridViewMatrix.Columns[this.TheAward.Band].DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter;
+                this.dataGridViewMatrix.AutoResizeRows();
+                List<string> c = new List<string>();
+                // All four mode award codes are passed along, though ComputeDetails does not read
+                // this list.
+                c.Add("Sota_Winter_Award");
+                c.Add("Sota_Mountain_Goat_Award");
+                c.Add("Sota_Hiking_Award");
+                c.Add("Sota_Leader_Award");
+                foreach (SotaStatistic statistic5 in this.statistics)
+                {
+                    bool flag8 = false;
+                    foreach (string str18 in values)
+                    {
+                        if (statistic5.Sota.Dxcc.Contains(int.Parse(str18)))
+                        {
+                            flag8 = true;
+                            break;
+                        }
+                    }
+                    if (flag8)
+                    {
+                        // The band is looked up once per summit, and the same Band object feeds
+                        // both the visibility filter and the cell, so the two cannot disagree.
+                        Band band5 = statistic5.TheBands.GetBand(this.TheAward.Band);
+                        this.MatrixCount++;
+                        if (!this.toolStripButtonHideConfirmed.Checked || band5.Worked)
+                        {
+                            int index = this.dataGridViewMatrix.Rows.Add();
+                            this.dataGridViewMatrix.Rows[index].Tag = statistic5;
+                            this.dataGridViewMatrix.Rows[index].Cells["Association"].Value = statistic5.Sota.AssociationName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Region"].Value = statistic5.Sota.RegionName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Dxcc"].Value = Functions.ListToString(statistic5.Sota.Dxcc, ';').ToString();
+                            this.dataGridViewMatrix.Rows[index].Cells["SummitCode"].Value = statistic5.Sota.SummitCode;
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Value = statistic5.Sota.SummitName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Tag = GetStatisticsURL(statistic5.Sota.SummitCode);
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Style.Font = new Font(FontFamily.GenericSansSerif, 8.25f, FontStyle.Underline);
+                            Color color9 = Color.White;
+                            Color color10 = Color.Black;
+                            string str20 = string.Empty;
+                            QSO qso = null;
+                            if (band5.Worked)
+                            {
+                                // In the single-band view the worked total is counted here, and
+                                // ComputeDetails updates the confirmed and waiting tallies because
+                                // true is passed.
+                                this.MatrixTotalConfirmed++;
+                                this.ComputeDetails(band5.WorkedStatus.Mixed.QslAndLotwRcvdStatus, true, statistic5.Sota.SummitCode, this.TheAward.Band, c, index, out color10, out color9, out str20, out qso);
+                                this.dataGridViewMatrix.Rows[index].Cells[this.TheAward.Band].Value = str20;
+                                this.dataGridViewMatrix.Rows[index].Cells[this.TheAward.Band].Style.BackColor = color9;
+                                this.dataGridViewMatrix.Rows[index].Cells[this.TheAward.Band].Style.ForeColor = color10;
+                                this.dataGridViewMatrix.Rows[index].Cells[this.TheAward.Band].Tag = band5;
+                            }
+                        }
+                    }
+                }
+            }
+            catch (Exception exception)
+            {
+                LogWriter.Write(exception);
+            }
+            finally
+            {
+                this.dataGridViewMatrix.ResumeLayout();
+                this.labelAwardProgress.Text = this.MatrixTotalConfirmed.ToString() + " / " + this.MatrixCount.ToString();
+                this.labelWaitingQsl.Text = this.MatrixConfirmed.ToString() + " / " + this.MatrixTotalConfirmed.ToString();
+                this.labelWaitingQslLotw.Text = this.MatrixWaitingQsl.ToString() + " / " + this.MatrixTotalConfirmed.ToString();
+            }
+        }
+
+        private void ComputeDetails(ReceivedStatusEnum resStatus, bool bolQsl, string strTmpCall, string strBand, List<string> lstAwards, int iRow, out Color tmpForeColor, out Color tmpBackColor, out string tmpQslColor, out QSO qsoTmpLotw)
+        {
+            qsoTmpLotw = null;
+            tmpForeColor = Color.Black;
+            tmpBackColor = Color.White;
+            // Odd rows get a Gainsboro background so a cell left without a status still matches
+            // the grid's alternating row shading; a status colour set below overrides it.
+            if ((iRow % 2) != 0)
+            {
+                tmpBackColor = Color.Gainsboro;
+            }
+            tmpQslColor = string.Empty;
+            try
+            {
+                // When the worked-type filter is "%", every received or pending status shows as
+                // "Waiting QSL" in YellowGreen, so callers that count "Confirmed" results never
+                // increment their confirmed tally in this mode.
+                if (this.cboWorkedType.Text == "%")
+                {
+                    switch (resStatus)
+                    {
+                        case ReceivedStatusEnum.QslAndLotwRcvd:
+                        case ReceivedStatusEnum.QslRcvd:
+                        case ReceivedStatusEnum.LotwRcvd:
+                            tmpBackColor = Color.YellowGreen;
+                            tmpForeColor = Color.Black;
+                            tmpQslColor = "Waiting QSL";
+                            // Only the single-band view passes true here; the mode views pass
+                            // false and count per summit from the returned text, so each summit is
+                            // counted once and not once per band.
+                            if (bolQsl)
+                            {
+                                this.MatrixConfirmed++;
+                            }
+                            break;
+
+                        case ReceivedStatusEnum.Requested:
+                        case ReceivedStatusEnum.Waiting:
+                            tmpBackColor = Color.YellowGreen;
+                            tmpForeColor = Color.Black;
+                            tmpQslColor = "Waiting QSL";
+                            if (bolQsl)
+                            {
+                                this.MatrixWaitingQsl++;
+                            }
+                            break;
+
+                        default:
+                            tmpQslColor = string.Empty;
+                            break;
+                    }
+                }
+                else
+                {
+                    switch (resStatus)
+                    {
+                        case ReceivedStatusEnum.QslAndLotwRcvd:
+                        case ReceivedStatusEnum.QslRcvd:
+                        case ReceivedStatusEnum.LotwRcvd:
+                            tmpBackColor = Color.Violet;
+                            tmpForeColor = Color.White;
+                            tmpQslColor = "Confirmed";
+                            if (bolQsl)
+                            {
+                                this.MatrixConfirmed++;
+                            }
+                            break;
+
+                        case ReceivedStatusEnum.Requested:
+                        case ReceivedStatusEnum.Waiting:
+                            tmpBackColor = Color.Gray;
+                            tmpForeColor = Color.White;
+                            tmpQslColor = "Waiting QSL";
+                            if (bolQsl)
+                            {
+                                this.MatrixWaitingQsl++;
+                            }
+                            break;
+
+                        default:
+                            tmpQslColor = string.Empty;
+                            break;
+                    }
+                }
+            }
+            catch
+            {
+            }
+        }
+
+        private string GetStatisticsURL(string strCode)
+        {
+            string[] textArray1;
+            try
+            {
+                // The pattern needs "SM", then a slash, then at least one further character,
+                // matched without regard to case; codes without this shape return an empty string
+                // and the Statistics cell opens nothing.
+                Regex regex = new Regex(@"(SM)(.*)(\/)(.*)" + @".+", RegexOptions.IgnoreCase | RegexOptions.Singleline);
+                Match match = regex.Match(strCode);
+                if (match.Success)
+                {
+                    // Group 1 is the literal "SM" text as it appears in the code and group 3 is
+                    // the literal "/", so the path is built from those captures and not from the
+                    // association or region parts.
+                    string str = match.Groups[1].ToString();
+                    string str2 = match.Groups[3].ToString();
+                    // The result is the map base URL given to SotaMapsUrl, followed by
+                    // "SE/browse/", the captured prefix, a slash, the captured slash, "/summits/"
+                    // and the full summit code. The base URL is empty until SotaMapsUrl is called.
+                    textArray1 = new string[] { this.m_sMapUrl, @"SE/browse/", str, @"/", str2, @"/summits/", strCode };
+                    return string.Concat(textArray1);
+                }
+                return string.Empty;
+            }
+            catch (Exception)
+            {
+                return string.Empty;
+            }
+        }
+
+        /// <summary>
+        /// The export list is built from the award's parameters plus worked-type and date
+        /// conditions; dates are formatted as yyyyMMdd to match the QSODATE column. It does nothing
+        /// when no database is open.
+        /// </summary>
+        private void toolStripMenuItemCSV_Click(object sender, EventArgs e)
+        {
+            try
+            {
+                if (DatabaseManagement.CurrentDatabase != null)
+                {
+                    QueryParameters parameters = new QueryParameters();
+                    parameters = parameters.MergeParameters(this.TheAward.AwardSearchParameters);
+                    // The "%" type and the other non-QSO types both add the TEMP_VALUE condition;
+                    // only the QSO type skips it, and every type except "%" adds the SOTA_OK
+                    // condition.
+                    if (this.cboWorkedType.Text == "%")
+                    {
+                        parameters.Add(new QueryParameter("TEMP_VALUE", "", StringLookup.cc(-553679914), string.Empty));
+                    }
+                    else if (this.cboWorkedType.Text == "QSO")
+                    {
+                        parameters.Add(new QueryParameter("SOTA_OK", "TEMP_VALUE", StringLookup.cc(-553679914), string.Empty));
+                    }
+                    else
+                    {
+                        parameters.Add(new QueryParameter("TEMP_VALUE", "", StringLookup.cc(-553679914), string.Empty));
+                        parameters.Add(new QueryParameter("SOTA_OK", "TEMP_VALUE", StringLookup.cc(-553679914), string.Empty));
+                    }
+                    if (this.dateTimePickerFrom.Checked)
+                    {
+                        parameters.Add(new QueryParameter("TEMP_VALUE", "QSODATE", StringLookup.cc(-553679960), this.dateTimePickerFrom.Value.ToString("yyyyMMdd")));
+                    }
+                    if (this.dateTimePickerTo.Checked)
+                    {
+                        parameters.Add(new QueryParameter("QSODATE", "QSODATE", StringLookup.cc(-553680316), this.dateTimePickerTo.Value.ToString("yyyyMMdd")));
+                    }
+                    FormShowSOTAQsl lsl = new FormShowSOTAQsl(parameters);
+                    try
+                    {
+                        lsl.ContextMenuClickEvent += new FormShowSOTAQsl.ContextMenuClickHandler(this.ContextMenuClick);
+                        lsl.ExportToAdifEvent += new FormShowSOTAQsl.ExportToAdifHandler(this.ExportToADIF);
+                        lsl.ExportToCSVEvent += new FormShowSOTAQsl.ExportToCSVHandler(this.ExportToCSV);
+                        lsl.ExportToSotaActivatorEvent += new FormShowSOTAQsl.ExportToSotaActivatorHandler(this.ExportToSOTAActivator);
+                        lsl.ExportToSotaChaserEvent += new FormShowSOTAQsl.ExportToSotaChaserHandler(this.ExportToSOTAChaser);
+                        lsl.ShowDialog();
+                    }
+                    finally
+                    {
+                        lsl.Dispose();
+                    }
+                }
+            }
+            catch (Exception exception)
+            {
+                LogWriter.Write(exception);
+            }
+        }
+
+        public delegate void ContextMenuClickHandler(string action, string qsoId);
+
+        public delegate void ExportToAdifHandler(Log tempLog);
+
+        public delegate void ExportToCsvHandler(Log tempLog);
+
+        public delegate void ExportToSotaActivatorHandler(Log tempLog);
+
+        public delegate void ExportToSotaChaserHandler(Log tempLog);
+    }
+}

@@ -1,0 +1,38 @@
+using System;
+using System.Runtime.Serialization;
+
+namespace LogOM.BE
+{
+  /// <summary>
+  /// Map export data: a locator and the log attached to it.
+  /// </summary>
+  [Serializable]
+  [DataContract(Namespace = "http//Log4OM/BE")]
+  public class Kml
+  {
+    public Kml(String providedlocator)
+    {
+      // Writes the field directly, so the Trim and ToUpper in the setter are skipped here.
+      locator = providedlocator;
+    }
+
+    [DataMember]
+    public String Locator
+    {
+      get { return locator; }
+      // Normalised to trimmed upper case; a null value throws.
+      set { locator = value.Trim().ToUpper(); }
+    }
+
+    [DataMember]
+    public Log AttachedLog
+    {
+      get { return attachedLog; }
+      set { attachedLog = value; }
+    }
+
+    private String locator = String.Empty;
+    private Log attachedLog = new Log();
+
+  }
+}

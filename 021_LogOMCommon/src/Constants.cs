@@ -1,0 +1,76 @@
+using System;
+using System.Reflection;
+
+namespace LogOM.Common
+{    
+    /// <summary>
+    /// Constants used within Log4OM.
+    /// </summary>    
+    public static class Constants
+    {
+        /// <summary>
+        /// Log4OM Folder. This folder contains application generated files as well as log books.
+        /// </summary>
+        public static String Log4OMFolder = String.Concat(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "\\OBLEMEX");
+
+        /// <summary>
+        /// Backup folder under Log4OMFolder.
+        /// </summary>
+        public static String Log4OMBackupFolder = String.Concat(Log4OMFolder, @"\Backups");
+
+        /// <summary>
+        /// Network control folder under Log4OMFolder.
+        /// </summary>
+        public static String Log4OMNetControlFolder = String.Concat(Log4OMFolder, @"\NetControl");
+
+        /// <summary>
+        /// Hamlib folder under Log4OMFolder.
+        /// </summary>
+        public static String Log4OMHamlibFolder = String.Concat(Log4OMFolder, @"\Hamlib");
+
+        /// <summary>
+        /// Log folder under Log4OMFolder.
+        /// </summary>
+        public static String Log4OMLogFolder = String.Concat(Log4OMFolder, @"\Log");
+
+        /// <summary>
+        /// Labels folder under Log4OMFolder.
+        /// </summary>
+        public static String Log4OMLabelFolder = String.Concat(Log4OMFolder, @"\Labels");
+
+        /// <summary>
+        /// Audio folder under Log4OMFolder.
+        /// </summary>
+        public static String Log4OMAudioFolder = String.Concat(Log4OMFolder, @"\Audio");
+
+        /// <summary>
+        /// Awards folder under Log4OMFolder.
+        /// </summary>
+        public static String Log4OMAwardsFolder = String.Concat(Log4OMFolder, @"\Awards");
+
+        /// <summary>
+        /// Temporary folder under Log4OMFolder.
+        /// </summary>
+        public static String Log4OMTemporaryFolder = String.Concat(Log4OMFolder, @"\Temporary");
+        
+        /// <summary>
+        /// Path of the Log4OM application.
+        /// </summary>
+        public static String Log4OMApplicationPath = String.Concat(System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().GetName().CodeBase).Replace(@"file:\", String.Empty), @"\");
+
+        /// <summary>
+        /// Current version of Log4OM database.
+        /// </summary>
+        public static int ActualDatabaseVersion = 6;
+
+        /// <summary>
+        /// Dx Cluster heart beat time in seconds
+        /// </summary>
+        public static int ClusterHeartBeatTimeInSeconds = 240;
+
+        /// <summary>
+        /// Maximum number of spots to consider
+        /// </summary>
+        public static int MaxNumberOfClusterSpot = 300;
+    }
+}

@@ -1,0 +1,135 @@
+Imports BBlogger
+Namespace Global.BribeRio
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Public Class UCLogger
+    Inherits System.Windows.Forms.UserControl
+
+    'UserControl esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            ' When disposing is False the call comes from the finalizer, so the managed components
+            ' are left alone. components is Nothing when the designer never created the container.
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            ' Runs in Finally so the base control is always disposed and its window handle
+            ' released, even if disposing the components throws.
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Richiesto da Progettazione Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    ''' <summary>
+    ''' Because these fields are WithEvents, assigning one moves every Handles-bound handler to the
+    ''' new object. Setting one to Nothing unhooks those handlers.
+    ''' </summary>
+    Friend WithEvents ToolStripSeparator25 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents BtnNewQso As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnSearchLog As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Qslsend As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents SetYToQslS As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SetDToQslS As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SetOToQslS As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SetIToQslS As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Qslrx As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents SetYToQslR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator47 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SetDToQslR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator46 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SetIToQslR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnRac As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnManager As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator24 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnColonne As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents MenuRiordinoColonne As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator48 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuAutosizeColonne As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuAutoCol As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator50 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuManualCol As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator49 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuGridFont As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator51 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents LogDiplayedToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExactToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PartialToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Menu100rec As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Menu1000rec As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Menu5000rec As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Menu10000rec As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Menu20000rec As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuHeaderStyle As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BtnSpeddSearch As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuGridLog2 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents MenuModQso As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuExportAdif As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator22 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuQthSelection As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator53 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuCheckDXCC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuDelSelection As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuStatusDXCC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator16 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuEliminaQSO As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents StatusLog As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripSeparator17 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuStatusCall As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuModificaQSO As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuGridLog As System.Windows.Forms.ContextMenuStrip
+    ''' <summary>
+    ''' A Windows Forms timer raises Tick on the UI thread, so its handlers can touch GridLog and
+    ''' the toolbar without Invoke.
+    ''' </summary>
+    Friend WithEvents TimerLog As System.Windows.Forms.Timer
+    Friend WithEvents GridLog As System.Windows.Forms.DataGridView
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuInviaQSLEmail As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BtnFastQSO As System.Windows.Forms.ToolStripButton
+
+    ''' <summary>
+    ''' A Short starts at 0, so the control is in manual column mode until something sets this
+    ''' field.
+    ''' </summary>
+    Private ModoColumn As Short '   0 manuale ; 1 autosize
+
+    ''' <summary>
+    ''' RaiseEvent with no subscribers does nothing, so raising this event never needs a null check.
+    ''' </summary>
+    Public Event LogStarted As LogStartedEventHandler
+
+    ''' <summary>
+    ''' These flags start as False until they are set, so every column they stand for counts as off
+    ''' by default.
+    ''' </summary>
+    Dim coleQslr As Boolean
+    Dim colLotW As Boolean
+    Dim colQslr As Boolean
+    Dim colQsls As Boolean
+
+    ''' <summary>
+    ''' This stays Nothing until it is assigned, so any member that reads it before then gets a
+    ''' NullReferenceException.
+    ''' </summary>
+    Dim logTable As DataTable
+
+End Class
+End Namespace

@@ -1,0 +1,65 @@
+Partial Class FormCluster
+    Inherits UiExtender.Docking.DockContent
+
+    Friend WithEvents ToolStrip2 As System.Windows.Forms.ToolStrip
+    Friend WithEvents BtnConnect As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtnDisconnect As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtnClear As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtnSendSpot As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Lblimg As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents TextNewOne As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents NotifyIcon As System.Windows.Forms.NotifyIcon
+
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents TabCluster As System.Windows.Forms.TabControl
+    Friend WithEvents TabMONITOR As System.Windows.Forms.TabPage
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
+    Friend WithEvents TabSpotdx As System.Windows.Forms.TabPage
+    Friend WithEvents TabMAIL As System.Windows.Forms.TabPage
+    Friend WithEvents TabANN As System.Windows.Forms.TabPage
+    Friend WithEvents TabFilter As System.Windows.Forms.TabPage
+    Friend WithEvents SplitContainer3 As System.Windows.Forms.SplitContainer
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TimerRadio As System.Windows.Forms.Timer
+    Friend WithEvents TabWWV As System.Windows.Forms.TabPage
+    Friend WithEvents SplitWWV As System.Windows.Forms.SplitContainer
+    Friend WithEvents ToolWWV As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolGREYLINE As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolLAST10WWV As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolLAST100WWV As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolProp As System.Windows.Forms.ToolStripButton
+  Friend WithEvents SplitContainer4 As System.Windows.Forms.SplitContainer
+  Friend WithEvents SplitContainer5 As System.Windows.Forms.SplitContainer
+  Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+  Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+  Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+  Friend WithEvents BtnEditNodeTelnet As System.Windows.Forms.Button
+  Friend WithEvents LinkTelnet As System.Windows.Forms.LinkLabel
+  Friend WithEvents BtnDeleteNodeTelnet As System.Windows.Forms.Button
+  Friend WithEvents BtnAddNodeTelnet As System.Windows.Forms.Button
+  Friend WithEvents Label5 As System.Windows.Forms.Label
+  Friend WithEvents CmbListNodiTelnet As System.Windows.Forms.ComboBox
+  Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
+  Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+  Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+  Friend WithEvents CmbHandshake As System.Windows.Forms.ComboBox
+  Friend WithEvents Label10 As System.Windows.Forms.Label
+  Friend WithEvents TxtMonitor As System.Windows.Forms.RichTextBox
+  Friend WithEvents BtnSetRadio As System.Windows.Forms.Button
+  Friend WithEvents Label9 As System.Windows.Forms.Label
+  Friend WithEvents TxtListCmd As System.Windows.Forms.RichTextBox
+  Friend WithEvents BtnEditNodeRadio As System.Windows.Forms.Button
+  Friend WithEvents CmbTnc As System.Windows.Forms.ComboBox
+  Friend WithEvents Label8 As System.Windows.Forms.Label
+  Friend WithEvents BtnDeleteNodeRadio As System.Windows.Forms.Button
+  Friend WithEvents BtnAddNodeRadio As System.Windows.Forms.Button
+  Friend WithEvents CmbListNodiRadio As System.Windows.Forms.ComboBox
+  Friend WithEvents Label2 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,65 @@
+Partial Class FormTerm
+    Inherits UiExtender.Docking.DockContent
+
+    Friend WithEvents Macro19 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Macro20 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TimerUtc As System.Windows.Forms.Timer
+    Friend WithEvents MenuHisRsq As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents LblEpc As System.Windows.Forms.Label
+    Friend WithEvents TextRSTr As System.Windows.Forms.TextBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents LblModesetting As System.Windows.Forms.Label
+    Friend WithEvents LblUtc As System.Windows.Forms.Label
+    Friend WithEvents TextUtc As System.Windows.Forms.TextBox
+    Friend WithEvents TextNumber As System.Windows.Forms.TextBox
+    Friend WithEvents CmbBand As System.Windows.Forms.ComboBox
+    Friend WithEvents CmbMode As System.Windows.Forms.ComboBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents TextRSTs As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents TextCOMMENT As System.Windows.Forms.TextBox
+    Friend WithEvents TextLOCATOR As System.Windows.Forms.TextBox
+    Friend WithEvents TextQTH As System.Windows.Forms.TextBox
+    Friend WithEvents TextNAME As System.Windows.Forms.TextBox
+    Friend WithEvents TextCALL As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents LblLotw As System.Windows.Forms.Label
+    Friend WithEvents ToolStripContainer1 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents ToolBBtermSet2 As System.Windows.Forms.ToolStrip
+    Friend WithEvents Btnsetting As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator27 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnMytag As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator41 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolScope As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents ToolNet As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator16 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents WidthOfdisplayeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Hz1000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Hz2000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Hz3000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CmdTx As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator33 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripLabel1 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents CheckSaverx As System.Windows.Forms.CheckBox
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Public WithEvents CmbQslS As System.Windows.Forms.ComboBox
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator24 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RTTYFilterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FiltroIIR As System.Windows.Forms.ToolStripMenuItem
+
+End Class

@@ -1,0 +1,57 @@
+Partial Class UCLogger
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents ToolStripSeparator25 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents BtnNewQso As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnSearchLog As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Qslsend As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents SetYToQslS As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SetDToQslS As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SetOToQslS As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SetIToQslS As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Qslrx As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents SetYToQslR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator47 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SetDToQslR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator46 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SetIToQslR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnRac As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnManager As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator24 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnColonne As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents MenuRiordinoColonne As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator48 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuAutosizeColonne As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuAutoCol As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator50 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuManualCol As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator49 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuGridFont As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator51 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents LogDiplayedToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExactToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PartialToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Menu100rec As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Menu1000rec As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Menu5000rec As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Menu10000rec As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Menu20000rec As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuHeaderStyle As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BtnSpeddSearch As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuGridLog2 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents MenuModQso As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuExportAdif As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator22 As System.Windows.Forms.ToolStripSeparator
+End Class

@@ -1,0 +1,62 @@
+Partial Class UCcluster
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents ToolStrip2 As Windows.Forms.ToolStrip
+    Friend WithEvents BtnConnect As Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnDisconnect As Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnClear As Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnSendSpot As Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator5 As Windows.Forms.ToolStripSeparator
+    Friend WithEvents Lblimg As Windows.Forms.ToolStripLabel
+    Friend WithEvents TextNewOne As Windows.Forms.ToolStripTextBox
+    Friend WithEvents MenuReadMsg As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator19 As Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuMessage As Windows.Forms.ContextMenuStrip
+    Friend WithEvents MenuDeleteMsg As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TimerPreamble As Windows.Forms.Timer
+    Friend WithEvents TimerWatch As Windows.Forms.Timer
+    Friend WithEvents TimerTalk As Windows.Forms.Timer
+    Friend WithEvents TimerClock As Windows.Forms.Timer
+    Friend WithEvents TimerRadio As Windows.Forms.Timer
+    Friend WithEvents ToolTip1 As Windows.Forms.ToolTip
+    Friend WithEvents NotifyIcon As Windows.Forms.NotifyIcon
+    Friend WithEvents TimerEndSpots As Windows.Forms.Timer
+    Friend WithEvents SplitContainer1 As Windows.Forms.SplitContainer
+    Friend WithEvents TabCluster As Windows.Forms.TabControl
+    Friend WithEvents TabMONITOR As Windows.Forms.TabPage
+    Friend WithEvents SplitContainer2 As Windows.Forms.SplitContainer
+    Friend WithEvents TextClusterRX As Windows.Forms.RichTextBox
+    Friend WithEvents FlowCmd As Windows.Forms.FlowLayoutPanel
+    Friend WithEvents TextClusterTX As Windows.Forms.RichTextBox
+    Friend WithEvents TabSpotdx As Windows.Forms.TabPage
+    Friend WithEvents Gridspot As Windows.Forms.DataGridView
+    Friend WithEvents ColFrq As Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ColCall As Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ColNote As Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ColUTC As Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ColDxde As Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ColCountry As Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ColBshort As Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ColBlong As Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ColnewOne As Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Collotw As Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Colband As Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents TabBands As Windows.Forms.TabPage
+    Friend WithEvents SplitContainer6 As Windows.Forms.SplitContainer
+    Friend WithEvents FlowBands As Windows.Forms.FlowLayoutPanel
+    Friend WithEvents GridBands As Windows.Forms.DataGridView
+    Friend WithEvents colfrq2 As Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colcall2 As Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colnote2 As Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colutc2 As Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents coldxde2 As Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colcountry2 As Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colbshort2 As Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colblong2 As Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colnewone2 As Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents collotw2 As Windows.Forms.DataGridViewTextBoxColumn
+
+End Class
