@@ -6,7 +6,7 @@ namespace LogOM.Common
     /// <summary>
     /// Constants used within Log4OM.
     /// </summary>    
-    public static class Constants
+    public static partial class Constants
     {
         /// <summary>
         /// Log4OM Folder. This folder contains application generated files as well as log books.
@@ -72,5 +72,29 @@ namespace LogOM.Common
         /// Maximum number of spots to consider
         /// </summary>
         public static int MaxNumberOfClusterSpot = 300;
+
+        // File name parts used by Functions' data and command files.
+        public const String TxtFileExtension = ".txt";
+        public const String DefaultFileVersionExtension1 = "1";
+        public const String DATFileExtension1 = "1.dat";
+        public const String FormatFileExtension = ".dat";
+        public const String DefaultFileVersionExtension2 = "1.csv";
+        public const String RegexSplit = "\r\n";
+        public const String DecimalComma = ",";
+
+        // Modes and bands that FixModeToV3 / FixModeToInternal compare against.
+        public const String Digi = "DIGI";
+        public const String USB = "USB";
+        public const String LSB = "LSB";
+        public const String m160 = "160m";
+        public const String m80 = "80m";
+        public const String m60 = "60m";
+
+        // The three parts of SimplifiedExtractCallsign's pattern: an optional prefix ending in a
+        // slash, the call sign, and an optional suffix after a slash.
+        public const String StandardCallsignRegexPattern1 = @"^(?<prefix1>[A-Z0-9]+/)?";
+        public const String StandardCallsignRegexPattern2 = @"(?<callsign1>[A-Z0-9]+)";
+        public const String StandardCallsignRegexPattern3 = @"(?<suffix1>/[A-Z0-9]+)?$";
     }
 }
+
