@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using System.Runtime.Serialization;
-using LogOM.ADIF;
 using LogOM.Common;
 using System.Text.RegularExpressions;
 using System.Linq;
