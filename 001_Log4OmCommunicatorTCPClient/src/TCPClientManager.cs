@@ -360,7 +360,7 @@ namespace Log4OmCommunicator.TCPClient
 
 		#region Keep Alive
 
-		private static void ClientSocketKeepAlive(object sender, EventArgs e)
+		public static void ClientSocketKeepAlive(object sender, EventArgs e)
 		{
 			try
 			{

@@ -162,7 +162,8 @@ namespace Log4OmCommunicator.TCPClient
 						}
 						break;
 
-					// APPLICATION EVENT
+					// APPLICATION EVENT (the server's ShutdownCommunicator sends Close)
+					case MessageTypeEnum.Close:
 					case MessageTypeEnum.Application:
 						StorageFile.CallShutdownApplicationEvent();
 						break;

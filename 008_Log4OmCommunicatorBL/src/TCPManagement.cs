@@ -150,10 +150,8 @@ namespace Log4OmCommunicator.BL
                         {
                             LogWriter.Write("Listener - Adif received via TCP Port", LogWriter.Log4OmLogLevel.Notice);
 
-                            // Removes only the first four characters ("<?xm"), so the handler
-                            // receives a string starting with "l" followed by the rest of the
-                            // declaration and document.
-                            string adifData = xml.Substring(4, xml.Length - 4);
+                            // Removes the XML declaration, so the handler receives the document.
+                            string adifData = xml.Substring(xml.IndexOf("?>") + 2);
                             if (tcpIncomingAddMessageEvent == null || string.IsNullOrEmpty(adifData))
                                 continue;
                             // Handlers run on the listener thread; an exception in one is caught
@@ -192,8 +190,8 @@ namespace Log4OmCommunicator.BL
 
                 _pstRotatorClient = new UdpClient();
                 // Commands are broadcast to the whole local subnet on the configured port rather
-                // than sent to one host.
-                _pstRotatorEndpoint = new IPEndPoint(IPAddress.Broadcast, StorageFile.TheProgramConfig.PstConfiguration.PortPstRotator);
+                // than sent to one host, unless the PstRotatorAddress setting names a host.
+                _pstRotatorEndpoint = new IPEndPoint(IPAddress.Parse(System.Configuration.ConfigurationManager.AppSettings["PstRotatorAddress"] ?? IPAddress.Broadcast.ToString()), StorageFile.TheProgramConfig.PstConfiguration.PortPstRotator);
             }
             catch (Exception ex)
             {

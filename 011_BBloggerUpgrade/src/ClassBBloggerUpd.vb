@@ -466,7 +466,7 @@ Public Class ClassBBloggerUpd
                 Dim contenuto As System.IO.Stream
                 Dim lettore As System.IO.StreamReader
                 Dim risultato As String
-                Dim urlaggiorna As String = "http://www.radioclub.example/bbupd.txt"
+                Dim urlaggiorna As String = My.Settings.UpdateListUrl
                 Dim client As New System.Net.WebClient()
                 contenuto = client.OpenRead(urlaggiorna)
                 lettore = New System.IO.StreamReader(contenuto)

@@ -58,7 +58,7 @@ Public Class ClassZIP
             ' Impostare qui il nome e il percorso del file ZIP risultante, ad es.
             ' FileZipped = "C:\temp\Documento.zip"
 
-            Dim Crc32 As New ICSharpCode.SharpZipLib.Checksums.Crc32()
+            Dim Crc32 As New ICSharpCode.SharpZipLib.Checksum.Crc32()
             Dim fs As FileStream = File.OpenRead(FileToZip)
             Using s As New ZipOutputStream(File.Create(FileZipped))
                 ' The whole file is read into a single array. For an empty file the upper bound is

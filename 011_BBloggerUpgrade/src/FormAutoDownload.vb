@@ -395,7 +395,7 @@ Public Class FormAutoDownload
             FileNameToDownload = ParFileNameToDownload & ".zip"
             Me.PBprogress.Value = 0
             Me.DownLoader = New WebClient()
-            Dim url As New Uri("http://updates.example/upd/" & FileNameToDownload)
+            Dim url As New Uri(My.Settings.UpdatePackagesUrl & FileNameToDownload)
             DownLoader.DownloadFileAsync(url, Application.StartupPath & "\" & FileNameToDownload)
 
         Catch ex As Exception

@@ -39,7 +39,7 @@ Module ModuleGlobal
                 Dim theReply As System.Net.NetworkInformation.PingReply
                 ' The ping runs only when the adapter check reports no network; any ping failure
                 ' leaves the result False.
-                theReply = theSender.Send("www.google.com")
+                theReply = theSender.Send(My.Settings.PingHost)
                 If theReply.Status = Net.NetworkInformation.IPStatus.Success Then
                     connesso = True
                 End If

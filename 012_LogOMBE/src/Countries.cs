@@ -80,7 +80,7 @@ namespace LogOM.BE
                 cleanedCallsign = string.Empty;
                 strippedCallsign = string.Empty;
 
-                Functions.SimplifiedExtractCallsign(theCallsign, ref cleanedCallsign, ref strippedCallsign);
+                Functions.SimplifiedExtractCallsign(theCallsign, out cleanedCallsign, out strippedCallsign);
 
                 Regex re = null;
                 Match ma = null;

@@ -20,7 +20,16 @@ namespace LogOM.BE
         [EnumMember]
         DIGITAL,
         [EnumMember]
-        PHONE
+        PHONE,
+        [EnumMember]
+        Television,
+        [EnumMember]
+        DigitalCW,
+        // Other names callers use for the same values.
+        Cw = CW, CwOrBoth = CW,
+        Digital = DIGITAL, Digi = DIGITAL, Data = DIGITAL, DataDigital = DIGITAL, DataOrBoth = DIGITAL,
+        Phone = PHONE, SSB = PHONE, PhoneOrBoth = PHONE,
+        NONE = UNDEFINED, Unknown = UNDEFINED
     };
 
     /// <summary>
@@ -49,7 +58,9 @@ namespace LogOM.BE
     {
         Requested,
         No,
-        Both
+        Both,
+        // Other names callers use for the same values.
+        OnlyRequested = Requested, OnlyNotRequested = No, Any = Both
     }
 
     /// <summary>
@@ -62,7 +73,10 @@ namespace LogOM.BE
         Bureau,
         Direct,
         Manager,
-        ManagerDirect
+        ManagerDirect,
+        Auto,
+        // Other names callers use for the same values.
+        None = NoSend, Buro = Bureau
     }
 
     /// <summary>
@@ -77,7 +91,26 @@ namespace LogOM.BE
         Requested,
         Worked,
         Unworked,
-        Invalid
+        Invalid,
+        NotVerified,
+        QslAndLotwRcvd,
+        DoNotRequest,
+        Eqsl,
+        NotSent,
+        NotSet,
+        NeededForBand,
+        NotQsoNotConfirmed,
+        Empty,
+        ConfirmedNoNeed,
+        Unknown,
+        // Ranks before Verified where callers keep the lowest status.
+        CreditGranted = -1,
+        // Other names callers use for the same values.
+        Bureau = Confirmed, Complete = Confirmed, QslRcvd = Confirmed, QslReceived = Confirmed,
+        Granted = CreditGranted, CreditSubmitted = Submitted, Waiting = Submitted,
+        LotwRcvd = Verified, LotwReceived = Verified, QslAndLotwReceived = QslAndLotwRcvd,
+        NoQsl = Worked, NotConfirmed = Worked, QslSent = Requested,
+        None = Unworked, NotWorked = Unworked, Needed = Unworked, Reset = Unworked
     }
 
     /// <summary>
@@ -92,7 +125,15 @@ namespace LogOM.BE
         Date,
         Time,
         Boolean,
-        Decimal
+        Decimal,
+        DateTime,
+        Numeric1,
+        Numeric2,
+        // Other names callers use for the same values.
+        STRING = String, Text = String,
+        NUMERIC = Integer, Int = Integer, Number = Integer, Numeric = Integer,
+        DATE = Date, date = Date, TIME = Time,
+        BOOLEAN = Boolean, Catcode = Boolean, FLOAT = Decimal
     }
 
     /// <summary>
@@ -113,7 +154,9 @@ namespace LogOM.BE
     public enum CatSoftwareEnum
     {
         Hamlib,
-        OmniRig
+        OmniRig,
+        // Other names callers use for the same values.
+        HAMLIB = Hamlib, HamLib = Hamlib
     }
 
     /// <summary>
@@ -126,7 +169,9 @@ namespace LogOM.BE
         QSL,
         EQSL,
         LOTW,
-        LOTW_QSL
+        LOTW_QSL,
+        // Other names callers use for the same values.
+        COUNTRIES_LOG = Country, ByCountry = Country, ByQSL = QSL, ByEqsl = EQSL, ByLotw = LOTW, ByQslLotw = LOTW_QSL
     }
 
     [Serializable]
@@ -137,7 +182,11 @@ namespace LogOM.BE
         Requested,
         NotSent,
         Unworked,
-        Undefined
+        Undefined,
+        Confirmed,
+        // Other names callers use for the same values.
+        AlreadySent = Sent, NotConfirmedSent = Requested, NotConfirmedNotSent = NotSent,
+        Other = Unworked, Empty = Undefined
     }
 
     public enum QSLType
@@ -146,7 +195,9 @@ namespace LogOM.BE
         QSL,
         EQSL,
         LOTW,
-        DXCC
+        DXCC,
+        // Paper QSL or LoTW.
+        PQSL
     }
 
     /// <summary>
@@ -165,7 +216,10 @@ namespace LogOM.BE
     {
         Chaser,
         Activator,
-        S2s
+        S2s,
+        // Other names callers use for the same values.
+        OwnActivationStat = Chaser, TotalSummits = Chaser, ActivationsStatOfAllOperators = Activator, MySummits = Activator,
+        OwnHutActivationStat = S2s, Summits2Sota = S2s
     }
 
     public enum QsoAction
@@ -173,7 +227,10 @@ namespace LogOM.BE
         Nothing,
         Insert,
         Update,
-        Delete
+        Delete,
+        // Other names callers use for the same values.
+        NoAction = Nothing, noaction = Nothing, insert = Insert, delete = Delete,
+        update = Update, Updated = Update, Modify = Update, Modified = Update, Edited = Update
     }
 
     public enum DataQuality
@@ -184,7 +241,9 @@ namespace LogOM.BE
         Medium,
         High,
         Excellent,
-        Spot
+        Spot,
+        // Other names callers use for the same values.
+        Weak = Low
     }
 
     [Serializable]
@@ -203,20 +262,35 @@ namespace LogOM.BE
         ExportCSV,
         Statistics,
         Submission,
-        Sota
+        Sota,
+        ExternalLookup,
+        SubSetDX,
+        SubSetLog,
+        SMASP2plus,
+        ChildRelationship,
+        // Other names callers use for the same values.
+        Fields = Full, CompleteGridConfiguration = Full, QslReceive = QSL, SotaQslGrid = Sota, SubmissionToUsHoD = Submission
     }
 
     public enum DatabaseTypes
     {
         SqlLite,
-        MySql
+        MySql,
+        // Other names callers use for the same values.
+        SQLite = SqlLite, SqLite = SqlLite, MySqlCe = MySql
     }
 
     public enum SubmissionTypeEnum
     {
         ARRL,
         RSGB,
-        SOTA
+        SOTA,
+        Awards,
+        CQWAS,
+        PAPER,
+        Any,
+        // Other names callers use for the same values.
+        Arrl = ARRL, DXCC = ARRL, Country = ARRL, IOTA = RSGB, Iota = RSGB, Sota = SOTA
     }
 
     public enum AwardSponsorEnum
@@ -228,13 +302,17 @@ namespace LogOM.BE
         ARRL_WAS,
         CQ_WAZ,
         ARRL_WAC,
-        SOTA
+        SOTA,
+        // Other names callers use for the same values.
+        Arrl = ARRL, Cqz = CQ_WAZ, CQMag = CQ_WAZ, Iaru = ARRL_WAC
     }
 
     public enum SubmissionStatusEnum
     {
         NotSent,
-        Submitted
+        Submitted,
+        // Other names callers use for the same values.
+        None = NotSent, NotUploaded = NotSent, Uploaded = Submitted, REQUESTED = Submitted
     }
 
 }

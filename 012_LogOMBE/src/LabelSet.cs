@@ -125,7 +125,7 @@ namespace LogOM.BE
                         string checkCall = string.Empty;
                         // Only a word taken as a callsign that differs from the worked station's
                         // own callsign counts as a manager.
-                        bool isCallsignAffix = Functions.SimplifiedExtractCallsign(item, ref checkCall);
+                        bool isCallsignAffix = Functions.SimplifiedExtractCallsign(item, out checkCall);
 
                         if (isCallsignAffix && stationCallsign.Trim().ToUpper() != checkCall.Trim().ToUpper())
                         {

@@ -23,6 +23,11 @@ namespace LogOM.BE
         /// RealProgramCode.
         /// </summary>
         bool customAward = true;
+
+        /// <summary>
+        /// Added to the code of a custom award in RealProgramCode.
+        /// </summary>
+        public const string CustomAwardSuffix = "_CUSTOM";
         RegularExpressionFilters regExpSearch = new RegularExpressionFilters();
         List<string> validBands = new List<string>();
 

@@ -467,9 +467,9 @@ namespace LogOM.BL
                     stringBuilder.Append(AddHeaderElement(Constants.ADIFV_LOTWQSL_RCVD, q.LotwQslRcvd, string.Empty)); //nob4
                     stringBuilder.Append(AddHeaderElement(Constants.ADIFV_LOTWQSL_SENT, q.LotwQslSent, string.Empty)); //nob4
                     string modeTemp = string.Empty;
-                    // The version 3 table gives back the mode and sets the submode through the ref
+                    // The version 3 table gives back the mode and sets the submode through the out
                     // argument. Both are written, and each is left out when empty.
-                    string modeConv = Storage.Storage.TheModeConversionList.InternalToV3(q.Mode, ref modeTemp);
+                    string modeConv = Storage.Storage.TheModeConversionList.InternalToV3(q.Mode, out modeTemp);
                     stringBuilder.Append(AddHeaderElement(Constants.ADIFV_MODE, modeConv, string.Empty));//enum nob4
                     stringBuilder.Append(AddHeaderElement(Constants.ADIFV_SUBMODE3, modeTemp, string.Empty)); //nob4
                     stringBuilder.Append(AddHeaderElement(Constants.ADIFV_MY_CITY, q.MyCity, string.Empty)); //nob4
@@ -920,10 +920,6 @@ namespace LogOM.BL
 
                 j = 0;
 
-                // Replace is case-sensitive but the Regex.Split below ignores case. So this
-                // removes only exact-case separators, and any separator in another letter case is
-                // what still divides the text into chunks.
-                adif = adif.Replace(Constants.ADIF_RECORD_SEPARATOR, string.Empty);
                 adif = adif.Replace("<EOH>", Constants.ADIF_HEADER_MARKER);
                 string adifWithoutHeader = string.Empty;
 
@@ -957,6 +953,9 @@ namespace LogOM.BL
                                 if (chunkData.Trim() != Constants.ADIF_RECORD_SEPARATOR)
                                 {
                                     int startIndex = chunkData.IndexOf(Constants.ADIFV_SEP_CHAR, iHeaderCharCountStart);
+                                    // Text before the first tag, such as an exported file's preamble, is skipped.
+                                    chunkData = chunkData.Substring(startIndex);
+                                    startIndex = 0;
                                     // A field runs from one tag character up to the next one. A
                                     // value that contains that character is cut short there, which
                                     // is why export replaces angle brackets with spaces. If no
@@ -1224,6 +1223,9 @@ namespace LogOM.BL
                         if (qsoChunk.Trim() != Constants.ADIF_RECORD_SEPARATOR)
                         {
                             int startIndex = qsoChunk.IndexOf(Constants.ADIFV_SEP_CHAR, iHeaderCharCountStart);
+                            // Text before the first tag, such as an exported file's preamble, is skipped.
+                            qsoChunk = qsoChunk.Substring(startIndex);
+                            startIndex = 0;
                             // Same slicing rule as the bulk import: a value ends at the next tag
                             // character, and a missing next tag character makes Substring throw.
                             headerBodySplitter = qsoChunk.Substring(startIndex, qsoChunk.IndexOf(Constants.ADIFV_SEP_CHAR, startIndex + 1) - startIndex);

@@ -123,7 +123,7 @@ namespace LogOM.BL
                 // The handlers are attached before StartRecording so no buffer or stop event is
                 // missed.
                 _waveSource.DataAvailable += new EventHandler<WaveInEventArgs>(waveSource_DataAvailable);
-                _waveSource.RecordingStopped += new EventHandler(waveSource_RecordingStopped);
+                _waveSource.RecordingStopped += new EventHandler<StoppedEventArgs>(waveSource_RecordingStopped);
                 
                 _waveSource.StartRecording();
 
@@ -220,7 +220,7 @@ namespace LogOM.BL
                 // formats can play through the same path.
                 _waveOut.Init(new WaveChannel32(_waveReader));
                 _waveOut.Volume = 1F;
-                _waveOut.PlaybackStopped += new EventHandler(waveOut_PlaybackStopped);
+                _waveOut.PlaybackStopped += new EventHandler<StoppedEventArgs>(waveOut_PlaybackStopped);
                 _waveOut.Play();
 
                 if (ReproductionStatusEvent != null)

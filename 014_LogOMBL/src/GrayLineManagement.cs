@@ -38,8 +38,8 @@ namespace LogOM.BL
                 for (i = 0; i < len; i++)
                     shade[i] = -1;
 
-                double s = Math.Sin(-Functions.dtr(el));
-                double c1 = Math.Cos(-Functions.dtr(el));
+                double s = Math.Sin(-MaidenheadLocator.DegToRad(el));
+                double c1 = Math.Cos(-MaidenheadLocator.DegToRad(el));
 
                 // Walks the terminator in steps of pi/100, giving 101 points from -90° to +90°.
                 for (t = -Math.PI / 2; t <= Math.PI / 2 + 0.001; t += Math.PI / 100)  // +0.001: floating point rounding error protection
@@ -48,9 +48,9 @@ namespace LogOM.BL
                     y = -s * Math.Sin(t);
                     x = Math.Cos(t);
                     a = c1 * Math.Sin(t);
-                    b = x == 0 && y == 0 ? 0 : Functions.rtd(Math.Atan2(x, y));
+                    b = x == 0 && y == 0 ? 0 : MaidenheadLocator.RadToDeg(Math.Atan2(x, y));
 
-                    z = Functions.rtd(Math.Asin(a));
+                    z = MaidenheadLocator.RadToDeg(Math.Asin(a));
                     // Maps latitude z from -90 to +90 degrees onto rows len down to 0, so the
                     // north pole is at the top.
                     sh = (int)(len - ((z + 90) * (len / 180.0)));
@@ -235,7 +235,7 @@ namespace LogOM.BL
                 utc = DateTime.UtcNow;
 
                 glt = Astro.jtime(utc);
-                Astro.sunpos(glt, false, ref sunaz, ref sunel, ref glsun, ref ssha);
+                Astro.sunpos(glt, false, out sunaz, out sunel, out glsun, out ssha);
                 gha = Astro.gmst(glt);
 
                 // Bitmap used by the calling routines

@@ -11,7 +11,7 @@ using LogOM.Common;
 using LogOM.BE;
 using System.Windows.Forms;
 using LogOM.Storage;
-using LogOM.Storage.Notifications;
+using static LogOM.Storage.Notifications;
 
 
 
@@ -634,7 +634,7 @@ namespace LogOM.BL
             modulationType = 0;
             // A frequency outside the band plan presumably leaves the band empty and the emission
             // type 0. The default branch below then marks everything unworked.
-            LogOM.Storage.Storage.TheBandPlan.GetBandFullInfo(newItem.Frequency, ref BandName, ref modulationType, ref emissionType);
+            LogOM.Storage.Storage.TheBandPlan.GetBandFullInfo(newItem.Frequency, out BandName, out modulationType, out emissionType);
 
             // risalgo alla banda
             newItem.Band = BandName;
@@ -754,7 +754,7 @@ namespace LogOM.BL
                 {
                   if (ClusterNewSpotEvent != null)
                   {
-                    ClusterNewSpotEvent(newItem, NotificationSource.Superclusterlist);
+                    ClusterNewSpotEvent(newItem, NotificationSource.SuperCluster);
                   }
                 }
               }

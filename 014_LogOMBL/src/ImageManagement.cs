@@ -9,7 +9,7 @@ using System.Runtime.InteropServices;
 using LogOM.BE;
 using LogOM.Common;
 using LogOM.Storage;
-using static MaidenheadLocator;
+using static LogOM.BL.MaidenheadLocator;
 
 
 namespace LogOM.BL
@@ -167,6 +167,11 @@ namespace LogOM.BL
 
         #region Pin image
         /// <summary>
+        /// Address of the live map service that MergeImage downloads from (a setting: this machine here).
+        /// </summary>
+        public static string LiveMapAddress = "http://127.0.0.1";
+
+        /// <summary>
         /// Updates the base image of the world with the newer version from HRDLog (Once every 15 minutes).
         /// </summary>
         /// <returns></returns>
@@ -176,7 +181,7 @@ namespace LogOM.BL
             {
                 var bandLink = new Dictionary<string, string>();
 
-                var linkheader = baseLink + @"https://www.hrdlog.net/permlink/livemap-export.php?view=clusterimg&id=" + locator + @"&callsign=&datefrom=&license=0";
+                var linkheader = baseLink + LiveMapAddress + @"/permlink/livemap-export.php?view=clusterimg&id=" + locator + @"&callsign=&datefrom=&license=0";
                 if (!String.IsNullOrEmpty(band)) linkheader += @"&band=" + band;
                 bandLink.Add(@"linkheader", linkheader);
                 bandLink.Add(@"band", band);

@@ -698,9 +698,9 @@ namespace LogOM.BL
         /// gives 72 points and 1 cm gives 28. All layout math in this class runs on these
         /// whole-point values.
         /// </summary>
-        private int CmToPoints(double cm)
+        private int CmToPoints(decimal cm)
         {
-            return (int)(cm * 72d / 2.54);
+            return (int)((double)cm * 72d / 2.54);
         }
 
         /// <summary>

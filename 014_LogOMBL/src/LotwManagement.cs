@@ -177,7 +177,7 @@ namespace LogOM.BL
 
                                     QueryParameter parameter = new QueryParameter();
 
-                                    parameter.TableColumn = LogFields.CALL;
+                                    parameter.TableColumn = Constants.FIELD_CALL;
                                     parameter.ParamName = "@CALL";
                                     parameter.ParamOperator = "=";
                                     parameter.ParamValue = adif.Call;
@@ -186,7 +186,7 @@ namespace LogOM.BL
                                     //qso_date previous
                                     parameter = new QueryParameter();
                                     parameter.Query = "qso_date || time_on >= ";
-                                    parameter.Query += DatabaseManagement.CurrentDatabase.ConcatenateFields(LogFields.QSO_DATE, LogFields.TIME_ON);
+                                    parameter.Query += DatabaseManagement.CurrentDatabase.ConcatenateFields(Constants.FIELD_QSODATETIME, Constants.FIELD_TIME_ON);
                                     parameter.Query += " AND qso_date || time_on <= ";
                                     // The upper bound is the contact time minus 30 minutes, e.g.
                                     // 12:30 gives 12:00. Both date parameters are compared as
@@ -198,7 +198,7 @@ namespace LogOM.BL
                                     //qso_date next               
                                     parameter = new QueryParameter();
                                     parameter.Query = "qso_date || time_on >= ";
-                                    parameter.Query += DatabaseManagement.CurrentDatabase.ConcatenateFields(LogFields.QSO_DATE, LogFields.TIME_ON);
+                                    parameter.Query += DatabaseManagement.CurrentDatabase.ConcatenateFields(Constants.FIELD_QSODATETIME, Constants.FIELD_TIME_ON);
                                     parameter.Query += " AND qso_date || time_on <= ";
                                     // Same shape as the previous filter, with 30 minutes added,
                                     // e.g. 12:30 gives 13:00.
@@ -208,7 +208,7 @@ namespace LogOM.BL
 
                                     // Frequency
                                     parameter = new QueryParameter();
-                                    parameter.TableColumn = LogFields.BAND;
+                                    parameter.TableColumn = Constants.FIELD_BAND;
                                     parameter.ParamName = "@BAND";
                                     parameter.ParamOperator = "=";
                                     parameter.ParamValue = adif.Band.ToLower();
@@ -216,7 +216,7 @@ namespace LogOM.BL
 
                                     // Mode
                                     parameter = new QueryParameter();
-                                    parameter.TableColumn = LogFields.MODE;
+                                    parameter.TableColumn = Constants.FIELD_MODE;
                                     parameter.ParamName = "@MODE";
                                     parameter.ParamOperator = "=";
                                     parameter.ParamValue = adif.Mode;

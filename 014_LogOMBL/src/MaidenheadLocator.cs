@@ -91,7 +91,7 @@ namespace LogOM.BL
                 // since the patterns only accept capital letters.
                 locator = locator.Trim().ToUpper();
 
-                if (Regex.IsMatch(locator, @"[A-X][A-X]"))      // level 1
+                if (Regex.IsMatch(locator, @"^[A-X][A-X]$"))      // level 1
                 {
                     // A field is 20 degrees of longitude by 10 of latitude, and the +0.5 moves the
                     // point to the middle of the field. Example: "J" gives (9+0.5)*20 - 180 = 10.
@@ -99,14 +99,14 @@ namespace LogOM.BL
                     ll.Lat = (locator[1] - 'A' + 0.5) * 10 - 90;
                     return ll;
                 }
-                else if (Regex.IsMatch(locator, @"[A-X][A-X]\d\d"))     // level 2
+                else if (Regex.IsMatch(locator, @"^[A-X][A-X]\d\d$"))     // level 2
                 {
                     // A square is 2 degrees of longitude by 1 of latitude inside its field.
                     ll.Long = (locator[0] - 'A') * 20 + (locator[2] - '0' + 0.5) * 2 - 180;
                     ll.Lat = (locator[1] - 'A') * 10 + (locator[3] - '0' + 0.5) - 90;
                     return ll;
                 }
-                else if (Regex.IsMatch(locator, @"[A-X][A-X]\d\d[A-X][A-X]"))    // level 3
+                else if (Regex.IsMatch(locator, @"^[A-X][A-X]\d\d[A-X][A-X]$"))    // level 3
                 {
                     // A subsquare is 1/12 of a degree of longitude (5 minutes) by 1/24 of a degree
                     // of latitude (2.5 minutes).
@@ -114,7 +114,7 @@ namespace LogOM.BL
                     ll.Lat = (locator[1] - 'A') * 10 + (locator[3] - '0') + (locator[5] - 'A' + 0.5) / 24 - 90;
                     return ll;
                 }
-                else if (Regex.IsMatch(locator, @"[A-X][A-X]\d\d[A-X][A-X]\d\d"))   // level 4 (extended 1)
+                else if (Regex.IsMatch(locator, @"^[A-X][A-X]\d\d[A-X][A-X]\d\d$"))   // level 4 (extended 1)
                 {
                     // The extended digit pair splits a subsquare into 10 by 10, giving steps of
                     // 1/120 of a degree of longitude and 1/240 of latitude. The whole-subsquare
@@ -123,7 +123,7 @@ namespace LogOM.BL
                     ll.Lat = (locator[1] - 'A') * 10 + (locator[3] - '0') + (locator[5] - 'A') / 24d + (locator[7] - '0' + 0.5) / 240 - 90;
                     return ll;
                 }
-                else if (Regex.IsMatch(locator, @"[A-X][A-X]\d\d[A-X][A-X]\d\d[A-X][A-X]"))   // level 5 (extended 2)
+                else if (Regex.IsMatch(locator, @"^[A-X][A-X]\d\d[A-X][A-X]\d\d[A-X][A-X]$"))   // level 5 (extended 2)
                 {
                     // The second extended pair splits each extended square into 24 by 24 again.
                     ll.Long = (locator[0] - 'A') * 20 + (locator[2] - '0') * 2 + (locator[4] - 'A') / 12d + (locator[6] - '0') / 120d + (locator[8] - 'A' + 0.5) / 120 / 24 - 180;
@@ -562,7 +562,7 @@ namespace LogOM.BL
                 // Each level uses the same centre formulas as LocatorToLatLong. The deltas are
                 // half the size of the square, so the centre plus or minus each delta gives the
                 // corners.
-                if (Regex.IsMatch(locator, @"[A-X][A-X]"))      // level 1
+                if (Regex.IsMatch(locator, @"^[A-X][A-X]$"))      // level 1
                 {
                     ll.Long = (locator[0] - 'A' + 0.5) * 20 - 180;
                     ll.Lat = (locator[1] - 'A' + 0.5) * 10 - 90;
@@ -625,7 +625,7 @@ namespace LogOM.BL
                     }
                     return coords;
                 }
-                else if (Regex.IsMatch(locator, @"[A-X][A-X]\d\d"))     // level 2
+                else if (Regex.IsMatch(locator, @"^[A-X][A-X]\d\d$"))     // level 2
                 {
                     ll.Long = (locator[0] - 'A') * 20 + (locator[2] - '0' + 0.5) * 2 - 180;
                     ll.Lat = (locator[1] - 'A') * 10 + (locator[3] - '0' + 0.5) - 90;
@@ -681,7 +681,7 @@ namespace LogOM.BL
                     }
                     return coords;
                 }
-                else if (Regex.IsMatch(locator, @"[A-X][A-X]\d\d[A-X][A-X]"))    // level 3
+                else if (Regex.IsMatch(locator, @"^[A-X][A-X]\d\d[A-X][A-X]$"))    // level 3
                 {
                     ll.Long = (locator[0] - 'A') * 20 + (locator[2] - '0') * 2 + (locator[4] - 'A' + 0.5) / 12 - 180;
                     ll.Lat = (locator[1] - 'A') * 10 + (locator[3] - '0') + (locator[5] - 'A' + 0.5) / 24 - 90;
@@ -737,7 +737,7 @@ namespace LogOM.BL
                     }
                     return coords;
                 }
-                else if (Regex.IsMatch(locator, @"[A-X][A-X]\d\d[A-X][A-X]\d\d"))   // level 4 (extended 1)
+                else if (Regex.IsMatch(locator, @"^[A-X][A-X]\d\d[A-X][A-X]\d\d$"))   // level 4 (extended 1)
                 {
                     ll.Long = (locator[0] - 'A') * 20 + (locator[2] - '0') * 2 + (locator[4] - 'A') / 12d + (locator[6] - '0' + 0.5) / 120 - 180;
                     ll.Lat = (locator[1] - 'A') * 10 + (locator[3] - '0') + (locator[5] - 'A') / 24d + (locator[7] - '0' + 0.5) / 240 - 90;
@@ -793,7 +793,7 @@ namespace LogOM.BL
                     }
                     return coords;
                 }
-                else if (Regex.IsMatch(locator, @"[A-X][A-X]\d\d[A-X][A-X]\d\d[A-X][A-X]"))   // level 5 (extended 2)
+                else if (Regex.IsMatch(locator, @"^[A-X][A-X]\d\d[A-X][A-X]\d\d[A-X][A-X]$"))   // level 5 (extended 2)
                 {
                     ll.Long = (locator[0] - 'A') * 20 + (locator[2] - '0') * 2 + (locator[4] - 'A') / 12d + (locator[6] - '0') / 120d + (locator[8] - 'A' + 0.5) / 120 / 24 - 180;
                     ll.Lat = (locator[1] - 'A') * 10 + (locator[3] - '0') + (locator[5] - 'A') / 24d + (locator[7] - '0') / 240d + (locator[9] - 'A' + 0.5) / 240 / 24 - 90;

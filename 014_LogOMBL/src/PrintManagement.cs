@@ -4,6 +4,7 @@ using LogOM.BE;
 using LogOM.Common;
 using LogOM.Storage;
 using sharpPDF;
+using Enumerators = sharpPDF.Enumerators;
 
 namespace LogOM.BL
 {

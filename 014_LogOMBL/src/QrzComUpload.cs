@@ -87,7 +87,7 @@ namespace LogOM.BL
                         {
                             try
                             {
-                                qsoToUpload.QrzcomQsoUploadDate = DateTime.UtcNow.ToString(Functions.DATE_FORMAT);
+                                qsoToUpload.QrzcomQsoUploadDate = DateTime.UtcNow.ToString(Constants.DateFormat);
                                 qsoToUpload.QrzcomQsoUploadStatus = "Y";
                                 qsoToUpload.Dirty = true;
                                 qsoToUpload.Action = QsoAction.Updated;

@@ -146,11 +146,11 @@ namespace LogOM.BL
                             // A historic lookup uses the QSO date, while the other path asks only
                             // for the current record. correctDateTime reports whether the ClubLog
                             // data covers the date, and the QSO is tagged when it does.
-                            exceptionRecord = Storage.Storage.TheClubLogDatabase.GetExceptionRecord(fullCallsign, date, ref correctDateTime);
+                            exceptionRecord = Storage.Storage.TheClubLogDatabase.GetExceptionRecord(fullCallsign, date, out correctDateTime);
                         }
                         else
                         {
-                            exceptionRecord = Storage.Storage.TheClubLogDatabase.GetActualExceptionRecord(fullCallsign, ref correctDateTime);
+                            exceptionRecord = Storage.Storage.TheClubLogDatabase.GetActualExceptionRecord(fullCallsign, out correctDateTime);
                         }
 
                         if (correctDateTime)
@@ -349,12 +349,12 @@ namespace LogOM.BL
                         exceptionRecord = new ExceptionRecord();
                         if (historic)
                         {
-                            exceptionRecord = Storage.Storage.TheClubLogDatabase.GetExceptionRecord(fullCallsign, date, ref correctDateTime);
+                            exceptionRecord = Storage.Storage.TheClubLogDatabase.GetExceptionRecord(fullCallsign, date, out correctDateTime);
                         }
                         else
                         {
 
-                            exceptionRecord = Storage.Storage.TheClubLogDatabase.GetActualExceptionRecord(fullCallsign, ref correctDateTime);
+                            exceptionRecord = Storage.Storage.TheClubLogDatabase.GetActualExceptionRecord(fullCallsign, out correctDateTime);
                         }
 
                         // This tag goes on the object that may still be replaced just below, so it

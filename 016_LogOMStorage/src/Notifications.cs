@@ -12,7 +12,9 @@ namespace LogOM.Storage
         public enum NotificationSource
         {
             Cluster,
-            SuperCluster
+            SuperCluster,
+            // Other name callers use for the same value.
+            Superclusterlist = SuperCluster
         }
 
         /// <summary>List of calls notified by email.</summary>

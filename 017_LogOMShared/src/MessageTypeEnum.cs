@@ -2,16 +2,19 @@ namespace LogOM.Shared
 {
 	/// <summary>
 	/// Values are numbered from 0 in order, so reordering changes meaning between components.
+	/// The XmlSerializer writes the names, so the server (TCPServer) and the Communicator
+	/// (TCPEventManager) must use these same names.
 	/// </summary>
 	public enum MessageTypeEnum
 	{
 		Undefined,
-		RotatorMessage,
-		EmailMessage,
-		PushMessage,
-		CommunicatorControl,
-		RigStatusMessage,
+		Rotator,
+		Email,
+		Push,
+		Application,
+		Rig,
 		QsoMessage,
-		ShutDown
+		Close,
+		Server
 	}
 }

@@ -15,8 +15,9 @@ namespace Log4OmCommunicator.Common
     public static class LogWriter
     {
         /// <summary>
-        /// Each member name must match an NLog level name, because Write parses it with
-        /// LogLevel.FromString; that is also why Off is listed.
+        /// Each member name up to Fatal must match an NLog level name, because Write parses it with
+        /// LogLevel.FromString; that is also why Off is listed. Notice, Warning and Information are
+        /// written as Info, Warn and Info (see NLogName).
         /// </summary>
         public enum Log4OmLogLevel
         {
@@ -26,8 +27,14 @@ namespace Log4OmCommunicator.Common
             Warn,
             Off,
             Error,
-            Fatal
+            Fatal,
+            Notice,
+            Warning,
+            Information
         }
+
+        private static Log4OmLogLevel NLogName(Log4OmLogLevel level) =>
+            level == Log4OmLogLevel.Warning ? Log4OmLogLevel.Warn : level > Log4OmLogLevel.Fatal ? Log4OmLogLevel.Info : level;
 
         /// <summary>
         /// Receives each formatted line, prefixed with local time and the level padded to 10
@@ -113,6 +120,7 @@ namespace Log4OmCommunicator.Common
             {
                 return;
             }
+            level = NLogName(level);
             try
             {
                 LogEventInfo logEvent = new LogEventInfo();
@@ -154,6 +162,7 @@ namespace Log4OmCommunicator.Common
             {
                 return;
             }
+            level = NLogName(level);
             try
             {
                 LogEventInfo logEvent = new LogEventInfo();

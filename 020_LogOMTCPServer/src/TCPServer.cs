@@ -269,8 +269,8 @@ namespace LogOM.TCPServer
             {
                 LogWriter.Write("TCPService - Stopping services", LogOM.Common.LogWriter.Log4OmLogLevel.Info);
                 // prima di tutto mando un messaggio di shudown al communicator
-                OnServerDisconnected();
                 TCPEventManager.ShutdownCommunicator();
+                OnServerDisconnected();
                 // aspetto 1 sec per dar il tempo al communicator di chiudersi..poi forzo la chiusura dei processi         
                 Thread.Sleep(1000);
                 Process[] pro = Process.GetProcesses();
@@ -522,7 +522,7 @@ namespace LogOM.TCPServer
                 }
                 else
                 {
-                    LogWriter.Write("TCPService - Warning: " + thePath + " does not exist.", LogOM.Common.LogWriter.Log4OmLogLevel.Warning);
+                    LogWriter.Write("TCPService - Warning: " + thePath + " does not exist.", LogOM.Common.LogWriter.Log4OmLogLevel.Warn);
                 }
             }
             catch (Exception ex)

@@ -27,6 +27,12 @@ namespace LogOM.Common
             Info,
             Debug,
             Trace,
+            // Other names callers use for the same values.
+            ERROR = Error, error = Error,
+            WARN = Warn, Warning = Warn, warning = Warn,
+            INFO = Info, info = Info, Information = Info,
+            DEBUG = Debug, debug = Debug,
+            TRACE = Trace, VERBOSE = Trace, Verbose = Trace,
         }
 
         public delegate void DebugLogUpdatedHandler(string message, Log4OmLogLevel logLevel);

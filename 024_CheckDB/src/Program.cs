@@ -1,6 +1,7 @@
+extern alias OleDbStandIn;
 using System;
 using System.Data;
-using System.Data.OleDb;
+using OleDbStandIn::System.Data.OleDb;
 
 namespace CheckDB
 {

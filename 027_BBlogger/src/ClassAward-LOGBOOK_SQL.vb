@@ -608,7 +608,7 @@ Partial Public Class ClassAward
         Return mydtaw
     End Function
 
-    Public Function AwardIsValid(ByVal ParAwd As String, ByVal ParDataqso As Date, ByVal Parmsg As Boolean, ByVal ParCode As Int16) As Boolean
+    Public Function AwardIsValid(ByVal ParAwd As String, ByVal ParDataqso As Date, Optional ByVal Parmsg As Boolean = False, Optional ByVal ParCode As Int16 = 0) As Boolean
         ' Starts as True, so an award missing from awddir, or a failed lookup, counts as valid.
         Dim valido As Boolean = True
         Try

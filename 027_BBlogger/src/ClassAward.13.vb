@@ -405,6 +405,15 @@ Partial Public Class ClassAward
         EUCC
         OHFF
         KFF
+        Challenge_VHF
+        DX_Quadrant
+        WAE_Euro
+        WAE_World
+        Worked_All_Provinces
+        India_ICQZ
+        MWA
+        [DIM]
+        MC
     End Enum
 
     ''' <summary>
@@ -522,6 +531,7 @@ Partial Public Class ClassAward
         DVR
         DEE
         EUCC
+        MYAWARD
     End Enum
 
     ''' <summary>
@@ -636,6 +646,7 @@ Partial Public Class ClassAward
         _4MM '28 '"_4MM"
         _2MM '29 '"_2MM"
         _1MM '30 '"_1MM"
+        Tutte 'any band: the leftmost band column that has a value
     End Enum
 
 #End Region

@@ -4,7 +4,7 @@ Partial Public Class ClassAward
     Public Function GetNetherlandEUCCfromZipCode(ByVal ParCap As String) As ArrayList
         Dim ListNetherland As New ArrayList
         Try
-            If OpenConnToDBAward("europe") = ResultOpen.OPEN_OK Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim Sql As String
                 Dim CurrentCoccDataReader As OleDbDataReader
                 Dim valFromInt% = 0
@@ -13,7 +13,7 @@ Partial Public Class ClassAward
                 Dim ParCapInt As Integer = Val(ParCap)
                 Sql = "SELECT * FROM netherlands"
                 CurrentCoccDataReader = Nothing
-                If OpenReaderOnDBAward(Sql, CurrentCoccDataReader) = ResultOpen.OPEN_OK Then
+                If OpenReaderOnDBAward(Sql, CurrentCoccDataReader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If CurrentCoccDataReader.HasRows = True Then
                         While CurrentCoccDataReader.Read
                             If CurrentCoccDataReader("from_zip").ToString.IndexOf("-") > 0 Then
@@ -46,7 +46,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableEURA_Netherland(IsEUCC As Boolean) As DataTable
         Dim dtb As New DataTable
         Try
-            If OpenConnToDBAward("europe") = ResultOpen.OPEN_OK Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 'EUCC,REGNAME
                 Dim Sql As String = ""
                 If IsEUCC = True Then
@@ -67,7 +67,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableWALA(Parcode As Short, Pardate As Date) As DataTable
         Dim dt As New DataTable
         Try
-            If OpenConnToDBAward("EUROPE") = ResultOpen.OPEN_OK Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = "SELECT DISTINCT WALA_REF as [WALA Reference]"
                 If Parcode > 0 Then
                     sql = sql & " FROM NORWAY where code=" & Parcode & " and"
@@ -86,7 +86,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableWANCA(Parcode As Short, Pardate As Date) As DataTable
         Dim dt As New DataTable
         Try
-            If OpenConnToDBAward("EUROPE") = ResultOpen.OPEN_OK Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = "SELECT DISTINCT wanca_ref as [WANCA Reference],COMMUNE,TOWN"
                 sql = sql & " FROM NORWAY where code=" & Parcode & " AND"
                 sql = sql & " (valid_until >= " & DTsql(Pardate) & " or valid_until IS NULL) ORDER BY wanca_ref asc"
@@ -101,13 +101,13 @@ Partial Public Class ClassAward
     Public Function GetReferenceWALA_WANCA(Parcode As Short, Pardate As Date, ZipCode As String, ParType As tipoAward) As String
         Dim result As String = ""
         Try
-            If OpenConnToDBAward("EUROPE") = ResultOpen.OPEN_OK Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
 
                 Dim sql As String = "SELECT DISTINCT WALA_REF,WANCA_REF,commune,valid_from,valid_until,zip"
                 sql = sql & " FROM NORWAY where code=" & Parcode
                 Dim MyDatareader As OleDbDataReader = Nothing
                 Dim IsValid As Boolean = False
-                If OpenReaderOnDBAward(sql, MyDatareader) = ResultOpen.OPEN_OK Then
+                If OpenReaderOnDBAward(sql, MyDatareader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If MyDatareader.HasRows = True Then
                         While MyDatareader.Read
                             If MyDatareader("zip") = ZipCode Then
@@ -139,12 +139,12 @@ Partial Public Class ClassAward
     Public Function GetReferenceWALA(ParWanca As String) As String
         Dim result As String = ""
         Try
-            If OpenConnToDBAward("EUROPE") = ResultOpen.OPEN_OK Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim myCode As String = ParWanca.Substring(ParWanca.IndexOf("[") + 1, ParWanca.IndexOf("]") - 1)
                 Dim sql As String = "SELECT DISTINCT WALA_REF"
                 sql = sql & " FROM NORWAY where wanca_ref=" & CTsql(myCode)
                 Dim MyDatareader As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(sql, MyDatareader) = ResultOpen.OPEN_OK Then
+                If OpenReaderOnDBAward(sql, MyDatareader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If MyDatareader.HasRows = True Then
                         While MyDatareader.Read
                             result = MyDatareader("WALA_REF")
@@ -161,7 +161,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableZWP() As DataTable
         Dim dt As New DataTable
         Try
-            If OpenConnToDBAward("CCC") = ResultOpen.OPEN_OK Then
+            If OpenConnToDBAward("CCC") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim Sql As String = "SELECT distinct REF,NAME AS CASTLE,WCA,EURA,LOCATOR as WWL,CODEW,CODEP,PGA1 FROM ZWP"
                 Sql = Sql & " WHERE REF<>'' ORDER BY REF asc"
                 FillNewDatSet(Sql, dt)
@@ -175,7 +175,7 @@ Partial Public Class ClassAward
     Public Function GetDataTablePOWIAT() As DataTable
         Dim dt As New DataTable
         Try
-            If OpenConnToDBAward("EUROPE") = ResultOpen.OPEN_OK Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim Sql As String = "SELECT distinct codep AS [CODE P],Powiat,Wojewodztwo,EURA,codew AS [CODE W],EUCC FROM POLAND"
                 Sql = Sql & " where not codep is null ORDER BY codep asc"
                 FillNewDatSet(Sql, dt)
@@ -189,7 +189,7 @@ Partial Public Class ClassAward
     Public Function GetDataTablePOLSKA() As DataTable
         Dim dt As New DataTable
         Try
-            If OpenConnToDBAward("EUROPE") = ResultOpen.OPEN_OK Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim Sql As String = "SELECT distinct codew AS [CODE W],Wojewodztwo,EURA FROM POLAND"
                 Sql = Sql & " where not codew is null ORDER BY codew asc"
                 FillNewDatSet(Sql, dt)
@@ -203,7 +203,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableSPIA() As DataTable
         Dim dt As New DataTable
         Try
-            If OpenConnToDBAward("MIA") = ResultOpen.OPEN_OK Then
+            If OpenConnToDBAward("MIA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim Sql As String = ""
                 Sql = Sql & "SELECT distinct REF_SPIA,"
                 Sql = Sql & "DESCRIZIONE AS DESCRIPTION,IOTA,EURA FROM SPIA"
@@ -219,7 +219,7 @@ Partial Public Class ClassAward
     Public Function GetDataTablePGA() As DataTable
         Dim dt As New DataTable
         Try
-            If OpenConnToDBAward("EUROPE") = ResultOpen.OPEN_OK Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim Sql As String = "SELECT distinct PGA1 AS [PGA(1)],G_NAME1 AS [Gmina(1)],"
                 Sql = Sql & "PGA2 AS [PGA(2)],G_NAME2 AS [Gmina(2)]"
                 Sql = Sql & " from poland where not pga1 is null order by pga1 asc"
@@ -235,7 +235,7 @@ Partial Public Class ClassAward
     Public Function GetZipInfoPolonia(ParCap As Integer) As ArrayList
         Dim myListPolonia As New ArrayList
         Try
-            If OpenConnToDBAward("EUROPE") = ResultOpen.OPEN_OK Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim CurrentZipReader As OleDbDataReader = Nothing
                 Dim Sql As String = String.Empty
                 Sql = "SELECT * FROM POLAND"
@@ -244,7 +244,7 @@ Partial Public Class ClassAward
                 Dim ToInt% = 0
                 Dim C% = 0
                 Dim result As String = ""
-                If OpenReaderOnDBAward(Sql, CurrentZipReader) = ResultOpen.OPEN_OK Then
+                If OpenReaderOnDBAward(Sql, CurrentZipReader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If CurrentZipReader.HasRows Then
                         While CurrentZipReader.Read
                             fromInt = Val(NTV(CurrentZipReader("from_zip"), "").ToString.Replace("-", ""))
@@ -276,12 +276,12 @@ Partial Public Class ClassAward
     Public Function GetInfoPoloniaFromPGA(ParCriterio As String) As ArrayList
         Dim myListPolonia As New ArrayList
         Try
-            If OpenConnToDBAward("EUROPE") = ResultOpen.OPEN_OK Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim CurrentZipReader As OleDbDataReader = Nothing
                 Dim Sql As String = String.Empty
                 Sql = "SELECT * FROM POLAND where " & ParCriterio
                 Dim result As String = ""
-                If OpenReaderOnDBAward(Sql, CurrentZipReader) = ResultOpen.OPEN_OK Then
+                If OpenReaderOnDBAward(Sql, CurrentZipReader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If CurrentZipReader.HasRows Then
                         While CurrentZipReader.Read
                             result = NTV(CurrentZipReader("codew"), "") & "|"
@@ -307,7 +307,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableEURA_Portugal() As DataTable
         Dim dtb As New DataTable
         Try
-            If OpenConnToDBAward("europe") = ResultOpen.OPEN_OK Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim Sql As String = ""
                 Sql = "SELECT DISTINCT EURA,EUCC,regname as [REGION]"
                 Sql = Sql & " FROM portugal ORDER BY eura asc"
@@ -322,7 +322,7 @@ Partial Public Class ClassAward
     Public Function GetDataTablePORTUGAL(ParQso As BBlogger.ClassBBlogger.QSOLOG, ISDIP As Boolean) As DataTable
         Dim dtb As New DataTable
         Try
-            If OpenConnToDBAward("MIA") = ResultOpen.OPEN_OK Then
+            If OpenConnToDBAward("MIA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim Sql As String = ""
                 If ParQso.CODEDXCC = 0 Then
                     If ISDIP Then
@@ -354,7 +354,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableMultiPortugal(Parcode As Short, ParAward As CUSTOMERaward) As DataTable
         Dim dt As New DataTable
         Try
-            If OpenConnToDBAward("CCC") = ResultOpen.OPEN_OK Then
+            If OpenConnToDBAward("CCC") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = ""
                 Select Case ParAward
                     Case CUSTOMERaward.DCFP
@@ -393,13 +393,13 @@ Partial Public Class ClassAward
 
     Public Sub GetPortugal_Aw(ParCap As String, ByRef ParList As ArrayList)
         Try
-            If OpenConnToDBAward("europe") = ResultOpen.OPEN_OK Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim Sql As String = "SELECT * FROM portugal"
                 Dim valFromInt% = 0
                 Dim valToInt% = 0
                 Dim xZip As Integer = Val(ParCap)
                 Dim CdpReader As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(Sql, CdpReader) = ResultOpen.OPEN_OK Then
+                If OpenReaderOnDBAward(Sql, CdpReader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If CdpReader.HasRows = True Then
                         While CdpReader.Read
                             valFromInt = Val(CdpReader("from_zip"))
@@ -421,7 +421,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableRHO() As DataTable
         Dim dt As New DataTable
         Try
-            If OpenConnToDBAward("CCC") = ResultOpen.OPEN_OK Then
+            If OpenConnToDBAward("CCC") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim Sql As String = ""
                 Sql = "SELECT distinct REF,NAME_CASTLE AS CASTLE,QTH AS LOCATION,WCA,EURA,"
                 Sql = Sql & "REGNAME,REF_COUNT,NAME_COUNTY FROM RHO ORDER BY REF ASC"

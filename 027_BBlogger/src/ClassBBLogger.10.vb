@@ -582,7 +582,7 @@ Partial Public Class ClassBBlogger
         Return iDList
 
     End Function
-    Private Function TraslateModeImport(ByRef ParMode As String) As String
+    Public Function TraslateModeImport(ByRef ParMode As String) As String
         Dim ConfLoc As Boolean
         Dim Mode As String = ""
 

@@ -4,7 +4,7 @@ Partial Public Class ClassBBlogger
     ''' Collapses a submode to its parent mode, for example "JT65B2" to "JT65". Any value not
     ''' listed, including parent modes and "", is returned unchanged. ParMode is only read.
     ''' </summary>
-    Private Function TraslateSubModeImport(ByRef ParMode As String) As String
+    Public Function TraslateSubModeImport(ByRef ParMode As String) As String
         Dim WrkMode As String = ""
         Dim WrkMode1 As String
 

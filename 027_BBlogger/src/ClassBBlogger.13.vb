@@ -124,7 +124,7 @@ Partial Public Class ClassBBlogger
         End Try
     End Sub
 
-    Private Function GetInfoTagAdif(ByVal ParTag As String) As String
+    Public Function GetInfoTagAdif(ByVal ParTag As String) As String
         Dim res As String = String.Empty
 
         Try
@@ -148,7 +148,7 @@ Partial Public Class ClassBBlogger
         Return res.Trim
     End Function
 
-    Private Function GetInfoBandaAdif(ByVal ParTag As String) As String
+    Public Function GetInfoBandaAdif(ByVal ParTag As String) As String
         Dim res As String = String.Empty
 
         Try

@@ -539,7 +539,7 @@ Partial Public Class ClassBBlogger
             ' eid.
             Dim SqlCmd As String = "SELECT idc, dateqsls, dateqslr FROM eqsl WHERE eid=" & ParId
             Dim myRead As OleDbDataReader = Nothing
-            If OpenReaderOnDataBase(SqlCmd, myRead) = SqlState.ReaderOk Then
+            If OpenReaderOnDataBase(SqlCmd, myRead) = SqlState.ExecSqlOK Then
                 Dim dataRecord As DateTime
 
                 If myRead.HasRows Then 'Already exist

@@ -27,7 +27,7 @@ Partial Public Class ClassBBlogger
 
         Try
             StrSql = "SELECT idc FROM eqsl WHERE eid=" & ParId
-            If OpenReaderOnDataBase(StrSql, ObjReader) = SqlState.OpenReaderOK Then
+            If OpenReaderOnDataBase(StrSql, ObjReader) = SqlState.ExecSqlOK Then
                 ' Upsert keyed on eid: the existing eqsl row is updated, otherwise a new one is
                 ' inserted holding only the one sent flag.
                 If ObjReader.HasRows Then
@@ -62,7 +62,7 @@ Partial Public Class ClassBBlogger
             ' ParLogname may hold several log names separated by "|"; empty entries are dropped.
             Dim ArrLognames() As String = ParLogname.Split(New Char() {"|"c}, StringSplitOptions.RemoveEmptyEntries)
 
-            If OpenConnToDBLog() = SqlState.OpenConnOK Then
+            If OpenConnToDBLog() = SqlState.ExecSqlOK Then
                 Dim SqlBufferSelect As String
                 SqlBufferSelect = "SELECT "
                 SqlBufferSelect += "IDQSO,"
@@ -143,7 +143,7 @@ Partial Public Class ClassBBlogger
             Dim ArrLognames() As String = ParLogname.Split(New Char() {"|"c}, StringSplitOptions.RemoveEmptyEntries)
             Dim SqlBufferSelect As String = ""
 
-            If OpenConnToDBLog() = SqlState.OpenConnOK Then
+            If OpenConnToDBLog() = SqlState.ExecSqlOK Then
                 SqlBufferSelect = "SELECT ID,"
                 If VistaLogOM.TIPOLOG = TipoLOG.SWL Then
                     SqlBufferSelect += "CALLSIGN AS CALL_HRD,"
@@ -198,7 +198,7 @@ Partial Public Class ClassBBlogger
             Dim ArrLognames() As String = ParLogname.Split(New Char() {"|"c}, StringSplitOptions.RemoveEmptyEntries)
             Dim SqlBufferSelect As String = ""
 
-            If OpenConnToDBLog() = SqlState.OpenConnOK Then
+            If OpenConnToDBLog() = SqlState.ExecSqlOK Then
                 SqlBufferSelect = "SELECT ID,"
                 If VistaLogOM.TIPOLOG = TipoLOG.SWL Then
                     SqlBufferSelect += "CALLSIGN AS CALL_HRD,"
@@ -242,7 +242,7 @@ Partial Public Class ClassBBlogger
         Dim NumLotw As Integer = 0
         Try
             Dim SqlBufferSelect As String = ""
-            If OpenConnToDBLog() = SqlState.OpenConnOK Then
+            If OpenConnToDBLog() = SqlState.ExecSqlOK Then
                 ' Counts the QSOs of the current log only. Those with no eqsl row drop out,
                 ' because the test on lotwqslr fails on null. Any error returns 0.
                 SqlBufferSelect = "SELECT ID from mylog LEFT JOIN eqsl ON eqsl.eid=mylog.id WHERE eqsl.lotwqslr='Y'"
@@ -266,7 +266,7 @@ Partial Public Class ClassBBlogger
     Public Function GetDataTableQslswl(ParLogName As String) As DataTable
         Dim Dtb As New DataTable
         Try
-            If OpenConnToDBLog() = SqlState.OpenConnOK Then
+            If OpenConnToDBLog() = SqlState.ExecSqlOK Then
                 Dim SqlBufferSelect As String = ""
                 Dim Dtb0 As New DataTable
                 Dim ObjReader As OleDbDataReader = Nothing
@@ -379,7 +379,7 @@ Partial Public Class ClassBBlogger
             End If
             SqlBufferInsert += " order by mylog.DATAUTC asc"
             Dim ObjReader As OleDbDataReader = Nothing
-            If OpenReaderOnDataBase(SqlBufferInsert, ObjReader) = SqlState.OpenReaderOK Then
+            If OpenReaderOnDataBase(SqlBufferInsert, ObjReader) = SqlState.ExecSqlOK Then
                 If ObjReader.HasRows Then
                     While ObjReader.Read
                         ' Keeps the window responsive while up to 25000 rows are processed.

@@ -535,7 +535,7 @@ Partial Public Class ClassBBlogger
     Public Function ExecSqlOnDBLog(ByVal ParSql As String) As SqlState
         ExecSqlOnDBLog = SqlState.ExecSqlOK
         Try
-            If OpenConnToDBLog() = SqlState.OpenDBOK Then
+            If OpenConnToDBLog() = SqlState.ExecSqlOK Then
                 Using cmd As New OleDbCommand(ParSql, ObjConDBLog)
                     cmd.ExecuteNonQuery()
                 End Using

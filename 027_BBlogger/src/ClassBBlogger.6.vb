@@ -235,7 +235,7 @@ Partial Public Class ClassBBlogger
     ''' Qso is ByRef so the ID of the matching stored contact can be handed back when a duplicate is
     ''' found.
     ''' </summary>
-    Public Function CheckDuplicateQso(ByRef Qso As QSOLOG) As SqlState
+    Public Function CheckDuplicateQso(ByRef Qso As QSOLOG, Optional ByVal MinutiPerDupe As Short = 0) As SqlState
 
         CheckDuplicateQso = SqlState.ExecSqlOK
 
@@ -269,7 +269,7 @@ Partial Public Class ClassBBlogger
                     Dim MYvaluefromDB As New Date(FromDB.Year, FromDB.Month, FromDB.Day, FromDB.Hour, FromDB.Minute, 0)
                     Dim CurrentDateTime As New Date(CurrentDate.Year, CurrentDate.Month, CurrentDate.Day, CurrentDate.Hour, CurrentDate.Minute, 0)
 
-                    If DateDiff(DateInterval.Minute, MYvaluefromDB, CurrentDateTime) = 0 Then
+                    If Math.Abs(DateDiff(DateInterval.Minute, MYvaluefromDB, CurrentDateTime)) <= MinutiPerDupe Then
 
                         CheckDuplicateQso = SqlState.ExecSqlDuplicate
                         Qso.ID = CInt(MyData("id"))
@@ -430,7 +430,7 @@ Partial Public Class ClassBBlogger
     ''' Each element is meant to hold one record. It counts when both tags appear. The match is case
     ''' sensitive, and "CALL" also matches inside longer field names.
     ''' </summary>
-    Private Function GetNumAdi(ByVal Ar() As String) As Integer
+    Public Function GetNumAdi(ByVal Ar() As String) As Integer
         Dim Risultato As Integer = 0
         Try
             For I As Integer = 0 To Ar.Length - 1
@@ -448,7 +448,7 @@ Partial Public Class ClassBBlogger
     ''' and upper-cased. The declared length in the tag is ignored. Example: "PROGRAMID:7&gt;Logger
     ''' &lt;EOH&gt;" gives "LOGGER".
     ''' </summary>
-    Private Function NomeAdif(ByVal arg As String) As String
+    Public Function NomeAdif(ByVal arg As String) As String
         Dim Risultato As String = ""
         Try
             ' Positions are Int16, so an offset above 32767 fails the conversion. That exception,

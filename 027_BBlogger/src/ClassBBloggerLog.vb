@@ -6,7 +6,7 @@ Partial Public Class ClassBBlogger
     Public Sub GetTableAwardInLog(ByVal ParQuery As String, ByRef objDT As DataTable, Optional ByVal converti As Boolean = False)
         Try
 
-            If OpenConnToDBLog() = MsgOk Then
+            If OpenConnToDBLog() = SqlState.ExecSqlOK Then
 
                 If converti Then
                     ParQuery = ConvertDistinctToGroupBy(ParQuery)
@@ -34,7 +34,7 @@ Partial Public Class ClassBBlogger
         Dim LW = New ArrayList
         Try
             Dim OleRead As System.Data.OleDb.OleDbDataReader = Nothing
-            If OpenReaderOnDataBase(sqlQuery, OleRead) = MsgOk Then
+            If OpenReaderOnDataBase(sqlQuery, OleRead) = SqlState.ExecSqlOK Then
                 While OleRead.Read
                     If NTV(OleRead("wpx"), "").ToString <> "" Then
                         If Not LW.Contains(OleRead("wpx").ToString()) Then

@@ -625,7 +625,7 @@ Public Class FormBase
     ''' All award items are hidden first. LogIsStarted shows the ones allowed for the log type once
     ''' the new logger reports it has started.
     ''' </summary>
-    Private Sub ApriLog(ByVal ParNamelog As String)
+    Public Sub ApriLog(ByVal ParNamelog As String)
         Try
             ToolAwardDxcc.Visible = False
             ToolAwardCQ.Visible = False
@@ -692,7 +692,7 @@ Public Class FormBase
                 ToolAwardCustom.Visible = True
                 ToolAwardToplist.Visible = True
 
-            ElseIf VistaLogOM.TIPOLOG = ClassBBlogger.TipoLOG.OM Then
+            ElseIf VistaLogOM.TIPOLOG = ClassBBlogger.TipoLOG.HUNTER Then
                 ToolAwardsManager.Visible = True
                 ToolCustomAwards.Visible = True
                 MenuQslSWLtoOM.Visible = False
@@ -1603,7 +1603,7 @@ Public Class FormBase
                 Dim filelang As String = Application.StartupPath & "\Help\index.htm"
                 Dim filleng As String = Application.StartupPath & "\Help_en\index.htm"
 
-                If BBL.MyLanguage = Lingua.ITALIAN Then
+                If BBL.MyLanguage = Lingua.ITALIANO Then
                     If IO.File.Exists(filelang) Then
                         System.Diagnostics.Process.Start(filelang)
                     End If
@@ -1699,7 +1699,7 @@ Public Class FormBase
         Else
             lang = CType(CInt(Val(lan)), Lingua)
         End If
-        If lang = Lingua.ITALIAN Then
+        If lang = Lingua.ITALIANO Then
             Process.Start("https://preview.bblogger.example/bbloggertest.html", "BBLOGGER ANTEPRIMA")
         Else
             Process.Start("https://preview.bblogger.example/en/bblogger-test.html", "BBLOGGER ANTEPRIMA")

@@ -12,6 +12,17 @@ Imports BBlogger.FormGrid
 
 Partial Public Class FormCluster
     Inherits UiExtender.Docking.DockContent
+    ' Fields moved here from BribeRio/FormCluster.vb (left out of the build: it repeats this class)
+    Private components As System.ComponentModel.IContainer
+    Private nText As String
+    Private ComPort As String
+    Private ComSpeed As Int16
+    Private MyTNC As modemtnc
+    Private ntestRadio As Boolean
+    Private streamToPrint As System.IO.StreamReader
+    Private tempoTalk As Integer
+    Private onGrig As Boolean
+    Private numAutoClear As Short
 
     Friend WithEvents TabBands As System.Windows.Forms.TabPage
     Friend WithEvents SplitContainer6 As System.Windows.Forms.SplitContainer

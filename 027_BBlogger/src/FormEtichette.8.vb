@@ -1,7 +1,6 @@
 Partial Public Class FormEtichette
     Inherits System.Windows.Forms.Form
 
-    Private Property labelTemplate As UClabelCustom
 
     ''' <summary>
     ''' Moves the control named in LblObject to the Y in Yvalue and always keeps its X. A data-row

@@ -465,7 +465,7 @@ Partial Public Class FormFile
                     Exit Sub
                 End If
             ElseIf CmbEsport.SelectedIndex = 6 Then
-                If BBL.OptDocuments = ClassBBlogger.DOCUMENTI.MSO Then
+                If BBL.OptDocuments = ClassBBlogger.DOCUMENTI.MS Then
                     If Not TextPathExport.Text.ToLower.EndsWith("whsa_activator_report_sheet.xls") Then
                         MsgBox(BBL.GetResource("MsgNoFileName"), MsgBoxStyle.Exclamation)
                         PathFileExportExcel()

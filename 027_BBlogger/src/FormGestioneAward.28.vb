@@ -73,7 +73,7 @@ Partial Public Class FormGestioneAward
                     If Not trovato Then
                         'guarda se è QSL con verifica autocall
                         contaQso = 0
-                        contaQso = AW.GetNumberBOOKS(myrif, , ParViewLog.Item(i)("datautc"))
+                        contaQso = AW.GetNumberBOOKS(myrif, "", ParViewLog.Item(i)("datautc"))
                         ' A zero count from GetNumberBOOKS means the contact is not yet confirmed
                         ' in the book, and nothing is added.
                         If contaQso > 0 Then
@@ -135,7 +135,7 @@ Partial Public Class FormGestioneAward
                         'conta quanti qso ci sono col quel call e tag
                         'se uguale a zero ancora non confermato nel book
                         contaQso = 0
-                        contaQso = AW.GetNumberBOOKS(myrif, , ParViewLog.Item(i)("datautc"))
+                        contaQso = AW.GetNumberBOOKS(myrif, "", ParViewLog.Item(i)("datautc"))
                         If contaQso > 0 Then
                             mydati(2) = contaQso
                             'guarda se l'award utente richiede verifica data

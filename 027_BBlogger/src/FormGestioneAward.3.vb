@@ -322,7 +322,7 @@ Partial Public Class FormGestioneAward
                 BtnExpNoCreditedExcel.Text = "Export in OpenOffice"
                 MenuGenericSheet.Text = "Export in OpenOffice (WKD)"
                 MenuCompleteSheet.Text = "Export in OpenOffice (ALL)"
-            ElseIf BBL.OptDocuments = DOCUMENTI.EXCEL Then
+            ElseIf BBL.OptDocuments = DOCUMENTI.MS Then
                 BtnExpNoCreditedExcel.Text = "Export in Excel"
                 MenuGenericSheet.Text = "Export in Excel (WKD)"
                 MenuCompleteSheet.Text = "Export in Excel (ALL)"
@@ -336,7 +336,7 @@ Partial Public Class FormGestioneAward
             If BBL.OptDocuments = DOCUMENTI.OOP Then
                 BtnExpNoCreditedExcel.Text = "Export in OpenOffice"
                 MenuGenericSheet.Text = "Export in OpenOffice"
-            ElseIf BBL.OptDocuments = DOCUMENTI.EXCEL Then
+            ElseIf BBL.OptDocuments = DOCUMENTI.MS Then
                 BtnExpNoCreditedExcel.Text = "Export in Excel"
                 MenuGenericSheet.Text = "Export in Excel"
             Else

@@ -1,4 +1,3 @@
-Imports Interop.JRO
 Imports System.Data.OleDb
 Imports System.net
 Imports MailKit

@@ -263,7 +263,7 @@ Partial Public Class FormGestioneMyAward
             End If
 
             BloccaForm()
-            If BBL.OptDocuments = DOCUMENTI.EXCEL Then
+            If BBL.OptDocuments = DOCUMENTI.MS Then
                 StampaExcel(RiproponiAncheQSl, False)
             End If
 

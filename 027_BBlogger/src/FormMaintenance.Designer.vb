@@ -158,5 +158,5 @@ Partial Class FormMaintenance
     Friend WithEvents lblUpdateBBL As Label
     Friend WithEvents btnSatList As Button
 
-    Public Event ReloadLog As ReloadLogEventHandler
+    Public Event ReloadLog()
 End Class

@@ -42,7 +42,6 @@ Partial Public Class FormQSO
     End Sub
     '---------------------------------------------------------
 
-    Const WM_USER As Integer = &H400
 
     ''' <summary>
     ''' Holds exactly three forwarding targets, and CaricaQsoUdp indexes 0 to 2.

@@ -4,8 +4,6 @@ Imports System.Threading
 Partial Public Class FormQSOFast
     Inherits System.Windows.Forms.Form
 
-    Dim rowContent As String
-    Dim qsoudp() As clsQsoUdp
     Dim nDxcc As ClassDXCC.DXCC
 
     Private Sub btnSpotDX_Click(sender As Object, e As EventArgs) Handles btnSpotDX.Click

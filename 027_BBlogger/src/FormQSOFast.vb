@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Threading
-Imports Interop.JRO
 Imports MimeKit
 Imports MailKit
 Imports System.Net.Sockets
@@ -54,13 +53,8 @@ Partial Public Class FormQSOFast
     Private editQso As ClassBBlogger.QSOLOG
     Private AW As ClassAward
     Private objconDB As OleDbConnection
-    Private tableName As String
-    Private dbName As String
-    Private logOnLine As Boolean
     Private sendQSOThread As Thread
-    Private flagElabora As Boolean
     Public Event UpdateGridLog As UpdateGridLogEventHandler
-    Public Shared wsjtxClass As Object
     '-----------------------------
     Private Sub FormQSOFast_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         timerWsjtx = False

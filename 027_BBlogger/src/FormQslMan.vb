@@ -507,7 +507,7 @@ Public Class FormQslMan
         Try
             If Me.GridQsl.RowCount = 0 Then Exit Sub
             Me.Cursor = Cursors.WaitCursor
-            If BBL.OptDocuments = ClassBBlogger.DOCUMENTI.MSO Then
+            If BBL.OptDocuments = ClassBBlogger.DOCUMENTI.MS Then
                 ClassExcel.EsportaRicercheInExcel(Me.GridQsl, ClassExcel.TypeExport.TypeQsl)
             ElseIf BBL.OptDocuments = ClassBBlogger.DOCUMENTI.OOP Then
                 ClassExcel.EsportaRicercheInSCALC(Me.GridQsl, ClassExcel.TypeExport.TypeQsl)

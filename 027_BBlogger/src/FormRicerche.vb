@@ -1152,7 +1152,7 @@ Public Class FormRicerche
 
         If GridFound.RowCount = 0 Then Exit Sub
         Me.Cursor = Cursors.WaitCursor
-        If BBL.OptDocuments = DOCUMENTI.OFFICE Then
+        If BBL.OptDocuments = DOCUMENTI.MS Then
             ClassExcel.EsportaRicercheInExcel(Me.GridFound, 2)
         ElseIf BBL.OptDocuments = DOCUMENTI.OOP Then
             ClassExcel.EsportaRicercheInSCALC(Me.GridFound, 2)

@@ -197,7 +197,7 @@ Public Class FormStoricoQso
             ' grid is not reloaded after editing.
             Select Case VistaLogOM.TIPOLOG
 
-                Case ClassBBlogger.TipoLOG.CONTESTER
+                Case ClassBBlogger.TipoLOG.HUNTER
                     Dim F2 As New FormQSO()
                     ' Column 0 is mylog.id. It is hidden in SetGridStyle but is still read here as
                     ' the record key.

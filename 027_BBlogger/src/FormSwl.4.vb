@@ -145,7 +145,7 @@ Partial Public Class FormSwl
             .WPX = root.HisWPX
             ' When the call yields no WPX prefix, the entity prefix with "0" appended is used.
             If .WPX = "" Then .WPX = ParDxcc.PREFIX & "0"
-            .PREFIX = root.HisCall()
+            .PREFIX = root.HisCall
         End With
         If nDxcc.DELETED = "*" Then MsgBox(BBL.GetResource("String8") & " > " & nDxcc.COUNTRY, MsgBoxStyle.Exclamation)
         LblCountry.Text = nDxcc.COUNTRY

@@ -185,7 +185,7 @@ Partial Public Class FormTerm
             CmbMode.Items.Add("RTTY FSK-N")
             CmbMode.Items.Add("RTTY FSK-R")
             g_dwHandle = MMVARI.dwHandle
-            MMVARI.set_wCharset(0, 1)
+            MMVARI.wCharset(0) = 1
             MMVARI.bNET = True
             MMVARI.bATC = True
             MMVARI.nBPF = 0

@@ -529,7 +529,7 @@ Partial Public Class ServerWebHttp
                             ' running otherwise. A non-empty return only adds a message: the
                             ' record is still written below, because the write does not test
                             ' ImportQsoQsl.
-                            If (ParAggiornaDaCallbook Or ParForzaAggDaCallbook) And ((Not ParSkipDupe) Or (ParSkipDupe And Not SkipDuped)) AndAlso Not String.IsNullOrWhiteSpace(adifDllCallback.GetAllReferenceOfThisCall(rec, Not ParCheckDxcc, Nothing, False, False, UsaQRZ, UsaHamQth, Not ParForzaAggDaCallbook)) Then
+                            If (ParAggiornaDaCallbook Or ParForzaAggDaCallbook) And ((Not ParSkipDupe) Or (ParSkipDupe And Not SkipDuped)) AndAlso Not String.IsNullOrWhiteSpace(adifDllCallback.GetAllReferenceOfThisCall(rec, Not ParCheckDxcc, Nothing, False, False, UsaQRZ, UsaHamQth)) Then
 
                                 ErrMsgTemp = "QSO imported but references need to be checked = " & rec.CALLSIGN & " " & rec.DATAUTC_ON
                                 ErrorMessages.Add(ErrMsgTemp)
@@ -537,7 +537,7 @@ Partial Public Class ServerWebHttp
                             End If
                             'Now Write to Database
                             If (Not ParSkipDupe) Or (Not SkipDuped) Or (ParSkipDupe And Not SkipDuped) Then
-                                SqlRes = BBL.WriteNewQso(rec, False, False, False, MinutiPerDupe)
+                                SqlRes = BBL.WriteNewQso(rec, False, False, False)
                             Else
                                 ' Skipped duplicates go through the duplicate branch so they are
                                 ' counted in SkippedDuped.

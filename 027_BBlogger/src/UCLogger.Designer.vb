@@ -1,6 +1,26 @@
 Partial Class UCLogger
     Inherits System.Windows.Forms.UserControl
 
+    'UserControl esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            ' When disposing is False the call comes from the finalizer, so the managed components
+            ' are left alone. components is Nothing when the designer never created the container.
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            ' Runs in Finally so the base control is always disposed and its window handle
+            ' released, even if disposing the components throws.
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Richiesto da Progettazione Windows Form
+    Private components As System.ComponentModel.IContainer
+
+
     'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
     'Può essere modificata in Progettazione Windows Form.  
     'Non modificarla con l'editor del codice.

@@ -2,6 +2,25 @@ Imports System.IO
 
 Partial Public Class UCcluster
     Inherits System.Windows.Forms.UserControl
+    ' Fields moved here from BribeRio/UCcluster.vb (left out of the build: it repeats this class)
+    Private components As System.ComponentModel.IContainer
+    Private oTcpClient As System.Net.Sockets.Socket
+    Private nText As String
+    Private ComPort As String
+    Private ComSpeed As Short
+    Private MyTNC As modemtnc
+    Private Mcolor As System.Drawing.Color
+    Private bufferTx As Hashtable 'buffertx
+    Private bufferCount As Integer
+    Private ntestRadio As Boolean 'forza test su radio
+    Private onGrig As Boolean
+    Private ultimoOrario As Date
+    Private preNum As Short
+    Private sFileP As String
+    Private preDone As Boolean
+    Private logPath As String
+    Private arrayCmd As ArrayList 'arrayvalue of command
+    Private numAutoClear As Short
 
     Friend WithEvents LblPhone As System.Windows.Forms.Label
     Friend WithEvents TabControlWWV As System.Windows.Forms.TabControl

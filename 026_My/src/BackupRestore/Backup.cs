@@ -32,7 +32,7 @@ namespace BackupRestore
         }
         Lingua MyLanguage;
 
-        [DllImport("kernel32.dll", CharSet = CharSet.Auto)]
+        [DllImport("kernel32.dll", CharSet = CharSet.Unicode)]
         private static extern int GetPrivateProfileString(string lpApplicationName, string lpKeyName, string lpDefault, string lpReturnedString, int nSize, string lpFileName);
 
         [DllImport("kernel32.dll", CharSet = CharSet.Auto)]
@@ -427,7 +427,7 @@ namespace BackupRestore
                 // These loose copies use File.Copy, which throws when a source file is missing.
                 // The zip below adds the same settings files only when they exist.
                 string sNameFile = sDestinazione + "\\DB_LOG.MDB";
-                string sPathFile = sPathDB + "\\DB_LOG.MDB";
+                string sPathFile = sPathDB + "\\DB_LOG.mdb";
                 if (File.Exists(sNameFile))
                     File.Delete(sNameFile);
                 File.Copy(sPathFile, sNameFile, true);
@@ -456,7 +456,7 @@ namespace BackupRestore
                     File.Delete(sNameFile);
                 File.Copy(sPathFile, sNameFile, true);
 
-                sPathFile = sPathDB + "\\DB_LOG.MDB";
+                sPathFile = sPathDB + "\\DB_LOG.mdb";
                 sNameFile = sDestinazione + "\\" + sFileBackup;
                 using (ZipFile zip = new ZipFile())
                 {
@@ -476,7 +476,7 @@ namespace BackupRestore
                     if (File.Exists(sPathFile))
                         zip.AddFile(sPathFile, "");
 
-                    sPathFile = sPathBB + "\\satlist.txt";
+                    sPathFile = sPathBB + "\\Satlist.txt";
                     if (File.Exists(sPathFile))
                         zip.AddFile(sPathFile, "");
 
@@ -538,12 +538,12 @@ namespace BackupRestore
                     sNameFile = sPathDB + "\\DB_LOG2.MDB";
                     if (File.Exists(sNameFile))
                         File.Delete(sNameFile);
-                    sPathFile = sPathDB + "\\DB_LOG.MDB";
-                    // JRO is created late-bound from its ProgID, so no interop reference is
-                    // needed. The compact reads DB_LOG.MDB and writes a new compacted file at
+                    sPathFile = sPathDB + "\\DB_LOG.mdb";
+                    // JRO.JetEngine is the stand-in in stubs/OleDb (Mono has no COM to create it
+                    // from its ProgID). The compact reads DB_LOG.MDB and writes a new compacted file at
                     // DB_LOG2.MDB. Both connection strings must carry the same engine type and
                     // password.
-                    var jro = Activator.CreateInstance(Type.GetTypeFromProgID("JRO.JetEngine"));
+                    var jro = new JRO.JetEngine();
                     object[] compactArgs = new object[] { "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" + sPathFile + ";Jet OLEDB:Engine Type=5;Jet OLEDB:Database Password=YOUR_DB_PASSWORD;", "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" + sNameFile + ";Jet OLEDB:Engine Type=5;Jet OLEDB:Database Password=YOUR_DB_PASSWORD" };
                     jro.GetType().InvokeMember("CompactDatabase", BindingFlags.InvokeMethod, null, jro, compactArgs);
 

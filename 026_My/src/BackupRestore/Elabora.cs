@@ -61,7 +61,7 @@ namespace BackupRestore
         #endregion
 
         #region dll
-        [DllImport("kernel32.dll", CharSet = CharSet.Auto)]
+        [DllImport("kernel32.dll", CharSet = CharSet.Unicode)]
         private static extern int GetPrivateProfileString(
             string lpApplicationName,
             string lpKeyName,
@@ -448,9 +448,9 @@ namespace BackupRestore
 
                     string oldpath = sPathDB;
 
-                    // JRO is created late-bound from its ProgID and called by reflection, so the
-                    // build needs no COM interop reference.
-                    var jro = Activator.CreateInstance(Type.GetTypeFromProgID("JRO.JetEngine"));
+                    // JRO.JetEngine is the stand-in in stubs/OleDb (Mono has no COM to create it
+                    // from its ProgID); it is called by reflection.
+                    var jro = new JRO.JetEngine();
                     object[] parameters = {
                         "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" + oldpath + ";Jet OLEDB:Engine Type=5;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER;",
                         "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" + newpath + ";Jet OLEDB:Engine Type=5;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER"

@@ -1,6 +1,6 @@
 Imports BBlogger
 Imports System.Data.OleDb
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 Partial Public Class ClassAward
 #Region "EUROPE"
     Public Function GetTPEA(ParCap As String) As String

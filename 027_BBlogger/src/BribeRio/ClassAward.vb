@@ -2,15 +2,14 @@ Option Strict Off
 Option Explicit On
 
 Imports BBlogger
-Imports BribeRio.ClassBribeRio
+Imports BBlogger.ClassBBlogger
 Imports System.Data
 Imports System.Data.OleDb
-Imports BribeRio.ModuleGlobal
+Imports BBlogger.ModuleGlobal
 
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 Partial Public Class ClassAward
     'This class incapsulates of use of various mAwards:
-    Public ObjConDBAward As OleDbConnection
 
 #Region "DB Conn & Award"
 #Region "DB Generic Method"
@@ -18,7 +17,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableDFCF(ByVal ParDxccCode As Short) As DataTable
         Dim dtable As New DataTable
         Try
-            If OpenConnToDBAward("EUROPE") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("EUROPE") = SqlState.ExecSqlOK Then
                 Dim StrSqlQ As String = ""
                 StrSqlQ = "SELECT DISTINCT refdfcf as [DFCF Reference],name as Description,WCA"
                 ' ParDxccCode is a Short, so concatenating it can only add a number to the SQL
@@ -43,8 +42,8 @@ Partial Public Class ClassAward
             ' Single quotes are doubled so a reference containing an apostrophe stays inside the
             ' SQL string literal.
             strsql = "SELECT refdfcf as ref FROM dfcf where wca='" & Replace(WCAref, "'", "''") & "'"
-            If OpenConnToDBAward("EUROPE") = General.MsgBoxResult.Ok Then
-                If OpenReaderOnDBAward(strsql, objDR) = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("EUROPE") = SqlState.ExecSqlOK Then
+                If OpenReaderOnDBAward(strsql, objDR) = SqlState.ExecSqlOK Then
                     ' If several rows share the WCA reference, the last one read is returned. With
                     ' no row the result stays "".
                     While objDR.Read()
@@ -65,7 +64,7 @@ Partial Public Class ClassAward
     Public Function GetFrance_DDFM(ByVal ParCap As String, ByVal ParCode As Integer) As String
         Dim ris As String = String.Empty
         Try
-            If OpenConnToDBAward("EUROPE") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("EUROPE") = SqlState.ExecSqlOK Then
                 Dim objDR As OleDbDataReader = Nothing
                 Dim strsql As String = String.Empty
                 Dim supstr As String = ""
@@ -77,7 +76,7 @@ Partial Public Class ClassAward
                     supstr = ParCap.Substring(0, i)
                     ' Quotes in the prefix are doubled so the LIKE pattern stays a single literal.
                     strsql = "SELECT top 1 depnr,department FROM francia WHERE zip LIKE '" & Replace(supstr, "'", "''") & "%' and code=" & ParCode
-                    If OpenReaderOnDBAward(strsql, objDR) = General.MsgBoxResult.Ok Then
+                    If OpenReaderOnDBAward(strsql, objDR) = SqlState.ExecSqlOK Then
                         If objDR.HasRows Then
                             While objDR.Read()
                                 ' Result has the form "[depnr] department". GetFrance_DPF relies
@@ -100,7 +99,7 @@ Partial Public Class ClassAward
     Public Function GetFrance_DPF(ByVal ParDepertmentNumber As String) As String
         Dim ris As String = String.Empty
         Try
-            If OpenConnToDBAward("EUROPE") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("EUROPE") = SqlState.ExecSqlOK Then
                 Dim objDR As OleDbDataReader = Nothing
                 Dim strsql As String = String.Empty
                 ' Takes the two characters after the opening bracket of a "[depnr] department"
@@ -108,7 +107,7 @@ Partial Public Class ClassAward
                 ' throws, the exception is caught, and the method returns "".
                 Dim Par As String = ParDepertmentNumber.Substring(1, 2)
                 strsql = "SELECT distinct region FROM francia where depnr=" & CTsql(Par) & ""
-                If OpenReaderOnDBAward(strsql, objDR) = General.MsgBoxResult.Ok Then
+                If OpenReaderOnDBAward(strsql, objDR) = SqlState.ExecSqlOK Then
                     If objDR.HasRows Then
                         While objDR.Read()
                             ris = objDR.Item("region")
@@ -128,7 +127,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableDPF(ByVal ParDxccCode As Short) As DataTable
         Dim dtable As New DataTable
         Try
-            If OpenConnToDBAward("EUROPE") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("EUROPE") = SqlState.ExecSqlOK Then
                 Dim StrSqlQ As String = ""
                 StrSqlQ = "SELECT distinct Region from francia"
                 ' A code of zero or less selects rows of both codes 227 and 214 instead of a
@@ -150,7 +149,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableDIFM(ByVal ParDxccCode As Short) As DataTable
         Dim dtable As New DataTable
         Try
-            If OpenConnToDBAward("EUROPE") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("EUROPE") = SqlState.ExecSqlOK Then
                 Dim StrSqlQ As String = "SELECT DISTINCT ref as [DIFM Reference],Name as Island,IOTA,"
                 ' As in GetDataTableDPF, a code of zero or less returns rows for both codes 227
                 ' and 214.
@@ -172,7 +171,7 @@ Partial Public Class ClassAward
     Public Function GetFranceRegionDepartment(ByVal ParDFCF As String, ByVal ParDepnr As String) As ArrayList
         Dim Arrayris As New ArrayList
         Try
-            If OpenConnToDBAward("EUROPE") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("EUROPE") = SqlState.ExecSqlOK Then
                 Dim objDR As OleDbDataReader = Nothing
                 Dim strsql As String = String.Empty
                 ' An empty ParDepnr switches the lookup to the DFCF reference. Otherwise the
@@ -183,7 +182,7 @@ Partial Public Class ClassAward
                     strsql = "SELECT distinct depnr,department,region FROM dfcf WHERE depnr=" & CTsql(ParDepnr) & ""
                 End If
 
-                If OpenReaderOnDBAward(strsql, objDR) = General.MsgBoxResult.Ok Then
+                If OpenReaderOnDBAward(strsql, objDR) = SqlState.ExecSqlOK Then
                     If objDR.HasRows Then
                         ' Only the first row with non-null depnr and department is used. The list
                         ' then holds depnr, department and region in that order, or is empty.
@@ -209,7 +208,7 @@ Partial Public Class ClassAward
         Dim dtable As New DataTable
         Try
             ' This table and the DMF and LDK tables come from the "MIA" database, not "EUROPE".
-            If OpenConnToDBAward("MIA") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("MIA") = SqlState.ExecSqlOK Then
                 Dim StrSqlQ As String = ""
                 StrSqlQ = "SELECT distinct REF_DIFO AS DIFO,"
                 StrSqlQ &= "DESCRIZIONE AS DESCRIPTION,IOTA,EURA FROM DIFO"
@@ -229,7 +228,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableDMF(ByVal ParDxccCode As Short) As DataTable
         Dim dtable As New DataTable
         Try
-            If OpenConnToDBAward("MIA") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("MIA") = SqlState.ExecSqlOK Then
                 Dim StrSqlQ As String = ""
                 StrSqlQ = "SELECT distinct ref_dmf as [REF Reference],name_dmf as Description,EURA FROM DMF"
                 ' A code of zero or less returns all DMF rows.
@@ -250,12 +249,12 @@ Partial Public Class ClassAward
     Public Function GetDepartmentNrFromDMF(ByVal ParRefDMF As String) As Integer
         Dim ris As Short = 0
         Try
-            If OpenConnToDBAward("MIA") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("MIA") = SqlState.ExecSqlOK Then
                 Dim objDR As OleDbDataReader = Nothing
                 Dim strsql As String = String.Empty
                 strsql = "SELECT depnr FROM DMF where ref_dmf=" & CTsql(ParRefDMF) & ""
 
-                If OpenReaderOnDBAward(strsql, objDR) = General.MsgBoxResult.Ok Then
+                If OpenReaderOnDBAward(strsql, objDR) = SqlState.ExecSqlOK Then
                     If objDR.HasRows Then
                         While objDR.Read()
                             ' Val reads a leading number and returns 0 for non-numeric text, so
@@ -279,14 +278,14 @@ Partial Public Class ClassAward
     Public Function GetFrance_DPF_DDFM_FromEUCC(ByVal ParEUCC As String) As ArrayList
         Dim ris As New ArrayList
         Try
-            If OpenConnToDBAward("EUROPE") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("EUROPE") = SqlState.ExecSqlOK Then
                 Dim objDR As OleDbDataReader = Nothing
                 Dim strsql As String = String.Empty
                 ' Removes every "EUCC-FR-" from the input, so "EUCC-FR-13" searches depnr "13".
                 ' Input without the prefix is searched as it stands.
                 Dim EUCCtoSearch = ParEUCC.Replace("EUCC-FR-", "")
                 strsql = "SELECT distinct depnr,department,region FROM francia where depnr='" & Replace(EUCCtoSearch, "'", "''") & "'"
-                If OpenReaderOnDBAward(strsql, objDR) = General.MsgBoxResult.Ok Then
+                If OpenReaderOnDBAward(strsql, objDR) = SqlState.ExecSqlOK Then
                     If objDR.HasRows Then
                         ' Returns exactly two items: "[depnr] department" and the region. It
                         ' returns an empty list when nothing matches, so callers must check Count
@@ -326,13 +325,13 @@ Partial Public Class ClassAward
     Public Function GetDOKfromCall(ByVal Parcall As String, ByVal parData As Date) As String
         Dim ris As String = ""
         Try
-            If OpenConnToDBAward("EUROPE") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("EUROPE") = SqlState.ExecSqlOK Then
                 Dim objDR As OleDbDataReader = Nothing
                 Dim strsql As String = String.Empty
                 Dim Foundit As Boolean = False
                 'if no data from-to we will consider always justified with call
                 strsql = "SELECT * FROM dok where call=" & CTsql(Parcall) & ""
-                If OpenReaderOnDBAward(strsql, objDR) = General.MsgBoxResult.Ok Then
+                If OpenReaderOnDBAward(strsql, objDR) = SqlState.ExecSqlOK Then
                     If objDR.HasRows Then
                         ' The first row whose validity window contains parData wins. Both bounds
                         ' are exclusive: a contact dated exactly on from_date or to_date does not
@@ -368,7 +367,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableDOK() As DataTable
         Dim dtable As New DataTable
         Try
-            If OpenConnToDBAward("EUROPE") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("EUROPE") = SqlState.ExecSqlOK Then
                 Dim StrSqlQ As String = "SELECT distinct codice as [DOK Reference],descriz AS Description"
                 StrSqlQ &= " from dok ORDER BY codice asc"
                 FillNewDatSet(StrSqlQ, dtable)
@@ -383,7 +382,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableGIA() As DataTable
         Dim dtable As New DataTable
         Try
-            If OpenConnToDBAward("EUROPE") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("EUROPE") = SqlState.ExecSqlOK Then
                 Dim StrSqlQ As String = "SELECT DISTINCT Reference as [GIA Reference],Name as Island,IOTA"
                 StrSqlQ &= " FROM gia ORDER BY reference asc"
                 FillNewDatSet(StrSqlQ, dtable)
@@ -398,7 +397,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableGCOTA() As DataTable
         Dim dtable As New DataTable
         Try
-            If OpenConnToDBAward("EUROPE") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("EUROPE") = SqlState.ExecSqlOK Then
                 Dim StrSqlQ As String = "SELECT distinct REF as [GCOTA Reference],name as Description,"
                 StrSqlQ &= "qth as Location,WCA FROM GCOTA ORDER BY REF ASC"
                 FillNewDatSet(StrSqlQ, dtable)
@@ -416,8 +415,8 @@ Partial Public Class ClassAward
             Dim objDR As OleDbDataReader = Nothing
             Dim strsql As String = String.Empty
             strsql = "SELECT ref FROM GCOTA where wca='" & Replace(WCAref, "'", "''") & "'"
-            If OpenConnToDBAward("EUROPE") = General.MsgBoxResult.Ok Then
-                If OpenReaderOnDBAward(strsql, objDR) = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("EUROPE") = SqlState.ExecSqlOK Then
+                If OpenReaderOnDBAward(strsql, objDR) = SqlState.ExecSqlOK Then
                     ' As with the DFCF lookup, the last matching row wins and no match gives "".
                     While objDR.Read()
                         ris = NTV(objDR.Item("ref"), "")
@@ -435,7 +434,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableLDK() As DataTable
         Dim dtable As New DataTable
         Try
-            If OpenConnToDBAward("MIA") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("MIA") = SqlState.ExecSqlOK Then
                 Dim StrSqlQ As String = "SELECT distinct REF_LDK as [LDK Reference],DISTRICTNAME as Description"
                 StrSqlQ &= " FROM LDK ORDER BY REF_LDK ASC"
                 FillNewDatSet(StrSqlQ, dtable)
@@ -447,9 +446,9 @@ Partial Public Class ClassAward
         Return dtable
     End Function
 
-    Public Sub Get_LDK_EUCC_DISTRICT(ByVal ParCap As Integer, ByRef ParQso As ClassBribeRio.QSOLOG)
+    Public Sub Get_LDK_EUCC_DISTRICT(ByVal ParCap As Integer, ByRef ParQso As ClassBBlogger.QSOLOG)
         Try
-            If OpenConnToDBAward("MIA") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("MIA") = SqlState.ExecSqlOK Then
                 Dim objDR As OleDbDataReader = Nothing
                 Dim strsql As String = String.Empty
                 Dim supstr As String = ParCap.ToString
@@ -462,7 +461,7 @@ Partial Public Class ClassAward
                 ParQso.REF_AWD.EUCC = ""
                 ParQso.REF_AWD.LDK = ""
                 strsql = "SELECT distinct REF_LDK,EUCC FROM LDK where zip_code='" & supstr & "'"
-                If OpenReaderOnDBAward(strsql, objDR) = General.MsgBoxResult.Ok Then
+                If OpenReaderOnDBAward(strsql, objDR) = SqlState.ExecSqlOK Then
                     If objDR.HasRows Then
                         ' With several matching rows, the last non-null value of each column wins.
                         While objDR.Read()
@@ -489,7 +488,7 @@ Partial Public Class ClassAward
         End Try
     End Sub
 
-    Public Function GetGreeceEURA(ByVal ParQso As ClassBribeRio.QSOLOG) As String
+    Public Function GetGreeceEURA(ByVal ParQso As ClassBBlogger.QSOLOG) As String
         Dim Eura As String = ""
         Try
             ' A WPX that contains "8" is resolved from the IOTA reference alone. Any IOTA not
@@ -510,10 +509,10 @@ Partial Public Class ClassAward
     Public Function GetRAAGfromWPX(ByVal ParWPX As String) As String
         Dim Raag As String = ""
         Try
-            If OpenConnToDBAward("europe") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("europe") = SqlState.ExecSqlOK Then
                 Dim StrSqlQ As String = "SELECT distinct raagaward FROM greece where prefix=" & CTsql(ParWPX) & ""
                 Dim objDR As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(StrSqlQ, objDR) = General.MsgBoxResult.Ok Then
+                If OpenReaderOnDBAward(StrSqlQ, objDR) = SqlState.ExecSqlOK Then
                     If objDR.HasRows Then
                         While objDR.Read()
                             Raag = objDR.Item("raagaward")
@@ -531,7 +530,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableRAAG(ByVal ParcodeDxccc As Short) As DataTable
         Dim dtable As New DataTable
         Try
-            If OpenConnToDBAward("EUROPE") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("EUROPE") = SqlState.ExecSqlOK Then
                 Dim StrSqlQ As String = "SELECT DISTINCT raagaward as [RAAG Reference],IOTA,EURA"
                 ' A code of zero or less returns the whole GREECE table.
                 If ParcodeDxccc > 0 Then
@@ -551,7 +550,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableEURAGreece(ByVal ParcodeDxccc As Short, ByVal IsEucc As Boolean, ByVal IsRaag As Boolean) As DataTable
         Dim dtable As New DataTable
         Try
-            If OpenConnToDBAward("mia") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("mia") = SqlState.ExecSqlOK Then
                 Dim StrSqlQ As String = ""
                 ' The flags choose both the column order and the sort key. IsRaag takes precedence
                 ' whatever IsEucc is, and with both flags False the rows are sorted by EURA.
@@ -589,7 +588,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableGIOTA(ByVal ParcodeDxccc As Short) As DataTable
         Dim dtable As New DataTable
         Try
-            If OpenConnToDBAward("EUROPE") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("EUROPE") = SqlState.ExecSqlOK Then
                 Dim StrSqlQ As String = "SELECT DISTINCT REFERENCE as [REF],NAME AS ISLAND,IOTA,EURA"
                 ' A code of zero or less returns the whole GIOTA table.
                 If ParcodeDxccc > 0 Then
@@ -609,10 +608,10 @@ Partial Public Class ClassAward
     Public Function GetMIARefFromGIOTA(ByVal ParGIOTA As String) As String
         Dim ris As String = ""
         Try
-            If OpenConnToDBAward("EUROPE") = General.MsgBoxResult.Ok Then
+            If OpenConnToDBAward("EUROPE") = SqlState.ExecSqlOK Then
                 Dim StrSqlQ As String = "SELECT mia FROM giota where reference=" & CTsql(ParGIOTA)
                 Dim objDR As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(StrSqlQ, objDR) = General.MsgBoxResult.Ok Then
+                If OpenReaderOnDBAward(StrSqlQ, objDR) = SqlState.ExecSqlOK Then
                     If objDR.HasRows Then
                         ' The last matching row wins, and no match gives "".
                         While objDR.Read()

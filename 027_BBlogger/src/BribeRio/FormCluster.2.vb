@@ -14,7 +14,7 @@ Imports System.Threading.Thread
 
 #End Region
 
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 Partial Public Class FormCluster
     Inherits DockContent
 
@@ -26,7 +26,7 @@ Partial Public Class FormCluster
         TextClusterRX.Font = cc.Carattere
         ' Saved as Name#Size#Style, with the style written as its numeric value. For example,
         ' Arial 9 bold is stored as "Arial#9#1".
-        ScriviFileIniBribeRio("ClusterConfiguration", "TextClusterRXFont", _
+        ScriviFileIniBBlogger("ClusterConfiguration", "TextClusterRXFont", _
                               cc.Carattere.Name & "#" & cc.Carattere.Size & "#" & cc.Carattere.Style)
         ' The RX box is the source for the look of the announce, show-spot, WWV and directory
         ' views, so they are updated after every RX change.
@@ -37,7 +37,7 @@ Partial Public Class FormCluster
         If e.Button <> Windows.Forms.MouseButtons.Right Then Exit Sub
         Dim cc As MyChar = ChangeFont(TextClusterTX.Font, TextClusterTX.ForeColor, False)
         TextClusterTX.Font = cc.Carattere
-        ScriviFileIniBribeRio("ClusterConfiguration", "TextClusterTXFont", _
+        ScriviFileIniBBlogger("ClusterConfiguration", "TextClusterTXFont", _
                               cc.Carattere.Name & "#" & cc.Carattere.Size & "#" & cc.Carattere.Style)
     End Sub
     Private Sub Gridspot_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Gridspot.MouseDown
@@ -55,7 +55,7 @@ Partial Public Class FormCluster
         Catch ex As Exception
 
         End Try
-        ScriviFileIniBribeRio("ClusterConfiguration", "GridSpotFont", cc.Carattere.Name & "#" & cc.Carattere.Size & "#" & cc.Carattere.Style)
+        ScriviFileIniBBlogger("ClusterConfiguration", "GridSpotFont", cc.Carattere.Name & "#" & cc.Carattere.Size & "#" & cc.Carattere.Style)
 
     End Sub
     Private Sub LinkTelnetClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkTelnet.LinkClicked
@@ -119,8 +119,8 @@ Partial Public Class FormCluster
 
         End Try
         ' Both node names are saved whether or not the connection attempt succeeded.
-        ScriviFileIniBribeRio("ClusterConfiguration", "LastNodeRadioUsed", CmbListNodiRadio.Text)
-        ScriviFileIniBribeRio("ClusterConfiguration", "LastNodeTelnetUsed", CmbListNodiTelnet.Text)
+        ScriviFileIniBBlogger("ClusterConfiguration", "LastNodeRadioUsed", CmbListNodiRadio.Text)
+        ScriviFileIniBBlogger("ClusterConfiguration", "LastNodeTelnetUsed", CmbListNodiTelnet.Text)
         TextClusterTX.Select()
     End Sub
     Private Sub BtnConnect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnConnect.Click
@@ -170,7 +170,7 @@ Partial Public Class FormCluster
         If tempcolor.ShowDialog = Windows.Forms.DialogResult.OK Then TextClusterRX.ForeColor = tempcolor.Color
 
         Dim ColorCode As String = tempcolor.Color.ToArgb
-        ScriviFileIniBribeRio("ClusterConfiguration", "ForeColorRx", ColorCode)
+        ScriviFileIniBBlogger("ClusterConfiguration", "ForeColorRx", ColorCode)
         tempcolor.Dispose()
         AssignedToText()
 
@@ -181,7 +181,7 @@ Partial Public Class FormCluster
         tempcolor.Color = TextClusterRX.BackColor
         If tempcolor.ShowDialog = Windows.Forms.DialogResult.OK Then TextClusterRX.BackColor = tempcolor.Color
         Dim ColorCode As String = tempcolor.Color.ToArgb
-        ScriviFileIniBribeRio("ClusterConfiguration", "BackColorRx", ColorCode)
+        ScriviFileIniBBlogger("ClusterConfiguration", "BackColorRx", ColorCode)
         tempcolor.Dispose()
         AssignedToText()
 
@@ -195,7 +195,7 @@ Partial Public Class FormCluster
         End If
         tempcolor.Dispose()
         Dim ColorCode As String = tempcolor.Color.ToArgb
-        ScriviFileIniBribeRio("ClusterConfiguration", "MarkerColor", ColorCode)
+        ScriviFileIniBBlogger("ClusterConfiguration", "MarkerColor", ColorCode)
         BtnMarkercolor.BackColor = Mcolor
     End Sub
 
@@ -254,54 +254,54 @@ Partial Public Class FormCluster
             ' left blank.
             Select Case MyTNC
                 Case modemtnc.DR_135_TP
-                    ListSettings = LeggeFileIniBribeRio("ClusterConfiguration", "DR_135_TP")
+                    ListSettings = LeggeFileIniBBlogger("ClusterConfiguration", "DR_135_TP")
                     ' An empty entry is replaced by the default list and written back, so later
                     ' reads find it and any edits to it are kept.
                     If ListSettings = "" Then
                         ListSettings = "ECHO OFF;AWLEN 8;BEACON EVERY 0;MON ON;MCOM ON;"
                         ListSettings = ListSettings & "CONOK OFF;LTMHEAD ON;LTMON 10;HB 1200;LOC E 0;"
 
-                        ScriviFileIniBribeRio("ClusterConfiguration", "DR_135_TP", ListSettings)
+                        ScriviFileIniBBlogger("ClusterConfiguration", "DR_135_TP", ListSettings)
                     End If
                 Case modemtnc.TNC2
-                    ListSettings = LeggeFileIniBribeRio("ClusterConfiguration", "TNC2")
+                    ListSettings = LeggeFileIniBBlogger("ClusterConfiguration", "TNC2")
                     If ListSettings = "" Then
                         ListSettings = "ECHO OFF;AWLEN 8;8BIT ON;HEADER ON;BEACON EVERY 0;"
                         ListSettings = ListSettings & "NEWMODE ON;NOMODE OFF;CONOK OFF;SENDPAC $0D;PACLEN 250;"
                         ListSettings = ListSettings & "MON ON;MCOM ON;PASSALL OFF;"
-                        ScriviFileIniBribeRio("ClusterConfiguration", "TNC2", ListSettings)
+                        ScriviFileIniBBlogger("ClusterConfiguration", "TNC2", ListSettings)
                     End If
                 Case modemtnc.KANTRONICS
-                    ListSettings = LeggeFileIniBribeRio("ClusterConfiguration", "KANTRONICS")
+                    ListSettings = LeggeFileIniBBlogger("ClusterConfiguration", "KANTRONICS")
                     If ListSettings = "" Then
                         ListSettings = "ECHO OFF;8BIT ON;HEADER ON;BEACON EVERY 0;NEWMODE ON;"
                         ListSettings = ListSettings & "NOMODE OFF;CONOK OFF;SENDPAC $0D;PACLEN 250;"
                         ListSettings = ListSettings & "Filter OFF;MON ON;MCOM ON;PASSALL OFF;"
-                        ScriviFileIniBribeRio("ClusterConfiguration", "KANTRONICS", ListSettings)
+                        ScriviFileIniBBlogger("ClusterConfiguration", "KANTRONICS", ListSettings)
                     End If
                 Case modemtnc.PK_AUTOB
-                    ListSettings = LeggeFileIniBribeRio("ClusterConfiguration", "PK_AUTOB")
+                    ListSettings = LeggeFileIniBBlogger("ClusterConfiguration", "PK_AUTOB")
                     If ListSettings = "" Then
                         ListSettings = "*~!cmd:!2;^C^C^C~!cmd:!2;EXPERT ON;ECHO OFF;AWLEN 8;"
                         ListSettings = ListSettings & "8BIT ON;Packet;ACRDISP 0;BBSMSGS OFF;MFILTER $0;"
                         ListSettings = ListSettings & "HEADER ON;BEACON EVERY 0;NEWMODE ON;NOMODE OFF;"
                         ListSettings = ListSettings & "CONOK OFF;SENDPAC $0D;PACLEN 250;MON 0;PASSALL OFF;"
-                        ScriviFileIniBribeRio("ClusterConfiguration", "PK_AUTOB", ListSettings)
+                        ScriviFileIniBBlogger("ClusterConfiguration", "PK_AUTOB", ListSettings)
                     End If
                 Case modemtnc.PK232
-                    ListSettings = LeggeFileIniBribeRio("ClusterConfiguration", "PK232")
+                    ListSettings = LeggeFileIniBBlogger("ClusterConfiguration", "PK232")
                     If ListSettings = "" Then
                         ListSettings = "*;AWLEN 8;CONS ON;DAYS ON;EXPERT ON;FLOW OFF;"
                         ListSettings = ListSettings & "MON 0;MS ON;PAR 0;START 0;STOP 0;DXFLOW OFF;"
                         ListSettings = ListSettings & "XFLOW OFF;XOFF 0;XON 0;"
-                        ScriviFileIniBribeRio("ClusterConfiguration", "PK232", ListSettings)
+                        ScriviFileIniBBlogger("ClusterConfiguration", "PK232", ListSettings)
                     End If
 
                 Case modemtnc.UNKNOWN
-                    ListSettings = LeggeFileIniBribeRio("ClusterConfiguration", "UNKNOWN")
+                    ListSettings = LeggeFileIniBBlogger("ClusterConfiguration", "UNKNOWN")
                     If ListSettings = "" Then
                         ListSettings = "MON ON;"
-                        ScriviFileIniBribeRio("ClusterConfiguration", "UNKNOWN", ListSettings)
+                        ScriviFileIniBBlogger("ClusterConfiguration", "UNKNOWN", ListSettings)
                     End If
 
             End Select
@@ -337,7 +337,7 @@ Partial Public Class FormCluster
     End Sub
     Private Sub SettingFilters()
         Try
-            Dim Distribuzione As String = LeggeFileIniBribeRio("ClusterConfiguration", "LastFilterUsed")
+            Dim Distribuzione As String = LeggeFileIniBBlogger("ClusterConfiguration", "LastFilterUsed")
             ' A stored value exactly 78 characters long gets an extra leading "0;" field, so every
             ' later value moves up one index and Setting(0) becomes the inserted zero (CBool("0")
             ' is False).
@@ -415,7 +415,7 @@ Partial Public Class FormCluster
             Try
                 ' The row count is set first so rows 0-19 exist before they are filled.
                 GridSeekcalls.RowCount = 20
-                Dim wrkstring As String = LeggeFileIniBribeRio("ClusterConfiguration", "Seekcallsigns").ToString
+                Dim wrkstring As String = LeggeFileIniBBlogger("ClusterConfiguration", "Seekcallsigns").ToString
                 Dim list() As String = wrkstring.Split(";")
                 ' Rows are filled from the first 20 fields. The enclosing Try ends the loop at the
                 ' first index the list does not have.
@@ -434,7 +434,7 @@ Partial Public Class FormCluster
 
             Try
                 GridSeekcomment.RowCount = 20
-                Dim wrkstring As String = LeggeFileIniBribeRio("ClusterConfiguration", "Seekcomment").ToString
+                Dim wrkstring As String = LeggeFileIniBBlogger("ClusterConfiguration", "Seekcomment").ToString
                 Dim list() As String = wrkstring.Split(";")
                 ' Same rule as the seek callsigns: rows come from the first 20 fields and the Try
                 ' ends the loop at the first missing index.
@@ -480,7 +480,7 @@ Partial Public Class FormCluster
                 End If
             Next
             FlowBands.Refresh()
-            Dim bandeshow As String = LeggeFileIniBribeRio("ClusterConfiguration", "LastBandShow")
+            Dim bandeshow As String = LeggeFileIniBBlogger("ClusterConfiguration", "LastBandShow")
             ' Handlers are attached after all buttons exist, exactly once per button. The saved
             ' band is matched by button text; if none matches, varTextBand keeps its previous
             ' value.
@@ -511,7 +511,7 @@ Partial Public Class FormCluster
             pcurrent.ForeColor = Color.Red
             ' The chosen band is saved before the grid refresh, so it is restored the next time
             ' the buttons are rebuilt.
-            ScriviFileIniBribeRio("ClusterConfiguration", "LastBandShow", pcurrent.Text)
+            ScriviFileIniBBlogger("ClusterConfiguration", "LastBandShow", pcurrent.Text)
             varTextBand = pcurrent.Text
             UpdateGridBands()
             Exit Sub

@@ -6,7 +6,7 @@ Imports System.ComponentModel
 Imports System.IO
 Imports System.Net.Mail
 
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class FormCluster
     Inherits UiExtender.Docking.DockContent
@@ -318,7 +318,7 @@ Partial Public Class FormCluster
     ''' </summary>
     Private ListAnnunci As ArrayList
     Private MyTNC As modemtnc
-    Private CurrentNodePacket As ClassBribeRio.Packet
+    Private CurrentNodePacket As ClassBBlogger.Packet
     Private Mcolor As System.Drawing.Color
     ''' <summary>
     ''' Hashtable returns Nothing for a missing key instead of throwing, so a lookup cannot tell an

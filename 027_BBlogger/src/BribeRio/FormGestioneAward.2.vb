@@ -1,20 +1,11 @@
 Imports BBlogger
 Imports System.ComponentModel
 
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 Partial Public Class FormGestioneAward
   Inherits System.Windows.Forms.Form
 
-  Dim MyAward As ClassAward.tipoAward
-  Dim gAW As UCgriglia
-  Dim AW As ClassAward
 
-  Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
-  Friend WithEvents TabLista As System.Windows.Forms.TabPage
-  Friend WithEvents OptOnlyLotw As System.Windows.Forms.RadioButton
-  Friend WithEvents OptLotwAndQsl As System.Windows.Forms.RadioButton
-  Friend WithEvents CheckFlags As System.Windows.Forms.CheckBox
-  Friend WithEvents CheckDeleted As System.Windows.Forms.CheckBox
 
 
   ''' <summary>

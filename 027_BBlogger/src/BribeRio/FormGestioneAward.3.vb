@@ -4,13 +4,10 @@ Imports System.Globalization.CultureInfo
 Imports System.Net.Mail
 Imports System.Drawing.Printing
 Imports System.IO
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 Partial Public Class FormGestioneAward
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents Lblaward As System.Windows.Forms.Label
-    Friend WithEvents ListDetails As System.Windows.Forms.ListView
-    Friend WithEvents LblInformation As System.Windows.Forms.ToolStripLabel
 
 
     ''' <summary>
@@ -146,8 +143,8 @@ Partial Public Class FormGestioneAward
                     CreaFileTestoCreditiDCI()
                 Case ClassAward.tipoAward.DDI, ClassAward.tipoAward.IDCA
                     ' If the option is neither OPxls nor OOP, no DDI/IDCA request is produced.
-                    If BBL.OptDocuments = ClassBribeRio.DOCUMENTI.OPxls Then StampaExcelIDCA_DDI(False, True)
-                    If BBL.OptDocuments = ClassBribeRio.DOCUMENTI.OOP Then StampaScalcIDCA_DDI(False, True)
+                    If BBL.OptDocuments = ClassBBlogger.DOCUMENTI.MS Then StampaExcelIDCA_DDI(False, True)
+                    If BBL.OptDocuments = ClassBBlogger.DOCUMENTI.OOP Then StampaScalcIDCA_DDI(False, True)
                 Case ClassAward.tipoAward.DAI
                     CreaAdifRichiestaCredito("dai@aribusto.it")
                 Case ClassAward.tipoAward.IIA_NEW
@@ -170,7 +167,7 @@ Partial Public Class FormGestioneAward
         Try
             Dim TextLine As System.Text.StringBuilder = New System.Text.StringBuilder
             Dim riga As String = ""
-            Dim MyQso As ClassBribeRio.QSOLOG
+            Dim MyQso As ClassBBlogger.QSOLOG
             TextLine.AppendLine(Space(27) & "D.C.I.   Diploma dei Castelli D'italia")
             TextLine.AppendLine(Space(7) & VistaLogOM.VarUser.MYCALL)
             TextLine.AppendLine(Space(23) & VistaLogOM.VarUser.MYNAME & " " & VistaLogOM.VarUser.MYSURNAME)

@@ -1,12 +1,10 @@
 Imports BBlogger
-Imports BribeRio.ModuleCommandProcessor
-Imports BribeRio.ModuleLogger
 Imports MimeKit
 Imports MimeKit.Text
 Imports MailKit
 Imports MailKit.Net.Smtp
 
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 Partial Public Class FormGestioneAward
     Inherits System.Windows.Forms.Form
 

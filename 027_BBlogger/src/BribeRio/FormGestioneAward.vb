@@ -1,7 +1,7 @@
 Imports BBlogger
 Imports System.Data.OleDb
 
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 Partial Public Class FormGestioneAward
     Inherits Form
 

@@ -1,5 +1,5 @@
 Imports BBlogger
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 Partial Public Class FormGestioneMyAward
     Inherits System.Windows.Forms.Form
 

@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 
 Imports System.IO
 
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 
 Partial Public Class FormGestioneMyAward
     Inherits System.Windows.Forms.Form

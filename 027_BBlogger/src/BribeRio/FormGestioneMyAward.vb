@@ -1,47 +1,14 @@
 Imports BBlogger
 Imports System.Windows.Forms.ListView
 Imports ClassAward
-Imports ClassBribeRio
+Imports ClassBBlogger
 Imports System.Data.OleDb
 
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 Partial Public Class FormGestioneMyAward
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
-    Friend WithEvents CmbAward As System.Windows.Forms.ToolStripComboBox
-    Friend WithEvents PBarAwd As System.Windows.Forms.ProgressBar
-    Friend WithEvents FlowAward As System.Windows.Forms.FlowLayoutPanel
-    Friend WithEvents Lblaward As System.Windows.Forms.Label
-    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
-    Friend WithEvents TabSetting As System.Windows.Forms.TabPage
-    Friend WithEvents CheckeBand As System.Windows.Forms.CheckedListBox
-    Friend WithEvents CheckedClassicMode As System.Windows.Forms.CheckedListBox
-    Friend WithEvents CheckedDigiMode As System.Windows.Forms.CheckedListBox
-    Friend WithEvents CheckedCont As System.Windows.Forms.CheckedListBox
-    Friend WithEvents TabLista As System.Windows.Forms.TabPage
-    Friend WithEvents TabDetails As System.Windows.Forms.TabPage
-    Friend WithEvents ListDetails As System.Windows.Forms.ListView
-    Friend WithEvents ToolStrip2 As System.Windows.Forms.ToolStrip
-    Friend WithEvents LblInformation As System.Windows.Forms.ToolStripLabel
-    Friend WithEvents BtnResetCredit As System.Windows.Forms.ToolStripButton
-    Friend WithEvents BtnSetAllCredits As System.Windows.Forms.ToolStripButton
-    Friend WithEvents CheckProp As System.Windows.Forms.CheckedListBox
-    Friend WithEvents DocExcel As ToolStripMenuItem
-    Friend WithEvents BtnDeletAwd As ToolStripButton
-    Friend WithEvents GroupCalendar As GroupBox
-    Friend WithEvents TimeMax As DateTimePicker
-    Friend WithEvents TimeMin As DateTimePicker
-    Friend WithEvents CheckDate As CheckBox
-    Friend WithEvents LblMinDate As Label
-    Friend WithEvents MaxDate As DateTimePicker
-    Friend WithEvents MinDate As DateTimePicker
-    Friend WithEvents LblMaxDate As Label
 
-    Dim gAW As UCgriglia
-    Dim selBande, selModeClass, selModeDigi, selProp As Boolean
-    Dim minDateQso, maxDateQso As Date
-    Dim myAward As MY_AWARD
 
     Private Sub SetAllCredits(ByVal value As String, ByVal message As String)
         Dim msgx, msgmsg As String
@@ -304,7 +271,7 @@ Partial Public Class FormGestioneMyAward
         ' If neither document option matches, the menu item keeps its designer text.
         If BBL.OptDocuments = DOCUMENTI.OOP Then
             Me.DocExcel.Text = "Export in OpenOffice"
-        ElseIf BBL.OptDocuments = DOCUMENTI.EXCEL Then
+        ElseIf BBL.OptDocuments = DOCUMENTI.MS Then
             Me.DocExcel.Text = "Export in Excel"
         End If
 

@@ -1,5 +1,5 @@
 Imports BBlogger
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FormListDxcc
     Inherits System.Windows.Forms.Form

@@ -1,7 +1,7 @@
 Imports BBlogger
 Imports System.ComponentModel
 
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 Partial Public Class FormLogger
     Inherits UiExtender.Docking.DockContent
 
@@ -9,7 +9,7 @@ Partial Public Class FormLogger
     ''' Builds the new row by matching each grid column's name, so it works with whatever column
     ''' order the grid has. Columns not named here get Nothing.
     ''' </summary>
-    Public Sub RefreshLogAfterInsert(ByVal qso As ClassBribeRio.QSOLOG)
+    Public Sub RefreshLogAfterInsert(ByVal qso As ClassBBlogger.QSOLOG)
         Try
             ' vett is the last column index. A VB array declared with upper bound vett holds
             ' ColumnCount slots, e.g. 30 columns give vett 29 and 30 values.
@@ -222,7 +222,7 @@ Partial Public Class FormLogger
     Private Sub MenuManualCol_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuManualCol.Click
         Me.GridLog.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         ModoColumn = DataGridViewAutoSizeColumnMode.None
-        ScriviFileIniBribeRio("MainConfiguration", "ModeColumns", ModoColumn.ToString)
+        ScriviFileIniBBlogger("MainConfiguration", "ModeColumns", ModoColumn.ToString)
     End Sub
 
     Private Sub MenuAutoCol_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuAutoCol.Click
@@ -231,7 +231,7 @@ Partial Public Class FormLogger
         ' (2) Or DisplayedCells (10) gives 10, the same as DisplayedCells alone. Manual mode saves
         ' None, which is 1.
         ModoColumn = DataGridViewAutoSizeColumnMode.ColumnHeader Or DataGridViewAutoSizeColumnMode.DisplayedCells
-        ScriviFileIniBribeRio("MainConfiguration", "ModeColumns", ModoColumn.ToString)
+        ScriviFileIniBBlogger("MainConfiguration", "ModeColumns", ModoColumn.ToString)
     End Sub
 
 #End Region
@@ -252,7 +252,7 @@ Partial Public Class FormLogger
         End Try
         ' Saved as name#size#style#colour. Size and style are written as numbers, so 9 pt bold
         ' black Tahoma gives "Tahoma#9#1#Black". Whatever reads this value must split on "#".
-        ScriviFileIniBribeRio("MainConfiguration", "GridLogFont", CarColor.Carattere.Name & "#" & CarColor.Carattere.Size & "#" & CarColor.Carattere.Style & "#" & CarColor.Colore.Name)
+        ScriviFileIniBBlogger("MainConfiguration", "GridLogFont", CarColor.Carattere.Name & "#" & CarColor.Carattere.Size & "#" & CarColor.Carattere.Style & "#" & CarColor.Colore.Name)
     End Sub
 
 #End Region

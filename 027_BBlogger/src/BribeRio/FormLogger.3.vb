@@ -1,7 +1,7 @@
 Imports BBlogger
 Imports System.Runtime.InteropServices
 
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 Partial Public Class FormLogger
     Inherits UiExtender.Docking.DockContent
 
@@ -62,7 +62,7 @@ Partial Public Class FormLogger
     Private Sub MenuHeaderStyle_Click(sender As Object, e As System.EventArgs) Handles MenuHeaderStyle.Click
         GridLog.EnableHeadersVisualStyles = Not (GridLog.EnableHeadersVisualStyles)
         ' Saves the new state as "1" or "0" so it survives a restart.
-        ScriviFileIniBribeRio("MainConfiguration", "HeaderStyle", CStr(IIf(GridLog.EnableHeadersVisualStyles, "1", "0")))
+        ScriviFileIniBBlogger("MainConfiguration", "HeaderStyle", CStr(IIf(GridLog.EnableHeadersVisualStyles, "1", "0")))
     End Sub
 
 

@@ -1,23 +1,9 @@
 Imports BBlogger
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FormLogger
     Inherits UiExtender.Docking.DockContent
 
-    'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
-    <System.Diagnostics.DebuggerNonUserCode()> _
-    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        Try
-            If disposing AndAlso components IsNot Nothing Then
-                components.Dispose()
-            End If
-        Finally
-            MyBase.Dispose(disposing)
-        End Try
-    End Sub
-
-    'Richiesto da Progettazione Windows Form
-    Private components As System.ComponentModel.IContainer
 
     Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
     Friend WithEvents BtnNewQso As System.Windows.Forms.ToolStripButton

@@ -1,5 +1,5 @@
 Imports BBlogger
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 Partial Class FormQSO
     Inherits System.Windows.Forms.Form
 

@@ -8,12 +8,11 @@ Imports MailKit.Net.Smtp
 Imports MMVARILib
 Imports System.Net.Sockets
 
-Imports BribeRio.ClassWSJTX
 
 Imports System.Data.Odbc
 
 
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class FormQSOFast
     Inherits System.Windows.Forms.Form
@@ -37,14 +36,6 @@ Partial Public Class FormQSOFast
     'Richiesto da Progettazione Windows Form
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents TextManager As TextBox
-    Friend WithEvents btnSpotDX As Button
-    Friend WithEvents txtMsgOut As TextBox
-    Friend WithEvents btnQRZ As Button
-    Friend WithEvents btnHamQTH As Button
-    Friend WithEvents BtnManagerDB As Button
-    Friend WithEvents lblOperatore As Label
-    Friend WithEvents TxtOperatore As TextBox
 
     ''' <summary>
     ''' This is Shared, so every FormQSOFast instance uses this one object. Because it is typed as
@@ -59,29 +50,20 @@ Partial Public Class FormQSOFast
     Private Const WM_GETMODE As Int32 = 2
 
 
-    Private timeOnBloccato As Boolean
-    Private timeManuale As Boolean
-    Private timeOnWsjt As Boolean
 
     Private freqOk As Boolean
 
-    Private timerWsjtx As Boolean
 
 
-    Private editQso As BribeRio.ClassBribeRio.QSOLOG
-    Private AW As ClassAward
     Private spotRCV As Boolean
     Private catRCV As Boolean
 
-    Private objconDB As System.Data.OleDb.OleDbConnection
 
     Private tableName As String = "FastQSOBuffer"
     Private dbName As String = "BBLBuffer"
 
-    Private logOnLine As Boolean = False
 
     'Qso da UDP(WSJTX)
-    Private sendQSOThread As Thread
 
     Private flagElabora As Boolean = False
     Private rowContent As String = ""
@@ -91,13 +73,11 @@ Partial Public Class FormQSOFast
     ''' </summary>
     Private qsoudp As clsQsoUdp() = {New clsQsoUdp, New clsQsoUdp, New clsQsoUdp}
 
-    Private nDxcc As ClassDXCC.DXCC
 
     ''' <summary>
     ''' A Private event can only be raised from inside this class, and handlers can only be attached
     ''' from here.
     ''' </summary>
-    Private Event UpdateGridLog As UpdateGridLogEventHandler
 
     ''' <summary>
     ''' InitializeComponent must run first: every WithEvents control above is Nothing until it does.

@@ -1,5 +1,5 @@
 Imports BBlogger
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 Public Class FormSubChannel
 
   Public Event CanaleChiuso(ByVal index As Short)

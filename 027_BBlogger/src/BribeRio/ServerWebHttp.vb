@@ -6,7 +6,7 @@ Imports MailKit.Net.Smtp
 Imports MailKit
 Imports MailKit.Search
 Imports MailKit.Security
-Imports BribeRio.ClassBribeRio
+Imports BBlogger.ClassBBlogger
 Imports ICSharpCode.SharpZipLib.Zip.Compression
 Imports Newtonsoft.Json.Linq
 Imports MimeKit.Cryptography
@@ -17,7 +17,7 @@ Imports Newtonsoft.Json
 Imports System.Web
 Imports System.Runtime.InteropServices
 
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 Partial Public Class ServerWebHttp
 
 #Region "Funzioni Private"
@@ -28,7 +28,7 @@ Partial Public Class ServerWebHttp
     ''' </summary>
     Private Function GetBooleanSetting(ByVal key As String, ByVal defaultValue As Boolean) As Boolean
         Try
-            Dim valore As String = ModuleGlobal.LeggeFileIniBribeRio("ImportAdif", key)
+            Dim valore As String = ModuleGlobal.LeggeFileIniBBlogger("ImportAdif", key)
             If String.IsNullOrEmpty(valore) Then
                 Return defaultValue
             End If
@@ -42,7 +42,7 @@ Partial Public Class ServerWebHttp
 
     Private Function GetIntegerSetting(ByVal key As String, ByVal defaultValue As Integer) As Integer
         Try
-            Dim valore As String = ModuleGlobal.LeggeFileIniBribeRio("ImportAdif", key)
+            Dim valore As String = ModuleGlobal.LeggeFileIniBBlogger("ImportAdif", key)
             If String.IsNullOrEmpty(valore) Then
                 Return defaultValue
             End If
@@ -61,10 +61,10 @@ Partial Public Class ServerWebHttp
         ' A failing write is ignored and stops the remaining ones. Keys written before it keep
         ' their new values.
         Try
-            ModuleGlobal.ScriviFileIniBribeRio("ImportAdif", "AggiornaDaCallBook", updateMissing.ToString())
-            ModuleGlobal.ScriviFileIniBribeRio("ImportAdif", "AggiornaDaCallBookForza", forceUpdate.ToString())
-            ModuleGlobal.ScriviFileIniBribeRio("ImportAdif", "NonAggiornareDupe", skipExisting.ToString())
-            ModuleGlobal.ScriviFileIniBribeRio("ImportAdif", "MinutiDupe", doubleMinutes.ToString())
+            ModuleGlobal.ScriviFileIniBBlogger("ImportAdif", "AggiornaDaCallBook", updateMissing.ToString())
+            ModuleGlobal.ScriviFileIniBBlogger("ImportAdif", "AggiornaDaCallBookForza", forceUpdate.ToString())
+            ModuleGlobal.ScriviFileIniBBlogger("ImportAdif", "NonAggiornareDupe", skipExisting.ToString())
+            ModuleGlobal.ScriviFileIniBBlogger("ImportAdif", "MinutiDupe", doubleMinutes.ToString())
         Catch ex As Exception
         End Try
     End Sub
@@ -138,7 +138,7 @@ Partial Public Class ServerWebHttp
     Public Delegate Sub AggiornaQslRicevutaEventHandler(ByVal idq As Integer, ByVal TipoQsl As String)
     Public Delegate Sub AggiornaeQslInviataEventHandler(ByVal idq As Integer, ByVal TipoQsl As String)
     Public Delegate Sub AggiornaeQslRicevutaEventHandler(ByVal idq As Integer, ByVal TipoQsl As String)
-    Public Delegate Sub AggiornarecordEventHandler(ByVal qso As ClassBribeRio.QSOLOG)
+    Public Delegate Sub AggiornarecordEventHandler(ByVal qso As ClassBBlogger.QSOLOG)
     Public Delegate Sub DeleterecordEventHandler(ByVal nID As Integer)
 
     Public Structure ImportProgressInfo

@@ -7,7 +7,7 @@ Imports ICSharpCode.SharpZipLib
 Imports System.Text
 Imports System.Net.Sockets
 
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 Partial Public Class UCcluster
     Inherits System.Windows.Forms.UserControl
 
@@ -79,8 +79,8 @@ Partial Public Class UCcluster
             CmbListNodiRadio.Refresh()
             ' The last used node is restored from the ini file. If none is stored, the first item
             ' is selected.
-            CmbListNodiRadio.Text = LeggeFileIniBribeRio("ClusterConfiguration", "LastNodeRadioUsed")
-            CmbListNodiTelnet.Text = LeggeFileIniBribeRio("ClusterConfiguration", "LastNodeTelnetUsed")
+            CmbListNodiRadio.Text = LeggeFileIniBBlogger("ClusterConfiguration", "LastNodeRadioUsed")
+            CmbListNodiTelnet.Text = LeggeFileIniBBlogger("ClusterConfiguration", "LastNodeTelnetUsed")
             If CmbListNodiRadio.Text = "" And CmbListNodiRadio.Items.Count > 0 Then CmbListNodiRadio.SelectedIndex = 0
             If CmbListNodiTelnet.Text = "" And CmbListNodiTelnet.Items.Count > 0 Then CmbListNodiTelnet.SelectedIndex = 0
             dbRead.Close()
@@ -94,14 +94,14 @@ Partial Public Class UCcluster
     Private Sub BtnSetRadio_Click(sender As System.Object, e As System.EventArgs) Handles BtnSetRadio.Click
         ComSpeed = CmbComSpeed.Text
         ComPort = CmbComPort.Text
-        ScriviFileIniBribeRio("ClusterConfiguration", "ComSpeed", ComSpeed.ToString)
-        ScriviFileIniBribeRio("ClusterConfiguration", "ComPort", ComPort)
-        ScriviFileIniBribeRio("ClusterConfiguration", "HandShake", CmbHandshake.SelectedIndex.ToString)
+        ScriviFileIniBBlogger("ClusterConfiguration", "ComSpeed", ComSpeed.ToString)
+        ScriviFileIniBBlogger("ClusterConfiguration", "ComPort", ComPort)
+        ScriviFileIniBBlogger("ClusterConfiguration", "HandShake", CmbHandshake.SelectedIndex.ToString)
         OptRadio.Checked = True
         ' Closes any telnet socket before switching to radio.
         Call [Stop]()
-        ScriviFileIniBribeRio("ClusterConfiguration", "Radioenable", "1")
-        ScriviFileIniBribeRio("ClusterConfiguration", "MYTNC", CInt(MyTNC).ToString)
+        ScriviFileIniBBlogger("ClusterConfiguration", "Radioenable", "1")
+        ScriviFileIniBBlogger("ClusterConfiguration", "MYTNC", CInt(MyTNC).ToString)
         BtnConnect.Text = "Conn. [" & CmbListNodiRadio.Text & "]"
         Dim SzCmd As String = ""
         ' Non-empty lines are saved joined by ";" under the key of the selected TNC. For example
@@ -112,17 +112,17 @@ Partial Public Class UCcluster
         Next
         Select Case MyTNC
             Case modemtnc.DR_135_TP
-                ScriviFileIniBribeRio("ClusterConfiguration", "DR_135_TP", SzCmd)
+                ScriviFileIniBBlogger("ClusterConfiguration", "DR_135_TP", SzCmd)
             Case modemtnc.TNC2
-                ScriviFileIniBribeRio("ClusterConfiguration", "TNC2", SzCmd)
+                ScriviFileIniBBlogger("ClusterConfiguration", "TNC2", SzCmd)
             Case modemtnc.KANTRONICS
-                ScriviFileIniBribeRio("ClusterConfiguration", "KANTRONICS", SzCmd)
+                ScriviFileIniBBlogger("ClusterConfiguration", "KANTRONICS", SzCmd)
             Case modemtnc.PK_AUTOB
-                ScriviFileIniBribeRio("ClusterConfiguration", "PK_AUTOB", SzCmd)
+                ScriviFileIniBBlogger("ClusterConfiguration", "PK_AUTOB", SzCmd)
             Case modemtnc.PK232
-                ScriviFileIniBribeRio("ClusterConfiguration", "PK232", SzCmd)
+                ScriviFileIniBBlogger("ClusterConfiguration", "PK232", SzCmd)
             Case modemtnc.UNKNOWN
-                ScriviFileIniBribeRio("ClusterConfiguration", "UNKNOWN", SzCmd)
+                ScriviFileIniBBlogger("ClusterConfiguration", "UNKNOWN", SzCmd)
         End Select
         ' The port is opened 500 ms later by TimerRadio_Tick rather than inside this click
         ' handler.
@@ -143,7 +143,7 @@ Partial Public Class UCcluster
                 RS232.Dispose()
             End If
             RS232 = New IO.Ports.SerialPort
-            Dim HSK As String = LeggeFileIniBribeRio("ClusterConfiguration", "HandShake")
+            Dim HSK As String = LeggeFileIniBBlogger("ClusterConfiguration", "HandShake")
             With RS232
                 If .IsOpen Then
                     .Close()

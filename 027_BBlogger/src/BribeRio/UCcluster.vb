@@ -4,12 +4,11 @@ Imports System.Threading
 Imports System.IO
 Imports System.Runtime.InteropServices
 Imports System.Timers
-Imports BribeRio.CLASSBRIBERIO
+Imports BBlogger.ClassBBlogger
 Imports System.Drawing.Printing
 Imports MimeKit
-Imports BribeRio.Logger.BribeRioMapping.helper
 
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class UCcluster
     Inherits System.Windows.Forms.UserControl
@@ -341,7 +340,7 @@ Partial Public Class UCcluster
     ''' </summary>
     Private ListAnnunci As ArrayList
     Private MyTNC As modemtnc
-    Private CurrentNodePacket As ClassBribeRio.Packet
+    Private CurrentNodePacket As ClassBBlogger.Packet
     ''' <summary>
     ''' Until assigned this is Color.Empty, not Color.Black. IsEmpty is True, and it does not
     ''' compare equal to any named color.

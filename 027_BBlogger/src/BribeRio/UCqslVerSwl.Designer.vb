@@ -1,5 +1,5 @@
 Imports BBlogger
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class UCqslVerSwl
     Inherits System.Windows.Forms.UserControl

@@ -1,5 +1,5 @@
 Imports BBlogger
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 Public Class UCqslVerSwl
     Dim startX As Integer
     Dim startY As Integer

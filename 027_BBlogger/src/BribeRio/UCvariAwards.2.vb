@@ -2,9 +2,9 @@ Option Strict Off
 Option Explicit On
 Imports BBlogger
 Imports System.Threading.Timer
-Imports BribeRio.ClassBribeRio
-Imports BribeRio.ClassAward
-Namespace Global.BribeRio
+Imports BBlogger.ClassBBlogger
+Imports BBlogger.ClassAward
+Namespace Global.BBlogger
 Partial Public Class UCvariAwards
     Inherits System.Windows.Forms.UserControl
 

@@ -1,5 +1,5 @@
 Imports BBlogger
-Namespace Global.BribeRio
+Namespace Global.BBlogger
 Partial Public Class UCvariAwards
     Inherits System.Windows.Forms.UserControl
 
@@ -7,7 +7,6 @@ Partial Public Class UCvariAwards
     ''' Every child of this panel is read as a UCaward by the loop below. A child of any other type
     ''' throws on the cast, and the catch then ends the fill for every panel after it.
     ''' </summary>
-    Friend WithEvents FlowAW As System.Windows.Forms.FlowLayoutPanel
 
     ''' <summary>
     ''' Copies into each award panel the reference stored on ParQso for that panel's Type. Panels
@@ -15,7 +14,7 @@ Partial Public Class UCvariAwards
     ''' Case below or the loop never reaches it. If ParQso or its REF_AWD is Nothing, the first
     ''' panel with a matching Case throws and no panel gets a new value.
     ''' </summary>
-    Public Sub LoadAwardsOfQSO(ParQso As ClassBribeRio.QSOLOG)
+    Public Sub LoadAwardsOfQSO(ParQso As ClassBBlogger.QSOLOG)
         ' Any exception stops the whole loop at the panel that raised it. The exception is
         ' discarded without a message, so a partial fill looks the same as a complete one.
         Try

@@ -1,0 +1,4 @@
+-- FilesAward\AWDDIRECTIONS.mdb: award reference tables (SQLite, opened through the OleDb stand-in in stubs/OleDb),
+-- with the tables and columns that the programs' SQL reads; empty in this plain form.
+CREATE TABLE AWDDIR (ID INTEGER PRIMARY KEY AUTOINCREMENT, ACTIVE_DXCC Text(100), AWARD Text(100), IOCA Text(100), QSO_VALID_FROM datetime);
+CREATE TABLE IOCA (ID INTEGER PRIMARY KEY AUTOINCREMENT, IOCA Text(100), IOTA Text(100));

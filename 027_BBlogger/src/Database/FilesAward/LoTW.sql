@@ -1,0 +1,6 @@
+-- FilesAward\LoTW.mdb: award reference tables (SQLite, opened through the OleDb stand-in in stubs/OleDb),
+-- with the tables and columns that the programs' SQL reads; empty in this plain form.
+CREATE TABLE EPC (ID INTEGER PRIMARY KEY AUTOINCREMENT, CALLSIGN Text(100), EPC_NR Text(100));
+CREATE TABLE EQSLAG (ID INTEGER PRIMARY KEY AUTOINCREMENT, CALLSIGN Text(100));
+CREATE TABLE LOTW (ID INTEGER PRIMARY KEY AUTOINCREMENT, CALLSIGN Text(100));
+CREATE TABLE WABHOLDERS (ID INTEGER PRIMARY KEY AUTOINCREMENT, CALLSIGN Text(100), DATEVAL datetime, INVALID Text(100));
