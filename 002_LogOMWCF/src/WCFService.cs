@@ -183,7 +183,7 @@ namespace LogOM.WCF
 
                 AdifManagement a = new AdifManagement();
 
-                string adifText = a.WriteToADIF(l, true, AdifManagement.AdifVersion.Ver3);
+                string adifText = a.WriteToADIF(l, true, AdifManagement.AdifVersion.Version3x);
                 return adifText;
             }
             catch (Exception ex)

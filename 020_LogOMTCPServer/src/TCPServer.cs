@@ -522,7 +522,7 @@ namespace LogOM.TCPServer
                 }
                 else
                 {
-                    LogWriter.Write("TCPService - Warning: " + thePath + " does not exist.", LogOM.Common.LogWriter.Log4OmLogLevel.Warn);
+                    LogWriter.Write("TCPService - Warning: " + thePath + " does not exist.", LogOM.Common.LogWriter.Log4OmLogLevel.Warning);
                 }
             }
             catch (Exception ex)

@@ -8,6 +8,8 @@ Partial Public Class ClassBBlogger
     End Structure
     'Struttura utenti
     Public Structure OM
+        Public ALRAVIO_USER As String
+        Public ALRAVIO_PW As String
         Public ID As Integer
         Public MYCALL As String
         Public ADDRESS As String

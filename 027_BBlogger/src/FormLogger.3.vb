@@ -438,7 +438,7 @@ Partial Public Class FormLogger
         OpenDBLog()
 
     End Sub
-    Private Sub DateQslSentModificate(ByVal arg As Date)
+    Private Sub DateQslSentModificate(ByVal arg As Date, Optional ByVal solo1900 As Boolean = True, Optional ByVal statoQSL As String = "")
         Me.Cursor = Cursors.WaitCursor
 
         Try
@@ -468,7 +468,7 @@ Partial Public Class FormLogger
         Me.Cursor = Cursors.Default
 
     End Sub
-    Private Sub DateQslRecModificate(ByVal arg As Date)
+    Private Sub DateQslRecModificate(ByVal arg As Date, Optional ByVal solo1900 As Boolean = True, Optional ByVal statoQSL As String = "")
         Me.Cursor = Cursors.WaitCursor
 
         Try

@@ -8,17 +8,17 @@ Imports Mono.Data.Sqlite
 
 Namespace Global.System.Data.OleDb
 
-    Friend Module JetSql
+    Friend NotInheritable Class JetSql
 
-        Private ReadOnly TokenPattern As New Regex("'(?:[^']|'')*'|""(?:[^""]|"""")*""|#[^#]*#|\[[^\]]*\]|\w+|\s+|.", RegexOptions.Singleline)
+        Private Shared ReadOnly TokenPattern As New Regex("'(?:[^']|'')*'|""(?:[^""]|"""")*""|#[^#]*#|\[[^\]]*\]|\w+|\s+|.", RegexOptions.Singleline)
 
-        Friend Sub RegisterFunctions()
+        Friend Shared Sub RegisterFunctions()
             For Each f In {GetType(JetLeft), GetType(JetRight), GetType(JetYear), GetType(JetMonth), GetType(JetDay), GetType(JetHour), GetType(JetMinute), GetType(JetIsDate)}
                 SqliteFunction.RegisterFunction(f)
             Next
         End Sub
 
-        Friend Function Translate(sql As String) As String
+        Friend Shared Function Translate(sql As String) As String
             Dim t As New List(Of String)
             For Each m As Match In TokenPattern.Matches(If(sql, ""))
                 t.Add(m.Value)
@@ -124,12 +124,12 @@ Namespace Global.System.Data.OleDb
             Return String.Concat(t)
         End Function
 
-        Private Function AsDate(v As Object, ByRef d As Date) As Boolean
+        Private Shared Function AsDate(v As Object, ByRef d As Date) As Boolean
             If TypeOf v Is Date Then d = CDate(v) : Return True
             Return TypeOf v Is String AndAlso Date.TryParse(CStr(v), CultureInfo.InvariantCulture, DateTimeStyles.None, d)
         End Function
 
-        Private Function PartOf(v As Object, part As Func(Of Date, Integer)) As Object
+        Private Shared Function PartOf(v As Object, part As Func(Of Date, Integer)) As Object
             Dim d As Date
             If AsDate(v, d) Then Return part(d)
             Return Nothing
@@ -196,6 +196,6 @@ Namespace Global.System.Data.OleDb
             End Function
         End Class
 
-    End Module
+    End Class
 
 End Namespace

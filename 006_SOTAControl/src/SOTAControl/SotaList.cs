@@ -251,7 +251,7 @@ namespace SOTAControl
                         // Locator conversion and map notification failures are swallowed without
                         // logging, so the name, points and bonus stay shown even when the
                         // coordinates cannot be converted.
-                        string locator = MaidenheadLocator.LatLongToLocator(summit.Latitude, summit.Longitude);
+                        string locator = MaidenheadLocator.LatLongToLocator((double)summit.Latitude, (double)summit.Longitude);
                         if (LocatorChangedEvent != null)
                             LocatorChangedEvent(locator, summit.SummitName);
                     }

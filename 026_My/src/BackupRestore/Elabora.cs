@@ -482,7 +482,7 @@ namespace BackupRestore
                     strCon += "Jet OLEDB:Engine Type=5;";
 
                     ProcessStartInfo psi = new ProcessStartInfo();
-                    psi.FileName = Application.StartupPath + "\\CheckDB.exe";
+                    psi.FileName = Path.Combine(Application.StartupPath, "CheckDB.exe");
                     // The whole connection string goes in quotes as one argument, since it
                     // contains spaces and semicolons.
                     psi.Arguments = "\"" + strCon + "\"";
