@@ -18,6 +18,8 @@ namespace DataGridViewCustom
         /// <summary>
         /// Shows rows found by the query parameters.
         /// </summary>
-        UseQueryParameters
+        UseQueryParameters,
+        // Other names callers use for the same values.
+        UseLogs = UseLog, InHost = UseLog, Standard = UseQueryParameters
     }
 }

@@ -116,10 +116,10 @@ Partial Public Class FormQSO
     Private Sub LoadSat()
         Try
             Dim _pathSat As String = Application.StartupPath & "\Satlist.txt"
-            If IO.File.Exists(_pathSat) Then
+            If System.IO.File.Exists(_pathSat) Then
                 ' The blank first entry lets a contact have no satellite.
                 CmbSat.Items.Add("")
-                Dim File_Input As IO.StreamReader = IO.File.OpenText(_pathSat)
+                Dim File_Input As System.IO.StreamReader = System.IO.File.OpenText(_pathSat)
                 While File_Input.Peek >= 0
                     Dim sta As String = File_Input.ReadLine()
                     CmbSat.Items.Add(sta)

@@ -204,7 +204,7 @@ Public Class UCvariMyAwards
             ' The award name is used as the file name. With no file the grid stays empty and the
             ' label shows 0 references.
             Dim PathXML As String = Application.StartupPath & "\filesaward\" & AwdName & ".xml"
-            If IO.File.Exists(PathXML) Then
+            If System.IO.File.Exists(PathXML) Then
 
                 Dim DtsetAward As New DataSet
                 DtsetAward.ReadXml(PathXML, XmlReadMode.Auto)

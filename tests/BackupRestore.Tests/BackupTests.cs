@@ -17,7 +17,7 @@ public class BackupTests
         File.WriteAllText(Path.Combine(bb, "BBLconfig.ini"), "[MainConfiguration]\r\nLanguage=0\r\nBackUpOptimize=1\r\nBackupTieniUltimi=0\r\n");
         File.WriteAllText(Path.Combine(bb, "BBTermconfig.ini"), "[MainConfiguration]\r\n");
         File.WriteAllText(Path.Combine(bb, "QARTestInterface.ini"), "[QARTest]\r\n");
-        File.WriteAllText(Path.Combine(bb, "satlist.txt"), "AO-07\r\n");
+        File.WriteAllText(Path.Combine(bb, "Satlist.txt"), "AO-07\r\n");
         foreach (string f in new[] { "QslTemplate/t.qsl", "MyAward/a.txt", "FilesAward/f.txt", "FilesAward/skip.mdb", "QslEmail/note.txt", "QslEmail/cover.jpg" })
         {
             Directory.CreateDirectory(Path.GetDirectoryName(Path.Combine(bb, f)));
@@ -57,7 +57,7 @@ public class BackupTests
         using (var zip = ZipFile.Read(zipPath))
         {
             var names = zip.Entries.Select(e => e.FileName.TrimStart('/')).Where(n => !n.EndsWith("/")).OrderBy(n => n).ToArray();
-            Assert.Equal(new[] { "BBLconfig.ini", "BBTermconfig.ini", "DB_LOG.mdb", "FilesAward/f.txt", "MyAward/a.txt", "QARTestInterface.ini", "QslEmail/note.txt", "QslTemplate/t.qsl", "satlist.txt" }, names);
+            Assert.Equal(new[] { "BBLconfig.ini", "BBTermconfig.ini", "DB_LOG.mdb", "FilesAward/f.txt", "MyAward/a.txt", "QARTestInterface.ini", "QslEmail/note.txt", "QslTemplate/t.qsl", "Satlist.txt" }, names);
         }
         // the choices are saved to BBLconfig.ini through the INI functions
         Assert.Contains("BackUppath=" + dest, File.ReadAllText(Path.Combine(bb, "BBLconfig.ini")));

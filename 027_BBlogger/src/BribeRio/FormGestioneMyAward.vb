@@ -1,7 +1,7 @@
 Imports BBlogger
 Imports System.Windows.Forms.ListView
-Imports ClassAward
-Imports ClassBBlogger
+Imports BBlogger.ClassAward
+Imports BBlogger.ClassBBlogger
 Imports System.Data.OleDb
 
 Namespace Global.BBlogger
