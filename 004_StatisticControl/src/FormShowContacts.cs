@@ -189,28 +189,28 @@ namespace StatisticControl
                 switch (item.Key)
                 {
                     case "": lblCntQslRcvdBlank.Text = qslRcvdCountPayload[""].ToString();
-                        lblCntQslRcvdBlank.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.QslRcvd, string.Empty, item.Key);
+                        lblCntQslRcvdBlank.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.QslRcvd, EnrichedQSOPropertyName.QslRcvd, QPConditionEnum.EQUALS, item.Key);
                         break;
                     // Unlike the other boxes, this one stores a QueryParameters group in its Tag:
                     // "Y" plus the submitted condition. Label_Click adds each part of the group to
                     // the filter, so a click shows the same contacts that were counted here.
                     case "V": lblCntQslRcvdV.Text = qslRcvdCountPayload["V"].ToString();
                         QueryParameters qslRcvdRequested = new QueryParameters();
-                        qslRcvdRequested.Add(new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.QslRcvd, string.Empty, "Y"));
+                        qslRcvdRequested.Add(new QueryParameter("@" + EnrichedQSOPropertyName.QslRcvd, EnrichedQSOPropertyName.QslRcvd, QPConditionEnum.EQUALS, "Y"));
                         qslRcvdRequested.ArrlSubmitted();
                         lblCntQslRcvdV.Tag = qslRcvdRequested;
                         break;
                     case "Y": lblCntQslRcvdY.Text = qslRcvdCountPayload["Y"].ToString();
-                        lblCntQslRcvdY.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.QslRcvd, string.Empty, item.Key);
+                        lblCntQslRcvdY.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.QslRcvd, EnrichedQSOPropertyName.QslRcvd, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "I": lblCntQslRcvdI.Text = qslRcvdCountPayload["I"].ToString();
-                        lblCntQslRcvdI.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.QslRcvd, string.Empty, item.Key);
+                        lblCntQslRcvdI.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.QslRcvd, EnrichedQSOPropertyName.QslRcvd, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "N": lblCntQslRcvdN.Text = qslRcvdCountPayload["N"].ToString();
-                        lblCntQslRcvdN.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.QslRcvd, string.Empty, item.Key);
+                        lblCntQslRcvdN.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.QslRcvd, EnrichedQSOPropertyName.QslRcvd, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "R": lblCntQslRcvdR.Text = qslRcvdCountPayload["R"].ToString();
-                        lblCntQslRcvdR.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.QslRcvd, string.Empty, item.Key);
+                        lblCntQslRcvdR.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.QslRcvd, EnrichedQSOPropertyName.QslRcvd, QPConditionEnum.EQUALS, item.Key);
                         break;
                     // A key not matched by any case goes into the "Other" total. For example, keys
                     // "Q" = 2 and "X" = 3 give 5.
@@ -238,19 +238,19 @@ namespace StatisticControl
                 switch (item.Key)
                 {
                     case "": lblCntEQslRcvdBlank.Text = eQslRcvdCountPayload[""].ToString();
-                        lblCntEQslRcvdBlank.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.EqslQslRcvd, string.Empty, item.Key);
+                        lblCntEQslRcvdBlank.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.EqslQslRcvd, EnrichedQSOPropertyName.EqslQslRcvd, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "Y": lblCntEQslRcvdY.Text = eQslRcvdCountPayload["Y"].ToString();
-                        lblCntEQslRcvdY.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.EqslQslRcvd, string.Empty, item.Key);
+                        lblCntEQslRcvdY.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.EqslQslRcvd, EnrichedQSOPropertyName.EqslQslRcvd, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "I": lblCntEQslRcvdI.Text = eQslRcvdCountPayload["I"].ToString();
-                        lblCntEQslRcvdI.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.EqslQslRcvd, string.Empty, item.Key);
+                        lblCntEQslRcvdI.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.EqslQslRcvd, EnrichedQSOPropertyName.EqslQslRcvd, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "N": lblCntEQslRcvdN.Text = eQslRcvdCountPayload["N"].ToString();
-                        lblCntEQslRcvdN.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.EqslQslRcvd, string.Empty, item.Key);
+                        lblCntEQslRcvdN.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.EqslQslRcvd, EnrichedQSOPropertyName.EqslQslRcvd, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "R": lblCntEQslRcvdR.Text = eQslRcvdCountPayload["R"].ToString();
-                        lblCntEQslRcvdR.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.EqslQslRcvd, string.Empty, item.Key);
+                        lblCntEQslRcvdR.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.EqslQslRcvd, EnrichedQSOPropertyName.EqslQslRcvd, QPConditionEnum.EQUALS, item.Key);
                         break;
                     default: counter = counter + item.Value;
                         break;
@@ -270,19 +270,19 @@ namespace StatisticControl
                 switch (item.Key)
                 {
                     case "": lblCntLotwRcvdBlank.Text = lotwQslRcvdCountPayload[""].ToString();
-                        lblCntLotwRcvdBlank.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.LotwQslRcvd, string.Empty, item.Key);
+                        lblCntLotwRcvdBlank.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.LotwQslRcvd, EnrichedQSOPropertyName.LotwQslRcvd, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "Y": lblCntLotwRcvdY.Text = lotwQslRcvdCountPayload["Y"].ToString();
-                        lblCntLotwRcvdY.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.LotwQslRcvd, string.Empty, item.Key);
+                        lblCntLotwRcvdY.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.LotwQslRcvd, EnrichedQSOPropertyName.LotwQslRcvd, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "I": lblCntLotwRcvdI.Text = lotwQslRcvdCountPayload["I"].ToString();
-                        lblCntLotwRcvdI.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.LotwQslRcvd, string.Empty, item.Key);
+                        lblCntLotwRcvdI.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.LotwQslRcvd, EnrichedQSOPropertyName.LotwQslRcvd, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "N": lblCntLotwRcvdN.Text = lotwQslRcvdCountPayload["N"].ToString();
-                        lblCntLotwRcvdN.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.LotwQslRcvd, string.Empty, item.Key);
+                        lblCntLotwRcvdN.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.LotwQslRcvd, EnrichedQSOPropertyName.LotwQslRcvd, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "R": lblCntLotwRcvdR.Text = lotwQslRcvdCountPayload["R"].ToString();
-                        lblCntLotwRcvdR.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.LotwQslRcvd, string.Empty, item.Key);
+                        lblCntLotwRcvdR.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.LotwQslRcvd, EnrichedQSOPropertyName.LotwQslRcvd, QPConditionEnum.EQUALS, item.Key);
                         break;
                     default: counter = counter + item.Value;
                         break;
@@ -302,19 +302,19 @@ namespace StatisticControl
                 switch (item.Key)
                 {
                     case "": lblCntQslSentBlank.Text = qslSentCountPayload[""].ToString();
-                        lblCntQslSentBlank.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.QslSent, string.Empty, item.Key);
+                        lblCntQslSentBlank.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.QslSent, EnrichedQSOPropertyName.QslSent, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "Y": lblCntQslSentY.Text = qslSentCountPayload["Y"].ToString();
-                        lblCntQslSentY.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.QslSent, string.Empty, item.Key);
+                        lblCntQslSentY.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.QslSent, EnrichedQSOPropertyName.QslSent, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "I": lblCntQslSentI.Text = qslSentCountPayload["I"].ToString();
-                        lblCntQslSentI.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.QslSent, string.Empty, item.Key);
+                        lblCntQslSentI.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.QslSent, EnrichedQSOPropertyName.QslSent, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "N": lblCntQslSentN.Text = qslSentCountPayload["N"].ToString();
-                        lblCntQslSentN.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.QslSent, string.Empty, item.Key);
+                        lblCntQslSentN.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.QslSent, EnrichedQSOPropertyName.QslSent, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "R": lblCntQslSentR.Text = qslSentCountPayload["R"].ToString();
-                        lblCntQslSentR.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.QslSent, string.Empty, item.Key);
+                        lblCntQslSentR.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.QslSent, EnrichedQSOPropertyName.QslSent, QPConditionEnum.EQUALS, item.Key);
                         break;
                     default: counter = counter + item.Value;
                         break;
@@ -335,19 +335,19 @@ namespace StatisticControl
                 switch (item.Key)
                 {
                     case "": lblCntEQslSentBlank.Text = eQslSentCountPayload[""].ToString();
-                        lblCntEQslSentBlank.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.EqslQslSent, string.Empty, item.Key);
+                        lblCntEQslSentBlank.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.EqslQslSent, EnrichedQSOPropertyName.EqslQslSent, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "Y": lblCntEQslSentY.Text = eQslSentCountPayload["Y"].ToString();
-                        lblCntEQslSentY.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.EqslQslSent, string.Empty, item.Key);
+                        lblCntEQslSentY.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.EqslQslSent, EnrichedQSOPropertyName.EqslQslSent, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "I": lblCntEQslSentI.Text = eQslSentCountPayload["I"].ToString();
-                        lblCntEQslSentI.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.EqslQslSent, string.Empty, item.Key);
+                        lblCntEQslSentI.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.EqslQslSent, EnrichedQSOPropertyName.EqslQslSent, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "N": lblCntEQslSentN.Text = eQslSentCountPayload["N"].ToString();
-                        lblCntEQslSentN.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.EqslQslSent, string.Empty, item.Key);
+                        lblCntEQslSentN.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.EqslQslSent, EnrichedQSOPropertyName.EqslQslSent, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "R": lblCntEQslSentR.Text = eQslSentCountPayload["R"].ToString();
-                        lblCntEQslSentR.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.EqslQslSent, string.Empty, item.Key);
+                        lblCntEQslSentR.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.EqslQslSent, EnrichedQSOPropertyName.EqslQslSent, QPConditionEnum.EQUALS, item.Key);
                         break;
                     default: counter = counter + item.Value;
                         break;
@@ -368,19 +368,19 @@ namespace StatisticControl
                 switch (item.Key)
                 {
                     case "": lblCntLotwSentBlank.Text = lotwQslSentCountPayload[""].ToString();
-                        lblCntLotwSentBlank.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.LotwQslSent, string.Empty, item.Key);
+                        lblCntLotwSentBlank.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.LotwQslSent, EnrichedQSOPropertyName.LotwQslSent, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "Y": lblCntLotwSentY.Text = lotwQslSentCountPayload["Y"].ToString();
-                        lblCntLotwSentY.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.LotwQslSent, string.Empty, item.Key);
+                        lblCntLotwSentY.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.LotwQslSent, EnrichedQSOPropertyName.LotwQslSent, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "I": lblCntLotwSentI.Text = lotwQslSentCountPayload["I"].ToString();
-                        lblCntLotwSentI.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.LotwQslSent, string.Empty, item.Key);
+                        lblCntLotwSentI.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.LotwQslSent, EnrichedQSOPropertyName.LotwQslSent, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "N": lblCntLotwSentN.Text = lotwQslSentCountPayload["N"].ToString();
-                        lblCntLotwSentN.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.LotwQslSent, string.Empty, item.Key);
+                        lblCntLotwSentN.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.LotwQslSent, EnrichedQSOPropertyName.LotwQslSent, QPConditionEnum.EQUALS, item.Key);
                         break;
                     case "R": lblCntLotwSentR.Text = lotwQslSentCountPayload["R"].ToString();
-                        lblCntLotwSentR.Tag = new QueryParameter(QPConditionEnum.EQUALS, EnrichedQSOPropertyName.LotwQslSent, string.Empty, item.Key);
+                        lblCntLotwSentR.Tag = new QueryParameter("@" + EnrichedQSOPropertyName.LotwQslSent, EnrichedQSOPropertyName.LotwQslSent, QPConditionEnum.EQUALS, item.Key);
                         break;
                     default: counter = counter + item.Value;
                         break;

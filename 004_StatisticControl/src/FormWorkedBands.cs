@@ -1,6 +1,5 @@
 using System;
 using System.Windows.Forms;
-using LogOM.Storage.MiscTypes;
 using LogOM.BE;
 using LogOM.Storage;
 using LogOM.Common;

@@ -954,7 +954,7 @@ namespace StatisticControl
 
                     // Set the rule for the country
                     selectionRule = new QueryParameter();
-                    selectionRule.ParamName = QueryColumnDefinition.DXCC;
+                    selectionRule.ParamName = "@" + QueryColumnDefinition.DXCC;
                     selectionRule.TableColumn = QueryColumnDefinition.DXCC;
                     selectionRule.ParamOperator = QueryOperator.IsEqualTo;
                     // The filter uses the DXCC value, not the displayed country name, so countries
@@ -1021,7 +1021,7 @@ namespace StatisticControl
                     {
                         Statistic statistic = (Statistic)this.trwStatistics.SelectedNode.Parent.Tag;
                         selectionRule = new QueryParameter();
-                        selectionRule.ParamName = QueryColumnDefinition.DXCC;
+                        selectionRule.ParamName = "@" + QueryColumnDefinition.DXCC;
                         selectionRule.TableColumn = QueryColumnDefinition.DXCC;
                         selectionRule.ParamOperator = QueryOperator.IsEqualTo;
                         selectionRule.ParamValue = statistic.TheCountry.Dxcc;
@@ -1030,7 +1030,7 @@ namespace StatisticControl
 
                     // Set the rule for the band
                     selectionRule = new QueryParameter();
-                    selectionRule.ParamName = QueryColumnDefinition.Band;
+                    selectionRule.ParamName = "@" + QueryColumnDefinition.Band;
                     selectionRule.TableColumn = QueryColumnDefinition.Band;
                     selectionRule.ParamOperator = QueryOperator.IsEqualTo;
                     // The band is matched by name, which is also the text shown on the node.
@@ -1093,7 +1093,7 @@ namespace StatisticControl
                     {
                         Statistic statistic = (Statistic)this.trwStatistics.SelectedNode.Parent.Parent.Tag;
                         selectionRule = new QueryParameter();
-                        selectionRule.ParamName = QueryColumnDefinition.DXCC;
+                        selectionRule.ParamName = "@" + QueryColumnDefinition.DXCC;
                         selectionRule.TableColumn = QueryColumnDefinition.DXCC;
                         selectionRule.ParamOperator = QueryOperator.IsEqualTo;
                         selectionRule.ParamValue = statistic.TheCountry.Dxcc;
@@ -1105,7 +1105,7 @@ namespace StatisticControl
                     {
                         Band band = (Band)this.trwStatistics.SelectedNode.Parent.Tag;
                         selectionRule = new QueryParameter();
-                        selectionRule.ParamName = QueryColumnDefinition.Band;
+                        selectionRule.ParamName = "@" + QueryColumnDefinition.Band;
                         selectionRule.TableColumn = QueryColumnDefinition.Band;
                         selectionRule.ParamOperator = QueryOperator.IsEqualTo;
                         selectionRule.ParamValue = band.BandName;
@@ -1114,7 +1114,7 @@ namespace StatisticControl
 
                     // Set the rule for the subband
                     selectionRule = new QueryParameter();
-                    selectionRule.ParamName = QueryColumnDefinition.Mode;
+                    selectionRule.ParamName = "@" + QueryColumnDefinition.Mode;
                     selectionRule.TableColumn = QueryColumnDefinition.Mode;
                     selectionRule.ParamOperator = QueryOperator.IsEqualTo;
                     // The mode is matched by its radio-mode name, which is also what the node

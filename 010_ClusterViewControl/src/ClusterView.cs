@@ -699,12 +699,12 @@ namespace ClusterViewControl
                         // Only the first matching check among the rule on the note, the rule on
                         // the note with age, and the plain note text colours a row and is counted.
                         // continue skips the remaining checks for that row.
-                        if (Filters.MatchRule(Z.Cells[cNote].Value.ToString(), ref ForeColor, ref BackColor)){
+                        if (Filters.MatchRule(Z.Cells[cNote].Value.ToString(), out ForeColor, out BackColor)){
                            Z.Cells[cNote].Style.BackColor = BackColor ; Z.Cells[cNote].Style.ForeColor = ForeColor;
                            N = myTempCluster.GetByCallsign(Z.Cells[cCallsign].Value.ToString().Trim()); if (N!=null) N.Highlighted=true ;
                             I++; continue;
                         }
-                        if (Filters.MatchRule(Z.Cells[cNotePlusTimeAgo].Value.ToString(), ref ForeColor, ref BackColor))
+                        if (Filters.MatchRule(Z.Cells[cNotePlusTimeAgo].Value.ToString(), out ForeColor, out BackColor))
                         {
                             // A rule match on the note with its age is still shown on the plain
                             // note cell.

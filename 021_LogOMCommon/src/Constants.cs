@@ -56,7 +56,7 @@ namespace LogOM.Common
         /// <summary>
         /// Path of the Log4OM application.
         /// </summary>
-        public static String Log4OMApplicationPath = String.Concat(System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().GetName().CodeBase).Replace(@"file:\", String.Empty), @"\");
+        public static String Log4OMApplicationPath = String.Concat(System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().GetName().CodeBase).Replace(@"file:\", String.Empty).Replace("file:", String.Empty), @"\");
 
         /// <summary>
         /// Current version of Log4OM database.
@@ -86,6 +86,11 @@ namespace LogOM.Common
         public const String Digi = "DIGI";
         public const String USB = "USB";
         public const String LSB = "LSB";
+        // Mode groups the keyer window picks its report lists by (MODE_DIG is a prefix).
+        public const String MODE_PHONE = "PHONE";
+        public const String MODE_SSB = "SSB";
+        public const String MODE_CW = "CW";
+        public const String MODE_DIG = "DIG";
         public const String m160 = "160m";
         public const String m80 = "80m";
         public const String m60 = "60m";

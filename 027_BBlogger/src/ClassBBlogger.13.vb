@@ -72,7 +72,7 @@ Partial Public Class ClassBBlogger
                     ' Only a six-character reference found in the IOTA list is stored. A later
                     ' valid word replaces an earlier one.
                     If iota_wrk.Length = 6 Then
-                        If insIOTA.GetTypeAward(iota_wrk, ClassAward.CUSTOMERaward.IOTA) = ClassAward.AwardBANDMODE.IR Then
+                        If insIOTA.GetTypeAward(iota_wrk, ClassAward.CUSTOMERaward.IOTA) = SqlState.ExecSqlOK Then
                             q.IOTA_REF = iota_wrk
                         End If
                     End If
@@ -98,7 +98,7 @@ Partial Public Class ClassBBlogger
                     ' The IFF- check must stay first and the WFF- check second, because those
                     ' tokens also contain "FF-" and would otherwise fall into the last branch.
                     If wff_wrk.Contains("IFF-") Then
-                        If insWFF.GetTypeAward(wff_wrk, ClassAward.CUSTOMERaward.IFFA) = ClassAward.AwardBANDMODE.IR Then
+                        If insWFF.GetTypeAward(wff_wrk, ClassAward.CUSTOMERaward.IFFA) = SqlState.ExecSqlOK Then
                             ' Each valid token overwrites the previous one, so the last reference
                             ' in the comment is the one kept.
                             q.REF_AWD.WFF = wff_wrk
@@ -109,11 +109,11 @@ Partial Public Class ClassBBlogger
                     ElseIf wff_wrk.Contains("WFF-") Then
                         ' The WFF lookup is given the token without its "WFF-" prefix. The other
                         ' branches pass the whole token.
-                        If insWFF.GetTypeAward(wff_wrk.Replace("WFF-", ""), ClassAward.CUSTOMERaward.WFF) = ClassAward.AwardBANDMODE.IR Then
+                        If insWFF.GetTypeAward(wff_wrk.Replace("WFF-", ""), ClassAward.CUSTOMERaward.WFF) = SqlState.ExecSqlOK Then
                             q.REF_AWD.WFF = wff_wrk
                         End If
                     ElseIf wff_wrk.Contains("FF-") Then
-                        If insWFF.GetTypeAward(wff_wrk, ClassAward.CUSTOMERaward.WFF) = ClassAward.AwardBANDMODE.IR Then
+                        If insWFF.GetTypeAward(wff_wrk, ClassAward.CUSTOMERaward.WFF) = SqlState.ExecSqlOK Then
                             q.REF_AWD.WFF = wff_wrk
                         End If
                     End If

@@ -259,7 +259,7 @@ Partial Public Class ClassBBlogger
             Dim lSQL As String = "SELECT awd_name,awd_dxcc FROM myawards"
             Dim lDataReader As OleDbDataReader = Nothing
 
-            If OpenReaderOnDataBase(lSQL, lDataReader) = ApiCOM.ReturnCode.rcOK Then
+            If OpenReaderOnDataBase(lSQL, lDataReader) = SqlState.ExecSqlOK Then
 
                 If lDataReader.HasRows Then
 

@@ -1,4 +1,9 @@
 Public Class ClassExcel
+    ''' <summary>Grid kinds: the columns up to this index are left out of the export.</summary>
+    Public Enum TypeExport As Short
+        TypeQsl = 0
+    End Enum
+
 
     ''' <summary>
     ''' Writes the visible columns after position index to a new Excel workbook, with bold headers

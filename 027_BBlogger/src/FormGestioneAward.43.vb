@@ -155,7 +155,7 @@ Partial Public Class FormGestioneAward
 
                 BloccaForm()
 
-                If BBL.OptDocuments = ClassBBlogger.DOCUMENTI.EXCEL Then
+                If BBL.OptDocuments = ClassBBlogger.DOCUMENTI.MS Then
                     StampaExcelDxcc()
                 End If
                 If BBL.OptDocuments = ClassBBlogger.DOCUMENTI.OOP Then
@@ -199,7 +199,7 @@ Partial Public Class FormGestioneAward
 
             BloccaForm()
 
-            If BBL.OptDocuments = ClassBBlogger.DOCUMENTI.EXCEL Then
+            If BBL.OptDocuments = ClassBBlogger.DOCUMENTI.MS Then
                 ' Each document option has its own If, so only the export matching
                 ' BBL.OptDocuments runs.
                 StampaExcel(creditoDirectDownload, False)
@@ -224,7 +224,7 @@ Partial Public Class FormGestioneAward
 
             BloccaForm()
 
-            If BBL.OptDocuments = ClassBBlogger.DOCUMENTI.EXCEL Then
+            If BBL.OptDocuments = ClassBBlogger.DOCUMENTI.MS Then
                 ' Triple Play WAS has its own export layout. All other awards share the generic
                 ' credit export.
                 If MyAward = ClassAward.tipoAward.TRIPLE_PLAY_WAS Then
@@ -257,7 +257,7 @@ Partial Public Class FormGestioneAward
 
             BloccaForm()
 
-            If BBL.OptDocuments = ClassBBlogger.DOCUMENTI.EXCEL Then
+            If BBL.OptDocuments = ClassBBlogger.DOCUMENTI.MS Then
                 ' The complete sheet passes True as the second argument, where the generic sheet
                 ' passes False. Direct-download credit is always False here.
                 StampaExcel(False, True)

@@ -478,7 +478,7 @@ Public Class FormInviaQSLPerEmail
             ' The stored date comes from the database's DATE() function, while the in-memory copy
             ' below uses this machine's DateTime.Now.
             Dim sqlComm As String = "UPDATE EQSL SET QSLsByEmail = DATE() WHERE EID=" & datiQSO.ID.ToString
-            If BBL.ExecSqlOnDBLog(sqlComm) <> esito.OK Then
+            If BBL.ExecSqlOnDBLog(sqlComm) <> ClassBBlogger.SqlState.ExecSqlOK Then
                 Return BBL.GetResource("QSLEmailInviataMaErrDB")
             End If
             Return ""

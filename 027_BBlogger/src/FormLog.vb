@@ -951,7 +951,7 @@ Public Class FormLog
     ''' </summary>
     Private Sub BtnInfo_Click(sender As Object, e As EventArgs) Handles BtnInfo.Click
         Dim str As String = ""
-        If BBL.MyLanguage = LanguageOfResourceFile.It_IT Then
+        If BBL.MyLanguage = Lingua.ITALIANO Then
             str = "Creare un file tuoaward.txt con queste voci alla prima riga -> REFERENZA;DESCRIZIONE" & vbCrLf
             str += "per ogni riga successiva mettere il valore di referenza e descrizione separati da ;" & vbCrLf
             str += "oppure un file excel tuoaward.xls con queste intestazioni di colonna alla prima riga -> REFERENZA;DESCRIZIONE" & vbCrLf

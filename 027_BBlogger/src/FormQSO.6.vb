@@ -222,6 +222,15 @@ Partial Public Class FormQSO
         Cursor = Windows.Forms.Cursors.Default
     End Sub
 
+    Private Sub InviaQsoEnzoLog(ByVal ParQso As ClassBBlogger.QSOLOG)
+        Try
+            ClassWeb.InvioDatiEnzoLog(ParQso)
+        Catch ex As Exception
+        End Try
+        TextCall.Select()
+        Cursor = Windows.Forms.Cursors.Default
+    End Sub
+
     Private Sub EventiHrdNet(ByVal arg As ClassBBlogger.SqlState)
         Try
             Select Case arg

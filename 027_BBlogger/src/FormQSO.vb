@@ -192,6 +192,7 @@ Partial Public Class FormQSO
     ''' </summary>
     Public Event UpdateGridLog As UpdateGridLogEventHandler
     Dim usaMsgHrdLog As Boolean
+    Dim usaMsgAlravioLog As Boolean
     Dim usaMsgEnzoLog As Boolean
     Dim usaMsgClubLog As Boolean
     ''' <summary>

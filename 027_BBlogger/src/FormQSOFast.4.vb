@@ -457,7 +457,7 @@ Partial Public Class FormQSOFast
                 q.NAMEOM = CStr(nameom)
             End If
 
-            If BBL.WriteNewQso(q, False, False, False) = SALVATAGGIO.OK Then
+            If BBL.WriteNewQso(q, False, False, False) = ClassBBlogger.SqlState.ExecSqlOK Then
                 If q.ID > 0 Then
                     If VistaLogOM.CodeHRDNet <> "" And VistaLogOM.UsaHrdlog = "Y" Then
                         InviaQsoHrdNet(q)

@@ -153,7 +153,7 @@ Public Class FormQslCustom
         ListControls.Items.Add("MYNAME")
         ListControls.Items.Add("CALLSIGN")
         ' SWL CALLSIGN is offered only for SWL logs.
-        If VistaLogOM.TIPOLOG = EnTipoLogOM.SWL Then ListControls.Items.Add("SWL CALLSIGN")
+        If VistaLogOM.TIPOLOG = ClassBBlogger.TipoLOG.SWL Then ListControls.Items.Add("SWL CALLSIGN")
         ListControls.Items.Add("OPERATOR")
         ListControls.Items.Add("DD")
         ListControls.Items.Add("MM")

@@ -1839,7 +1839,7 @@ Public Class FormRicerche
                         Sfrase1 += "nameom=" & CTsql(ObjOm.NAMEOM) & ","
                         Sfrase1 += "locator=" & CTsql(ObjOm.LOCATOR)
                         Sfrase1 += " where id=" & IdQso
-                        If BBL.ExecSqlOnDBLog(Sfrase1) = Esito.OK Then
+                        If BBL.ExecSqlOnDBLog(Sfrase1) = ClassBBlogger.SqlState.ExecSqlOK Then
                             Try
                                 s.Cells("nameom").Value = ObjOm.NAMEOM
                             Catch ex As Exception

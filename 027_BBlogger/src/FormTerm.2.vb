@@ -1,5 +1,5 @@
-Partial Public Class FormTerm
-    Inherits UiExtender.Docking.DockContent
+Partial Public Class UCbbterm
+    Inherits System.Windows.Forms.UserControl
 
     ''' <summary>
     ''' HandleDestroyed also fires when Windows Forms re-creates the window handle, not only on

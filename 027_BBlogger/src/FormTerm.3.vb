@@ -1,7 +1,19 @@
-Partial Public Class FormTerm
-    Inherits UiExtender.Docking.DockContent
+Partial Public Class UCbbterm
+    Inherits System.Windows.Forms.UserControl
 
 #Region " CONTROLLI "
+    ''' <summary>The main window hands the terminal its Ctrl, Alt and Escape keys (the terminal is a
+    ''' tab of the main window, so the keys reach the main window first).</summary>
+    Public Sub TermKeyDownCtrl(ByVal e As KeyEventArgs)
+        FormTermKeyDown(Me, e)
+    End Sub
+    Public Sub TermKeyDownAlt(ByVal e As KeyEventArgs)
+        FormTermKeyDown(Me, e)
+    End Sub
+    Public Sub TermKeyDownEsc()
+        FormTermKeyDown(Me, New KeyEventArgs(Keys.Escape))
+    End Sub
+
     Private Sub FormTermKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' Ctrl+Shift is tested before Ctrl alone, so any key pressed with both modifiers switches
         ' macro groups instead of sending a macro.
@@ -227,7 +239,7 @@ Partial Public Class FormTerm
             CheckAutoQso.Checked = IIf(Val(LeggeFileIniBBTerm("MainConfiguration", "AutoDigiQso")) = 0, False, True)
 
         Catch ex As Exception
-            Close()
+            RaiseEvent BBtermClosed()
         End Try
     End Sub
     ''' <summary>

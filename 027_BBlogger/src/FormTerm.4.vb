@@ -4,8 +4,8 @@ Imports System.IO
 Imports BBTerm
 Imports System.Data.Odbc
 Imports System.Resources
-Partial Public Class FormTerm
-    Inherits DockContent
+Partial Public Class UCbbterm
+    Inherits System.Windows.Forms.UserControl
 
     Private Sub ComboMode_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbMode.SelectedIndexChanged
         Try
@@ -335,7 +335,7 @@ Partial Public Class FormTerm
             End If
         End If
 
-        If (e.KeyValue = vbKeyBack) Then
+        If (e.KeyValue = Keys.Back) Then
             If (TxWindow.SelectionStart <= g_dwXmitSelPos) Then
                 'nothing more to delete
                 MMVARI.SendText(vbBack)

@@ -7,8 +7,8 @@ Imports System.Media
 Imports System.Runtime.InteropServices
 Imports System.Security.Permissions
 
-Partial Public Class FormTerm
-    Inherits DockContent
+Partial Public Class UCbbterm
+    Inherits System.Windows.Forms.UserControl
 
     ''' <summary>
     ''' A right click opens the editor for macro 1. The id must match the ini section "MACRO1" read
@@ -671,124 +671,5 @@ Partial Public Class FormTerm
         Return riga.Trim
 
     End Function
-
-    Private Sub SalvaQsoBBterm()
-        Dim Ff As Form
-        ' The contact is saved only from the Catch branch. When no form named FormQSO is open, the
-        ' lookup gives Nothing and reading Visible throws. If FormQSO is open, whether visible or
-        ' hidden, nothing is saved.
-        Try
-            Ff = Application.OpenForms.Item("FormQSO")
-            If Ff.Visible Then Exit Sub
-        Catch ex As Exception
-            If TextCALL.Text.Trim = "" Then
-                Exit Sub
-            End If
-            ' Without a logger nothing is saved and the fields are kept.
-            If MyLogger IsNot Nothing Then
-                If TextRSTs.Text = "" Then
-                    varQSO.RSTs = "599"
-                Else
-                    varQSO.RSTs = Val(TextRSTs.Text)
-                End If
-                If TextRSTr.Text = "" Then
-                    varQSO.RSTr = "599"
-                Else
-                    varQSO.RSTr = Val(TextRSTr.Text)
-                End If
-
-                varQSO.CALLSIGN = TextCALL.Text.Trim
-                varQSO.NAMEOM = TextNAME.Text.Trim
-                If CmbMode.Text.Contains("RTTY") Then
-                    varQSO.MODO = "RTTY"
-                Else
-
-                    varQSO.MODO = CmbMode.Text
-
-                End If
-
-                varQSO.BANDA = CmbBand.Text
-                varQSO.QTH = TextQTH.Text.Trim
-                Dim varx As String
-                Dim varFreq As Double
-                varFreq = 0
-                ' Both terms are read as hertz and the sum is turned into MHz, for example 1500 +
-                ' 14070000 gives 14.0715.
-                varFreq = (MMVARI.wRxCarrier(0) + XMMVView.dwFreqHz) / 1000000
-                varQSO.FREQ = BBL.FrequencyToString(varFreq.ToString)
-                varQSO.LOCATOR = TextLOCATOR.Text
-                varQSO.DATAUTC_ON = Now.ToUniversalTime
-                ' The end time is set one minute after the start time.
-                varQSO.DATAUTC_OFF = Now.AddMinutes(1).ToUniversalTime
-                varQSO.COMMENT = TextCOMMENT.Text
-                varQSO.QSLs = CmbQslS.Text
-                ' The serial number is padded to at least three digits. For example 7 becomes
-                ' "007", while 1234 stays as it is. Empty or non-numeric text gives Val 0, which
-                ' becomes "000".
-                varx = Val(TextNumber.Text)
-                Do Until varx.Length >= 3
-                    varx = "0" & varx
-                Loop
-                ' The ini keeps the number sent with this contact, written before the field is
-                ' stepped on.
-                ScriviFileIniBBTerm("MainConfiguration", "ContestValue", varx)
-                Select Case rsqType
-
-                    Case ClassBBlogger.RSQ.RAPPORT_NUMBER
-
-                        varQSO.COMMENT &= " CONTEST REPORT " & varx
-
-                        ' The number goes up by one and is padded again, so "007" becomes "008".
-                        ' PulisciBBTerm never clears TextNumber, so the sequence carries over to
-                        ' the next contact.
-                        TextNumber.Text = Val(TextNumber.Text) + 1
-                        Do Until TextNumber.Text.Length >= 3
-                            TextNumber.Text = "0" & TextNumber.Text
-                        Loop
-
-                    Case ClassBBlogger.RSQ.RAPPORT_NUMBER_UTC
-
-                        varQSO.COMMENT &= " CONTEST REPORT " & varx & " " & TextUtc.Text
-                        TextNumber.Text = Val(TextNumber.Text) + 1
-                        Do Until TextNumber.Text.Length >= 3
-                            TextNumber.Text = "0" & TextNumber.Text
-                        Loop
-
-                End Select
-                BBL.SaveDigiQso(varQSO)
-                If VistaLogOM.WithScore Then
-                    LblCallWkd.Text = VistaLogOM.ScoreCalls
-                    LblPoints.Text = VistaLogOM.ScorePoints
-                End If
-
-                ' Fields are cleared only after a successful save, so an exception from
-                ' SaveDigiQso leaves the entered data in place.
-                PulisciBBTerm()
-
-            End If
-
-        End Try
-    End Sub
-
-    ''' <summary>
-    ''' This keeps the macro value in step with typing as well as with menu picks from the RX
-    ''' window.
-    ''' </summary>
-    Private Sub TextNameTerm_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextNAME.TextChanged
-
-        UserBBTerm.NAMEOM = TextNAME.Text.Trim
-
-    End Sub
-
-    ''' <summary>
-    ''' This keeps &lt;HISQTH&gt; in step with whatever is in the QTH box.
-    ''' </summary>
-    Private Sub TextQth_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextQTH.TextChanged
-
-        UserBBTerm.ADDRESS = TextQTH.Text.Trim
-
-    End Sub
-
-
 
 End Class

@@ -6,7 +6,6 @@ Imports System.Text
 Imports System.Threading
 Imports System.Web.Script.Serialization
 Imports Newtonsoft.Json
-Imports Zuby.ADGV
 
 Partial Public Class ServerWebHttp
 
@@ -62,7 +61,7 @@ Partial Public Class ServerWebHttp
 
                     ' Log list page
                     Try
-                        Dim qlist As AdvancedDataGridView = MyLogger.GridLog
+                        Dim qlist As DataGridView = MyLogger.GridLog
 
                         Dim dt As DataTable = qlist.DataSource
                         AggiornaGrigliaWeb(dt)
@@ -298,7 +297,7 @@ Partial Public Class ServerWebHttp
                         End If
 
                         ' Dopodiché, aggiorna la griglia
-                        Dim qlist As AdvancedDataGridView = MyLogger.GridLog
+                        Dim qlist As DataGridView = MyLogger.GridLog
                         Dim dt As DataTable = qlist.DataSource
                         AggiornaGrigliaWeb(dt)
                         qlist.DataSource = dt
@@ -1233,7 +1232,7 @@ Partial Public Class ServerWebHttp
 
                 Case "/refreshdata"
                     ' Aggiorna dati in griglia web
-                    Dim qlist As AdvancedDataGridView = MyLogger.GridLog
+                    Dim qlist As DataGridView = MyLogger.GridLog
 
                     Dim dt As DataTable = qlist.DataSource
                     AggiornaGrigliaWeb(dt)

@@ -181,3 +181,14 @@ Namespace Global.AxMMVARILib
         End Sub
     End Class
 End Namespace
+
+' The control's index constants (its type library MMVARILib).
+Namespace Global.MMVARILib
+    Public Enum PTTLINES
+        DTR = 0
+        RTS = 1
+    End Enum
+    Public Enum WATERLAVEL
+        PHASE = 0
+    End Enum
+End Namespace

@@ -4,14 +4,17 @@
  * the UTF-16 strings of a CharSet.Unicode declaration and fills the caller's string in place.
  * Windows paths are turned into real paths here: backslashes become slashes, and each part of
  * the path is matched without regard to letter case. */
-#include <ctype.h>
 #include <dirent.h>
+#include <pthread.h>
 #include <stdint.h>
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
 #include <strings.h>
 #include <sys/stat.h>
+
+/* One call at a time, as on Windows: a reader never sees a file half rewritten. */
+static pthread_mutex_t lock = PTHREAD_MUTEX_INITIALIZER;
 
 static void real_path(const char *in, char *out, size_t cap)
 {
@@ -101,7 +104,7 @@ static int utf8_chars(const char *s, int bytes)
     return c;
 }
 
-int GetPrivateProfileString(const char *section, const char *key, const char *def,
+static int get_string(const char *section, const char *key, const char *def,
                             char *ret, int size, const char *file)
 {
     char **lines, name[4096], tmp[70000], *k, *v, val[70000];
@@ -127,7 +130,7 @@ int GetPrivateProfileString(const char *section, const char *key, const char *de
     return utf8_chars(ret, len);
 }
 
-int WritePrivateProfileString(const char *section, const char *key, const char *value, const char *file)
+static int write_string(const char *section, const char *key, const char *value, const char *file)
 {
     char **lines, name[4096], tmp[70000], *k, *v, path[4096];
     if (!section) return 0;
@@ -143,7 +146,9 @@ int WritePrivateProfileString(const char *section, const char *key, const char *
         if (key && keyLine < 0 && is_key(lines[i], tmp, sizeof tmp, &k, &v) && strcasecmp(k, key) == 0) keyLine = i;
     }
     real_path(file, path, sizeof path);
-    FILE *f = fopen(path, "wb");
+    char tmpPath[4200];
+    snprintf(tmpPath, sizeof tmpPath, "%s.tmp", path);        /* written aside, then put in place */
+    FILE *f = fopen(tmpPath, "wb");
     if (!f) { free_lines(lines, n); return 0; }
     for (int i = 0; i < n; i++) {
         if (!key && secStart >= 0 && i >= secStart && i <= secEnd) continue;   /* drop the section */
@@ -163,7 +168,23 @@ int WritePrivateProfileString(const char *section, const char *key, const char *
     }
     fclose(f);
     free_lines(lines, n);
-    return 1;
+    return rename(tmpPath, path) == 0;
+}
+
+int GetPrivateProfileString(const char *section, const char *key, const char *def, char *ret, int size, const char *file)
+{
+    pthread_mutex_lock(&lock);
+    int n = get_string(section, key, def, ret, size, file);
+    pthread_mutex_unlock(&lock);
+    return n;
+}
+
+int WritePrivateProfileString(const char *section, const char *key, const char *value, const char *file)
+{
+    pthread_mutex_lock(&lock);
+    int n = write_string(section, key, value, file);
+    pthread_mutex_unlock(&lock);
+    return n;
 }
 
 /* UTF-16 <-> UTF-8 for the W entry (characters of the Basic Multilingual Plane). */

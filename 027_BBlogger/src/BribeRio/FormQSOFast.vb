@@ -62,6 +62,8 @@ Partial Public Class FormQSOFast
     Private tableName As String = "FastQSOBuffer"
     Private dbName As String = "BBLBuffer"
 
+    Private logOnLine As Boolean = False
+
 
     'Qso da UDP(WSJTX)
 

@@ -77,7 +77,7 @@ Partial Public Class ServerWebHttp
     Private Sub MostraNotifica(ByVal messaggio As String, ByVal secondi As Integer)
 
         ' Crea un nuovo thread STA per mostrare il notifica
-        Dim notificaThread As New System.Threading.Thread(
+        Dim notificaThread As New System.Threading.Thread(New System.Threading.ThreadStart(
             Sub()
                 Using notificaForm As New Form()
                     ' Configura proprietà del form PRIMA di mostrarlo
@@ -101,7 +101,7 @@ Partial Public Class ServerWebHttp
                     Dim lblMessaggio As New Label()
                     lblMessaggio.Text = messaggio
                     lblMessaggio.Dock = DockStyle.Fill
-                    lblMessaggio.TextAlign = ContentAlignment.MiddleCenter
+                    lblMessaggio.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
                     lblMessaggio.Font = New System.Drawing.Font("Segoe UI", 12, FontStyle.Regular)
                     notificaForm.Controls.Add(lblMessaggio)
 
@@ -118,7 +118,7 @@ Partial Public Class ServerWebHttp
                     ' Esegui il messaggio SENZA bloccare il thread
                     Application.Run(notificaForm)
                 End Using
-            End Sub)
+            End Sub))
 
         ' Must be set before Start, because Windows Forms controls need an STA thread.
         notificaThread.SetApartmentState(System.Threading.ApartmentState.STA)

@@ -1,0 +1,14 @@
+namespace StatisticControl
+{
+    /// <summary>
+    /// Numbered look-up of strings the code hides from a reader: declared so that the code
+    /// compiles, decoding nothing.
+    /// </summary>
+    internal static class StringLookup
+    {
+        internal static string al(int id)
+        {
+            return string.Empty;
+        }
+    }
+}

@@ -1,0 +1,90 @@
+using System;
+using System.Collections.Generic;
+using System.Windows.Forms;
+using LogOM.BE;
+using Xunit;
+
+namespace LogOM.Controls.Tests
+{
+    public class ActivationControlTests
+    {
+        [Fact]
+        public void OnlyProgramsValidForTheQsoAreOffered()
+        {
+            var cwOnly = new QsoActivationProgram { ActivationProgramCode = "CWA", IsCw = true, IsPhone = false, IsDigital = false };
+            var phoneItaly = new QsoActivationProgram { ActivationProgramCode = "PHI", IsCw = false, IsPhone = true, IsDigital = true };
+            phoneItaly.DxccList.Add("248");
+            using (var control = new ActivationsControl.ActivationControl())
+            {
+                control.LoadActivation(new List<QsoActivationProgram> { cwOnly, phoneItaly });
+                var programs = (ComboBox)control.Controls.Find("CbPrograms", true)[0];
+
+                control.SetAllSearchParameters("248", DateTime.UtcNow, "20m", BandPlanEmissionTypeEnum.PHONE);
+                Assert.Equal(new object[] { "PHI" }, Codes(programs));
+                control.SetMode(BandPlanEmissionTypeEnum.CW);
+                Assert.Equal(new object[] { "CWA" }, Codes(programs));
+            }
+        }
+
+        static object[] Codes(ComboBox box)
+        {
+            var codes = new List<object>();
+            foreach (QsoActivationProgram p in box.Items) codes.Add(p.ActivationProgramCode);
+            return codes.ToArray();
+        }
+    }
+
+    public class SotaListTests
+    {
+        [Fact]
+        public void TypedSummitCodeSelectsTheSummitAndReportsItsLocator()
+        {
+            var db = new SotaDatabase();
+            db.Add(new Summit { SummitCode = "I/LO-001", AssociationName = "I", RegionName = "LO", SummitName = "Pizzo", Latitude = 45.5m, Longitude = 9.5m, Dxcc = new List<int> { 248 } });
+            db.Add(new Summit { SummitCode = "HB/BE-001", AssociationName = "HB", RegionName = "BE", SummitName = "Berg", Latitude = 46.5m, Longitude = 7.5m, Dxcc = new List<int> { 287 } });
+            using (var sota = new SOTAControl.SotaList())
+            {
+                string locator = null, name = null;
+                sota.LocatorChangedEvent += (l, n) => { locator = l; name = n; };
+                sota.SotaDb = db;
+                sota.PresetDxcc("248");
+                sota.SetSummit("I/LO-001");
+                Assert.Equal("I/LO-001", sota.GetSummit());
+                Assert.Equal("Pizzo", name);
+                Assert.StartsWith("JN45", locator.ToUpper());
+            }
+        }
+    }
+
+    public class Log4OMDataGridTests
+    {
+        [Fact]
+        public void SearchFormAppendsTheChosenColumnOperatorAndValue()
+        {
+            var parameters = new QueryParameters();
+            using (var form = new DataGridViewCustom.DefineSearchParameters(parameters))
+            {
+                form.Show();
+                var columns = (ComboBox)form.Controls.Find("CBColumnName", true)[0];
+                foreach (ViewConfiguration vc in columns.Items)
+                    if (vc.ColumnId == "Call") columns.SelectedItem = vc;
+                ((ComboBox)form.Controls.Find("CBFilterOperator", true)[0]).SelectedIndex = 6;
+                form.Controls.Find("TBFilterValue", true)[0].Text = " IK1% ";
+                ((Button)form.Controls.Find("BAppend", true)[0]).PerformClick();
+                Assert.Single(form.Parameters);
+                Assert.Equal("call LIKE IK1%", form.Parameters[0].TableColumn + " " + form.Parameters[0].ParamOperator + " " + form.Parameters[0].ParamValue);
+            }
+        }
+
+        [Fact]
+        public void GridAndColumnFormsAreCreatedWithTheirResources()
+        {
+            using (var grid = new DataGridViewCustom.Log4OMDataGrid())
+                Assert.True(grid.Width > 0);
+            using (var form = new DataGridViewCustom.UpdateViewConfigForm(new ViewConfigurations().Init(), true))
+                Assert.Equal("Grid columns", form.Text);
+            using (var form = new DataGridViewCustom.ExternalLookup("test"))
+                Assert.NotNull(form);
+        }
+    }
+}

@@ -1,0 +1,66 @@
+using System;
+using System.Diagnostics;
+using System.IO;
+using System.Linq;
+using System.Text;
+using System.Windows.Forms;
+using LogOM.WinKeyer;
+using Xunit;
+
+namespace LogOM.WinKeyer.Tests
+{
+    public class WinKeyerUITests
+    {
+        // The keyer window connects to the stand-in keyer (stubs/WinKeyerSim on a socat
+        // pseudo-terminal), sets the speed and sends a text; the stand-in records the bytes.
+        [Fact]
+        public void ConnectSetSpeedAndSendText()
+        {
+            string dir = Path.Combine(Path.GetTempPath(), "wk" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(dir);
+            string port = Path.Combine(dir, "ttyWK0"), recv = Path.Combine(dir, "recv.bin");
+            string sim = Path.Combine(Path.GetDirectoryName(typeof(WinKeyerUITests).Assembly.Location), "WinKeyerSim.exe");
+            var socat = Process.Start(new ProcessStartInfo("socat", "PTY,link=" + port + ",rawer EXEC:\"mono " + sim + " " + recv + "\"") { UseShellExecute = false });
+            var ui = new WinKeyerUI();
+            try
+            {
+                Wait(() => File.Exists(port) && File.Exists(recv));
+                ui.Show();
+                var portList = (ComboBox)ui.Controls.Find("cbCommPort", true)[0];
+                portList.Items.Add(port);
+                portList.SelectedItem = port;
+                ((Button)ui.Controls.Find("btnConnect", true)[0]).PerformClick();
+                Assert.True(LogOM.Storage.Storage.WinKeyerOpen);
+
+                ((NumericUpDown)ui.Controls.Find("Wpm", true)[0]).Value = 27;
+                ui.Controls.Find("button", true)[0].Text = "cq test";
+                ((Button)ui.Controls.Find("btnSend", true)[0]).PerformClick();
+
+                Wait(() => Encoding.ASCII.GetString(Read(recv)).Contains("CQ TEST"));
+                string got = BitConverter.ToString(Read(recv));
+                Assert.Contains("00-04-55", got);   // echo test before the version request
+                Assert.Contains("02-1B", got);      // speed command, 27 wpm
+                ((Button)ui.Controls.Find("btnClose", true)[0]).PerformClick();
+                Assert.False(LogOM.Storage.Storage.WinKeyerOpen);
+            }
+            finally
+            {
+                ui.Dispose();
+                if (!socat.HasExited) socat.Kill();
+            }
+        }
+
+        private static byte[] Read(string path)
+        {
+            using (var f = new FileStream(path, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+            using (var m = new MemoryStream()) { f.CopyTo(m); return m.ToArray(); }
+        }
+
+        private static void Wait(Func<bool> done)
+        {
+            var sw = Stopwatch.StartNew();
+            while (!done() && sw.ElapsedMilliseconds < 10000) { Application.DoEvents(); System.Threading.Thread.Sleep(50); }
+            Assert.True(done());
+        }
+    }
+}
