@@ -122,6 +122,7 @@ Partial Class FormMaintenance
         Me.txtIP1 = New System.Windows.Forms.TextBox
         Me.TabPage5 = New System.Windows.Forms.TabPage
         Me.LinkLabel27 = New System.Windows.Forms.LinkLabel
+        Me.LinkIz2bkt = New System.Windows.Forms.LinkLabel
         Me.LinkClublog = New System.Windows.Forms.LinkLabel
         Me.LinkOmnirig = New System.Windows.Forms.LinkLabel
         Me.LinkTorvolia = New System.Windows.Forms.LinkLabel
@@ -1424,6 +1425,7 @@ Partial Class FormMaintenance
         'TabPage5
         '
         Me.TabPage5.Controls.Add(Me.LinkLabel27)
+        Me.TabPage5.Controls.Add(Me.LinkIz2bkt)
         Me.TabPage5.Controls.Add(Me.LinkClublog)
         Me.TabPage5.Controls.Add(Me.LinkOmnirig)
         Me.TabPage5.Controls.Add(Me.LinkTorvolia)
@@ -1438,6 +1440,17 @@ Partial Class FormMaintenance
         Me.TabPage5.TabIndex = 5
         Me.TabPage5.Text = "Favorite Web Links"
         Me.TabPage5.UseVisualStyleBackColor = True
+        '
+        'LinkIz2bkt
+        '
+        Me.LinkIz2bkt.AutoSize = True
+        Me.LinkIz2bkt.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.LinkIz2bkt.Location = New System.Drawing.Point(308, 204)
+        Me.LinkIz2bkt.Name = "LinkIz2bkt"
+        Me.LinkIz2bkt.Size = New System.Drawing.Size(124, 16)
+        Me.LinkIz2bkt.TabIndex = 32
+        Me.LinkIz2bkt.TabStop = True
+        Me.LinkIz2bkt.Text = "IZ2BKT CAT Home Page"
         '
         'LinkLabel27
         '

@@ -486,6 +486,23 @@ Partial Public Class FormMaintenance
         "https://www.whsa.info", "WHSA")
     End Sub
 
+    Private Sub LinkIz2bkt_LinkClicked(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles LinkIz2bkt.LinkClicked
+        Process.Start(
+        "https://www.iz2bkt.example", "IZ2BKT")
+    End Sub
+
+    Private Sub LinkLabel27_LinkClicked(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles LinkLabel27.LinkClicked
+        Process.Start(
+        "https://www.qrz.com", "QRZ")
+    End Sub
+
+    ''' <summary>Opens the satellite list (Satlist.txt, one satellite per line) in the text editor.</summary>
+    Private Sub btnSatList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSatList.Click
+        Dim mFile As String = Application.StartupPath & "\Satlist.txt"
+        If Not IO.File.Exists(mFile) Then IO.File.Create(mFile).Close()
+        Process.Start(mFile)
+    End Sub
+
     Private Sub BtnClearPreferred_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnClearPreferred.Click
 
         Dim a = MsgBox(BBL.GetResource("String230"), MsgBoxStyle.YesNo)

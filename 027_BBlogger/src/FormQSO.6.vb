@@ -257,7 +257,7 @@ Partial Public Class FormQSO
         usaMsgHrdLog = False
     End Sub
 
-    Private Sub BtnAlravioLog_Click(sender As Object, e As EventArgs) Handles BtnAlravioLog.Click
+    Private Sub BtnAlravioLog_Click(sender As Object, e As EventArgs) Handles BtnEnzoLog.Click
         If Not LblCountry.Text = "" Then
             If MsgBox(BBL.GetResource("String70").Replace("eQSL.cc", "QRZLog"), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 Cursor = Windows.Forms.Cursors.WaitCursor
@@ -281,7 +281,7 @@ Partial Public Class FormQSO
         Try
             Select Case arg
                 Case ClassBBlogger.SqlState.ExecSqlOK
-                    BtnAlravioLog.BackColor = System.Drawing.Color.Lime
+                    BtnEnzoLog.BackColor = System.Drawing.Color.Lime
                     If usaMsgAlravioLog Then MsgBox(BBL.GetResource("StringSuccesso") & " in QRZLog Service", vbOKOnly + vbInformation)
                 Case Else
                     If usaMsgAlravioLog Then
@@ -326,11 +326,11 @@ Partial Public Class FormQSO
         Try
             Select Case arg
                 Case ClassBBlogger.SqlState.ExecSqlOK
-                    BtnAlravioLog.BackColor = System.Drawing.Color.Lime
+                    BtnEnzoLog.BackColor = System.Drawing.Color.Lime
                     If usaMsgAlravioLog Then MsgBox(BBL.GetResource("StringSuccesso") & " in QRZLog Service", vbOKOnly + vbInformation)
                 Case ClassBBlogger.SqlState.ExecSqlDuplicate
                     If usaMsgAlravioLog Then
-                        BtnAlravioLog.BackColor = System.Drawing.Color.Lime
+                        BtnEnzoLog.BackColor = System.Drawing.Color.Lime
                         ' A duplicate on QRZLog is recorded under the "ENZOLOG" tag.
                         If IDqso > 0 Then BBL.UpdateLogOnLine(IDqso, "ENZOLOG")
                         MsgBox("Warning of duplicate entry uploading QRZLog", vbOKOnly + vbCritical)

@@ -21,7 +21,6 @@ Partial Public Class FormQSO
     ''' Handles clauses attach to these WithEvents fields only when the fields are assigned, so no
     ''' control event can fire before InitializeComponent creates the control.
     ''' </summary>
-    Friend WithEvents BtnAlravioLog As New System.Windows.Forms.Button
     Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
     Friend WithEvents TabLog As System.Windows.Forms.TabControl
     Friend WithEvents TabCallInfo As System.Windows.Forms.TabPage

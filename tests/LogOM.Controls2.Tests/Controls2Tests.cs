@@ -1,0 +1,55 @@
+using System.Collections.Generic;
+using System.Linq;
+using System.Windows.Forms;
+using EXControls;
+using LogOM.BE;
+
+using Xunit;
+
+// Windows Forms under Mono: one test at a time.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
+namespace LogOM.Controls2.Tests
+{
+    internal static class Find
+    {
+        internal static T First<T>(Control parent) where T : Control
+        {
+            foreach (Control c in parent.Controls)
+            {
+                if (c is T) return (T)c;
+                T inner = First<T>(c);
+                if (inner != null) return inner;
+            }
+            return null;
+        }
+    }
+
+    public class StatisticControlTests
+    {
+        [Fact]
+        public void WorkedBandsShowsEachModeOfTheQsosGivenPerBand()
+        {
+            var countries = new Countries();
+            countries.CountryList.Add(new Country { CountryName = "Italy", Dxcc = "248" });
+            var stats = new CountryStatistics(countries);
+            stats.AddCountryBand("20m", "SSB", "Y", "", "", "", "", "", "248", SubmissionStatusEnum.NotSent, countries);
+            stats.AddCountryBand("40m", "CW", "N", "", "", "", "", "", "248", SubmissionStatusEnum.NotSent, countries);
+            LogOM.Storage.Storage.TheUserConfiguration.SelectedStatisticBand = new List<string> { "20m", "40m", "80m" };
+
+            using (var worked = new StatisticControl.WorkedBands())
+            {
+                worked.ShowInformations(stats[0], "40m", false);
+                var rows = Find.First<EXListView>(worked).Items.Cast<ListViewItem>().ToList();
+
+                Assert.Equal(new[] { "20m", "40m", "80m" }, rows.Select(r => r.Text));
+                // Columns: band, phone, cw, digital. A worked mode is a bool cell (confirmed or not).
+                Assert.True(((EXBoolListViewSubItem)rows[0].SubItems[1]).BoolValue);
+                Assert.False(rows[0].SubItems[2] is EXBoolListViewSubItem);
+                Assert.False(((EXBoolListViewSubItem)rows[1].SubItems[2]).BoolValue);
+                Assert.Equal(System.Drawing.Color.LightGreen, rows[1].SubItems[2].BackColor);
+                Assert.False(rows[2].SubItems.Cast<ListViewItem.ListViewSubItem>().Any(s => s is EXBoolListViewSubItem));
+            }
+        }
+    }
+}
