@@ -313,7 +313,7 @@ Partial Public Class ClassBBlogger
             'MOSTRO CHE STO CORREGGENDO LA STRUTTURA DELLE TABELLE IN MODO ASINCRONO
             'Inizio aggiornamento
             Dim infoCheckDB As New ProcessStartInfo
-            infoCheckDB.FileName = Application.StartupPath & "\BBTools\CheckDB.exe"
+            infoCheckDB.FileName = System.IO.Path.Combine(Application.StartupPath, "BBTools", "CheckDB.exe")
             ' The whole connection string is quoted as a single argument. ObjConDBLog must already
             ' be assigned, because this line is outside any Try.
             infoCheckDB.Arguments = """" & ObjConDBLog.ConnectionString & """"

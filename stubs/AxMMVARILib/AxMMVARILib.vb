@@ -26,6 +26,11 @@ Namespace Global.AxMMVARILib
     ''' <summary>Settings kept by name and sub-channel index.</summary>
     Public Class ChannelSettings
         Inherits System.Windows.Forms.Control
+        Implements System.ComponentModel.ISupportInitialize
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
         Private ReadOnly values As New Dictionary(Of String, Object)
         Protected Function GetV(Of T)(ByVal name As String, ByVal index As Short, ByVal def As T) As T
             Dim v As Object = Nothing

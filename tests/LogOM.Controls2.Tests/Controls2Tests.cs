@@ -53,3 +53,30 @@ namespace LogOM.Controls2.Tests
         }
     }
 }
+
+namespace LogOM.Controls2.Tests
+{
+    public class ClusterViewControlTests
+    {
+        [Fact]
+        public void SpotListShowsOnlySpotsOnTheSelectedClusterBands()
+        {
+            LogOM.Storage.Storage.TheUserConfiguration.SelectedClusterBand = new List<string> { "20m", "40m" };
+            LogOM.Storage.Storage.TheStatistics = new CountryStatistics(new Countries());
+            LogOM.Storage.Storage.TheCluster.Clear();
+            LogOM.Storage.Storage.TheCluster.Add(new ClusterItem { Callsign = "IK2ABC", Band = "20m", Note = "CQ" });
+            LogOM.Storage.Storage.TheCluster.Add(new ClusterItem { Callsign = "K1XYZ", Band = "6m", Note = "CQ" });
+            LogOM.Storage.Storage.TheCluster.Add(new ClusterItem { Callsign = "DL1AA", Band = "40m", Note = "CQ" });
+            LogOM.BL.ClusterManagement.connectionStatus = LogOM.BL.ConnState.Connected;
+
+            using (var view = new ClusterViewControl.ClusterView())
+            {
+                view.UpdateList();
+                var grid = Find.First<DataGridView>(view);
+                var calls = grid.Rows.Cast<DataGridViewRow>().Select(r => (string)r.Cells["Callsign"].Value).OrderBy(c => c);
+
+                Assert.Equal(new[] { "DL1AA", "IK2ABC" }, calls);
+            }
+        }
+    }
+}

@@ -1,7 +1,7 @@
 using System;
 using System.Diagnostics;
 using System.IO;
-using System.Linq;
+using System.Runtime.InteropServices;
 using System.Text;
 using System.Windows.Forms;
 using LogOM.WinKeyer;
@@ -11,6 +11,10 @@ namespace LogOM.WinKeyer.Tests
 {
     public class WinKeyerUITests
     {
+        // The pty has no modem lines: the host routes SerialPort's set_signal to stubs/WinKeyerSim/ptysignals.c.
+        [DllImport("__Internal")]
+        private static extern void mono_dllmap_insert(IntPtr assembly, string dll, string func, string tdll, string tfunc);
+
         // The keyer window connects to the stand-in keyer (stubs/WinKeyerSim on a socat
         // pseudo-terminal), sets the speed and sends a text; the stand-in records the bytes.
         [Fact]
@@ -21,6 +25,7 @@ namespace LogOM.WinKeyer.Tests
             string port = Path.Combine(dir, "ttyWK0"), recv = Path.Combine(dir, "recv.bin");
             string sim = Path.Combine(Path.GetDirectoryName(typeof(WinKeyerUITests).Assembly.Location), "WinKeyerSim.exe");
             var socat = Process.Start(new ProcessStartInfo("socat", "PTY,link=" + port + ",rawer EXEC:\"mono " + sim + " " + recv + "\"") { UseShellExecute = false });
+            mono_dllmap_insert(IntPtr.Zero, "MonoPosixHelper", "set_signal", Path.Combine(Path.GetDirectoryName(sim), "libptysignals.so"), "set_signal");
             var ui = new WinKeyerUI();
             try
             {
@@ -47,6 +52,7 @@ namespace LogOM.WinKeyer.Tests
             {
                 ui.Dispose();
                 if (!socat.HasExited) socat.Kill();
+                Directory.Delete(dir, true);
             }
         }
 
