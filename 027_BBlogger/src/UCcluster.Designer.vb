@@ -575,7 +575,7 @@ Partial Class UCcluster
         Me.TabMONITOR.Controls.Add(Me.SplitContainer2)
         Me.TabMONITOR.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TabMONITOR.ForeColor = System.Drawing.Color.Black
-        Me.TabMONITOR.ImageKey = "AP_LINK.ICO"
+        'Me.TabMONITOR.ImageKey = "AP_LINK.ICO"  ' TabCluster has no ImageList: under Mono these keys throw
         Me.TabMONITOR.Location = New System.Drawing.Point(4, 4)
         Me.TabMONITOR.Margin = New System.Windows.Forms.Padding(4, 4, 4, 4)
         Me.TabMONITOR.Name = "TabMONITOR"
@@ -654,7 +654,7 @@ Partial Class UCcluster
         Me.TabSpotdx.Controls.Add(Me.Gridspot)
         Me.TabSpotdx.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TabSpotdx.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.TabSpotdx.ImageKey = "ARRAY#2.ICO"
+        'Me.TabSpotdx.ImageKey = "ARRAY#2.ICO"
         Me.TabSpotdx.Location = New System.Drawing.Point(4, 4)
         Me.TabSpotdx.Margin = New System.Windows.Forms.Padding(4, 4, 4, 4)
         Me.TabSpotdx.Name = "TabSpotdx"
@@ -1215,7 +1215,7 @@ Partial Class UCcluster
         '
         Me.TabMAIL.Controls.Add(Me.SplitContainer4)
         Me.TabMAIL.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TabMAIL.ImageKey = "BACK.ICO"
+        'Me.TabMAIL.ImageKey = "BACK.ICO"
         Me.TabMAIL.Location = New System.Drawing.Point(4, 4)
         Me.TabMAIL.Margin = New System.Windows.Forms.Padding(4, 4, 4, 4)
         Me.TabMAIL.Name = "TabMAIL"
