@@ -80,3 +80,35 @@ namespace LogOM.Controls2.Tests
         }
     }
 }
+
+namespace LogOM.Controls2.Tests
+{
+    public class AwardControlTests
+    {
+        [Fact]
+        public void DxccAwardChartMarksTheWorkedBandsOfEachCountry()
+        {
+            // The award list is read from AwardsList.dat in the program folder (backslash path: MONO_IOMAP=all).
+            LogOM.Common.Constants.Log4OMFolder = System.IO.Directory.CreateDirectory(System.IO.Path.Combine(System.IO.Path.GetTempPath(), "controls2-" + System.Guid.NewGuid().ToString("N"))).FullName;
+            new LogOM.BL.FileManagement().SaveAwardList(new Awards { new Award { AwardCode = "DXCC", AwardName = "DXCC", AwardSponsor = AwardSponsorEnum.ARRL } });
+            LogOM.Storage.Storage.TheUserConfiguration.SelectedStatisticBand = new List<string> { "20m", "40m" };
+            var countries = new Countries();
+            countries.CountryList.Add(new Country { CountryName = "Italy", Dxcc = "248" });
+            countries.CountryList.Add(new Country { CountryName = "Japan", Dxcc = "339" });
+            var stats = new CountryStatistics(countries);
+            stats.AddCountryBand("20m", "SSB", "Y", "", "", "", "", "", "248", SubmissionStatusEnum.NotSent, countries);
+            stats.AddCountryBand("40m", "CW", "N", "", "", "", "", "", "339", SubmissionStatusEnum.NotSent, countries);
+
+            using (var arrl = new AwardControl.ArrlAwardControl())
+            {
+                arrl.LoadSubmissionList(stats);
+                var grid = (DataGridView)arrl.Controls.Find("gridLog", true)[0];
+                var rows = grid.Rows.Cast<DataGridViewRow>().ToDictionary(r => (string)r.Cells["gColCountry"].Value);
+
+                Assert.Equal("R", rows["Italy"].Cells["20m"].Value);
+                Assert.Null(rows["Italy"].Cells["40m"].Value);
+                Assert.Equal("QSL Req", rows["Japan"].Cells["40m"].Value);
+            }
+        }
+    }
+}
