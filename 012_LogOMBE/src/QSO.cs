@@ -1481,6 +1481,41 @@ namespace LogOM.BE
             set { qsoAwards = value; }
         }
 
+        // Columns of the default grid view (ViewConfigurations.Init) that the grid reads by name.
+        // Other names of data held above:
+        public DateTime QsoDateTime { get { return LogOM.Common.Functions.ConvertDateTime(qsoDate + timeOn); } }
+        public string Entity { get { return dxcc; } }
+        public string Locator { get { return gridsquare; } }
+        public string ExchangeRcvd { get { return srxString; } }
+        public string ExchangeSent { get { return stxString; } }
+        public int DistanceKm { get { return distance; } }
+        public int StationCqZone { get { return myCqZone; } }
+        public string NumberRcvd { get { return srx; } }
+        public string City { get { return qth; } }
+        public string Prefix { get { return pfx; } }
+        public string MyCityIntl { get { return myCity; } }
+        public string EqslRdates { get { return eqslQslrdate; } }
+        public string GuestOp { get { return theOperator; } }
+        // Data the log table does not hold:
+        public string RecA { get; set; } = string.Empty;
+        public string RecB { get; set; } = string.Empty;
+        public string RecC { get; set; } = string.Empty;
+        public bool RadioInterfaced { get; set; }
+        public string ModeRx { get; set; } = string.Empty;
+        public string SubModeRx { get; set; } = string.Empty;
+        public int Altitude { get; set; }
+        public string PropModeRx { get; set; } = string.Empty;
+        public string ContactedEntity { get; set; } = string.Empty;
+        public string Qualif { get; set; } = string.Empty;
+        public string Xchg1 { get; set; } = string.Empty;
+        public string UserDef1Name { get; set; } = string.Empty;
+        public string UserDef1Type { get; set; } = string.Empty;
+        public string UserDef2Name { get; set; } = string.Empty;
+        public string UserDef2Type { get; set; } = string.Empty;
+        public string QslRcvdIntl { get; set; } = string.Empty;
+        public bool SilentKey { get; set; }
+        public int MyDxcc { get; set; }
+
         #region ICloneable Members
         /// <summary>
         /// Clone method that create a copy of current object

@@ -567,11 +567,10 @@ Public Class FormBase
             NuovoLog()
             loglist = BBL.GetAllLogName
             If loglist.Count = 1 Then
-                ' GetAllLogName is read by key 1, not by position, so its entries must be keyed
-                ' from 1. If the user declines to create a log, the count stays 0 and the window
-                ' runs with no log open.
-                ScriviFileIniBBlogger("MainConfiguration", "LastLogUsed", loglist(1).ToString)
-                ApriLog(loglist(1).ToString)
+                ' GetAllLogName is keyed by the log's ID, so the one log is its only value. If the
+                ' user declines to create a log, the count stays 0 and the window runs with no log open.
+                ScriviFileIniBBlogger("MainConfiguration", "LastLogUsed", loglist.Values.Cast(Of Object).First.ToString)
+                ApriLog(loglist.Values.Cast(Of Object).First.ToString)
             End If
         End If
         loglist = Nothing

@@ -636,7 +636,7 @@ Module ModuleGlobal
             ' is set; otherwise it is the literal 0.
             Dim LnkExeBackup As String = "0"
             If ModuleGlobal.BackupRestoreInCorso Then
-                LnkExeBackup = Application.StartupPath & "\BBLogger.exe"
+                LnkExeBackup = System.IO.Path.Combine(Application.StartupPath, "BBLogger.exe")
             End If
 
             param = tipo & " "
@@ -671,7 +671,7 @@ Module ModuleGlobal
 
             ' This call does not wait for the tool, so returning here does not mean the backup
             ' or restore has finished. A failure to start it is swallowed.
-            Process.Start(Application.StartupPath + "\BBTools\BackupRestore.exe", param)
+            Process.Start(System.IO.Path.Combine(Application.StartupPath, "BBTools", "BackupRestore.exe"), param)
 
             Thread.Sleep(1000)
 

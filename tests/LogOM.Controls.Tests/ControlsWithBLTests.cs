@@ -77,6 +77,36 @@ namespace LogOM.Controls.Tests
         }
 
         [Fact]
+        public void GivenQsosAreShownUnderTheDefaultViewAndAddedRowsGoOnTop()
+        {
+            var log = new Log();
+            log.Add(new QSO { QsoId = 1, Call = "IK1ABC", QsoDate = "20240102", TimeOn = "1030", Gridsquare = "JN45", Distance = 120 });
+            log.Add(new QSO { QsoId = 2, Call = "HB9XYZ", QsoDate = "20240103", TimeOn = "2215", Gridsquare = "JN36" });
+            LogOM.BL.DatabaseManagement.CurrentDatabase = new LogOM.BL.SQLiteDatabaseManagement();
+            using (var form = new Form())
+            using (var grid = new DataGridViewCustom.Log4OMDataGrid { VisualizationMethod = DataGridViewCustom.DataGridVisualizationMethod.UseLog, ConfigType = ConfigurationType.Full })
+            {
+                bool done = false;
+                grid.RefreshCompletedEvent += () => done = true;
+                form.Controls.Add(grid);
+                form.Show();
+                grid.Update(log);
+                for (int i = 0; i < 500 && !done; i++) { Application.DoEvents(); System.Threading.Thread.Sleep(10); }
+                var rows = ((DataGridView)grid.Controls.Find("dataGridViewMain", true)[0]).Rows;
+                Assert.Equal(2, rows.Count);
+                Assert.Equal("IK1ABC", rows[0].Cells["Call"].Value);
+                Assert.Equal("JN45", rows[0].Cells["Locator"].Value);
+                Assert.Equal(120m, rows[0].Cells["DistanceKm"].Value);
+                Assert.Equal(new System.DateTime(2024, 1, 3, 22, 15, 0).ToString(), rows[1].Cells["QsoDateTime"].Value);
+                Assert.Equal(2L, rows[1].Cells["DataGridTag"].Value);
+
+                grid.AddRow(new QSO { QsoId = 3, Call = "DL1AAA" });
+                Assert.Equal("DL1AAA", rows[0].Cells["Call"].Value);
+                Assert.Equal(3L, rows[0].Cells["DataGridTag"].Value);
+            }
+        }
+
+        [Fact]
         public void GridAndColumnFormsAreCreatedWithTheirResources()
         {
             using (var grid = new DataGridViewCustom.Log4OMDataGrid())
