@@ -91,7 +91,7 @@ namespace LogOM.BE
             config.ColumnName = Constants.FIELD_MODE1;
             config.ADIFColumn = Constants.FIELD_MODE;
             config.Selectable = true;
-            config.ConfigType = ItemType.Integer;
+            config.ConfigType = ItemType.String;
             list.Add(config);
 
             config = new ViewConfiguration();

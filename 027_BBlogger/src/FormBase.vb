@@ -884,7 +884,7 @@ Public Class FormBase
             ' Unregistered users never launch the upgrader, whether from the notice or from
             ' MenuUpdate.
             If BBL.userReg = 0 Then Exit Sub
-            Process.Start(Application.StartupPath & "\bbloggerupgrade.exe")
+            Process.Start(System.IO.Path.Combine(Application.StartupPath, "bbloggerupgrade.exe"))
         Catch ex As Exception
 
         End Try
@@ -917,9 +917,9 @@ Public Class FormBase
                 If riaversi = "1" Then
 
                     Dim varPercBBLpath As String = "0"
-                    varPercBBLpath = Application.StartupPath & "\BBLogger.exe"
+                    varPercBBLpath = Application.ExecutablePath
                     Dim percorsoBBL As String = "Riavvia " & Chr(34) & varPercBBLpath & Chr(34)
-                    Process.Start(Application.StartupPath & "\BBTools\BackupRestore.exe", percorsoBBL)
+                    Process.Start(System.IO.Path.Combine(Application.StartupPath, "BBTools", "BackupRestore.exe"), percorsoBBL)
                     Threading.Thread.Sleep(1000)
                     ScriviFileIniBBlogger("MainConfiguration", "Riavviare", "0")
                     ChiudiSubito = True

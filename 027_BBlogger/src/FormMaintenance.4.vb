@@ -523,7 +523,7 @@ Partial Public Class FormMaintenance
         BackupRestoreInCorso = True
         ' Maintenance runs in BackupRestore.exe from the BBTools folder under the startup path,
         ' started with the argument "Manutenzione".
-        System.Diagnostics.Process.Start(Application.StartupPath & "\BBTools\BackupRestore.exe", "Manutenzione")
+        System.Diagnostics.Process.Start(System.IO.Path.Combine(Application.StartupPath, "BBTools", "BackupRestore.exe"), "Manutenzione")
         ' Waits one second after starting the tool before the application exits.
         Threading.Thread.Sleep(1000)
 

@@ -2,7 +2,7 @@ Partial Public Class FormQSO
     Inherits System.Windows.Forms.Form
 
     'dim per logging automatico wsjt_x
-    Public Shared wsjtxClass As Object
+    Public Shared wsjtxClass As Object = New WSJTXQso
 
     Private Sub chkWsjtxAutoSave_Click(sender As Object, e As EventArgs) Handles chkWsjtxAutoSave.Click
         If chkWsjtxAutoSave.Checked = True Then

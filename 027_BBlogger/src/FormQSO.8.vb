@@ -32,7 +32,7 @@ Partial Public Class FormQSO
         Me.chkWsjtx.Text = sPrg
 
         If sModo = "UDP" Then
-            Process.Start(Application.StartupPath & "\WSJT_I\Wsjt_I.exe", sIP & " " & sPort & " 0 " & sMsgID)
+            Process.Start(System.IO.Path.Combine(Application.StartupPath, "WSJT_I", "Wsjt_I.exe"), sIP & " " & sPort & " 0 " & sMsgID)
         Else
             ' File mode needs the log to exist already. Otherwise False is returned and the helper
             ' is not started.
@@ -42,7 +42,7 @@ Partial Public Class FormQSO
             End If
             ' The path is wrapped in quotes so a folder with spaces still reaches the helper as
             ' one argument.
-            Process.Start(Application.StartupPath & "\WSJT_I\Wsjt_I.exe", "File """ & sPath & """")
+            Process.Start(System.IO.Path.Combine(Application.StartupPath, "WSJT_I", "Wsjt_I.exe"), "File """ & sPath & """")
         End If
         Return True
     End Function

@@ -317,13 +317,13 @@ Partial Public Class FormSwl
         ' path.
         If modo = "UDP" Then
             ' ip porta ricezione, (1 uscita ) msgid
-            Process.Start(Application.StartupPath & "\WSJT_I\Wsjt_I.exe", ip & " " & port & " 0 " & msgid)
+            Process.Start(System.IO.Path.Combine(Application.StartupPath, "WSJT_I", "Wsjt_I.exe"), ip & " " & port & " 0 " & msgid)
         Else
             If Not File.Exists(path) Then
                 MsgBox(BBL.GetResource("WsjtxErroreFile"))
                 Return False
             End If
-            Process.Start(Application.StartupPath & "\WSJT_I\Wsjt_I.exe", "File """ & path & """")
+            Process.Start(System.IO.Path.Combine(Application.StartupPath, "WSJT_I", "Wsjt_I.exe"), "File """ & path & """")
         End If
         Return True
     End Function

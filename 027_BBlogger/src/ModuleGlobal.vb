@@ -636,7 +636,7 @@ Module ModuleGlobal
             ' is set; otherwise it is the literal 0.
             Dim LnkExeBackup As String = "0"
             If ModuleGlobal.BackupRestoreInCorso Then
-                LnkExeBackup = System.IO.Path.Combine(Application.StartupPath, "BBLogger.exe")
+                LnkExeBackup = Application.ExecutablePath
             End If
 
             param = tipo & " "

@@ -58,7 +58,7 @@ namespace ControlsDemo
             activations.SetAllSearchParameters("248", DateTime.UtcNow, "20m", BandPlanEmissionTypeEnum.PHONE);
 
             var log = new Log();
-            log.Add(new QSO { Call = "IK1ABC", Band = "20m", Mode = "SSB", RstSent = "59", RstRcvd = "57", Country = "Italy" });
+            log.Add(new QSO { Call = "IK1ABC", QsoDate = "20240102", TimeOn = "103000", Band = "20m", Mode = "SSB", RstSent = "59", RstRcvd = "57", Country = "Italy" });
             var grid = new DataGridViewCustom.Log4OMDataGrid { Width = 720, Height = 200, ReadOnlyGrid = true, VisualizationMethod = DataGridViewCustom.DataGridVisualizationMethod.UseLog };
             grid.ConfigType = ConfigurationType.SmallQSO;
             // The grid shows the given log (UseLog) once it is on a shown form; it asks only for a

@@ -80,7 +80,7 @@ namespace LogOM.Controls.Tests
         public void GivenQsosAreShownUnderTheDefaultViewAndAddedRowsGoOnTop()
         {
             var log = new Log();
-            log.Add(new QSO { QsoId = 1, Call = "IK1ABC", QsoDate = "20240102", TimeOn = "1030", Gridsquare = "JN45", Distance = 120 });
+            log.Add(new QSO { QsoId = 1, Call = "IK1ABC", Mode = "SSB", QsoDate = "20240102", TimeOn = "1030", Gridsquare = "JN45", Distance = 120 });
             log.Add(new QSO { QsoId = 2, Call = "HB9XYZ", QsoDate = "20240103", TimeOn = "2215", Gridsquare = "JN36" });
             LogOM.BL.DatabaseManagement.CurrentDatabase = new LogOM.BL.SQLiteDatabaseManagement();
             using (var form = new Form())
@@ -95,6 +95,7 @@ namespace LogOM.Controls.Tests
                 var rows = ((DataGridView)grid.Controls.Find("dataGridViewMain", true)[0]).Rows;
                 Assert.Equal(2, rows.Count);
                 Assert.Equal("IK1ABC", rows[0].Cells["Call"].Value);
+                Assert.Equal("SSB", rows[0].Cells["Mode"].Value);
                 Assert.Equal("JN45", rows[0].Cells["Locator"].Value);
                 Assert.Equal(120m, rows[0].Cells["DistanceKm"].Value);
                 Assert.Equal(new System.DateTime(2024, 1, 3, 22, 15, 0).ToString(), rows[1].Cells["QsoDateTime"].Value);
