@@ -12,9 +12,7 @@ namespace LogOM.Storage
         public enum NotificationSource
         {
             Cluster,
-            SuperCluster,
-            // Other name callers use for the same value.
-            Superclusterlist = SuperCluster
+            SuperCluster
         }
 
         /// <summary>List of calls notified by email.</summary>

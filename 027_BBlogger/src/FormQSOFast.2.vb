@@ -211,14 +211,14 @@ Partial Public Class FormQSOFast
         chkWsjtx.Text = programma
         If modoDB = "UDP" Then
             ' In UDP mode the arguments are ip, port, 0 and the message id.
-            Process.Start(Application.StartupPath & "\WSJT_I\Wsjt_I.exe", ip & " " & porta & " 0 " & msgID)
+            Process.Start(System.IO.Path.Combine(Application.StartupPath, "WSJT_I", "Wsjt_I.exe"), ip & " " & porta & " 0 " & msgID)
         Else
             If Not File.Exists(pathdb) Then
                 MsgBox(BBL.GetResource("WsjtxErroreFile"), MsgBoxStyle.OkOnly)
                 Return False
             End If
             ' The log path is quoted because it may contain spaces.
-            Process.Start(Application.StartupPath & "\WSJT_I\Wsjt_I.exe", "File """ & pathdb & """")
+            Process.Start(System.IO.Path.Combine(Application.StartupPath, "WSJT_I", "Wsjt_I.exe"), "File """ & pathdb & """")
         End If
         Return True
     End Function

@@ -516,8 +516,7 @@ Partial Public Class ServerWebHttp
 
                             Dim SkipDuped As Boolean = False
                             If ParSkipDupe Then
-                                ' MinutiPerDupe sets the time window for the duplicate check and
-                                ' is also passed to WriteNewQso.
+                                ' MinutiPerDupe sets the time window for the duplicate check.
                                 SqlRes = BBL.CheckDuplicateQso(rec, MinutiPerDupe)
                                 If SqlRes = ClassBBlogger.SqlState.ExecSqlDuplicate Then
                                     SkipDuped = True

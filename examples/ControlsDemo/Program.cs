@@ -23,9 +23,9 @@ namespace ControlsDemo
         public DemoForm()
         {
             Text = "LogOM controls";
-            Width = 760;
-            Height = 640;
-            var panel = new FlowLayoutPanel { Dock = DockStyle.Fill, FlowDirection = FlowDirection.TopDown, WrapContents = false, AutoScroll = true };
+            Width = 1400;
+            Height = 1000;
+            var panel = new FlowLayoutPanel { Dock = DockStyle.Fill, FlowDirection = FlowDirection.TopDown, WrapContents = true, AutoScroll = true };
             Controls.Add(panel);
 
             var rst = new RSTUserControl.RSTUserControl();
@@ -66,7 +66,29 @@ namespace ControlsDemo
             LogOM.BL.DatabaseManagement.CurrentDatabase = new LogOM.BL.SQLiteDatabaseManagement();
             Shown += (s, e) => grid.Update(log);
 
-            foreach (Control c in new Control[] { rst, dxcc, iota, sota, activations, grid })
+            LogOM.Storage.Storage.TheUserConfiguration.SelectedStatisticBand = new List<string> { "20m", "40m", "80m" };
+            var stats = new CountryStatistics(countries);
+            stats.AddCountryBand("20m", "SSB", "Y", "", "", "", "", "", "248", SubmissionStatusEnum.NotSent, countries);
+            stats.AddCountryBand("40m", "CW", "N", "", "", "", "", "", "248", SubmissionStatusEnum.NotSent, countries);
+            stats.AddCountryBand("40m", "FT8", "N", "", "", "", "", "", "287", SubmissionStatusEnum.NotSent, countries);
+            var worked = new StatisticControl.WorkedBands();
+            worked.ShowInformations(stats[0], "40m", false);
+
+            // The award control lists the awards of AwardsList.dat in the program folder: one ARRL award here.
+            LogOM.Common.Constants.Log4OMFolder = System.IO.Directory.CreateDirectory(System.IO.Path.Combine(System.IO.Path.GetTempPath(), "ControlsDemo")).FullName;
+            new LogOM.BL.FileManagement().SaveAwardList(new Awards { new Award { AwardCode = "DXCC", AwardName = "DXCC", AwardSponsor = AwardSponsorEnum.ARRL } });
+            var arrl = new AwardControl.ArrlAwardControl { Width = 640, Height = 440 };
+            arrl.LoadSubmissionList(stats);
+
+            LogOM.Storage.Storage.TheUserConfiguration.SelectedClusterBand = new List<string> { "20m", "40m" };
+            LogOM.Storage.Storage.TheStatistics = stats;
+            LogOM.Storage.Storage.TheCluster.Add(new ClusterItem { Callsign = "IK2ABC", Band = "20m", Note = "CQ" });
+            LogOM.Storage.Storage.TheCluster.Add(new ClusterItem { Callsign = "DL1AA", Band = "40m", Note = "CQ" });
+            LogOM.BL.ClusterManagement.connectionStatus = LogOM.BL.ConnState.Connected;
+            var cluster = new ClusterViewControl.ClusterView { Width = 480, Height = 440 };
+            cluster.UpdateList();
+
+            foreach (Control c in new Control[] { rst, dxcc, iota, sota, activations, grid, worked, arrl, cluster })
                 panel.Controls.Add(c);
         }
     }

@@ -1,8 +1,8 @@
 ' Stand-in for Microsoft Excel's automation object (CreateObject("Excel.Application")): the
 ' workbooks, sheets, cells and ranges that the export code uses. There is no Excel here: the
 ' cells that the code sets are written into a real file, a CSV (";"-separated) in the folder
-' "BBlogger export" of the user's documents, when the workbook is shown (Visible = True), saved
-' or closed, and a moment after the last change. Workbooks.Open reads such a text file back.
+' "BBlogger export" of the user's documents, when the workbook is shown (Visible = True) or
+' closed, and a moment after the last change. Workbooks.Open reads such a text file back.
 ' SheetFile, the sheet kept in memory and written to its file, also serves the OpenOffice
 ' stand-in (stubs/OpenOffice).
 Imports System.Runtime.InteropServices
@@ -108,7 +108,6 @@ Namespace Global.Excel
     Public Class Application
         Public ReadOnly Workbooks As New Workbooks()
         Private _visible As Boolean
-        Public Property DisplayAlerts As Boolean = True
 
         ''' <summary>Showing Excel writes the workbooks' sheets to their files.</summary>
         Public Property Visible As Boolean
@@ -187,10 +186,6 @@ Namespace Global.Excel
         Public Function Sheets(ByVal i As Object) As Worksheet
             Return foglio
         End Function
-        Public Sub SaveAs(ByVal file As String)
-            foglio.File.FileName = IO.Path.ChangeExtension(file, ".csv")
-            foglio.File.Scrivi()
-        End Sub
         Public Sub Close(Optional ByVal salva As Object = Nothing)
             foglio.File.Scrivi()
         End Sub

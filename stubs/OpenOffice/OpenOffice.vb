@@ -25,9 +25,6 @@ Namespace Global.com.sun.star
 
     ''' <summary>The dispatcher of office commands: there is no office window to send them to.</summary>
     Public Class DispatchHelper
-        Public Function executeDispatch(ByVal frame As Object, ByVal comando As String, ByVal target As String, ByVal flags As Integer, ByVal args As Object) As Object
-            Return Nothing
-        End Function
     End Class
 
     Public Class Desktop
@@ -83,9 +80,6 @@ Namespace Global.com.sun.star
         Public Sub setString(ByVal testo As String)
             f.Item(r, c) = testo
         End Sub
-        Public Function getString() As String
-            Return f.Item(r, c)
-        End Function
     End Class
 
     Public Class Columns
