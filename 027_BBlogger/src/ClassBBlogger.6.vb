@@ -264,8 +264,9 @@ Partial Public Class ClassBBlogger
                     Dim FromDB As Date = CDate(MyData("datautc"))
                     Dim CurrentDate As Date = Qso.DATAUTC_ON
 
-                    ' Seconds are dropped on both sides, so a duplicate means the same calendar
-                    ' minute: 12:05:59 and 12:05:01 match, but 12:05:59 and 12:06:00 do not.
+                    ' Seconds are dropped on both sides, so a duplicate means a calendar minute at
+                    ' most MinutiPerDupe away: with 0, 12:05:59 and 12:05:01 match, but 12:05:59 and
+                    ' 12:06:00 do not.
                     Dim MYvaluefromDB As New Date(FromDB.Year, FromDB.Month, FromDB.Day, FromDB.Hour, FromDB.Minute, 0)
                     Dim CurrentDateTime As New Date(CurrentDate.Year, CurrentDate.Month, CurrentDate.Day, CurrentDate.Hour, CurrentDate.Minute, 0)
 
