@@ -92,7 +92,7 @@ Partial Public Class ClassBBlogger
                 Select Case QslDestination
                     Case TipoOM.OM
                         SqlBufferSelect += "OPERATOR"
-                    Case TipoOM.SWL
+                    Case TipoOM.SWL, TipoOM.CLUB_STATION
                         SqlBufferSelect += "OPERATOR,SWL"
                 End Select
                 SqlBufferSelect += " from qslbuffer where ("

@@ -337,18 +337,32 @@ Partial Public Class ClassBBlogger
 #End Region
 
 #Region "Export ADIF per LoTW e HRDLog"
-    ''' <summary>The plain ADIF export (no award field), the file format that LoTW (TQSL) and HRDLog take.</summary>
+    ''' <summary>
+    ''' The plain ADIF export (no award field), the file format that LoTW (TQSL) and HRDLog take; the
+    ''' "not sent" options leave out the QSOs whose eqsl row marks them sent to that service.
+    ''' </summary>
     Public Sub ExportLogAdifLOTW(ByVal ParDate As String, ByVal ParLog As VISTALOG, ByVal FilePath As String, ByVal ParOptionEsport As EsportAdif, ByVal MultiSelect As ArrayList)
+        If ParOptionEsport = EsportAdif.LOTW_NOT_SENT Then ParDate &= " AND (eqsl.lotwqsls IS NULL OR eqsl.lotwqsls<>'Y')"
         ExportLogAdifGeneric(ParDate, "", ParLog, FilePath, ParOptionEsport, MultiSelect)
     End Sub
 
     Public Sub ExportLogAdifHrdLog(ByVal ParDate As String, ByVal ParLog As VISTALOG, ByVal FilePath As String, ByVal ParOptionEsport As EsportAdif, ByVal MultiSelect As ArrayList)
+        If ParOptionEsport = EsportAdif.HRDLOG_NOT_SENT Then ParDate &= " AND (eqsl.hrdnet IS NULL OR eqsl.hrdnet<>'Y')"
         ExportLogAdifGeneric(ParDate, "", ParLog, FilePath, ParOptionEsport, MultiSelect)
     End Sub
 
-    ''' <summary>The ADIF file of the selected QSOs of the open log, for the LoTW upload.</summary>
+    ''' <summary>
+    ''' The ADIF file of the open log's QSOs for the LoTW upload; ListOfIdQso receives each one's id,
+    ''' prefixed "I" when it has no eqsl row yet and "U" when it has one (read back by the upload).
+    ''' </summary>
     Public Sub CreateLogAdifLOTW(ByVal ParDate As String, ByVal ListOfIdQso As ArrayList, ByVal FilePath As String, ByVal ParOptionEsport As EsportAdif)
-        ExportLogAdifGeneric(ParDate, "", VistaLogOM, FilePath, ParOptionEsport, ListOfIdQso)
+        Dim filtro = ParDate & If(ParOptionEsport = EsportAdif.LOTW_NOT_SENT, " AND (eqsl.lotwqsls IS NULL OR eqsl.lotwqsls<>'Y')", "")
+        Dim ids As New ArrayList
+        For Each r As DataRow In TabellaParametri("SELECT mylog.id, eqsl.eid FROM mylog LEFT JOIN eqsl ON eqsl.eid=mylog.id WHERE mylog.mycall=? AND mylog.logname=?" & filtro, VistaLogOM.MYCALL, VistaLogOM.LOGNAME).Rows
+            ListOfIdQso.Add(If(IsDBNull(r(1)), "I", "U") & r(0))
+            ids.Add(r(0))
+        Next
+        If ids.Count > 0 Then ExportLogAdifGeneric(ParDate, "", VistaLogOM, FilePath, ParOptionEsport, ids)
     End Sub
 #End Region
 

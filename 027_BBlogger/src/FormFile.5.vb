@@ -166,7 +166,7 @@ Partial Public Class FormFile
                     File.Delete(FileToDownload)
                 End If
 
-                Dim LinkFileAdif As String = "https://www.eqsl.cc/qslcard/downloadedfiles/" & arg
+                Dim LinkFileAdif As String = ClassWeb.Url("EQSL") & "downloadedfiles/" & arg
                 Dim uri As New Uri(LinkFileAdif)
 
                 ' A new client is created for each download and disposed when the download

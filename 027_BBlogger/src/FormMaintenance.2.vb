@@ -7,7 +7,7 @@ Imports BBlogger.ClassBBlogger
 Partial Public Class FormMaintenance
     Inherits System.Windows.Forms.Form
 
-    Private Sub FormMaintenance_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FormMaintenance_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim PortaIngresso As Integer
         Dim appoggio As String

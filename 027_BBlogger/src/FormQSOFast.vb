@@ -172,7 +172,8 @@ Partial Public Class FormQSOFast
         grdView1.Columns(0).ReadOnly = True
 
         'Load grid
-        grdView1.AutoResizeRowHeadersWidth(DataGridViewRowHeadersWidthSizeMode.AutoSizeToAllHeaders)
+        ' Mono's DataGridView measures only the rows' headers here and throws while the grid has none.
+        If grdView1.RowCount > 0 Then grdView1.AutoResizeRowHeadersWidth(DataGridViewRowHeadersWidthSizeMode.AutoSizeToAllHeaders)
         LoadGrid()
 
         ' Started after the grid is loaded. flagElabora is reset before the thread can read it.

@@ -538,14 +538,15 @@ Public Class FormRicerche
                 .MultiSelect = True
                 .SelectionMode = DataGridViewSelectionMode.FullRowSelect
 
-                .Columns("codedxcc").Visible = False
-                .Columns("id").Visible = False
+                ' The names as the query gives them: Mono's column look-up by name heeds the case.
+                .Columns("CODEDXCC").Visible = False
+                .Columns("ID").Visible = False
 
-                .Columns("DATA1").DefaultCellStyle.Format = "dd-MM-yyyy"
-                .Columns("DATA2").DefaultCellStyle.Format = "HH:mm"
+                .Columns("data1").DefaultCellStyle.Format = "dd-MM-yyyy"
+                .Columns("data2").DefaultCellStyle.Format = "HH:mm"
 
-                .Columns("DATA1").HeaderText = "DD-MM-YYYY"
-                .Columns("DATA2").HeaderText = "UTC TIME"
+                .Columns("data1").HeaderText = "DD-MM-YYYY"
+                .Columns("data2").HeaderText = "UTC TIME"
 
                 'colonne fisse
                 If .Columns("MODO") IsNot Nothing Then .Columns("MODO").HeaderText = "MODE"

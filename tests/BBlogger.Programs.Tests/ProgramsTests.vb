@@ -63,6 +63,8 @@ Public Class ProgramsTests
         NellaCopia(Sub(cartella)
                        Dim zip As String = Path.Combine(cartella, "BKP", "Log_1.zip")
                        Directory.CreateDirectory(Path.GetDirectoryName(zip))
+                       ' the satellite list that BBlogger's start writes (ClassBBlogger.ReadSatFile), which Backup copies
+                       File.WriteAllText(Path.Combine(cartella, "Satlist.txt"), "AO-07" & vbCrLf)
                        Globale.GetMethod("EseguiBackupRestore").Invoke(Nothing, New Object() {"Backup", Path.Combine(cartella, "FilesDataBase"), zip, cartella})
                        ' the user's Start in the Backup window: four tabs from the first control reach it
                        Process.Start("xdotool", "search --sync --name ""BBLogger Backup"" sleep 1 windowfocus --sync %1 key Tab Tab Tab Tab space").WaitForExit(30000)

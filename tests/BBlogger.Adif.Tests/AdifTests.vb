@@ -1,0 +1,109 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Xunit
+Imports BBlogger
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>The file jobs of the File Manager (FormFile) and the spreadsheet export, on a first-run copy of the program.</summary>
+Public Class AdifTests
+
+    <Fact>
+    Public Sub AdifImportAddsTheFileQsosToTheOpenLogWithTheirDxcc()
+        Using p As New Programma
+            p.Importa().Dispose()
+            Dim q = p.Qso()
+            Assert.Equal({"DL1AB", "F5XYZ", "JA1XYZ"}, q.Rows.Cast(Of DataRow).Select(Function(r) r("callsign").ToString))
+            Assert.Equal({"230", "227", "339"}, q.Rows.Cast(Of DataRow).Select(Function(r) r("codedxcc").ToString))
+            ' the submode of the file is the QSO's mode
+            Assert.Equal("FT4", q.Rows(2)("modo").ToString)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GenericExportWritesTheQsosWithoutPaperQslSent()
+        Using p As New Programma
+            Using f = p.Importa()
+                Assert.Equal({"F5XYZ", "JA1XYZ"}, p.Esporta(f, 0, 0))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LotwExportLeavesOutTheQsosSentToLotw()
+        Using p As New Programma
+            Using f = p.Importa()
+                p.BBL.UpdateEqslLotwSentChange(CInt(p.Qso().Rows(2)("id")), "", "Y")
+                Assert.Equal({"DL1AB", "F5XYZ"}, p.Esporta(f, 2, 0))
+                Assert.Equal({"DL1AB", "F5XYZ", "JA1XYZ"}, p.Esporta(f, 2, 1))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HrdLogExportLeavesOutTheQsosSentToHrdLog()
+        Using p As New Programma
+            Using f = p.Importa()
+                p.BBL.UpdateLogOnLine(CInt(p.Qso().Rows(0)("id")), "HRDLOG")
+                Assert.Equal({"F5XYZ", "JA1XYZ"}, p.Esporta(f, 3, 0))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LotwUploadFileListsTheQsosNotYetSent()
+        Using p As New Programma
+            p.Importa().Dispose()
+            p.BBL.UpdateEqslLotwSentChange(CInt(p.Qso().Rows(0)("id")), "", "Y")
+            Dim ids As New ArrayList
+            Dim file = Path.Combine(p.Cartella, "FilesAdif", "LOTWUpload.adi")
+            p.BBL.CreateLogAdifLOTW("", ids, file, ClassBBlogger.EsportAdif.LOTW_NOT_SENT)
+            Assert.Equal({"U2", "U3"}, ids.Cast(Of String))
+            Assert.Equal(2, IO.File.ReadAllLines(file).Count(Function(r) r = "<EOR>"))
+        End Using
+    End Sub
+
+    ''' <summary>The QSL manager's grid of QSLs not sent, exported to the spreadsheet of the chosen office suite.</summary>
+    Private Shared Function Foglio(ByVal documenti As ClassBBlogger.DOCUMENTI) As String()
+        Using p As New Programma
+            p.Importa().Dispose()
+            p.BBL.OptDocuments = documenti
+            Dim cartella = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "BBlogger export")
+            Directory.CreateDirectory(cartella)
+            Dim prima = Directory.GetFiles(cartella)
+            Using q As New FormQslMan
+                q.Show()
+                Programma.Parte(Of ToolStripButton)(q, "ToolQslNotSent").PerformClick()
+                Programma.Parte(Of ToolStripButton)(q, "BtnPrint").PerformClick()
+            End Using
+            Dim nuovo As String = Nothing
+            For i = 1 To 50
+                nuovo = Directory.GetFiles(cartella).Except(prima).FirstOrDefault()
+                If nuovo IsNot Nothing AndAlso New FileInfo(nuovo).Length > 0 Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Dim righe = File.ReadAllLines(nuovo)
+            File.Delete(nuovo)
+            Return righe
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub ExcelExportWritesTheGridCells()
+        Dim righe = Foglio(ClassBBlogger.DOCUMENTI.MS)
+        ' headers on row 2, the two QSOs not sent from row 3
+        Assert.Contains("CALLSIGN", righe(1).ToUpper)
+        Assert.Equal(4, righe.Length)
+        Assert.Contains("F5XYZ", righe(2))
+        Assert.Contains("JA1XYZ", righe(3))
+    End Sub
+
+    <Fact>
+    Public Sub CalcExportWritesTheGridCells()
+        Dim righe = Foglio(ClassBBlogger.DOCUMENTI.OOP)
+        Assert.Contains("CALLSIGN", righe(1).ToUpper)
+        Assert.Equal(4, righe.Length)
+        Assert.Contains("F5XYZ", righe(2))
+        Assert.Contains("JA1XYZ", righe(3))
+    End Sub
+End Class

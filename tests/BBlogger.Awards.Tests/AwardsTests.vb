@@ -1,0 +1,94 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Runtime.InteropServices
+Imports System.Windows.Forms
+Imports Mono.Data.Sqlite
+Imports Xunit
+Imports BBlogger
+
+''' <summary>The award jobs (Awards Manager, DXCC list and status, custom awards) on a copy of the program's folder
+''' holding an operator, a log with a few QSOs and a few award reference rows.</summary>
+Public Class AwardsTests
+
+    ' Application.StartupPath is the folder of the process's first argument: set to the copy's BBlogger.exe.
+    <DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
+    End Function
+
+    Private Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
+
+    Private Shared Function Parte(Of T)(ByVal o As Object, ByVal nome As String) As T
+        Dim tipo As Type = o.GetType()
+        Const tutti As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+        Dim p As PropertyInfo = tipo.GetProperty(nome, tutti)
+        If p IsNot Nothing Then Return CType(p.GetValue(o), T)
+        Return CType(tipo.GetField(nome, tutti).GetValue(o), T)
+    End Function
+
+    ' One row into a table of one of the copy's databases, its values as parameters.
+    Private Shared Sub Riga(ByVal db As String, ByVal tabella As String, ByVal colonne As String, ParamArray valori As Object())
+        Using c As New SqliteConnection("Data Source=" & db)
+            c.Open()
+            Using cmd As New SqliteCommand("INSERT INTO " & tabella & " (" & colonne & ") VALUES (" &
+                                           String.Join(",", Enumerable.Range(0, valori.Length).Select(Function(i) "@p" & i)) & ")", c)
+                For i As Integer = 0 To valori.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, valori(i))
+                Next
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Private Const Qso As String = "MYCALL,LOGNAME,CALLSIGN,DATAUTC,BANDA,MODO,CODEDXCC,DXCC,QSLS,QSLR,WAZ,ITU,WAC,WPX,TIPO_LOG,IOTA_REF,DAI"
+
+    ''' <summary>Runs a job in a copy of the program's folder with operator I1TEST and its log MAINLOG open, as after the start.</summary>
+    Private Shared Sub ConIlLog(ByVal prova As Action(Of ClassBBlogger, String))
+        Dim programma As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger"))
+        Dim cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerAwd" & Guid.NewGuid().ToString("N"))
+        For Each sotto As String In New String() {"", "FilesDataBase", "FilesAward"}
+            Directory.CreateDirectory(Path.Combine(cartella, sotto))
+            For Each f As String In Directory.GetFiles(Path.Combine(programma, sotto))
+                File.Copy(f, Path.Combine(cartella, sotto, Path.GetFileName(f)))
+            Next
+        Next
+        Dim dblog As String = Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb")
+        Riga(dblog, "tabellauser", "MYCALL,STATE,TYPEOM", "I1TEST", "ITALY", "0")
+        Riga(dblog, "viste", "MYCALL,LOGNAME,TIPOLOG,AWD_ENUM,EQSLLOG,HRDLOG,ENZOLOG,CLUBLOG,FAVORITEBANDS,FAVORITEMODES",
+             "I1TEST", "MAINLOG", 0, "0;0", "N", "N", "N", "N", "1;1;1;1;1;1;1;1;1;1;", "1;1;1;1;1;1;1;1;1;1;")
+        Riga(dblog, "mylog", Qso, "I1TEST", "MAINLOG", "DL1ABC", New DateTime(2024, 3, 1, 10, 0, 0), "20m", "SSB", 230, "FEDERAL REPUBLIC OF GERMANY", "Y", "Y", 14, 28, "EU", "DL1", 0, "EU-001", "")
+        Riga(dblog, "mylog", Qso, "I1TEST", "MAINLOG", "JA1AA", New DateTime(2024, 3, 3, 12, 0, 0), "15m", "CW", 339, "JAPAN", "Y", "Y", 25, 45, "AS", "JA1", 0, "AS-007", "")
+        Riga(dblog, "mylog", Qso, "I1TEST", "MAINLOG", "I2BBB", New DateTime(2024, 3, 4, 13, 0, 0), "20m", "SSB", 248, "ITALY", "Y", "N", 15, 28, "EU", "I2", 0, "", "AB001")
+        Dim argomenti As String() = Environment.GetCommandLineArgs()
+        mono_runtime_set_main_args(1, New String() {Path.Combine(cartella, "BBlogger.exe")})
+        Try
+            ' as FormBase's Load and UCLogger.OpenDBLog do
+            Dim bbl As New ClassBBlogger()
+            Globale.GetField("BBL").SetValue(Nothing, bbl)
+            Globale.GetField("VistaLogOM").SetValue(Nothing, bbl.GetMyVistaData("MAINLOG"))
+            prova(bbl, cartella)
+        Finally
+            mono_runtime_set_main_args(argomenti.Length, argomenti)
+            Directory.Delete(cartella, True)
+        End Try
+    End Sub
+
+    ' The texts of the totals panel of the Awards Manager after a calculation.
+    Private Shared Function Totali(ByVal f As FormGestioneAward) As List(Of String)
+        Return Parte(Of FlowLayoutPanel)(f, "FlowAward").Controls.OfType(Of UCinfoaward)().Select(Function(u) Parte(Of Label)(u, "Lbl").Text.Trim()).ToList()
+    End Function
+
+    <Fact>
+    Public Sub ArrlAwardsCountTheDxccEntitiesOfTheLog()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Using f As New FormGestioneAward With {.SHOWAWARD = 0}
+                    f.Show()
+                    Application.DoEvents()
+                    Assert.Equal("DXCC_MIXED", Parte(Of ToolStripComboBox)(f, "CmbAward").Text)
+                    Parte(Of ToolStripButton)(f, "BtnCalcola").PerformClick()
+                    Dim t As List(Of String) = Totali(f)
+                    Assert.Contains(bbl.GetResource("Str_RefCollegate") & " : 3", t)
+                End Using
+            End Sub)
+    End Sub
+End Class
