@@ -227,14 +227,14 @@ Partial Public Class ClassBBlogger
             'path per immagini
             qslImagePath = LeggeFileIniBBLogger("MainConfiguration", "QslImagePath")
             If qslImagePath = "" Then
-                qslImagePath = Windows.Forms.Application.StartupPath & "\QslImage\"
+                qslImagePath = IO.Path.Combine(Windows.Forms.Application.StartupPath, "QslImage") & IO.Path.DirectorySeparatorChar
                 If Not Directory.Exists(qslImagePath) Then Directory.CreateDirectory(qslImagePath)
                 ' The empty value is kept so that the default folder under StartupPath keeps being
                 ' used.
                 ScriviFileIniBBlogger("MainConfiguration", "QslImagePath", "")
             End If
-            ' A trailing backslash lets callers append a file name directly.
-            If qslImagePath.EndsWith("\") = False Then qslImagePath &= "\"
+            ' A trailing separator lets callers append a file name directly.
+            If qslImagePath.EndsWith(IO.Path.DirectorySeparatorChar) = False Then qslImagePath &= IO.Path.DirectorySeparatorChar
 
             'Carica la tabella delle entità
             ObjDxcc = New ClassDXCC()

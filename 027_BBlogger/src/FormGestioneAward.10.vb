@@ -14,7 +14,7 @@ Partial Public Class FormGestioneAward
         Dim nTotCont_Y As Byte = nBand.AFy + nBand.ASy + nBand.EUy + nBand.NAy + nBand.OCy + nBand.SAy
         Dim nTotCont_N As Byte = nBand.AFn + nBand.ASn + nBand.EUn + nBand.NAn + nBand.OCn + nBand.SAn
 
-        Dim colIndex As Integer = gAW.GridAward.Columns("cont").Index
+        Dim colIndex As Integer = gAW.GridAward.Columns("CONT").Index
         ' Each row counts at most once as credited. Exit For stops at its first cyan, non-empty
         ' cell after the "cont" column.
         For Each r As DataGridViewRow In gAW.GridAward.Rows

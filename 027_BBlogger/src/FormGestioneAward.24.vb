@@ -279,7 +279,7 @@ Partial Public Class FormGestioneAward
                 End If
                 dtb1.Dispose()
                 ' Rows were added grouped by pass, and this regroups them by logged reference.
-                gAW.GridAward.Sort(gAW.GridAward.Columns("REF"), System.ComponentModel.ListSortDirection.Ascending)
+                gAW.GridAward.Sort(gAW.GridAward.Columns("ref"), System.ComponentModel.ListSortDirection.Ascending)
             End If
         Catch ex As Exception
 
@@ -338,7 +338,7 @@ Partial Public Class FormGestioneAward
 
             dtb1.Dispose()
 
-            gAW.GridAward.Sort(gAW.GridAward.Columns("REF"), System.ComponentModel.ListSortDirection.Ascending)
+            gAW.GridAward.Sort(gAW.GridAward.Columns("ref"), System.ComponentModel.ListSortDirection.Ascending)
         Catch ex As Exception
 
         End Try

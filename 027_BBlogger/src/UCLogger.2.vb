@@ -461,8 +461,8 @@ Partial Public Class UCLogger
             End If
             '' delete From LogBook
             BBL.CancellaSingoloQso(idday)
-            '' delete Row from Datagrid
-            GridLog.Rows.Remove(GridLog.Rows(0))
+            '' delete Row from Datagrid (the row of this QSO, not always the first)
+            GridLog.Rows.RemoveAt(RicercaTrovata(idday))
             '' Refresh Status Line
             UpdateStatusBar()
         Catch ex As Exception

@@ -3,10 +3,10 @@
 # callsign look-up), the HamQTH XML callbook, eQSL (ImportADIF upload, DownloadInBox and its downloadedfiles/,
 # answered as eQSL's ADIF and HTML result text) and the program's start notice (answered with the update list
 # "<NAME>yyyymmdd<", one CRLF-ended line each). Every answer is computed from the data folder given:
-#   accounts.txt   "<service> <user> <password>" (service qrz, hamqth or eqsl)
+#   accounts.txt   "<service> <user> <password>" (service qrz, hamqth or eqsl); lines starting "#" are notes
 #   callbook.txt   tab-separated: call, first name, last name, street, city, state, zip, grid, email, QSL manager
 #   eqsl/<USER>.adi   the user's eQSL inbox (ADIF; QSLRDATE is the date the card came in)
-#   versions.txt   "<NAME> <yyyymmdd>" per line, the versions the start notice answers with
+#   versions.txt   "<NAME> <yyyymmdd>" per line, the versions the start notice answers with ("#" lines are notes)
 # Uploaded QSOs go, for as long as the server runs, into the inbox of the call they were made with.
 # Usage: webservices.py <data folder> [port, default 80]; it listens on 127.0.0.1 only. Paths (the defaults of
 # BBLconfig.ini's [WebServices] and [QRZ.COM] LinkToQRZ): /qrz/ /hamqth/xml.php /eqsl/ /info/
@@ -126,7 +126,7 @@ def eqsl_inbox(q):
 def info(f):
     lines = (l.split() for l in read("versions.txt").splitlines())
     sys.stderr.write("start notice: %r\n" % f.get("info", ""))
-    return "".join("<%s>%s<\r\n" % (p[0], p[1]) for p in lines if len(p) >= 2)
+    return "".join("<%s>%s<\r\n" % (p[0], p[1]) for p in lines if len(p) >= 2 and p[0] != "#")
 
 class Handler(BaseHTTPRequestHandler):
     def answer(self, text, status=200, kind="text/html"):

@@ -92,18 +92,18 @@ Public Class AdifTests
     Public Sub ExcelExportWritesTheGridCells()
         Dim righe = Foglio(ClassBBlogger.DOCUMENTI.MS)
         ' headers on row 2, the two QSOs not sent from row 3
-        Assert.Contains("CALLSIGN", righe(1).ToUpper)
+        Assert.StartsWith("CALLSIGN;", righe(1))
         Assert.Equal(4, righe.Length)
-        Assert.Contains("F5XYZ", righe(2))
-        Assert.Contains("JA1XYZ", righe(3))
+        Assert.StartsWith("JA1XYZ; 17-01-2023 ;07:00;JAPAN;FT4;15m;", righe(2))
+        Assert.StartsWith("F5XYZ; 16-01-2023 ;08:30;FRANCE;CW;40m;", righe(3))
     End Sub
 
     <Fact>
     Public Sub CalcExportWritesTheGridCells()
         Dim righe = Foglio(ClassBBlogger.DOCUMENTI.OOP)
-        Assert.Contains("CALLSIGN", righe(1).ToUpper)
+        Assert.StartsWith("CALLSIGN;", righe(1))
         Assert.Equal(4, righe.Length)
-        Assert.Contains("F5XYZ", righe(2))
-        Assert.Contains("JA1XYZ", righe(3))
+        Assert.StartsWith("JA1XYZ;17-01-2023;07:00;JAPAN;FT4;15m;", righe(2))
+        Assert.StartsWith("F5XYZ;16-01-2023;08:30;FRANCE;CW;40m;", righe(3))
     End Sub
 End Class

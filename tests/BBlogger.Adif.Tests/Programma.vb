@@ -47,7 +47,7 @@ Public NotInheritable Class Programma
         Using lg As New FormLog With {.NameOflog = ""}
             lg.Show()
             Parte(Of TextBox)(lg, "TextLog").Text = "MAINLOG"
-            Parte(Of Button)(lg, "BtnSave").PerformClick()
+            Parte(Of Button)(lg, "Button2").PerformClick()
         End Using
         Globale.GetField("VistaLogOM").SetValue(Nothing, BBL.GetMyVistaData("MAINLOG"))
     End Sub

@@ -8,7 +8,7 @@ Imports BBlogger
 
 ''' <summary>The award jobs (Awards Manager, DXCC list and status, custom awards) on a copy of the program's folder
 ''' holding an operator, a log with a few QSOs and a few award reference rows.</summary>
-Public Class AwardsTests
+Partial Public Class AwardsTests
 
     ' Application.StartupPath is the folder of the process's first argument: set to the copy's BBlogger.exe.
     <DllImport("__Internal")>
@@ -58,6 +58,18 @@ Public Class AwardsTests
         Riga(dblog, "mylog", Qso, "I1TEST", "MAINLOG", "DL1ABC", New DateTime(2024, 3, 1, 10, 0, 0), "20m", "SSB", 230, "FEDERAL REPUBLIC OF GERMANY", "Y", "Y", 14, 28, "EU", "DL1", 0, "EU-001", "")
         Riga(dblog, "mylog", Qso, "I1TEST", "MAINLOG", "JA1AA", New DateTime(2024, 3, 3, 12, 0, 0), "15m", "CW", 339, "JAPAN", "Y", "Y", 25, 45, "AS", "JA1", 0, "AS-007", "")
         Riga(dblog, "mylog", Qso, "I1TEST", "MAINLOG", "I2BBB", New DateTime(2024, 3, 4, 13, 0, 0), "20m", "SSB", 248, "ITALY", "Y", "N", 15, 28, "EU", "I2", 0, "", "AB001")
+        ' a few reference rows in the award databases (shipped empty)
+        Dim iota As String = Path.Combine(cartella, "FilesAward", "IOTA.mdb")
+        Riga(iota, "IOTA", "CODE,COUNTRY,IOTA_REF,ISLAND_NAME", 230, "FEDERAL REPUBLIC OF GERMANY", "EU-001", "FEHMARN")
+        Riga(iota, "IOTA", "CODE,COUNTRY,IOTA_REF,ISLAND_NAME", 339, "JAPAN", "AS-007", "HONSHU")
+        Riga(iota, "IOTA", "CODE,COUNTRY,IOTA_REF,ISLAND_NAME", 248, "ITALY", "EU-025", "SICILY")
+        Dim abbazie As String = Path.Combine(cartella, "FilesAward", "ABBEYS.mdb")
+        Riga(abbazie, "TABELLAABBAZIE", "CODE,ID_DAI,NOME,PROVINCIA", 248, "AB001", "SAN GALGANO", "SI")
+        Riga(abbazie, "TABELLAABBAZIE", "CODE,ID_DAI,NOME,PROVINCIA", 248, "AB002", "CASAMARI", "FR")
+        ' a custom award with the references of two QSOs
+        Riga(dblog, "MYAWARDS", "AWD_NAME,AWD_DESCRIPTION,AWD_DXCC,AWD_WWFF", "MY_PARKS", "My parks", "230,339", 0)
+        Riga(dblog, "LogMYAWARDS", "IDQSO,AWD_NAME,AWD_REF,AWD_GRANT,LOGNAME", 1, "MY_PARKS", "P-01", "", "MAINLOG")
+        Riga(dblog, "LogMYAWARDS", "IDQSO,AWD_NAME,AWD_REF,AWD_GRANT,LOGNAME", 2, "MY_PARKS", "P-02", "", "MAINLOG")
         Dim argomenti As String() = Environment.GetCommandLineArgs()
         mono_runtime_set_main_args(1, New String() {Path.Combine(cartella, "BBlogger.exe")})
         Try
@@ -65,12 +77,24 @@ Public Class AwardsTests
             Dim bbl As New ClassBBlogger()
             Globale.GetField("BBL").SetValue(Nothing, bbl)
             Globale.GetField("VistaLogOM").SetValue(Nothing, bbl.GetMyVistaData("MAINLOG"))
+            bbl.LoadTableMyAwards()
             prova(bbl, cartella)
         Finally
             mono_runtime_set_main_args(argomenti.Length, argomenti)
             Directory.Delete(cartella, True)
         End Try
     End Sub
+
+    ' Opens the Awards Manager on a menu's page, picks an award and calculates it.
+    Private Shared Function Calcola(ByVal pagina As Byte, ByVal award As String) As List(Of String)
+        Using f As New FormGestioneAward With {.SHOWAWARD = pagina}
+            f.Show()
+            Application.DoEvents()
+            Parte(Of ToolStripComboBox)(f, "CmbAward").Text = award
+            Parte(Of ToolStripButton)(f, "BtnCalcola").PerformClick()
+            Return Totali(f)
+        End Using
+    End Function
 
     ' The texts of the totals panel of the Awards Manager after a calculation.
     Private Shared Function Totali(ByVal f As FormGestioneAward) As List(Of String)
@@ -87,7 +111,76 @@ Public Class AwardsTests
                     Assert.Equal("DXCC_MIXED", Parte(Of ToolStripComboBox)(f, "CmbAward").Text)
                     Parte(Of ToolStripButton)(f, "BtnCalcola").PerformClick()
                     Dim t As List(Of String) = Totali(f)
-                    Assert.Contains(bbl.GetResource("Str_RefCollegate") & " : 3", t)
+                    Assert.Contains(bbl.GetResource("Str_Collegati") & " : 3", t)
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub IslandAwardsCountTheIotaReferencesOfTheLog()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Dim t As List(Of String) = Calcola(3, "IOTA")
+                Assert.Contains(bbl.GetResource("Str_RefCollegate") & " : 2", t)
+                Assert.Contains(bbl.GetResource("Str_RefNonCollegate") & " : 1", t)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CastleAwardsCountTheDaiReferencesOfTheLog()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Dim t As List(Of String) = Calcola(4, "DAI")
+                Assert.Contains(bbl.GetResource("Str_RefCollegate") & " : 1", t)
+                Assert.Contains(bbl.GetResource("Str_RefNonCollegate") & " : 1", t)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DxccListShowsTheCountriesAndFiltersOne()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Using f As New FormListDxcc()
+                    f.Show()
+                    ' the grid is filled on the form's first timer tick
+                    Dim fine As DateTime = DateTime.Now.AddSeconds(5)
+                    While Not f.Text.StartsWith("DXCC : ") AndAlso DateTime.Now < fine
+                        Application.DoEvents()
+                    End While
+                    Dim griglia As DataGridView = Parte(Of DataGridView)(f, "DataGridDxcc")
+                    Assert.True(griglia.RowCount > 100, f.Text)
+                    Dim filtro As ToolStripComboBox = Parte(Of ToolStripComboBox)(f, "CmbFilterDxcc")
+                    filtro.SelectedItem = "JAPAN"
+                    Assert.All(griglia.Rows.Cast(Of DataGridViewRow)(), Sub(r) Assert.Equal("JAPAN", r.Cells("country").Value))
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DxccStatusShowsTheQsosOfTheCountryByBandAndMode()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Using f As New FormStatusDxcc With {.VarDxcc = 230}
+                    f.Text = "FEDERAL REPUBLIC OF GERMANY"
+                    f.Show()
+                    Dim griglia As DataGridView = Parte(Of DataGridView)(f, "GridDxcc")
+                    Assert.Equal("DL1ABC", griglia.Rows(0).Cells("_20M").Value)
+                    Assert.Null(griglia.Rows(1).Cells("_20M").Value)
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CustomAwardManagerCountsTheReferencesOfTheLog()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Using f As New FormGestioneMyAward()
+                    f.Show()
+                    Application.DoEvents()
+                    Assert.Equal("MY_PARKS", Parte(Of ToolStripComboBox)(f, "CmbAward").Text)
+                    Parte(Of ToolStripButton)(f, "BtnCalcola").PerformClick()
+                    Dim t As List(Of String) = Parte(Of FlowLayoutPanel)(f, "FlowAward").Controls.OfType(Of UCinfoaward)().Select(Function(u) Parte(Of Label)(u, "Lbl").Text.Trim()).ToList()
+                    Assert.Contains(bbl.GetResource("Str_RefCollegate") & " : 2", t)
                 End Using
             End Sub)
     End Sub

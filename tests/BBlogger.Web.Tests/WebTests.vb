@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Linq
 Imports System.Net.Sockets
 Imports System.Reflection
 Imports System.Runtime.InteropServices
@@ -92,6 +93,8 @@ Public Class WebTests
     Private Shared Function Attendi(ByVal fatto As Func(Of Boolean)) As Boolean
         For i As Integer = 1 To 100
             If fatto() Then Return True
+            ' the answers come back on this (the windows') thread
+            Application.DoEvents()
             Thread.Sleep(100)
         Next
         Return False
@@ -157,13 +160,24 @@ Public Class WebTests
                        ' IZ0TST's download in the import window, into its eQSL folder
                        Avvia()
                        Dim adi As String = Path.Combine(cartella, "DownloadFile", "eqsl_inbox.adi")
-                       Using f As New FormFile()
+                       Dim domanda As String = Nothing
+                       Using f As New FormFile(), t As New Windows.Forms.Timer With {.Interval = 100}
+                           ' the question whether to import the file downloaded (its buttons) is noted and answered No
+                           AddHandler t.Tick, Sub()
+                                                  For Each m As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
+                                                      domanda = m.Controls.Cast(Of Control)().Aggregate("", Function(a, c) a & c.Text)
+                                                      m.Close()
+                                                  Next
+                                              End Sub
+                           t.Start()
                            f.Show()
                            Parte(Of TextBox)(f, "TextUserEqsl").Text = "IZ0TST"
                            Parte(Of TextBox)(f, "TextPwEqsl").Text = "eqslpass"
                            Parte(Of TextBox)(f, "TextPatheQslDL").Text = cartella & "\DownloadFile\"
                            Chiama(f, "Btndownloadeqsl_Click", f, EventArgs.Empty)
-                           Assert.True(Attendi(Function() File.Exists(adi) AndAlso File.ReadAllText(adi).Contains("<QSLMSG:6>TNX 73 <CALL:5>DL1AA")))
+                           Assert.True(Attendi(Function() domanda IsNot Nothing))
+                           Assert.Equal("YesNo", domanda)
+                           Assert.Contains("<QSLMSG:6>TNX 73 <CALL:5>DL1AA", File.ReadAllText(adi))
                        End Using
                    End Sub)
     End Sub

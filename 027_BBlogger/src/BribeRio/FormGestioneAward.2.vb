@@ -445,7 +445,7 @@ Partial Public Class FormGestioneAward
     Dim StrCountry As String = String.Empty
     Dim StrPfx As String = String.Empty
     Dim vDxcc As Short = 0
-    gAW.GridAward.Columns("ENTITY").HeaderText = "ENTITY (" & Elenco.Count & ")"
+    gAW.GridAward.Columns("entity").HeaderText = "ENTITY (" & Elenco.Count & ")"
     For I As Short = 0 To Elenco.Count - 1
       Application.DoEvents()
       Dim aridx() As String

@@ -1,0 +1,188 @@
+Imports System.Drawing
+Imports System.IO
+Imports System.Reflection
+Imports System.Runtime.InteropServices
+Imports System.Windows.Forms
+Imports Mono.Data.Sqlite
+Imports Xunit
+Imports BBlogger
+
+''' <summary>The Print menu's jobs and the log grid's QSL menus, on a copy of the program's folder with a log of three QSOs.</summary>
+Public Class PrintTests
+    Implements IDisposable
+
+    <DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
+    End Function
+
+    Private Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
+    Private ReadOnly cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerPrint" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly argomenti As String() = Environment.GetCommandLineArgs()
+    Private ReadOnly bbl As ClassBBlogger
+    Private ReadOnly ids As New List(Of Integer)
+    ' Answers the modal dialogs the jobs open (filter, message boxes, file dialog) and takes the print preview's document.
+    Private WithEvents Risponditore As New Timer With {.Interval = 100}
+    Private anteprima As ClassLabelcustom
+    Private pixelEtichetta As Integer
+
+    Public Sub New()
+        Dim programma As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger"))
+        For Each d As String In New String() {"", "FilesDataBase", "QslImage"}
+            Directory.CreateDirectory(Path.Combine(cartella, d))
+            For Each f As String In Directory.GetFiles(Path.Combine(programma, d))
+                File.Copy(f, Path.Combine(cartella, d, Path.GetFileName(f)))
+            Next
+        Next
+        Dim ini As String = Path.Combine(cartella, "BBLconfig.ini")
+        File.WriteAllText(ini, File.ReadAllText(ini).Replace("LastLogUsed=", "LastLogUsed=TESTLOG"))
+        Using c As New SqliteConnection("Data Source=" & Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb"))
+            c.Open()
+            Using k As New SqliteCommand("INSERT INTO viste (mycall, logname, tipolog, awd_enum, custommodes) VALUES (@c, @l, 0, '0;0', 'FT8;')", c)
+                k.Parameters.AddWithValue("@c", "IK0TST")
+                k.Parameters.AddWithValue("@l", "TESTLOG")
+                k.ExecuteNonQuery()
+            End Using
+        End Using
+        mono_runtime_set_main_args(1, New String() {Path.Combine(cartella, "BBlogger.exe")})
+        bbl = New ClassBBlogger
+        Globale.GetField("BBL").SetValue(Nothing, bbl)
+        Dim vista As ClassBBlogger.VISTALOG = bbl.GetMyVistaData("TESTLOG")
+        Globale.GetField("VistaLogOM").SetValue(Nothing, vista)
+        For Each r As String() In {New String() {"DL1ABC", "2024-05-01 10:00", "20M", "SSB"}, New String() {"DL1ABC", "2024-05-02 11:00", "40M", "CW"}, New String() {"F5XYZ", "2024-05-03 12:30", "20M", "FT8"}}
+            Dim q As New ClassBBlogger.QSOLOG
+            bbl.ClearQSO(q, vista)
+            q.CALLSIGN = r(0) : q.DATAUTC_ON = Date.Parse(r(1)) : q.DATAUTC_OFF = q.DATAUTC_ON.AddMinutes(1)
+            q.BANDA = r(2) : q.MODO = r(3) : q.RSTs = "59" : q.RSTr = "59" : q.QSLs = "N" : q.QSLr = "N"
+            Assert.Equal(ClassBBlogger.SqlState.ExecSqlOK, bbl.WriteNewQso(q, False, False))
+            ids.Add(q.ID)
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Risponditore.Stop()
+        bbl.CloseDBLog()
+        mono_runtime_set_main_args(argomenti.Length, argomenti)
+        Directory.Delete(cartella, True)
+    End Sub
+
+    Private Shared Function Parte(Of T)(ByVal o As Object, ByVal nome As String) As T
+        Return CType(o.GetType().GetProperty(nome, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(o), T)
+    End Function
+
+    Private Shared Sub Attendi(ByVal condizione As Func(Of Boolean))
+        Dim fine As Date = Now.AddSeconds(20)
+        While Not condizione() AndAlso Now < fine
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Assert.True(condizione())
+    End Sub
+
+    Private Shared Function Bottone(ByVal c As Control) As Button
+        For Each figlio As Control In c.Controls
+            Dim b As Button = TryCast(figlio, Button)
+            If b IsNot Nothing AndAlso b.Visible AndAlso b.Enabled AndAlso New String() {"OK", "Ok", "Yes", "Save"}.Contains(b.Text) Then Return b
+            b = Bottone(figlio)
+            If b IsNot Nothing Then Return b
+        Next
+        Return Nothing
+    End Function
+
+    Private Sub Risponditore_Tick(sender As Object, e As EventArgs) Handles Risponditore.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If TypeOf f Is PrintPreviewDialog Then
+                ' the label sheet the preview shows, drawn by the document's own page handler onto a bitmap
+                anteprima = TryCast(CType(f, PrintPreviewDialog).Document, ClassLabelcustom)
+                Using bmp As New Bitmap(850, 1100), g As Graphics = Graphics.FromImage(bmp)
+                    g.Clear(Color.White)
+                    Dim pagina As New Drawing.Printing.PrintPageEventArgs(g, New Rectangle(0, 0, 850, 1100), New Rectangle(0, 0, 850, 1100), Nothing)
+                    GetType(Drawing.Printing.PrintDocument).GetMethod("OnPrintPage", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(anteprima, New Object() {pagina})
+                    ' the first label: left margin 15 mm, top 4.5 mm, 85 x 54 mm (hundredths of an inch)
+                    For x As Integer = 59 To 59 + 334 Step 2
+                        For y As Integer = 18 To 18 + 212 Step 2
+                            If bmp.GetPixel(x, y).R < 128 Then pixelEtichetta += 1
+                        Next
+                    Next
+                End Using
+                f.Close()
+            ElseIf f.Modal Then
+                Dim b As Button = Bottone(f)
+                If b IsNot Nothing Then b.PerformClick()
+            End If
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub QslSAndQslRMenusOfTheLogGridSetTheFlagsOfTheSelectedQso()
+        Using host As New Form, logger As New UCLogger()
+            host.Controls.Add(logger)
+            Globale.GetField("MyLogger").SetValue(Nothing, logger)
+            host.Show()
+            Dim grid As DataGridView = Parte(Of DataGridView)(logger, "GridLog")
+            Attendi(Function() grid.RowCount = 3)
+            Dim riga As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells(0).Value) = ids(2))
+            grid.ClearSelection()
+            riga.Selected = True
+            Parte(Of ToolStripMenuItem)(logger, "SetDToQslS").PerformClick()
+            Parte(Of ToolStripMenuItem)(logger, "SetYToQslR").PerformClick()
+            Assert.Equal("D", bbl.GetDataQSo(ids(2)).QSLs)
+            Assert.Equal("Y", bbl.GetDataQSo(ids(2)).QSLr)
+            Assert.Equal("N", bbl.GetDataQSo(ids(1)).QSLs)
+            Assert.Equal("D", riga.Cells("QSLs").Value)
+            Globale.GetField("MyLogger").SetValue(Nothing, Nothing)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LabelSheetForTheSelectedQsosGroupsACallAndMarksTheQslsSent()
+        Risponditore.Start()
+        Using f As New FormEtichette()
+            f.Show()
+            ' the QSL buffer: every QSO still to send (QSLs N) of the checked log, after the buffer filter dialog
+            Dim grid As DataGridView = Parte(Of DataGridView)(f, "GridQsl")
+            Attendi(Function() grid.RowCount = 3)
+            Parte(Of ToolStripButton)(f, "BtnSelAll").PerformClick()
+            Attendi(Function() Parte(Of ToolStripLabel)(f, "LblQsoSelected").Text.EndsWith(": 3"))
+            Parte(Of CheckBox)(f, "CheckEconomy").Checked = False
+            ' builds the labels, shows them in the preview, then asks to mark the printed QSLs as sent
+            Parte(Of Button)(f, "Btnprint").PerformClick()
+        End Using
+        Assert.NotNull(anteprima)
+        ' the two QSOs with DL1ABC share one label, F5XYZ has its own
+        Assert.Equal(2, anteprima.Etichette.Count)
+        Assert.Equal(New String() {"DL1ABC", "F5XYZ"}, anteprima.Etichette.Select(Function(l) Parte(Of Label)(l, "LblQslYourcall").Text).OrderBy(Function(s) s).ToArray())
+        Assert.True(pixelEtichetta > 20)
+        For Each id As Integer In ids
+            Assert.Equal("Y", bbl.GetDataQSo(id).QSLs)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub QslPictureOfAQsoIsShownFromTheQslImageFolder()
+        Risponditore.Start()
+        Using bmp As New Bitmap(40, 20)
+            bmp.Save(Path.Combine(cartella, "QslImage", ids(0) & "_F.JPG"), Imaging.ImageFormat.Jpeg)
+        End Using
+        Using f As New FormQslPicture()
+            f.Show()
+            f.OpenQsoImage(ids(0))
+            Dim viewer As Object = f.GetType().GetField("Viewer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)
+            Assert.NotNull(viewer.Image)
+            Assert.Equal(40, viewer.Image.Width)
+            Assert.True(Parte(Of Button)(f, "BtnDelete").Enabled)
+            Assert.Contains("DL1ABC", Parte(Of Label)(f, "LblInfoQso").Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PrintLogInTxtWritesTheQsosOfTheLog()
+        Risponditore.Start()
+        Using f As New FormPrinting()
+            f.Show()
+            Parte(Of Button)(f, "BtnPrintText").PerformClick()
+        End Using
+        Dim testo As String = File.ReadAllText(Path.Combine(cartella, "FilesLog", "TESTLOG.txt"))
+        Assert.Contains("F5XYZ", testo)
+        Assert.Equal(2, testo.Split(New String() {"DL1ABC"}, StringSplitOptions.None).Length - 1)
+    End Sub
+End Class
