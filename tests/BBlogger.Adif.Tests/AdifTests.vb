@@ -11,12 +11,22 @@ Public Class AdifTests
     <Fact>
     Public Sub AdifImportAddsTheFileQsosToTheOpenLogWithTheirDxcc()
         Using p As New Programma
-            p.Importa().Dispose()
-            Dim q = p.Qso()
-            Assert.Equal({"DL1AB", "F5XYZ", "JA1XYZ"}, q.Rows.Cast(Of DataRow).Select(Function(r) r("callsign").ToString))
-            Assert.Equal({"230", "227", "339"}, q.Rows.Cast(Of DataRow).Select(Function(r) r("codedxcc").ToString))
-            ' the submode of the file is the QSO's mode
-            Assert.Equal("FT4", q.Rows(2)("modo").ToString)
+            Using f = p.Importa()
+                Dim q = p.Qso()
+                Assert.Equal({"DL1AB", "F5XYZ", "JA1XYZ"}, q.Rows.Cast(Of DataRow).Select(Function(r) r("callsign").ToString))
+                Assert.Equal({"230", "227", "339"}, q.Rows.Cast(Of DataRow).Select(Function(r) r("codedxcc").ToString))
+                ' the submode of the file is the QSO's mode
+                Assert.Equal("FT4", q.Rows(2)("modo").ToString)
+                ' a QSO already in the log: with "Check QSLr" only its received QSL is taken
+                Dim adif = Path.Combine(p.Cartella, "FilesAdif", "qslr.adi")
+                File.WriteAllText(adif, "<EOH><CALL:5>DL1AB <QSO_DATE:8>20230115 <TIME_ON:4>1230 <BAND:3>20m <MODE:3>SSB <QSL_RCVD:1>Y <EOR>")
+                Programma.Parte(Of TabControl)(f, "TabControl1").SelectedIndex = 0
+                Programma.Parte(Of CheckBox)(f, "CheckQslr").Checked = True
+                Programma.Parte(Of TextBox)(f, "TextPathImport").Text = adif
+                Programma.Parte(Of Button)(f, "BtnImportAdif").PerformClick()
+                Assert.Equal(3, p.Qso().Rows.Count)
+                Assert.Equal("Y", p.BBL.TabellaParametri("SELECT qslr FROM mylog WHERE callsign=?", "DL1AB").Rows(0)(0))
+            End Using
         End Using
     End Sub
 
@@ -25,6 +35,13 @@ Public Class AdifTests
         Using p As New Programma
             Using f = p.Importa()
                 Assert.Equal({"F5XYZ", "JA1XYZ"}, p.Esporta(f, 0, 0))
+                ' all QSOs within a date range
+                Programma.Parte(Of CheckBox)(f, "CheckDate").Checked = True
+                Programma.Parte(Of DateTimePicker)(f, "MinDate").Value = #1/15/2023#
+                Programma.Parte(Of DateTimePicker)(f, "TimeMin").Value = #1/1/2023 12:31:00#
+                Programma.Parte(Of DateTimePicker)(f, "MaxDate").Value = #1/17/2023#
+                Programma.Parte(Of DateTimePicker)(f, "TimeMax").Value = #1/1/2023 06:59:00#
+                Assert.Equal({"F5XYZ"}, p.Esporta(f, 0, 1))
             End Using
         End Using
     End Sub
@@ -47,6 +64,30 @@ Public Class AdifTests
                 p.BBL.UpdateLogOnLine(CInt(p.Qso().Rows(0)("id")), "HRDLOG")
                 Assert.Equal({"F5XYZ", "JA1XYZ"}, p.Esporta(f, 3, 0))
             End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EqslExportLeavesOutTheQsosSentToEqsl()
+        Using p As New Programma
+            Using f = p.Importa()
+                p.BBL.UpdateEqslLotwSentChange(CInt(p.Qso().Rows(1)("id")), "Y", "")
+                Assert.Equal({"DL1AB", "JA1XYZ"}, p.Esporta(f, 1, 0))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LogGridExportWritesTheSelectedQsos()
+        Using p As New Programma
+            p.Importa().Dispose()
+            Dim file = Path.Combine(p.Cartella, "FilesAdif", "scelti.adi")
+            Using m As New MenuExportAdif With {.ListOfId = New ArrayList From {p.Qso().Rows(0)("id"), p.Qso().Rows(2)("id")}}
+                m.Show()
+                Programma.Parte(Of TextBox)(m, "TextPathExport").Text = file
+                Programma.Parte(Of Button)(m, "BtnExportAdif").PerformClick()
+            End Using
+            Assert.Equal({"<CALL:5>DL1AB", "<CALL:6>JA1XYZ"}, IO.File.ReadAllLines(file).Where(Function(r) r.StartsWith("<CALL:")))
         End Using
     End Sub
 

@@ -20,7 +20,6 @@ Public NotInheritable Class Programma
     Private ReadOnly argomenti As String() = Environment.GetCommandLineArgs()
     Private ReadOnly risponditore As New Timer With {.Interval = 100}
     Public ReadOnly Cartella As String
-    Public ReadOnly Messaggi As New List(Of String)
 
     Public Sub New()
         Dim programma = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger"))
@@ -47,6 +46,7 @@ Public NotInheritable Class Programma
         Using lg As New FormLog With {.NameOflog = ""}
             lg.Show()
             Parte(Of TextBox)(lg, "TextLog").Text = "MAINLOG"
+            ' the Ok of the data tab (BtnSave sits on the award tab, which a new log removes)
             Parte(Of Button)(lg, "Button2").PerformClick()
         End Using
         Globale.GetField("VistaLogOM").SetValue(Nothing, BBL.GetMyVistaData("MAINLOG"))
@@ -96,7 +96,6 @@ Public NotInheritable Class Programma
     Private Sub Rispondi(sender As Object, e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
-                Messaggi.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
                 f.DialogResult = DialogResult.Yes
             End If
         Next

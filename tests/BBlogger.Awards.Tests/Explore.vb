@@ -28,3 +28,27 @@ Partial Public Class AwardsTests
             End Sub)
     End Sub
 End Class
+Partial Public Class AwardsTests
+    <Fact>
+    Public Sub ZZExploreRefs()
+        ConIlLog(
+            Sub(bbl, cartella)
+                For Each codice As Short In New Short() {248, 230, 339, 291, 15, 54}
+                    For Each tipo As ClassAward.CUSTOMERaward In [Enum].GetValues(GetType(ClassAward.CUSTOMERaward))
+                        Console.WriteLine("@@AWARD " & codice & " " & tipo.ToString())
+                        Try
+                            Using u As New UCvariAwards()
+                                Dim q As New ClassBBlogger.QSOLOG With {.ID = 1, .CODEDXCC = codice, .CALLSIGN = "DL1ABC", .DATAUTC_ON = New DateTime(2024, 3, 1), .COMMENT = ""}
+                                u.LoadControlAward(q)
+                                GetType(UCvariAwards).GetMethod("ButtonAwardClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(u, New Object() {tipo, ""})
+                                Dim g = Parte(Of DataGridView)(u, "DataGridAwd")
+                                Console.WriteLine("@@TOT rows=" & g.RowCount & " panels=" & Parte(Of FlowLayoutPanel)(u, "FlowAW").Controls.Count)
+                            End Using
+                        Catch ex As Exception
+                            Console.WriteLine("@@FAIL " & ex.ToString())
+                        End Try
+                    Next
+                Next
+            End Sub)
+    End Sub
+End Class

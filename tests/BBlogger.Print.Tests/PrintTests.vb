@@ -27,7 +27,7 @@ Public Class PrintTests
 
     Public Sub New()
         Dim programma As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger"))
-        For Each d As String In New String() {"", "FilesDataBase", "QslImage"}
+        For Each d As String In New String() {"", "FilesDataBase", "FilesAward", "QslImage"}
             Directory.CreateDirectory(Path.Combine(cartella, d))
             For Each f As String In Directory.GetFiles(Path.Combine(programma, d))
                 File.Copy(f, Path.Combine(cartella, d, Path.GetFileName(f)))
@@ -48,6 +48,7 @@ Public Class PrintTests
         Globale.GetField("BBL").SetValue(Nothing, bbl)
         Dim vista As ClassBBlogger.VISTALOG = bbl.GetMyVistaData("TESTLOG")
         Globale.GetField("VistaLogOM").SetValue(Nothing, vista)
+        bbl.LoadTableMyAwards()
         For Each r As String() In {New String() {"DL1ABC", "2024-05-01 10:00", "20M", "SSB"}, New String() {"DL1ABC", "2024-05-02 11:00", "40M", "CW"}, New String() {"F5XYZ", "2024-05-03 12:30", "20M", "FT8"}}
             Dim q As New ClassBBlogger.QSOLOG
             bbl.ClearQSO(q, vista)
@@ -107,6 +108,7 @@ Public Class PrintTests
                 f.Close()
             ElseIf f.Modal Then
                 Dim b As Button = Bottone(f)
+                Console.WriteLine("DBG modal " & f.GetType().FullName & " " & f.Text & " | " & String.Join(" / ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
                 If b IsNot Nothing Then b.PerformClick()
             End If
         Next
@@ -166,6 +168,7 @@ Public Class PrintTests
         Using f As New FormQslPicture()
             f.Show()
             f.OpenQsoImage(ids(0))
+            Console.WriteLine("DBG ids " & String.Join(",", ids) & " files " & String.Join(",", Directory.GetFiles(Path.Combine(cartella, "QslImage"))) & " path " & bbl.qslImagePath)
             Dim viewer As Object = f.GetType().GetField("Viewer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)
             Assert.NotNull(viewer.Image)
             Assert.Equal(40, viewer.Image.Width)
