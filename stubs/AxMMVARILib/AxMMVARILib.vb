@@ -1,7 +1,8 @@
 ' Stand-in for the MMVARI sound-card modem ActiveX control (AxMMVARILib: AxMMVARI, AxXMMVView,
 ' AxXMMVLvl and their event types). There is no sound card modem here: the controls keep the
-' settings the terminal gives them (per sub-channel where the control has them), queue the text
-' to send, draw nothing and receive nothing, so the terminal opens and runs.
+' settings the terminal gives them (per sub-channel where the control has them), take the text
+' to send character by character while transmitting into a queue, draw nothing and receive
+' nothing, so the terminal opens and runs.
 Namespace Global.AxMMVARILib
     Public Class _DMMVARIEvents_OnRxCharEvent
         Public nIndex As Short
@@ -47,8 +48,36 @@ Namespace Global.AxMMVARILib
         Inherits ChannelSettings
         Public Property bATC As Boolean
         Public Property strPTTPort As String = "NONE"
-        Public Property bTX As Short
         Public Property bReqRX As Boolean
+        ''' <summary>While transmitting the modem asks for the text one character at a time (OnGetTxChar)
+        ''' until receive is requested (bReqRX); the state changes are told by OnTxState. As with the
+        ''' control's COM events, an exception of a handler goes no further than the event.</summary>
+        Private WithEvents txClock As New System.Windows.Forms.Timer With {.Interval = 10}
+        Private txOn As Short
+        Public Property bTX As Short
+            Get
+                Return txOn
+            End Get
+            Set(value As Short)
+                txOn = value
+                bReqRX = False
+                txClock.Enabled = value <> 0
+                Try
+                    RaiseEvent OnTxState(Me, New _DMMVARIEvents_OnTxStateEvent With {.wState = If(value <> 0, 1S, 0S)})
+                Catch
+                End Try
+            End Set
+        End Property
+        Private Sub txClock_Tick(sender As Object, e As EventArgs) Handles txClock.Tick
+            If bReqRX Then
+                bTX = 0
+            Else
+                Try
+                    RaiseEvent OnGetTxChar(Me, New _DMMVARIEvents_OnGetTxCharEvent)
+                Catch
+                End Try
+            End If
+        End Sub
         Public Property bCOMFSK As Boolean
         Public Property bCOMFSKINV As Boolean
         Public Property bNET As Boolean

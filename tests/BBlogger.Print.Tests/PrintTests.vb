@@ -22,8 +22,8 @@ Public Class PrintTests
     Private ReadOnly ids As New List(Of Integer)
     ' Answers the modal dialogs the jobs open (filter, message boxes, file dialog) and takes the print preview's document.
     Private WithEvents Risponditore As New Timer With {.Interval = 100}
-    Private anteprima As ClassLabelcustom
-    Private pixelEtichetta As Integer
+    Private anteprima As Drawing.Printing.PrintDocument
+    Private pixelPagina As Integer
 
     Public Sub New()
         Dim programma As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger"))
@@ -89,27 +89,33 @@ Public Class PrintTests
         Return Nothing
     End Function
 
+    ' Draws a page through the document's own PrintPage handler onto a bitmap and counts its dark points.
+    Private Shared Function Disegna(ByVal doc As Drawing.Printing.PrintDocument) As Integer
+        Dim punti As Integer = 0
+        Using bmp As New Bitmap(850, 1100), g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            Dim pagina As New Drawing.Printing.PrintPageEventArgs(g, New Rectangle(0, 0, 850, 1100), New Rectangle(0, 0, 850, 1100), Nothing)
+            GetType(Drawing.Printing.PrintDocument).GetMethod("OnPrintPage", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(doc, New Object() {pagina})
+            For x As Integer = 0 To 849 Step 2
+                For y As Integer = 0 To 1099 Step 2
+                    If bmp.GetPixel(x, y).R < 128 Then punti += 1
+                Next
+            Next
+        End Using
+        Return punti
+    End Function
+
     Private Sub Risponditore_Tick(sender As Object, e As EventArgs) Handles Risponditore.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If TypeOf f Is PrintPreviewDialog Then
-                ' the label sheet the preview shows, drawn by the document's own page handler onto a bitmap
-                anteprima = TryCast(CType(f, PrintPreviewDialog).Document, ClassLabelcustom)
-                Using bmp As New Bitmap(850, 1100), g As Graphics = Graphics.FromImage(bmp)
-                    g.Clear(Color.White)
-                    Dim pagina As New Drawing.Printing.PrintPageEventArgs(g, New Rectangle(0, 0, 850, 1100), New Rectangle(0, 0, 850, 1100), Nothing)
-                    GetType(Drawing.Printing.PrintDocument).GetMethod("OnPrintPage", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(anteprima, New Object() {pagina})
-                    ' the first label: left margin 15 mm, top 4.5 mm, 85 x 54 mm (hundredths of an inch)
-                    For x As Integer = 59 To 59 + 334 Step 2
-                        For y As Integer = 18 To 18 + 212 Step 2
-                            If bmp.GetPixel(x, y).R < 128 Then pixelEtichetta += 1
-                        Next
-                    Next
-                End Using
+                ' the page the preview shows, drawn by the document's own page handler onto a bitmap
+                anteprima = CType(f, PrintPreviewDialog).Document
+                pixelPagina = Disegna(anteprima)
                 f.Close()
             ElseIf f.Modal Then
                 Dim b As Button = Bottone(f)
-                Console.WriteLine("DBG modal " & f.GetType().FullName & " " & f.Text & " | " & String.Join(" / ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
-                If b IsNot Nothing Then b.PerformClick()
+                ' clicked from the message loop, so that a dialog the click opens is answered too
+                If b IsNot Nothing Then f.BeginInvoke(New MethodInvoker(AddressOf b.PerformClick))
             End If
         Next
     End Sub
@@ -145,18 +151,65 @@ Public Class PrintTests
             Attendi(Function() grid.RowCount = 3)
             Parte(Of ToolStripButton)(f, "BtnSelAll").PerformClick()
             Attendi(Function() Parte(Of ToolStripLabel)(f, "LblQsoSelected").Text.EndsWith(": 3"))
+            Parte(Of TabControl)(f, "TabControl1").SelectedIndex = 1
             Parte(Of CheckBox)(f, "CheckEconomy").Checked = False
             ' builds the labels, shows them in the preview, then asks to mark the printed QSLs as sent
             Parte(Of Button)(f, "Btnprint").PerformClick()
         End Using
-        Assert.NotNull(anteprima)
+        Dim foglio As ClassLabelcustom = Assert.IsType(Of ClassLabelcustom)(anteprima)
         ' the two QSOs with DL1ABC share one label, F5XYZ has its own
-        Assert.Equal(2, anteprima.Etichette.Count)
-        Assert.Equal(New String() {"DL1ABC", "F5XYZ"}, anteprima.Etichette.Select(Function(l) Parte(Of Label)(l, "LblQslYourcall").Text).OrderBy(Function(s) s).ToArray())
-        Assert.True(pixelEtichetta > 20)
+        Assert.Equal(2, foglio.Etichette.Count)
+        Assert.Equal(New String() {"DL1ABC", "F5XYZ"}, foglio.Etichette.Select(Function(l) Parte(Of Label)(l, "LblQslYourcall").Text).OrderBy(Function(s) s).ToArray())
+        Assert.True(pixelPagina > 20)
         For Each id As Integer In ids
             Assert.Equal("Y", bbl.GetDataQSo(id).QSLs)
         Next
+    End Sub
+
+    <Fact>
+    Public Sub SavedLabelTemplateIsTheLayoutTheLabelFormOpensWith()
+        Risponditore.Start()
+        Using f As New FormEtichette()
+            f.Show()
+            Attendi(Function() Parte(Of DataGridView)(f, "GridQsl").RowCount = 3)
+            Parte(Of TabControl)(f, "TabControl1").SelectedIndex = 1
+            Parte(Of NumericUpDown)(f, "NEtwidth").Value = 70
+            Parte(Of NumericUpDown)(f, "NumRows").Value = 7
+            Parte(Of Button)(f, "BtnSaveTemplate").PerformClick()
+        End Using
+        Assert.True(File.Exists(Path.Combine(cartella, "QslTemplate", "CustomLabel.lblc")))
+        Using f As New FormEtichette()
+            f.Show()
+            Assert.Equal(70D, Parte(Of NumericUpDown)(f, "NEtwidth").Value)
+            Assert.Equal(7D, Parte(Of NumericUpDown)(f, "NumRows").Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CustomQslCardsAreMadeForTheSelectedQsos()
+        Risponditore.Start()
+        Using f As New FormQslCustom()
+            f.Show()
+            Dim grid As DataGridView = Parte(Of DataGridView)(f, "GridQsl")
+            Attendi(Function() grid.RowCount = 3)
+            Parte(Of ToolStripButton)(f, "BtnSelAll").PerformClick()
+            Attendi(Function() Parte(Of ToolStripLabel)(f, "LblQsoSelected").Text.EndsWith(": 3"))
+            ' the card's design: the worked call, added from the list of fields with a double click
+            Parte(Of ListBox)(f, "ListControls").SelectedItem = "CALLSIGN"
+            f.GetType().GetMethod("ListControls_DoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {Nothing, EventArgs.Empty})
+            Dim stampa As Button = Parte(Of Button)(f, "Btnprint")
+            Dim pagina As Control = stampa
+            While Not TypeOf pagina Is TabPage
+                pagina = pagina.Parent
+            End While
+            Parte(Of TabControl)(f, "TabControl1").SelectedTab = CType(pagina, TabPage)
+            stampa.PerformClick()
+            ' one card per QSO, one a page (under Mono the preview itself needs an installed printer)
+            Dim carte As ClassQSLcustom = CType(f.GetType().GetField("mDoc", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), ClassQSLcustom)
+            Assert.Equal(New String() {"DL1ABC", "DL1ABC", "F5XYZ"}, CType(carte.Qsls, List(Of UCqslCustom)).Select(Function(c) Parte(Of Panel)(c, "PanelQsl").Controls("CALLSIGN").Text).OrderBy(Function(t) t).ToArray())
+            carte.numberOfQsl = carte.Qsls.Count
+            Assert.True(Disegna(carte) > 20)
+        End Using
     End Sub
 
     <Fact>
@@ -168,7 +221,6 @@ Public Class PrintTests
         Using f As New FormQslPicture()
             f.Show()
             f.OpenQsoImage(ids(0))
-            Console.WriteLine("DBG ids " & String.Join(",", ids) & " files " & String.Join(",", Directory.GetFiles(Path.Combine(cartella, "QslImage"))) & " path " & bbl.qslImagePath)
             Dim viewer As Object = f.GetType().GetField("Viewer", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)
             Assert.NotNull(viewer.Image)
             Assert.Equal(40, viewer.Image.Width)

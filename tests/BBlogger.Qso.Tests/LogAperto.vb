@@ -35,7 +35,7 @@ Public Class LogAperto
         Bbl = New ClassBBlogger()
         Globale.GetField("BBL").SetValue(Nothing, Bbl)
         ' what the start leaves behind: the operator, his log, the operator's own awards loaded
-        Bbl.ExecSqlParametri("INSERT INTO tabellauser (MYCALL, LOCATOR) VALUES (?, ?)", "IK0TST", "JN61FW")
+        Bbl.ExecSqlParametri("INSERT INTO tabellauser (MYCALL, LOCATOR, TYPEOM) VALUES (?, ?, ?)", "IK0TST", "JN61FW", 0)
         Bbl.LoadTableMyAwards()
         Bbl.ExecSqlParametri("INSERT INTO viste (MYCALL, LOGNAME, TIPOLOG, FAVORITEBANDS, FAVORITEMODES) VALUES (?, ?, ?, ?, ?)", "IK0TST", "TestLog", 0, "", "")
         Globale.GetMethod("ScriviFileIniBBlogger").Invoke(Nothing, New Object() {"MainConfiguration", "LastLogUsed", "TestLog"})
@@ -71,21 +71,23 @@ Public Class LogAperto
 
     ''' <summary>
     ''' Runs apri while a timer answers Yes to the program's message boxes and, once the window named
-    ''' nome is open (a modal one as well), runs dentro on it.
+    ''' nome is open (a modal one as well), another runs dentro on it (a timer's tick is not re-entered).
     ''' </summary>
     Public Shared Sub Durante(ByVal apri As Action, Optional ByVal nome As String = "", Optional ByVal dentro As Action(Of Form) = Nothing)
-        Dim fatto As Boolean = False
-        Using t As New Timer With {.Interval = 200}
-            AddHandler t.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                       If f.GetType().Name = "MessageBoxForm" Then f.DialogResult = DialogResult.Yes
-                                   Next
-                                   If Not fatto AndAlso nome <> "" AndAlso Application.OpenForms(nome) IsNot Nothing Then
-                                       fatto = True
-                                       dentro(Application.OpenForms(nome))
-                                   End If
-                               End Sub
-            t.Start()
+        Using risposta As New Timer With {.Interval = 200}, finestra As New Timer With {.Interval = 200}
+            AddHandler risposta.Tick, Sub()
+                                          For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                              If f.GetType().Name = "MessageBoxForm" Then f.DialogResult = DialogResult.Yes
+                                          Next
+                                      End Sub
+            AddHandler finestra.Tick, Sub()
+                                          If nome <> "" AndAlso Application.OpenForms(nome) IsNot Nothing Then
+                                              finestra.Stop()
+                                              dentro(Application.OpenForms(nome))
+                                          End If
+                                      End Sub
+            risposta.Start()
+            finestra.Start()
             apri()
         End Using
     End Sub

@@ -82,6 +82,7 @@ Public Class QsoTests
                 r.Selected = CStr(r.Cells("CALLSIGN").Value) = "DL1ABC"
             Next
             Durante(Sub() Parte(Of ToolStripMenuItem)(l.Logger, "MenuEliminaQSO").PerformClick())
+            Console.WriteLine("DBG2 " & String.Join(",", l.Bbl.TabellaParametri("SELECT ID, CALLSIGN FROM mylog").Rows.Cast(Of DataRow).Select(Function(x) x(0).ToString & x(1).ToString)))
             Assert.Equal(0, l.Qso("DL1ABC").Rows.Count)
             Assert.Equal(0, Righe(l.Griglia, "DL1ABC"))
             Assert.Equal(1, Righe(l.Griglia, "OE1XYZ"))

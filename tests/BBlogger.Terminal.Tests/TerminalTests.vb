@@ -40,8 +40,102 @@ Public Class TerminalTests
             t.DalRicevuto("Luigi", "MenuName")
             macro1.PerformClick()
             Assert.Equal("IK2ABC de IK0TST tnx Luigi ur 599" & vbCrLf, t.Parte(Of RichTextBox)("TxWindow").Text)
+            Assert.Equal("ANS", t.Ini("MACRO1", "HEADER"))
+            ' the modem has taken the text to send and gone back to receive
             Dim modem = t.Parte(Of AxMMVARI)("MMVARI")
-            Assert.NotEqual(0S, modem.bTX)
+            Terminale.Attendi(Function() modem.bTX = 0, 10)
+            Assert.Equal("IK2ABC de IK0TST tnx Luigi ur 599", modem.TxQueue.ToString().Trim())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub F12LogsTheQsoOfTheTerminalFields()
+        Using t As New Terminale()
+            t.Parte(Of ComboBox)("CmbMode").Text = "PSK31"
+            t.Parte(Of ComboBox)("CmbBand").Text = "20m"
+            t.Parte(Of TextBox)("TextCALL").Text = "IK2ABC"
+            t.Parte(Of TextBox)("TextNAME").Text = "Luigi"
+            t.Parte(Of TextBox)("TextQTH").Text = "Milano"
+            t.Parte(Of TextBox)("TextLOCATOR").Text = "JN45NL"
+            t.Parte(Of TextBox)("TextRSTr").Text = "579"
+            t.Term.SalvaQsoBBterm()
+            Dim q = t.Qso("IK2ABC")
+            Assert.Equal(1, q.Rows.Count)
+            Assert.Equal("PSK31", q.Rows(0)("MODO"))
+            Assert.Equal("20m", q.Rows(0)("BANDA"))
+            Assert.Equal("Luigi", q.Rows(0)("NAMEOM"))
+            Assert.Equal("JN45NL", q.Rows(0)("LOCATOR"))
+            Assert.Equal("579", q.Rows(0)("RSTr"))
+            ' the fields are cleared for the next QSO
+            Assert.Equal("", t.Parte(Of TextBox)("TextCALL").Text)
+        End Using
+    End Sub
+
+    ''' <summary>A macro sent at once: its text as the modem has taken it.</summary>
+    Private Shared Function Invia(ByVal t As Terminale, ByVal testo As String) As String
+        Terminale.Globale.GetMethod("ScriviFileIniBBTerm").Invoke(Nothing, New Object() {"MACRO2", "TEXT", testo})
+        Dim modem = t.Parte(Of AxMMVARI)("MMVARI")
+        modem.TxQueue.Clear()
+        t.Parte(Of ToolStripButton)("Macro2").PerformClick()
+        Terminale.Attendi(Function() modem.bTX = 0, 10)
+        Return modem.TxQueue.ToString().Trim()
+    End Function
+
+    <Fact>
+    Public Sub SettingsAndStationDataReachTheReportAndTheMacros()
+        Using t As New Terminale()
+            ' SETTING: reports with a contest number
+            Terminale.Durante(Sub() t.Parte(Of ToolStripButton)("Btnsetting").PerformClick(), "FormSetBBterm",
+                              Sub(f)
+                                  Terminale.Parte(Of ComboBox)(f, "ComboPort").Text = "NONE"
+                                  Terminale.Parte(Of RadioButton)(f, "OptRptNumber").Checked = True
+                                  Terminale.Parte(Of Button)(f, "BtnSet").PerformClick()
+                              End Sub)
+            Assert.Equal("1", t.Ini("MainConfiguration", "RsqType"))
+            Assert.Equal("NONE", t.Ini("MainConfiguration", "Comport"))
+            Assert.Equal("001", t.Parte(Of TextBox)("TextNumber").Text)
+            ' MY TAG: the station data of the macros
+            Terminale.Durante(Sub() t.Parte(Of ToolStripButton)("BtnMytag").PerformClick(), "FormUserBBterm",
+                              Sub(f)
+                                  Dim dati = Terminale.Parte(Of DataGridView)(f, "DataTag")
+                                  dati.Rows(1).Cells(1).Value = "Marco"
+                                  dati.Rows(5).Cells(1).Value = "FT-991"
+                                  Terminale.Parte(Of Button)(f, "BtnStart").PerformClick()
+                              End Sub)
+            Assert.Equal("Marco", t.Ini("MainConfiguration", "MYNAME"))
+            ' mode and band stay for the next time the tab opens
+            t.Parte(Of ComboBox)("CmbMode").Text = "PSK63"
+            t.Apri()
+            Assert.Equal("PSK63", t.Parte(Of ComboBox)("CmbMode").Text)
+            t.Parte(Of TextBox)("TextCALL").Text = "IK2ABC"
+            Assert.Equal("IK2ABC ur 599 - 001 op Marco rig FT-991", Invia(t, "<HISCALL> ur <MYRSQ> op <MYNAME> rig <MYRIG>"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExpeditionScoreGrowsWithTheLoggedQsoAndShowsInTheWhsaReport()
+        ' an expeditioner's log, portable, with score
+        Using t As New Terminale(1, "1;1")
+            Assert.True(t.Parte(Of Control)("ScoreBox").Visible)
+            t.Parte(Of ComboBox)("CmbMode").Text = "PSK31"
+            t.Parte(Of TextBox)("TextCALL").Text = "IK2ABC"
+            t.Term.SalvaQsoBBterm()
+            Dim v = Terminale.Globale.GetField("VistaLogOM").GetValue(Nothing)
+            Console.WriteLine("DBG " & v.DXCC_CODE & "|" & v.WAC & "|" & t.Qso("IK2ABC").Rows(0)("CODEDXCC") & "|" & t.Qso("IK2ABC").Rows(0)("WAC"))
+            ' same country, digital: 2 points
+            Assert.Equal("1", t.Parte(Of Label)("LblCallWkd").Text)
+            Assert.Equal("2", t.Parte(Of Label)("LblPoints").Text)
+            ' the score stays with the log for the next time the tab opens
+            t.Apri()
+            t.Term.AggiornaScore()
+            Assert.Equal("2", t.Parte(Of Label)("LblPoints").Text)
+            Using p As New FormPontScore()
+                p.Show()
+                Dim griglia = Terminale.Parte(Of DataGridView)(p, "DGrid")
+                Assert.Equal(1, griglia.Rows(1).Cells(1).Value)
+                Assert.Equal(2, griglia.Rows(9).Cells(3).Value)
+                Assert.Equal("Final Points : 2", Terminale.Parte(Of Label)(p, "LblFinPoint").Text)
+            End Using
         End Using
     End Sub
 End Class

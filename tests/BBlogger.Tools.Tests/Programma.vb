@@ -1,3 +1,4 @@
+Imports System.Data
 Imports System.IO
 Imports System.Reflection
 Imports System.Runtime.InteropServices
@@ -32,10 +33,22 @@ Public Class Programma
         mono_runtime_set_main_args(1, New String() {Path.Combine(Cartella, "BBlogger.exe")})
         Bbl = New ClassBBlogger()
         Globale.GetField("BBL").SetValue(Nothing, Bbl)
-        Bbl.ExecSqlParametri("INSERT INTO tabellauser (MYCALL, LOCATOR) VALUES (?, ?)", "IK0TST", "JN61FW")
-        Bbl.ExecSqlParametri("INSERT INTO viste (MYCALL, LOGNAME, TIPOLOG, FAVORITEBANDS, FAVORITEMODES) VALUES (?, ?, ?, ?, ?)", "IK0TST", "TestLog", 0, "", "")
+        Bbl.ExecSqlParametri("INSERT INTO tabellauser (MYCALL, LOCATOR, TYPEOM) VALUES (?, ?, ?)", "IK0TST", "JN61FW", 0)
+        Bbl.ExecSqlParametri("INSERT INTO viste (MYCALL, LOGNAME, TIPOLOG, FAVORITEBANDS, FAVORITEMODES, CUSTOMMODES) VALUES (?, ?, ?, ?, ?, ?)", "IK0TST", "TestLog", 0, "", "", "FT8;")
+        Globale.GetField("VistaLogOM").SetValue(Nothing, Bbl.GetMyVistaData("TestLog"))
         Ini("LastLogUsed") = "TestLog"
     End Sub
+
+    ''' <summary>A QSO of the operator's log as the log stores it.</summary>
+    Public Sub Qso(ByVal logname As String, ByVal callsign As String, ByVal banda As String, ByVal dxcc As String, ByVal giorno As Date)
+        Bbl.ExecSqlParametri("INSERT INTO mylog (MYCALL, LOGNAME, TIPO_LOG, CALLSIGN, BANDA, MODO, DXCC, CODEDXCC, DATAUTC, DATAUTCOFF, QSLs, QSLr) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
+                             "IK0TST", logname, 0, callsign, banda, "SSB", dxcc, 0, giorno, giorno.AddMinutes(5), "N", "N")
+    End Sub
+
+    ''' <summary>The callsigns of a log's QSOs, in order.</summary>
+    Public Function Calls(ByVal logname As String) As String
+        Return String.Join(",", Bbl.TabellaParametri("SELECT CALLSIGN FROM mylog WHERE LOGNAME=? ORDER BY CALLSIGN", logname).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
+    End Function
 
     ''' <summary>A key of BBLconfig.ini's MainConfiguration, through the program's own functions.</summary>
     Public Shared Property Ini(ByVal chiave As String) As String
@@ -56,25 +69,60 @@ Public Class Programma
         Return o.GetType().GetMethod(nome, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(o, argomenti)
     End Function
 
-    ''' <summary>
-    ''' Runs apri while a timer answers Yes/OK to the program's message boxes and, once the window named
-    ''' nome is open (a modal one as well), runs dentro on it.
-    ''' </summary>
     Public Shared Sub Durante(ByVal apri As Action, Optional ByVal nome As String = "", Optional ByVal dentro As Action(Of Form) = Nothing)
-        Dim fatto As Boolean = False
+        If nome = "" Then Durante(apri, New (String, Action(Of Form))() {}) Else Durante(apri, (nome, dentro))
+    End Sub
+
+    ''' <summary>
+    ''' Runs apri while a timer answers Yes/OK to the program's message boxes and, as each window of passi
+    ''' opens in turn (by its Name or its class name; a modal one as well), runs its action on it.
+    ''' </summary>
+    Public Shared Sub Durante(ByVal apri As Action, ParamArray passi() As (nome As String, dentro As Action(Of Form)))
+        Dim i As Integer = 0
         Using t As New Timer With {.Interval = 200}
             AddHandler t.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   Dim aperte = Application.OpenForms.Cast(Of Form).ToList()
+                                   For Each f As Form In aperte
                                        If f.GetType().Name = "MessageBoxForm" Then f.DialogResult = DialogResult.Yes
                                    Next
-                                   If Not fatto AndAlso nome <> "" AndAlso Application.OpenForms(nome) IsNot Nothing Then
-                                       fatto = True
-                                       dentro(Application.OpenForms(nome))
+                                   If i < passi.Length Then
+                                       Dim f = aperte.LastOrDefault(Function(x) x.Name = passi(i).nome OrElse x.GetType().Name = passi(i).nome)
+                                       If f IsNot Nothing Then
+                                           i += 1
+                                           passi(i - 1).dentro(f)
+                                       End If
                                    End If
                                End Sub
             t.Start()
             apri()
         End Using
+    End Sub
+
+    ''' <summary>The main window shown as the program starts it, once its log view holds the last log used.</summary>
+    Public Function Principale() As FormBase
+        Globale.GetField("ChiudiSubito").SetValue(Nothing, False)
+        Dim f As New FormBase()
+        f.Show()
+        Attendi(Function() Griglia() IsNot Nothing AndAlso Griglia().DataSource IsNot Nothing, 30)
+        Return f
+    End Function
+
+    ''' <summary>The log view's grid (UCLogger.GridLog) of the main window, as ModuleGlobal.MyLogger holds it.</summary>
+    Public Shared Function Griglia() As DataGridView
+        Dim l = Globale.GetField("MyLogger").GetValue(Nothing)
+        Return If(l Is Nothing OrElse CType(l, Control).IsDisposed, Nothing, Parte(Of DataGridView)(l, "GridLog"))
+    End Function
+
+    Public Shared Function Vista() As ClassBBlogger.VISTALOG
+        Return CType(Globale.GetField("VistaLogOM").GetValue(Nothing), ClassBBlogger.VISTALOG)
+    End Function
+
+    Public Shared Sub Attendi(ByVal condizione As Func(Of Boolean), ByVal secondi As Integer)
+        Dim fine = Now.AddSeconds(secondi)
+        Do Until condizione() OrElse Now > fine
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

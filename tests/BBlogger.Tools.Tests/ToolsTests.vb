@@ -12,12 +12,80 @@ Public Class ToolsTests
             Using f As New FormLog()
                 f.Show()
                 Parte(Of TextBox)(f, "TextLog").Text = "Second Log"
-                Durante(Sub() Parte(Of Button)(f, "BtnSave").PerformClick())
+                Durante(Sub() Parte(Of Button)(f, "Button2").PerformClick())
             End Using
             Dim v = p.Bbl.GetMyVistaData("Second_Log")
             Assert.Equal("IK0TST", v.MYCALL)
             Assert.Equal(ClassBBlogger.TipoLOG.HUNTER, v.TIPOLOG)
             Assert.Equal(2, p.Bbl.GetAllLogName().Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LogChosenInFormSceltaLogOpensInTheMainWindowAndIsKeptAsLastLogUsed()
+        Using p As New Programma()
+            p.Bbl.ExecSqlParametri("INSERT INTO viste (MYCALL, LOGNAME, TIPOLOG, FAVORITEBANDS, FAVORITEMODES) VALUES (?, ?, ?, ?, ?)", "IK0TST", "Contest", 0, "", "")
+            Using b = p.Principale()
+                Assert.Equal("TestLog", Vista().LOGNAME)
+                Durante(Sub() b.ScegliunLog(), "FormSceltaLog", Sub(f)
+                                                                   Parte(Of ComboBox)(f, "CmbLogName").Text = "Contest"
+                                                                   Parte(Of Button)(f, "BtnOK").PerformClick()
+                                                               End Sub)
+                Attendi(Function() Vista().LOGNAME = "Contest" AndAlso Griglia()?.DataSource IsNot Nothing, 20)
+                Assert.Equal("Contest", Vista().LOGNAME)
+                Assert.Equal("Contest", Ini("LastLogUsed"))
+                Assert.NotNull(Griglia().DataSource)
+                Globale.GetField("ChiudiSubito").SetValue(Nothing, True)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ColumnLeftOutInFormLogColumnsLeavesTheLogView()
+        Using p As New Programma()
+            Using b = p.Principale()
+                Assert.True(Griglia().Columns.Contains("QTH"))
+                Durante(Sub() Call New FormLogColumns().ShowDialog(), "FormLogColumns", Sub(f)
+                                                                                      Dim c = Parte(Of CheckedListBox)(f, "CheckColumns")
+                                                                                      c.SetItemChecked(c.Items.IndexOf("QTH"), False)
+                                                                                      Parte(Of Button)(f, "BtnOk").PerformClick()
+                                                                                  End Sub)
+                Assert.Contains("QTH(0)", Ini("ColumnsDefault"))
+                Attendi(Function() Griglia() IsNot Nothing AndAlso Griglia().DataSource IsNot Nothing AndAlso Not Griglia().Columns.Contains("QTH"), 20)
+                Assert.False(Griglia().Columns.Contains("QTH"))
+                Assert.True(Griglia().Columns.Contains("CALLSIGN"))
+                Globale.GetField("ChiudiSubito").SetValue(Nothing, True)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FilteredLogTakesTheQsosOfTheSourceLogThatMatchTheFilter()
+        Using p As New Programma()
+            p.Qso("TestLog", "DL1ABC", "20M", "GERMANY", #2024-03-01 10:00#)
+            p.Qso("TestLog", "OE1XYZ", "40M", "AUSTRIA", #2024-03-02 11:00#)
+            p.Qso("TestLog", "DL2XYZ", "20M", "GERMANY", #2024-03-03 12:00#)
+            Dim f As New FormFilter()
+            Parte(Of TabControl)(f, "TabControl1").TabPages.Remove(Parte(Of TabPage)(f, "TabLogLog"))
+            Parte(Of TabControl)(f, "TabControl1").TabPages.Remove(Parte(Of TabPage)(f, "TabBufferFilter"))
+            Durante(Sub() f.ShowDialog(),
+                    ("FormSceltaLog", Sub(s)
+                                          Parte(Of ComboBox)(s, "CmbLogName").Text = "TestLog"
+                                          Parte(Of Button)(s, "BtnOK").PerformClick()
+                                      End Sub),
+                    ("FormFilter", Sub(x)
+                                       Parte(Of ComboBox)(x, "CmbField").Text = "BAND"
+                                       Parte(Of ComboBox)(x, "CmbBand").Text = "20M"
+                                       x.BeginInvoke(Sub() Parte(Of Button)(x, "BtnOk").PerformClick())
+                                   End Sub),
+                    ("InputBoxForm", Sub(x)
+                                         Console.WriteLine("DBG " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(o) o.GetType().Name & ":" & o.Name)))
+                                         x.Controls.OfType(Of TextBox).First().Text = "Only 20"
+                                         x.AcceptButton.PerformClick()
+                                     End Sub))
+            f.Dispose()
+            Assert.Equal("DL1ABC,DL2XYZ", p.Calls("Only_20"))
+            Assert.Equal("IK0TST", p.Bbl.GetMyVistaData("Only_20").MYCALL)
         End Using
     End Sub
 End Class
