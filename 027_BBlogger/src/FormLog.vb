@@ -275,6 +275,8 @@ Public Class FormLog
         Try
             Dim counter As Int16 = 0
             listOfDxccCode = New ArrayList
+            ' The award page is selected first: Mono leaves the page that follows a removed selected page hidden.
+            TabControl1.SelectedTab = TabAwd
             TabControl1.TabPages.Remove(TabDati)
             TabControl1.TabPages.Remove(TabModeBands)
             For Each el As DictionaryEntry In BBL.ObjDxcc.ListCountriesDel

@@ -9,9 +9,10 @@ Public Class FormPontScore
             .Columns.Add("nrqso", "Nr. QSOs")
             .Columns.Add("void2", "")
             .Columns.Add("score", "Score")
-            ' Rows 0 to 9 are indexed below, so the grid must hold ten rows even though only nine
-            ' are added here.
-            .Rows.Add(9)
+            ' Rows 0 to 9 are indexed below: ten rows, none of them the new row (Mono keeps no
+            ' value written into the new row).
+            .AllowUserToAddRows = False
+            .Rows.Add(10)
             .Rows(0).Cells(0).Value = "With same Country SSB"
             .Rows(1).Cells(0).Value = "With same Country Digi"
             .Rows(2).Cells(0).Value = "With same Country CW"

@@ -1103,7 +1103,8 @@ Public Class FormRicerche
             Try
                 Dim idqso As Integer
                 idqso = GridFound.Rows(GridFound.SelectedRows(0).Index).Cells(1).Value
-                GridFound.Rows.Remove(GridFound.SelectedRows(0))
+                ' Through the bound row: under Mono, Rows.Remove on a bound grid drops another row and leaves the table.
+                CType(GridFound.SelectedRows(0).DataBoundItem, DataRowView).Delete()
                 RaiseEvent Deleterecord(idqso)
             Catch ex As Exception
 
@@ -1881,7 +1882,8 @@ Public Class FormRicerche
                 For Each s As DataGridViewRow In GridFound.SelectedRows
                     Application.DoEvents()
                     BBL.CancellaSingoloQso(Val(s.Cells(1).Value))
-                    GridFound.Rows.Remove(s)
+                    ' Through the bound row: under Mono, Rows.Remove on a bound grid drops another row and leaves the table.
+                    CType(s.DataBoundItem, DataRowView).Delete()
 
                 Next
             Catch ex As Exception

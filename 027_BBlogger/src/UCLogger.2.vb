@@ -462,7 +462,8 @@ Partial Public Class UCLogger
             '' delete From LogBook
             BBL.CancellaSingoloQso(idday)
             '' delete Row from Datagrid (the row of this QSO, not always the first)
-            GridLog.Rows.RemoveAt(RicercaTrovata(idday))
+            ' Through the bound row: under Mono, Rows.Remove on a bound grid drops another row and leaves the table.
+            CType(GridLog.Rows(RicercaTrovata(idday)).DataBoundItem, DataRowView).Delete()
             '' Refresh Status Line
             UpdateStatusBar()
         Catch ex As Exception

@@ -337,7 +337,8 @@ Partial Public Class UCLogger
                     Application.DoEvents()
                     ' The record is deleted from the database before its row leaves the grid.
                     BBL.CancellaSingoloQso(CInt(Val(riga.Cells(0).Value)))
-                    GridLog.Rows.Remove(riga)
+                    ' Through the bound row: under Mono, Rows.Remove on a bound grid drops another row and leaves the table.
+                    CType(riga.DataBoundItem, DataRowView).Delete()
                 Next
             Catch ex As Exception
             End Try
@@ -463,7 +464,8 @@ Partial Public Class UCLogger
             Dim rigaC As Integer = GridLog.SelectedRows(0).Index
             Dim myID As Integer = GridLog.Rows(rigaC).Cells(0).Value
             BBL.CancellaSingoloQso(myID)
-            GridLog.Rows.Remove(GridLog.SelectedRows(0))
+            ' Through the bound row: under Mono, Rows.Remove on a bound grid drops another row and leaves the table.
+            CType(GridLog.SelectedRows(0).DataBoundItem, DataRowView).Delete()
 
             ' After the deletion, the selection and scroll position return to the first row.
             GridLog.Rows(0).Selected = True

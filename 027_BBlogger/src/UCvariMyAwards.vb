@@ -65,7 +65,7 @@ Public Class UCvariMyAwards
                         MYAWD.AWD_NAME = MyKey.Key
                         BBL.LoadInfoMyAwards(MYAWD)
                         If MYAWD.ValidWWFF = 0 Then
-                            ControlAward = New UCaward(ClassAward.CUSTOMERaward.CUSTOMIZE, ParQso.ID, MyKey.Key)
+                            ControlAward = New UCaward(ClassAward.CUSTOMERaward.MYAWARD, ParQso.ID, MyKey.Key)
                             FlowAW.Controls.Add(ControlAward)
                             AddHandler ControlAward.ButtonMyAwardClick, AddressOf ButtonMyAwardClick
                             Exit For

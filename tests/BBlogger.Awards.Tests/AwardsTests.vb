@@ -86,14 +86,27 @@ Partial Public Class AwardsTests
     End Sub
 
     ' Opens the Awards Manager on a menu's page, picks an award and calculates it.
-    Private Shared Function Calcola(ByVal pagina As Byte, ByVal award As String) As List(Of String)
+    Private Shared Function Calcola(ByVal pagina As Byte, ByVal award As String, Optional ByVal poi As Action(Of FormGestioneAward) = Nothing) As List(Of String)
         Using f As New FormGestioneAward With {.SHOWAWARD = pagina}
             f.Show()
             Application.DoEvents()
             Parte(Of ToolStripComboBox)(f, "CmbAward").Text = award
             Parte(Of ToolStripButton)(f, "BtnCalcola").PerformClick()
+            If poi IsNot Nothing Then poi(f)
             Return Totali(f)
         End Using
+    End Function
+
+    ' Answers every message box of the program with its first button (Yes or OK) as soon as it shows, while the timer lives.
+    Private Shared Function RispondiSi() As Timer
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each m As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToList()
+                                   m.Controls.OfType(Of Button)().First().PerformClick()
+                               Next
+                           End Sub
+        t.Start()
+        Return t
     End Function
 
     ' The texts of the totals panel of the Awards Manager after a calculation.
@@ -105,14 +118,9 @@ Partial Public Class AwardsTests
     Public Sub ArrlAwardsCountTheDxccEntitiesOfTheLog()
         ConIlLog(
             Sub(bbl, cartella)
-                Using f As New FormGestioneAward With {.SHOWAWARD = 0}
-                    f.Show()
-                    Application.DoEvents()
-                    Assert.Equal("DXCC_MIXED", Parte(Of ToolStripComboBox)(f, "CmbAward").Text)
-                    Parte(Of ToolStripButton)(f, "BtnCalcola").PerformClick()
-                    Dim t As List(Of String) = Totali(f)
-                    Assert.Contains(bbl.GetResource("Str_Collegati") & " : 3", t)
-                End Using
+                Assert.Contains(bbl.GetResource("Str_Collegati") & " : 3", Calcola(0, "DXCC_MIXED"))
+                ' per mode: only JA1AA is CW
+                Assert.Contains(bbl.GetResource("Str_Collegati") & " : 1", Calcola(0, "DXCC_CW"))
             End Sub)
     End Sub
 
@@ -120,7 +128,8 @@ Partial Public Class AwardsTests
     Public Sub IslandAwardsCountTheIotaReferencesOfTheLog()
         ConIlLog(
             Sub(bbl, cartella)
-                Dim t As List(Of String) = Calcola(3, "IOTA")
+                Riga(Path.Combine(cartella, "FilesAward", "AWDDIRECTIONS.mdb"), "AWDDIR", "AWARD,NATION,SPONSOR", "IOTA", "ENGLAND", "RSGB")
+                Dim t As List(Of String) = Calcola(3, "IOTA", Sub(f) Assert.Contains("Sponsor  : " & vbTab & "RSGB", Parte(Of RichTextBox)(f, "TextInfo").Text))
                 Assert.Contains(bbl.GetResource("Str_RefCollegate") & " : 2", t)
                 Assert.Contains(bbl.GetResource("Str_RefNonCollegate") & " : 1", t)
             End Sub)
@@ -181,6 +190,83 @@ Partial Public Class AwardsTests
                     Parte(Of ToolStripButton)(f, "BtnCalcola").PerformClick()
                     Dim t As List(Of String) = Parte(Of FlowLayoutPanel)(f, "FlowAward").Controls.OfType(Of UCinfoaward)().Select(Function(u) Parte(Of Label)(u, "Lbl").Text.Trim()).ToList()
                     Assert.Contains(bbl.GetResource("Str_RefCollegate") & " : 2", t)
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NewCustomAwardIsSavedAndOpensForEditing()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Using t As Timer = RispondiSi()
+                    Using f As New FormLog With {.isNewAward = True}
+                        f.Show()
+                        Parte(Of TextBox)(f, "TextMyAWDname").Text = "MY LAKES"
+                        Parte(Of TextBox)(f, "TextMyAWDdescr").Text = "Lakes of Italy"
+                        Parte(Of Button)(f, "BtnSaveMyaward").PerformClick()
+                    End Using
+                End Using
+                Assert.Equal("248", bbl.ListOfMyAwards("MY_LAKES"))
+                Using s As New FormSceltaMyAward()
+                    s.Show()
+                    Parte(Of ComboBox)(s, "CmbAwdName").SelectedItem = "MY_LAKES"
+                    Parte(Of Button)(s, "BtnOK").PerformClick()
+                End Using
+                Using f As FormLog = Application.OpenForms.OfType(Of FormLog)().Single()
+                    Assert.Equal("Lakes of Italy", Parte(Of TextBox)(f, "TextMyAWDdescr").Text)
+                    Assert.Equal(New Object() {"ITALY"}, Parte(Of CheckedListBox)(f, "CheckDxcc").CheckedItems.Cast(Of Object)().ToArray())
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub QsoAwardPanelListsTheReferencesOfTheAward()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Using u As New UCvariAwards()
+                    u.LoadControlAward(New ClassBBlogger.QSOLOG With {.ID = 3, .CODEDXCC = 248, .CALLSIGN = "I2BBB", .DATAUTC_ON = New DateTime(2024, 3, 4), .COMMENT = ""})
+                    Dim dai As UCaward = Parte(Of FlowLayoutPanel)(u, "FlowAW").Controls.OfType(Of UCaward)().First(Function(c) c.Type = ClassAward.CUSTOMERaward.DAI)
+                    Parte(Of Button)(dai, "BtnInfoAW").PerformClick()
+                    Dim g As DataGridView = Parte(Of DataGridView)(u, "DataGridAwd")
+                    Assert.Equal(2, g.RowCount)
+                    Assert.Equal("AB001", g.Rows(0).Cells(0).Value)
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub QsoCustomAwardReferenceIsShownAndSaved()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Dim q As New ClassBBlogger.QSOLOG With {.ID = 1, .CODEDXCC = 230, .CALLSIGN = "DL1ABC"}
+                bbl.GetDataMyAwardsQSo(q)
+                Using u As New UCvariMyAwards()
+                    u.LoadControlAward(q)
+                    u.LoadAwardsOfQSO(q)
+                    Dim parchi As UCaward = Parte(Of FlowLayoutPanel)(u, "FlowAW").Controls.OfType(Of UCaward)().Single()
+                    Assert.Equal("P-01", Parte(Of TextBox)(parchi, "TxtRefAW").Text)
+                    Parte(Of TextBox)(parchi, "TxtRefAW").Text = "P-09"
+                    u.LoadAndCheckAward(q)
+                End Using
+                Assert.Equal(ClassBBlogger.SqlState.ExecSqlOK, bbl.UpdateQsoLogMyAward(q))
+                bbl.GetDataMyAwardsQSo(q)
+                Assert.Equal("P-09", q.REF_MyAWD.Single().AWD_REF)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SetAllCreditsCreditsTheListedQsos()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Using f As New FormGestioneAward With {.SHOWAWARD = 4}
+                    f.Show()
+                    Application.DoEvents()
+                    Parte(Of ToolStripComboBox)(f, "CmbAward").Text = "DAI"
+                    Parte(Of ToolStripButton)(f, "BtnCalcola").PerformClick()
+                    Using t As Timer = RispondiSi()
+                        Parte(Of ToolStripButton)(f, "BtnSetAllCredits").PerformClick()
+                    End Using
+                    Assert.Contains(bbl.GetResource("Str_accreditate") & " : 1", Totali(f))
                 End Using
             End Sub)
     End Sub

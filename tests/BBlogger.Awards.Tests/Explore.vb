@@ -33,7 +33,7 @@ Partial Public Class AwardsTests
     Public Sub ZZExploreRefs()
         ConIlLog(
             Sub(bbl, cartella)
-                For Each codice As Short In New Short() {248, 230, 339, 291, 15, 54}
+                For Each codice As Short In New Short() {248, 339, 291, 54}
                     For Each tipo As ClassAward.CUSTOMERaward In [Enum].GetValues(GetType(ClassAward.CUSTOMERaward))
                         Console.WriteLine("@@AWARD " & codice & " " & tipo.ToString())
                         Try

@@ -10,12 +10,27 @@ Public Class QsoTests
         Return g.Rows.Cast(Of DataGridViewRow).Count(Function(r) CStr(r.Cells("CALLSIGN").Value) = callsign)
     End Function
 
+    ''' <summary>The call's row made the current one, as a click on it does.</summary>
+    Private Shared Sub Seleziona(ByVal g As DataGridView, ByVal callsign As String)
+        Dim riga = g.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("CALLSIGN").Value) = callsign)
+        g.CurrentCell = riga.Cells("CALLSIGN")
+        g.ClearSelection()
+        riga.Selected = True
+    End Sub
+
+    Private Shared Function LoggaTre(ByVal l As LogAperto) As String()
+        Dim chiamate = {"DL1ABC", "OE1XYZ", "F5ABC"}
+        For Each c In chiamate
+            l.Logga(c).Close()
+        Next
+        Return chiamate
+    End Function
+
     <Fact>
     Public Sub NewQsoIsSavedInTheOpenLogWithItsCountryAndShownInTheLogView()
         Using l As New LogAperto()
             l.Logga("DL1ABC").Close()
             Dim r = l.Qso("DL1ABC")
-            Console.WriteLine("DBG rows " & r.Rows.Count & " dt " & CType(l.Griglia.DataSource, DataTable).Rows.Count & " vis " & l.Griglia.Visible & " grid " & l.Griglia.Rows.Count & " cols " & l.Griglia.ColumnCount & " lastlog " & CStr(LogAperto.Globale.GetMethod("LeggeFileIniBBLogger").Invoke(Nothing, New Object() {"MainConfiguration", "LastLogUsed"})) & " forms " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(x) x.Name)))
             Assert.Equal(1, r.Rows.Count)
             Assert.Equal(230, CInt(r.Rows(0)("CODEDXCC")))
             Assert.Equal("IK0TST", CStr(r.Rows(0)("MYCALL")))
@@ -60,9 +75,7 @@ Public Class QsoTests
         Using l As New LogAperto()
             l.Logga("OE1XYZ").Close()
             Dim id = CInt(l.Qso("OE1XYZ").Rows(0)("ID"))
-            For Each r As DataGridViewRow In l.Griglia.Rows
-                r.Selected = CInt(r.Cells("ID").Value) = id
-            Next
+            Seleziona(l.Griglia, "OE1XYZ")
             l.Logger.ModificaQSO()
             Dim f = Application.OpenForms("FormQSO")
             Assert.Equal("OE1XYZ", Parte(Of TextBox)(f, "TextCall").Text)
@@ -76,16 +89,15 @@ Public Class QsoTests
     <Fact>
     Public Sub QsoDeletedFromTheLogViewLeavesLogAndGrid()
         Using l As New LogAperto()
-            l.Logga("DL1ABC").Close()
-            l.Logga("OE1XYZ").Close()
-            For Each r As DataGridViewRow In l.Griglia.Rows
-                r.Selected = CStr(r.Cells("CALLSIGN").Value) = "DL1ABC"
-            Next
+            Dim chiamate = LoggaTre(l)
+            ' the middle row, neither the first nor the last
+            Dim via = CStr(l.Griglia.Rows(1).Cells("CALLSIGN").Value)
+            Seleziona(l.Griglia, via)
             Durante(Sub() Parte(Of ToolStripMenuItem)(l.Logger, "MenuEliminaQSO").PerformClick())
-            Console.WriteLine("DBG2 " & String.Join(",", l.Bbl.TabellaParametri("SELECT ID, CALLSIGN FROM mylog").Rows.Cast(Of DataRow).Select(Function(x) x(0).ToString & x(1).ToString)))
-            Assert.Equal(0, l.Qso("DL1ABC").Rows.Count)
-            Assert.Equal(0, Righe(l.Griglia, "DL1ABC"))
-            Assert.Equal(1, Righe(l.Griglia, "OE1XYZ"))
+            Assert.Equal(0, l.Qso(via).Rows.Count)
+            For Each c In chiamate
+                Assert.Equal(If(c = via, 0, 1), Righe(l.Griglia, c))
+            Next
         End Using
     End Sub
 
@@ -113,22 +125,21 @@ Public Class QsoTests
     <Fact>
     Public Sub QsoDeletedFromTheSearchLeavesItsOwnRowOfTheLogView()
         Using l As New LogAperto()
-            l.Logga("DL1ABC").Close()
-            l.Logga("OE1XYZ").Close()
-            ' the QSO that is not in the log view's first row
-            Dim altro = CStr(l.Griglia.Rows(1).Cells("CALLSIGN").Value)
-            Dim primo = CStr(l.Griglia.Rows(0).Cells("CALLSIGN").Value)
+            Dim chiamate = LoggaTre(l)
+            ' the middle row of the log view, neither the first nor the last
+            Dim via = CStr(l.Griglia.Rows(1).Cells("CALLSIGN").Value)
             Durante(Sub() l.Logger.SearchLog(), "FormRicerche",
                     Sub(f)
-                        Parte(Of TextBox)(f, "TextFind").Text = altro
+                        Parte(Of TextBox)(f, "TextFind").Text = via
                         Chiama(f, "AvviaRicerca")
                         Parte(Of DataGridView)(f, "GridFound").Rows(0).Selected = True
                         Parte(Of ToolStripMenuItem)(f, "MenuEliminaQSO").PerformClick()
                         f.Close()
                     End Sub)
-            Assert.Equal(0, l.Qso(altro).Rows.Count)
-            Assert.Equal(0, Righe(l.Griglia, altro))
-            Assert.Equal(1, Righe(l.Griglia, primo))
+            Assert.Equal(0, l.Qso(via).Rows.Count)
+            For Each c In chiamate
+                Assert.Equal(If(c = via, 0, 1), Righe(l.Griglia, c))
+            Next
         End Using
     End Sub
 

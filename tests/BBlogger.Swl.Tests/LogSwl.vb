@@ -40,10 +40,12 @@ Public Class LogSwl
         Bbl.LoadTableMyAwards()
     End Sub
 
-    ''' <summary>The listener's log (as FormLog writes it) opened in the log view.</summary>
-    Public Sub Apri()
-        Bbl.ExecSqlParametri("INSERT INTO viste (MYCALL, LOGNAME, TIPOLOG, FAVORITEBANDS, FAVORITEMODES) VALUES (?, ?, ?, ?, ?)", Ascoltatore, "Ascolti", CInt(ClassBBlogger.TipoLOG.SWL), "", "")
-        Globale.GetMethod("ScriviFileIniBBlogger").Invoke(Nothing, New Object() {"MainConfiguration", "LastLogUsed", "Ascolti"})
+    ''' <summary>The listener's log (as FormLog writes it) opened in the log view, or with om an operator's HUNTER log (Contatti).</summary>
+    Public Sub Apri(Optional ByVal om As Boolean = False)
+        Dim nome As String = If(om, "Contatti", "Ascolti")
+        If om Then Bbl.ExecSqlParametri("INSERT INTO tabellauser (MYCALL, LOCATOR, TYPEOM) VALUES (?, ?, ?)", "IK0TST", "JN61FW", "0")
+        Bbl.ExecSqlParametri("INSERT INTO viste (MYCALL, LOGNAME, TIPOLOG, FAVORITEBANDS, FAVORITEMODES) VALUES (?, ?, ?, ?, ?)", If(om, "IK0TST", Ascoltatore), nome, CInt(If(om, ClassBBlogger.TipoLOG.HUNTER, ClassBBlogger.TipoLOG.SWL)), "", "")
+        Globale.GetMethod("ScriviFileIniBBlogger").Invoke(Nothing, New Object() {"MainConfiguration", "LastLogUsed", nome})
         Logger = New UCLogger()
         Globale.GetField("MyLogger").SetValue(Nothing, Logger)
         finestra.Controls.Add(Logger)
@@ -71,16 +73,21 @@ Public Class LogSwl
     End Sub
 
     ''' <summary>Runs apri while a timer answers the program's message boxes, keeping their texts.</summary>
-    Public Shared Function Durante(ByVal apri As Action) As List(Of String)
+    Public Shared Function Durante(ByVal apri As Action, Optional ByVal nome As String = "", Optional ByVal dentro As Action(Of Form) = Nothing) As List(Of String)
         Dim testi As New List(Of String)
+        Dim fatto As Boolean = False
         Using t As New Timer With {.Interval = 200}
             AddHandler t.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                        If f.GetType().Name = "MessageBoxForm" Then
-                                           testi.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                                           testi.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
                                            f.DialogResult = DialogResult.Yes
                                        End If
                                    Next
+                                   If Not fatto AndAlso nome <> "" AndAlso Application.OpenForms(nome) IsNot Nothing Then
+                                       fatto = True
+                                       dentro(Application.OpenForms(nome))
+                                   End If
                                End Sub
             t.Start()
             apri()

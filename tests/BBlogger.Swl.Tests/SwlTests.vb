@@ -14,7 +14,7 @@ Public Class SwlTests
             f.Show()
             Assert.Equal("SWL", Parte(Of ComboBox)(f, "CmbTipoLog").Text)
             Parte(Of TextBox)(f, "TextLog").Text = "Ascolti"
-            Durante(Sub() Parte(Of Button)(f, "BtnSave").PerformClick())
+            Assert.Contains(Durante(Sub() Parte(Of Button)(f, "Button2").PerformClick()), Function(t) t = l.Bbl.GetResource("MsgLogCreateok"))
             Dim v = l.Bbl.TabellaParametri("SELECT * FROM viste WHERE LOGNAME=?", "Ascolti")
             Assert.Equal(1, v.Rows.Count)
             Assert.Equal(CInt(ClassBBlogger.TipoLOG.SWL), CInt(v.Rows(0)("TIPOLOG")))
@@ -37,13 +37,30 @@ Public Class SwlTests
     End Sub
 
     <Fact>
+    Public Sub StationHeardSelectedInTheLogViewIsEditedAndSaved()
+        Using l As New LogSwl()
+            l.Apri()
+            l.Ascolta("DL1ABC", "OE1XYZ").Close()
+            Dim id = CInt(l.Ascolti("DL1ABC").Rows(0)("ID"))
+            For Each r As DataGridViewRow In l.Griglia.Rows
+                r.Selected = CInt(r.Cells("ID").Value) = id
+            Next
+            l.Logger.ModificaQSO()
+            Dim f = Application.OpenForms("FormSwl")
+            Assert.Equal("OE1XYZ", Parte(Of TextBox)(f, "TextCall2").Text)
+            Parte(Of TextBox)(f, "TextCall2").Text = "OK1ZZZ"
+            Parte(Of Button)(f, "BtnSave").PerformClick()
+            Assert.Equal("OK1ZZZ", CStr(l.Ascolti("DL1ABC").Rows(0)("CALLSIGN2")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub StationHeardAgainShowsRedAndIsNotSavedTwice()
         Using l As New LogSwl()
             l.Apri()
             l.Ascolta("DL1ABC", "OE1XYZ").Close()
-            Dim testi As List(Of String) = Nothing
             Dim f As FormSwl = Nothing
-            testi = Durante(Sub() f = l.Ascolta("DL1ABC", "OE1XYZ"))
+            Dim testi = Durante(Sub() f = l.Ascolta("DL1ABC", "OE1XYZ"))
             Assert.Equal(Drawing.Color.Red, Parte(Of TextBox)(f, "TextCall").BackColor)
             Assert.Contains(testi, Function(t) t.Contains("Duplicate"))
             f.Close()
@@ -52,30 +69,49 @@ Public Class SwlTests
     End Sub
 
     <Fact>
-    Public Sub QslToSwlQueuesTheCardAndRecordsTheListenersReport()
+    Public Sub QslToSwlFromAnOmsQsoQueuesTheCardAndListsTheListenersReport()
         Using l As New LogSwl()
-            l.Apri()
-            l.Ascolta("DL1ABC", "OE1XYZ").Close()
+            l.Apri(True)
             Dim q As New ClassBBlogger.QSOLOG()
-            l.Bbl.ClearQSO(q, Nothing)
-            q.ID = CInt(l.Ascolti("DL1ABC").Rows(0)("ID"))
-            q.MYCALL = Ascoltatore
-            q.LOGNAME = "Ascolti"
+            l.Bbl.ClearQSO(q, CType(Globale.GetField("VistaLogOM").GetValue(Nothing), ClassBBlogger.VISTALOG))
             q.CALLSIGN = "DL1ABC"
-            q.DATAUTC_ON = New Date(2024, 3, 1, 12, 30, 0)
-            q.COMMENT = "tnx"
-            Dim f As New FormQslToSwl With {.qso = q}
-            f.Show()
-            Assert.Equal("tnx", Parte(Of TextBox)(f, "TextComment").Text)
-            Parte(Of TextBox)(f, "TextSWl").Text = "I2-999"
-            Parte(Of Button)(f, "BtnOk").PerformClick()
-            Dim c = l.Bbl.TabellaParametri("SELECT * FROM cfm_swl WHERE SWL_CALLSIGN=?", "I2-999")
-            Assert.Equal(1, c.Rows.Count)
-            Assert.Equal("DL1ABC", CStr(c.Rows(0)("CALLHEARD")))
-            Assert.Equal(q.ID, CInt(c.Rows(0)("IDqso")))
-            Dim b = l.Bbl.TabellaParametri("SELECT * FROM qslbuffer WHERE SWL=?", "I2-999")
+            l.Logger.NewQso(q, False)
+            Dim f = Application.OpenForms("FormQSO")
+            Parte(Of Button)(f, "BtnSave").PerformClick()
+            f.Close()
+            Dim id = CInt(l.Bbl.TabellaParametri("SELECT ID FROM mylog WHERE CALLSIGN=?", "DL1ABC").Rows(0)("ID"))
+            ' the QSO opened again from the log view, its SWL button answered for listener I2-999
+            For Each r As DataGridViewRow In l.Griglia.Rows
+                r.Selected = CInt(r.Cells("ID").Value) = id
+            Next
+            l.Logger.ModificaQSO()
+            f = Application.OpenForms("FormQSO")
+            Dim pagina = Parte(Of TabPage)(f, "TabSwl")
+            CType(pagina.Parent, TabControl).SelectedTab = pagina
+            Durante(Sub() Parte(Of Button)(f, "BtnSwl").PerformClick(), "FormQslToSwl",
+                    Sub(s)
+                        Parte(Of TextBox)(s, "TextSWl").Text = "I2-999"
+                        Parte(Of TextBox)(s, "TextComment").Text = "tnx swl"
+                        Parte(Of Button)(s, "BtnOk").PerformClick()
+                    End Sub)
+            Dim b = l.Bbl.TabellaParametri("SELECT CALLSIGN FROM qslbuffer WHERE SWL=? AND IDQSO=?", "I2-999", id)
             Assert.Equal(1, b.Rows.Count)
             Assert.Equal("DL1ABC", CStr(b.Rows(0)("CALLSIGN")))
+            Dim c = l.Bbl.GetDataTableQslswl("Contatti|")
+            Assert.Equal(1, c.Rows.Count)
+            Assert.Equal("I2-999", CStr(c.Rows(0)("SWL_CALLSIGN")))
+            Assert.Equal("DL1ABC", CStr(c.Rows(0)("CALLHEARD")))
+            Assert.Equal("tnx swl", CStr(c.Rows(0)("COMMENT")))
+            ' the QSL manager's SWL view lists the report and deletes it
+            Dim m As New FormQslMan()
+            m.Show()
+            Parte(Of ToolStripButton)(m, "ToolqslSwl").PerformClick()
+            Dim g = Parte(Of DataGridView)(m, "GridQsl")
+            Assert.Equal(1, g.Rows.Count)
+            g.Rows(0).Selected = True
+            Parte(Of ToolStripMenuItem)(m, "MenuEliminaQSO").PerformClick()
+            Assert.Equal(0, l.Bbl.TabellaParametri("SELECT SWLID FROM cfm_swl").Rows.Count)
+            m.Close()
         End Using
     End Sub
 
@@ -86,8 +122,7 @@ Public Class SwlTests
             For Each f As Form In {New FormSWLQsl(), New FormQslaSWL()}
                 f.Show()
                 Application.DoEvents()
-                Assert.True(f.Visible)
-                Assert.Contains(f.Controls.Cast(Of Control), Function(c) TypeOf c Is UserControl)
+                Assert.Contains(f.Controls.Cast(Of Control), Function(c) TypeOf c Is UCqslHorswl OrElse TypeOf c Is UCqslHorOMxSwl)
                 f.Close()
             Next
         End Using
@@ -96,14 +131,20 @@ Public Class SwlTests
     <Fact>
     Public Sub WsjtISettingsOfTheSwlWindowAreSavedWithAnExistingLogFile()
         Using l As New LogSwl()
+            l.Apri()
             Dim adif As String = Path.Combine(l.Cartella, "wsjtx_log.adi")
             File.WriteAllText(adif, "")
-            Dim f As New FormSetWsjt_i_swl()
-            f.Show()
+            Dim q As New ClassBBlogger.QSOLOG()
+            l.Bbl.ClearQSO(q, CType(Globale.GetField("VistaLogOM").GetValue(Nothing), ClassBBlogger.VISTALOG))
+            l.Logger.NewQso(q, False)
+            Dim f = Application.OpenForms("FormSwl")
+            Durante(Sub() Parte(Of Button)(f, "btnSetWsjt_i").PerformClick(), "FormSetWsjt_i_swl",
+                    Sub(s)
+                        Parte(Of ComboBox)(s, "cmbSoftware").Text = "JTDX"
+                        Parte(Of TextBox)(s, "txtAdifFile").Text = adif
+                        Parte(Of Button)(s, "btnOK").PerformClick()
+                    End Sub)
             Assert.Equal("2237", CStr(Globale.GetMethod("LeggeFileIniBBLogger").Invoke(Nothing, New Object() {"WSJT_I", "Port"})))
-            Parte(Of ComboBox)(f, "cmbSoftware").Text = "JTDX"
-            Parte(Of TextBox)(f, "txtAdifFile").Text = adif
-            Parte(Of Button)(f, "btnOK").PerformClick()
             Assert.Equal(adif, CStr(Globale.GetMethod("LeggeFileIniBBLogger").Invoke(Nothing, New Object() {"WSJT_I", "Path"})))
             Assert.Equal("JTDX", CStr(Globale.GetMethod("LeggeFileIniBBLogger").Invoke(Nothing, New Object() {"WSJT_I", "Programma"})))
         End Using

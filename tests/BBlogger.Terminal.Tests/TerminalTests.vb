@@ -120,8 +120,6 @@ Public Class TerminalTests
             t.Parte(Of ComboBox)("CmbMode").Text = "PSK31"
             t.Parte(Of TextBox)("TextCALL").Text = "IK2ABC"
             t.Term.SalvaQsoBBterm()
-            Dim v = Terminale.Globale.GetField("VistaLogOM").GetValue(Nothing)
-            Console.WriteLine("DBG " & v.DXCC_CODE & "|" & v.WAC & "|" & t.Qso("IK2ABC").Rows(0)("CODEDXCC") & "|" & t.Qso("IK2ABC").Rows(0)("WAC"))
             ' same country, digital: 2 points
             Assert.Equal("1", t.Parte(Of Label)("LblCallWkd").Text)
             Assert.Equal("2", t.Parte(Of Label)("LblPoints").Text)
@@ -133,6 +131,7 @@ Public Class TerminalTests
                 p.Show()
                 Dim griglia = Terminale.Parte(Of DataGridView)(p, "DGrid")
                 Assert.Equal(1, griglia.Rows(1).Cells(1).Value)
+                Assert.Equal("Tot. QSOs", griglia.Rows(9).Cells(0).Value)
                 Assert.Equal(2, griglia.Rows(9).Cells(3).Value)
                 Assert.Equal("Final Points : 2", Terminale.Parte(Of Label)(p, "LblFinPoint").Text)
             End Using

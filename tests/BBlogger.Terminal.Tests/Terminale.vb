@@ -35,7 +35,7 @@ Public Class Terminale
         mono_runtime_set_main_args(1, New String() {Path.Combine(Cartella, "BBlogger.exe")})
         Bbl = New ClassBBlogger()
         Globale.GetField("BBL").SetValue(Nothing, Bbl)
-        Bbl.ExecSqlParametri("INSERT INTO tabellauser (MYCALL, LOCATOR, MYNAME, STATE) VALUES (?, ?, ?, ?)", "IK0TST", "JN61FW", "Mario", "ITALY")
+        Bbl.ExecSqlParametri("INSERT INTO tabellauser (MYCALL, LOCATOR, MYNAME, STATE, TYPEOM) VALUES (?, ?, ?, ?, ?)", "IK0TST", "JN61FW", "Mario", "ITALY", "0")
         Bbl.LoadTableMyAwards()
         Bbl.ExecSqlParametri("INSERT INTO viste (MYCALL, LOGNAME, TIPOLOG, FAVORITEBANDS, FAVORITEMODES, AWD_ENUM) VALUES (?, ?, ?, ?, ?, ?)", "IK0TST", "TestLog", tipolog, "", "", awdEnum)
         Globale.GetMethod("ScriviFileIniBBlogger").Invoke(Nothing, New Object() {"MainConfiguration", "LastLogUsed", "TestLog"})

@@ -75,18 +75,21 @@ Public Class Programma
 
     ''' <summary>
     ''' Runs apri while a timer answers Yes/OK to the program's message boxes and, as each window of passi
-    ''' opens in turn (by its Name or its class name; a modal one as well), runs its action on it.
+    ''' opens in turn (by its Name, class name or title; a modal one as well), runs its action on it.
     ''' </summary>
     Public Shared Sub Durante(ByVal apri As Action, ParamArray passi() As (nome As String, dentro As Action(Of Form)))
         Dim i As Integer = 0
+        Dim fine = Now.AddSeconds(60)
         Using t As New Timer With {.Interval = 200}
             AddHandler t.Tick, Sub()
                                    Dim aperte = Application.OpenForms.Cast(Of Form).ToList()
+                                   ' a window left open past the minute (a job that broke) is closed, so the test ends and fails
+                                   If Now > fine Then aperte.AsEnumerable().Reverse().ToList().ForEach(Sub(x) x.Close())
                                    For Each f As Form In aperte
                                        If f.GetType().Name = "MessageBoxForm" Then f.DialogResult = DialogResult.Yes
                                    Next
                                    If i < passi.Length Then
-                                       Dim f = aperte.LastOrDefault(Function(x) x.Name = passi(i).nome OrElse x.GetType().Name = passi(i).nome)
+                                       Dim f = aperte.LastOrDefault(Function(x) x.Name = passi(i).nome OrElse x.GetType().Name = passi(i).nome OrElse x.Text = passi(i).nome)
                                        If f IsNot Nothing Then
                                            i += 1
                                            passi(i - 1).dentro(f)

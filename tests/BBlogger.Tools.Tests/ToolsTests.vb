@@ -62,9 +62,9 @@ Public Class ToolsTests
     <Fact>
     Public Sub FilteredLogTakesTheQsosOfTheSourceLogThatMatchTheFilter()
         Using p As New Programma()
-            p.Qso("TestLog", "DL1ABC", "20M", "GERMANY", #2024-03-01 10:00#)
-            p.Qso("TestLog", "OE1XYZ", "40M", "AUSTRIA", #2024-03-02 11:00#)
-            p.Qso("TestLog", "DL2XYZ", "20M", "GERMANY", #2024-03-03 12:00#)
+            p.Qso("TestLog", "DL1ABC", "20m", "GERMANY", #2024-03-01 10:00#)
+            p.Qso("TestLog", "OE1XYZ", "40m", "AUSTRIA", #2024-03-02 11:00#)
+            p.Qso("TestLog", "DL2XYZ", "20m", "GERMANY", #2024-03-03 12:00#)
             Dim f As New FormFilter()
             Parte(Of TabControl)(f, "TabControl1").TabPages.Remove(Parte(Of TabPage)(f, "TabLogLog"))
             Parte(Of TabControl)(f, "TabControl1").TabPages.Remove(Parte(Of TabPage)(f, "TabBufferFilter"))
@@ -75,13 +75,12 @@ Public Class ToolsTests
                                       End Sub),
                     ("FormFilter", Sub(x)
                                        Parte(Of ComboBox)(x, "CmbField").Text = "BAND"
-                                       Parte(Of ComboBox)(x, "CmbBand").Text = "20M"
+                                       Parte(Of ComboBox)(x, "CmbBand").Text = "20m"
                                        x.BeginInvoke(Sub() Parte(Of Button)(x, "BtnOk").PerformClick())
                                    End Sub),
-                    ("InputBoxForm", Sub(x)
-                                         Console.WriteLine("DBG " & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(o) o.GetType().Name & ":" & o.Name)))
+                    ("Filtered Log", Sub(x)
                                          x.Controls.OfType(Of TextBox).First().Text = "Only 20"
-                                         x.AcceptButton.PerformClick()
+                                         x.Controls.OfType(Of Button).First().PerformClick()
                                      End Sub))
             f.Dispose()
             Assert.Equal("DL1ABC,DL2XYZ", p.Calls("Only_20"))
