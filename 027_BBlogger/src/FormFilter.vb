@@ -230,7 +230,6 @@ Public Class FormFilter
 
 
       ' Spaces in the new log name become underscores, so "My Log" becomes "My_Log".
-      Console.WriteLine("DBGF " & LogName & " | " & SqlNewFiltro)
       Select Case BBL.CreaLogFiltrato(SourceLog, LogName.Replace(" ", "_"), SqlNewFiltro)
          Case ClassBBlogger.SqlState.ExecSqlUnknow, ClassBBlogger.SqlState.ExecSqlError
             MsgBox(BBL.GetResource("MsgNofiltered"), MsgBoxStyle.Information)

@@ -200,7 +200,8 @@ Public Class FormQARTest
         grdView1.Columns.Add(imageColumn)
         grdView1.Columns(0).Width = 40
         grdView1.Columns(0).ReadOnly = True
-        grdView1.AutoResizeRowHeadersWidth(DataGridViewRowHeadersWidthSizeMode.AutoSizeToAllHeaders)
+        ' Mono's DataGridView measures only the rows' headers here and throws while the grid has none.
+        If grdView1.RowCount > 0 Then grdView1.AutoResizeRowHeadersWidth(DataGridViewRowHeadersWidthSizeMode.AutoSizeToAllHeaders)
 
         LoadGrid()
     End Sub

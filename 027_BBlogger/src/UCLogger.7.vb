@@ -34,7 +34,7 @@ Partial Public Class UCLogger
     Public Sub deleteRecordContestual(ByVal nID As Integer)
         NellaGriglia(Sub()
                          Dim r = RicercaTrovata(nID)
-                         If r >= 0 Then GridLog.Rows.RemoveAt(r)
+                         If r >= 0 Then CType(GridLog.Rows(r).DataBoundItem, DataRowView).Delete()
                      End Sub)
     End Sub
 

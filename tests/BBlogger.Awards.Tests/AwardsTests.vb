@@ -8,7 +8,7 @@ Imports BBlogger
 
 ''' <summary>The award jobs (Awards Manager, DXCC list and status, custom awards) on a copy of the program's folder
 ''' holding an operator, a log with a few QSOs and a few award reference rows.</summary>
-Partial Public Class AwardsTests
+Public Class AwardsTests
 
     ' Application.StartupPath is the folder of the process's first argument: set to the copy's BBlogger.exe.
     <DllImport("__Internal")>
@@ -121,6 +121,8 @@ Partial Public Class AwardsTests
                 Assert.Contains(bbl.GetResource("Str_Collegati") & " : 3", Calcola(0, "DXCC_MIXED"))
                 ' per mode: only JA1AA is CW
                 Assert.Contains(bbl.GetResource("Str_Collegati") & " : 1", Calcola(0, "DXCC_CW"))
+                ' WAC (other awards): EU and AS
+                Assert.Contains(bbl.GetResource("Str_Collegati") & " : 2", Calcola(1, "WAC"))
             End Sub)
     End Sub
 

@@ -41,8 +41,8 @@ Public Class Programma
 
     ''' <summary>A QSO of the operator's log as the log stores it.</summary>
     Public Sub Qso(ByVal logname As String, ByVal callsign As String, ByVal banda As String, ByVal dxcc As String, ByVal giorno As Date)
-        Bbl.ExecSqlParametri("INSERT INTO mylog (MYCALL, LOGNAME, TIPO_LOG, CALLSIGN, BANDA, MODO, DXCC, CODEDXCC, DATAUTC, DATAUTCOFF, QSLs, QSLr) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
-                             "IK0TST", logname, 0, callsign, banda, "SSB", dxcc, 0, giorno, giorno.AddMinutes(5), "N", "N")
+        Bbl.ExecSqlParametri("INSERT INTO mylog (MYCALL, LOGNAME, TIPO_LOG, CALLSIGN, BANDA, MODO, DXCC, CODEDXCC, WAC, WAZ, ITU, DATAUTC, DATAUTCOFF, QSLs, QSLr) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
+                             "IK0TST", logname, 0, callsign, banda, "SSB", dxcc, 0, 3, 14, 28, giorno, giorno.AddMinutes(5), "N", "N")
     End Sub
 
     ''' <summary>The callsigns of a log's QSOs, in order.</summary>
@@ -88,7 +88,7 @@ Public Class Programma
                                    For Each f As Form In aperte
                                        If f.GetType().Name = "MessageBoxForm" Then f.DialogResult = DialogResult.Yes
                                    Next
-                                   If i < passi.Length Then
+                                   If i < passi.Length AndAlso Not aperte.Any(Function(x) x.GetType().Name = "MessageBoxForm") Then
                                        Dim f = aperte.LastOrDefault(Function(x) x.Name = passi(i).nome OrElse x.GetType().Name = passi(i).nome OrElse x.Text = passi(i).nome)
                                        If f IsNot Nothing Then
                                            i += 1

@@ -87,4 +87,50 @@ Public Class ToolsTests
             Assert.Equal("IK0TST", p.Bbl.GetMyVistaData("Only_20").MYCALL)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub LogMergedIntoAnotherLogBringsItsQsosThere()
+        Using p As New Programma()
+            p.Bbl.ExecSqlParametri("INSERT INTO viste (MYCALL, LOGNAME, TIPOLOG, FAVORITEBANDS, FAVORITEMODES, CUSTOMMODES) VALUES (?, ?, ?, ?, ?, ?)", "IK0TST", "Portable", 0, "", "", "FT8;")
+            p.Qso("Portable", "DL1ABC", "20m", "GERMANY", #2024-03-01 10:00#)
+            p.Qso("TestLog", "OE1XYZ", "40m", "AUSTRIA", #2024-03-02 11:00#)
+            Dim ricarica As Boolean = False
+            Dim f As New FormFilter()
+            AddHandler f.ReloadLog, Sub() ricarica = True
+            Parte(Of TabControl)(f, "TabControl1").TabPages.Remove(Parte(Of TabPage)(f, "TabFilter"))
+            Parte(Of TabControl)(f, "TabControl1").TabPages.Remove(Parte(Of TabPage)(f, "TabBufferFilter"))
+            Durante(Sub() f.ShowDialog(), "FormFilter", Sub(x)
+                                                            Parte(Of ComboBox)(x, "CmbLogSource").Text = "Portable"
+                                                            Parte(Of ComboBox)(x, "CmbLogDest").Text = "TestLog"
+                                                            x.BeginInvoke(Sub() Parte(Of Button)(x, "BtnLogLog").PerformClick())
+                                                        End Sub)
+            f.Dispose()
+            Assert.True(ricarica)
+            Assert.Equal("DL1ABC,OE1XYZ", p.Calls("TestLog"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FrequencyModeRuleAddedIsSavedOnCloseAndReadBack()
+        Using p As New Programma()
+            Dim xml = IO.Path.Combine(p.Cartella, "FilterFrMode.xml")
+            Dim righe As Integer
+            Durante(Sub() Call New FormFilterFrMode().ShowDialog(), "FormFilterFrMode", Sub(x)
+                                                                                            Parte(Of TextBox)(x, "txtFreqInizio").Text = "50.313"
+                                                                                            Parte(Of TextBox)(x, "txtFreqFine").Text = "50.316"
+                                                                                            Parte(Of CheckBox)(x, "chkFt").Checked = True
+                                                                                            Parte(Of Button)(x, "btnAggiungi").PerformClick()
+                                                                                            righe = Parte(Of DataGridView)(x, "dgvRegole").Rows.Count
+                                                                                            x.Close()
+                                                                                        End Sub)
+            Assert.True(righe > 0)
+            Assert.True(IO.File.Exists(xml))
+            Dim riletto As Integer
+            Durante(Sub() Call New FormFilterFrMode().ShowDialog(), "FormFilterFrMode", Sub(x)
+                                                                                            riletto = Parte(Of DataGridView)(x, "dgvRegole").Rows.Count
+                                                                                            x.Close()
+                                                                                        End Sub)
+            Assert.Equal(righe, riletto)
+        End Using
+    End Sub
 End Class
