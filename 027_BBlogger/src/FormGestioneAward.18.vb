@@ -547,9 +547,7 @@ Partial Public Class FormGestioneAward
                 ' Rows(I) below assumes these are the first rows in the grid. The method also adds
                 ' columns without clearing any, so it expects an empty grid.
                 gAW.GridAward.Rows.Add(aryList.Count)
-                ' Columns("ENTITY") finds the column added as "entity" because DataGridView looks
-                ' up column names case-insensitively.
-                gAW.GridAward.Columns("ENTITY").HeaderText = "ENTITY (" & aryList.Count & ")"
+                gAW.GridAward.Columns("entity").HeaderText = "ENTITY (" & aryList.Count & ")"
 
                 Dim arValore() As String
                 ' The Short index limits the list to 32767 entries.

@@ -6,7 +6,7 @@ Partial Public Class FormMaintenance
     ''' (Escape, backup, restore) saves it. If neither option in a radio pair is checked, that key
     ''' is not written and the earlier ini value stays.
     ''' </summary>
-    Private Sub FormMaintenance_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub FormMaintenance_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If OptOffice.Checked = True Then
             BBL.OptDocuments = ClassBBlogger.DOCUMENTI.MS
             Call ScriviFileIniBBlogger("MainConfiguration", "DocumentsType", "0")
@@ -55,7 +55,7 @@ Partial Public Class FormMaintenance
 
     End Sub
 
-    Private Sub FormKeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub FormKeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' Escape goes through Close, so the same closing save runs as for the close button.
         If e.KeyCode = Keys.Escape Then
             Me.Close()

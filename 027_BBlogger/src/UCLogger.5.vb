@@ -393,7 +393,7 @@ Partial Public Class UCLogger
             ' the window title stays blank.
             numdxcc = GridLog.Rows(GridLog.SelectedRows(0).Index).Cells(1).Value
             sigla = ""
-            If Not GridLog.Columns("dxcc") Is Nothing Then
+            If Not GridLog.Columns("DXCC") Is Nothing Then
                 sigla = GridLog.Rows(GridLog.SelectedRows(0).Index).Cells("dxcc").Value
             End If
             Dim myform As New FormStatusDxcc

@@ -60,6 +60,10 @@ Public Class TerminalTests
             t.Parte(Of TextBox)("TextRSTr").Text = "579"
             t.Term.SalvaQsoBBterm()
             Dim q = t.Qso("IK2ABC")
+            For Each r As DataRow In t.Bbl.TabellaParametri("SELECT LOGNAME, CALLSIGN FROM mylog").Rows
+                Console.WriteLine("DBG " & r(0) & "|" & r(1))
+            Next
+            Console.WriteLine("DBG V " & CType(Terminale.Globale.GetField("VistaLogOM").GetValue(Nothing), ClassBBlogger.VISTALOG).LOGNAME & " " & t.Bbl.dbMainPath)
             Assert.Equal(1, q.Rows.Count)
             Assert.Equal("PSK31", q.Rows(0)("MODO"))
             Assert.Equal("20m", q.Rows(0)("BANDA"))

@@ -121,16 +121,119 @@ Public Class ToolsTests
                                                                                             Parte(Of CheckBox)(x, "chkFt").Checked = True
                                                                                             Parte(Of Button)(x, "btnAggiungi").PerformClick()
                                                                                             righe = Parte(Of DataGridView)(x, "dgvRegole").Rows.Count
-                                                                                            x.Close()
+                                                                                            x.BeginInvoke(Sub() x.Close())
                                                                                         End Sub)
             Assert.True(righe > 0)
             Assert.True(IO.File.Exists(xml))
             Dim riletto As Integer
             Durante(Sub() Call New FormFilterFrMode().ShowDialog(), "FormFilterFrMode", Sub(x)
                                                                                             riletto = Parte(Of DataGridView)(x, "dgvRegole").Rows.Count
-                                                                                            x.Close()
+                                                                                            x.BeginInvoke(Sub() x.Close())
                                                                                         End Sub)
             Assert.Equal(righe, riletto)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ManagerSavedInFormManagerIsListedAndFound()
+        Using p As New Programma()
+            Dim f As New FormManager()
+            f.Show()
+            Parte(Of TabControl)(f, "TabControl1").SelectedTab = Parte(Of TabPage)(f, "TabNewManager")
+            Parte(Of TextBox)(f, "TextCall").Text = "ZZ9ZZ"
+            Parte(Of TextBox)(f, "TextManager").Text = "IK0MGR"
+            Parte(Of Button)(f, "Btnsave").PerformClick()
+            Dim griglia = Parte(Of DataGridView)(f, "DataGridMng")
+            Attendi(Function() griglia.Rows.Cast(Of DataGridViewRow).Any(Function(r) CStr(r.Cells("callsign").Value) = "ZZ9ZZ"), 10)
+            Assert.Equal("IK0MGR", CStr(griglia.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("callsign").Value) = "ZZ9ZZ").Cells("manager").Value))
+            Parte(Of TabControl)(f, "TabControl1").SelectedIndex = 0
+            Parte(Of Object)(f, "TextFind").Text = "ZZ9ZZ"
+            Parte(Of Object)(f, "BtnFindCall").PerformClick()
+            Assert.Equal("ZZ9ZZ", CStr(griglia.CurrentRow.Cells("callsign").Value))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub QslManagerListsTheQsosWhoseQslIsNotReceived()
+        Using p As New Programma()
+            p.Qso("TestLog", "DL1ABC", "20m", "GERMANY", #2024-03-01 10:00#)
+            p.Qso("TestLog", "OE1XYZ", "40m", "AUSTRIA", #2024-03-02 11:00#)
+            p.Bbl.ExecSqlParametri("UPDATE mylog SET QSLR=? WHERE CALLSIGN=?", "Y", "OE1XYZ")
+            Dim f As New FormQslMan()
+            f.Show()
+            Parte(Of ToolStripItem)(f, "ToolQslNotRx").PerformClick()
+            Dim g = Parte(Of DataGridView)(f, "GridQsl")
+            Assert.Equal({"DL1ABC"}, g.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("CALLSIGN").Value)).ToArray())
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SettingsWindowSavesItsChoicesInBBLconfigWhenClosedWithEscapeAndShowsThemAgain()
+        Using p As New Programma()
+            Dim f As New FormMaintenance()
+            f.Show()
+            Parte(Of TextBox)(f, "txtRtrUDP").Text = "12345"
+            Parte(Of TextBox)(f, "txtNote1").Text = "QSO to rig"
+            Parte(Of CheckBox)(f, "CheckAutoComplete").Checked = True
+            Chiama(f, "OnKeyDown", New KeyEventArgs(Keys.Escape))
+            Assert.True(f.IsDisposed)
+            Dim leggi = Function(s As String, k As String) CStr(Globale.GetMethod("LeggeFileIniBBLogger").Invoke(Nothing, New Object() {s, k}))
+            Assert.Equal("12345", leggi("Rotator", "Port"))
+            Assert.Equal("1", leggi("MainConfiguration", "CompleteCallsign"))
+            Dim g As New FormMaintenance()
+            g.Show()
+            Assert.Equal("12345", Parte(Of TextBox)(g, "txtRtrUDP").Text)
+            Assert.Equal("QSO to rig", Parte(Of TextBox)(g, "txtNote1").Text)
+            Assert.True(Parte(Of CheckBox)(g, "CheckAutoComplete").Checked)
+            g.Close()
+        End Using
+    End Sub
+
+    Private Shared Sub LogSpedizione(ByVal p As Programma)
+        p.Bbl.ExecSqlParametri("INSERT INTO viste (MYCALL, LOGNAME, TIPOLOG, AWD_REF, AWD_ENUM, EXPTYPE, FAVORITEBANDS, FAVORITEMODES, CUSTOMMODES) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?)",
+                               "IK0TST", "DXpedition", 1, "I-001", "1;0", "IOTA", "", "", "FT8;")
+        Globale.GetField("VistaLogOM").SetValue(Nothing, p.Bbl.GetMyVistaData("DXpedition"))
+    End Sub
+
+    <Fact>
+    Public Sub ExpeditionQsoIsLoggedWithItsCountryInTheExpeditionLog()
+        Using p As New Programma()
+            LogSpedizione(p)
+            Dim f As New FormExpedition()
+            f.Show()
+            Dim call1 = Parte(Of TextBox)(f, "TextCall")
+            call1.Text = "DL1ABC"
+            call1.Modified = True
+            Chiama(f, "FindDataCall")
+            Durante(Sub() Parte(Of Button)(f, "BtnSave").PerformClick())
+            f.Close()
+            Dim r = p.Bbl.TabellaParametri("SELECT * FROM mylog WHERE LOGNAME=? AND CALLSIGN=?", "DXpedition", "DL1ABC")
+            Assert.Equal(1, r.Rows.Count)
+            Assert.Equal(230, CInt(r.Rows(0)("CODEDXCC")))
+            Assert.Equal(1, CInt(r.Rows(0)("TIPO_LOG")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PartialCallsWindowOfTheExpeditionOffersTheCallsOfTheLogAndFillsTheOneChosen()
+        Using p As New Programma()
+            LogSpedizione(p)
+            p.Qso("DXpedition", "DL1ABC", "20m", "GERMANY", #2024-03-01 10:00#)
+            p.Qso("DXpedition", "OE1XYZ", "40m", "AUSTRIA", #2024-03-02 11:00#)
+            Dim f As New FormExpedition()
+            f.Show()
+            Parte(Of CheckBox)(f, "CheckPartial").Checked = True
+            Parte(Of TextBox)(f, "TextCall").Text = "L1"
+            Dim c = CType(Application.OpenForms("FormExpCalls"), FormExpCalls)
+            Dim lista = Parte(Of ListView)(c, "ListCalls")
+            Assert.Equal({"DL1ABC"}, lista.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
+            lista.Items(0).Selected = True
+            Chiama(c, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+            Assert.Equal("DL1ABC", Parte(Of TextBox)(f, "TextCall").Text)
+            f.Close()
+            c.Close()
         End Using
     End Sub
 End Class
