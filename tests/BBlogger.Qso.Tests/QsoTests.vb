@@ -102,40 +102,26 @@ Public Class QsoTests
     End Sub
 
     <Fact>
-    Public Sub SearchF3FindsTheCallInTheOpenLog()
-        Using l As New LogAperto()
-            l.Logga("DL1ABC").Close()
-            l.Logga("OE1XYZ").Close()
-            Dim trovati As New List(Of String)
-            Dim idVisibile As Boolean = True
-            Durante(Sub() l.Logger.SearchLog(), "FormRicerche",
-                    Sub(f)
-                        Parte(Of TextBox)(f, "TextFind").Text = "OE1"
-                        Chiama(f, "AvviaRicerca")
-                        Dim g = Parte(Of DataGridView)(f, "GridFound")
-                        trovati.AddRange(g.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("CALLSIGN").Value)))
-                        idVisibile = g.Columns("ID").Visible
-                        f.Close()
-                    End Sub)
-            Assert.Equal({"OE1XYZ"}, trovati)
-            Assert.False(idVisibile)
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub QsoDeletedFromTheSearchLeavesItsOwnRowOfTheLogView()
         Using l As New LogAperto()
             Dim chiamate = LoggaTre(l)
             ' the middle row of the log view, neither the first nor the last
             Dim via = CStr(l.Griglia.Rows(1).Cells("CALLSIGN").Value)
+            Dim trovati As New List(Of String)
+            Dim idVisibile As Boolean = True
             Durante(Sub() l.Logger.SearchLog(), "FormRicerche",
                     Sub(f)
                         Parte(Of TextBox)(f, "TextFind").Text = via
                         Chiama(f, "AvviaRicerca")
-                        Parte(Of DataGridView)(f, "GridFound").Rows(0).Selected = True
+                        Dim g = Parte(Of DataGridView)(f, "GridFound")
+                        trovati.AddRange(g.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("CALLSIGN").Value)))
+                        idVisibile = g.Columns("ID").Visible
+                        g.Rows(0).Selected = True
                         Parte(Of ToolStripMenuItem)(f, "MenuEliminaQSO").PerformClick()
                         f.Close()
                     End Sub)
+            Assert.Equal({via}, trovati)
+            Assert.False(idVisibile)
             Assert.Equal(0, l.Qso(via).Rows.Count)
             For Each c In chiamate
                 Assert.Equal(If(c = via, 0, 1), Righe(l.Griglia, c))

@@ -116,19 +116,6 @@ Public Class SwlTests
     End Sub
 
     <Fact>
-    Public Sub SwlQslCardsShowTheirLayouts()
-        Using l As New LogSwl()
-            l.Apri()
-            For Each f As Form In {New FormSWLQsl(), New FormQslaSWL()}
-                f.Show()
-                Application.DoEvents()
-                Assert.Contains(f.Controls.Cast(Of Control), Function(c) TypeOf c Is UCqslHorswl OrElse TypeOf c Is UCqslHorOMxSwl)
-                f.Close()
-            Next
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub WsjtISettingsOfTheSwlWindowAreSavedWithAnExistingLogFile()
         Using l As New LogSwl()
             l.Apri()

@@ -3,6 +3,9 @@ Imports AxMMVARILib
 Imports Xunit
 Imports BBlogger
 
+' the program's state is global (BBL, the open log, the program folder): one test at a time
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>The BBTERMINAL tab's jobs through its own controls, on a copy of the program's folder.</summary>
 Public Class TerminalTests
 
@@ -60,10 +63,6 @@ Public Class TerminalTests
             t.Parte(Of TextBox)("TextRSTr").Text = "579"
             t.Term.SalvaQsoBBterm()
             Dim q = t.Qso("IK2ABC")
-            For Each r As DataRow In t.Bbl.TabellaParametri("SELECT LOGNAME, CALLSIGN FROM mylog").Rows
-                Console.WriteLine("DBG " & r(0) & "|" & r(1))
-            Next
-            Console.WriteLine("DBG V " & CType(Terminale.Globale.GetField("VistaLogOM").GetValue(Nothing), ClassBBlogger.VISTALOG).LOGNAME & " " & t.Bbl.dbMainPath)
             Assert.Equal(1, q.Rows.Count)
             Assert.Equal("PSK31", q.Rows(0)("MODO"))
             Assert.Equal("20m", q.Rows(0)("BANDA"))

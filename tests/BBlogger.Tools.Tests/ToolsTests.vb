@@ -236,4 +236,62 @@ Public Class ToolsTests
             c.Close()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub QsoHistoryListsTheQsosWithTheCallOfTheOpenLog()
+        Using p As New Programma()
+            p.Qso("TestLog", "DL1ABC", "20m", "GERMANY", #2024-03-01 10:00#)
+            p.Qso("TestLog", "DL1ABC", "40m", "GERMANY", #2024-03-05 10:00#)
+            p.Qso("TestLog", "OE1XYZ", "40m", "AUSTRIA", #2024-03-02 11:00#)
+            Dim f As New FormStoricoQso With {.Parcall = "DL1ABC"}
+            f.Show()
+            Dim g = Parte(Of DataGridView)(f, "GridQso")
+            Assert.Equal({"40m", "20m"}, g.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("BAND").Value)).ToArray())
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub QsoFoundByBandInTheSearchIsMarkedQslReceived()
+        Using p As New Programma()
+            p.Qso("TestLog", "DL1ABC", "20m", "GERMANY", #2024-03-01 10:00#)
+            p.Qso("TestLog", "OE1XYZ", "40m", "AUSTRIA", #2024-03-02 11:00#)
+            Dim f As New FormRicerche()
+            f.Show()
+            Parte(Of ComboBox)(f, "CmbFind").SelectedIndex = 6
+            Parte(Of ComboBox)(f, "CmbJolly").Text = "40m"
+            Chiama(f, "AvviaRicerca")
+            Dim g = Parte(Of DataGridView)(f, "GridFound")
+            Assert.Equal({"OE1XYZ"}, g.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("CALLSIGN").Value)).ToArray())
+            g.Rows(0).Selected = True
+            Parte(Of ToolStripMenuItem)(f, "MenuQslRY").PerformClick()
+            Assert.Equal("Y", CStr(g.Rows(0).Cells("QSLr").Value))
+            f.Close()
+            Assert.Equal("Y", CStr(p.Bbl.TabellaParametri("SELECT QSLR FROM mylog WHERE CALLSIGN=?", "OE1XYZ").Rows(0)(0)))
+            Assert.Equal("N", CStr(p.Bbl.TabellaParametri("SELECT QSLR FROM mylog WHERE CALLSIGN=?", "DL1ABC").Rows(0)(0)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AwardListChosenInTheDataViewerIsShown()
+        Using p As New Programma()
+            Dim aw As New ClassAward()
+            aw.OpenConnToDBAward("IOTA")
+            ' the program's OleDb stand-in (System.Data.OleDb.OleDbCommand of BBlogger.exe) on the award database
+            Dim c As Object = Activator.CreateInstance(GetType(ClassAward).Assembly.GetType("System.Data.OleDb.OleDbCommand"), "INSERT INTO IOTA (IOTA_REF, island_name, Country, name_island, Code) VALUES (?, ?, ?, ?, ?)", aw.ObjConDBAward)
+            For Each v In {"EU-005", "Great Britain", "England", "Great Britain", "G"}
+                c.Parameters.AddWithValue("?", v)
+            Next
+            c.ExecuteNonQuery()
+            aw.ObjConDBAward.Close()
+            Dim f As New FormDataViewer()
+            f.Show()
+            Parte(Of ToolStripComboBox)(f, "CmbDatabase").Text = "IOTA_ISLANDS"
+            Parte(Of ToolStripButton)(f, "BtnView").PerformClick()
+            Dim g = Parte(Of DataGridView)(f, "GridDB")
+            Assert.True(g.Visible)
+            Assert.Equal("EU-005", CStr(g.Rows(0).Cells("REF").Value))
+            f.Close()
+        End Using
+    End Sub
 End Class
