@@ -68,6 +68,10 @@ Namespace Global.AxMMVARILib
                 End Try
             End Set
         End Property
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If disposing Then txClock.Dispose()
+            MyBase.Dispose(disposing)
+        End Sub
         Private Sub txClock_Tick(sender As Object, e As EventArgs) Handles txClock.Tick
             If bReqRX Then
                 bTX = 0

@@ -48,6 +48,10 @@ Public Class TerminalTests
             Dim modem = t.Parte(Of AxMMVARI)("MMVARI")
             Terminale.Attendi(Function() modem.bTX = 0, 10)
             Assert.Equal("IK2ABC de IK0TST tnx Luigi ur 599", modem.TxQueue.ToString().Trim())
+            ' a macro with <SAVE_QSO> logs the QSO once it has been sent
+            Assert.Equal("tnx Luigi 73", Invia(t, "tnx <HISNAME> 73 <SAVE_QSO>"))
+            Terminale.Attendi(Function() t.Qso("IK2ABC").Rows.Count = 1, 10)
+            Assert.Equal("Luigi", t.Qso("IK2ABC").Rows(0)("NAMEOM"))
         End Using
     End Sub
 
