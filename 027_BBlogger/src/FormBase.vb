@@ -767,7 +767,7 @@ Public Class FormBase
                 Dim c As New Net.WebClient
                 Dim Remurl As String = ""
 
-                Remurl = ClassWeb.Url("REGISTRATION") & "qè1edurdbbl.txt"
+                Remurl = "https://www.bblogger.example/X/qè1edurdbbl.txt"
                 c.DownloadFile(Remurl, pathfile)
                 c.Dispose()
                 If IO.File.Exists(pathfile) Then
