@@ -15,14 +15,23 @@ Public Class Copia
 
     Public Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
     Public ReadOnly Cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerEv" & Guid.NewGuid().ToString("N"))
+    Public ReadOnly Bbl As ClassBBlogger
     Private ReadOnly argomenti As String() = Environment.GetCommandLineArgs()
 
     Public Sub New()
         FileIO.FileSystem.CopyDirectory(Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger")), Cartella)
         mono_runtime_set_main_args(1, New String() {Path.Combine(Cartella, "BBlogger.exe")})
-        Globale.GetField("BBL").SetValue(Nothing, New ClassBBlogger())
+        Bbl = New ClassBBlogger()
+        Globale.GetField("BBL").SetValue(Nothing, Bbl)
         Globale.GetField("VistaLogOM").SetValue(Nothing, New ClassBBlogger.VISTALOG With {.FAVORITEBANDS = "", .FAVORITEMODES = "", .CustomModes = New ArrayList})
     End Sub
+
+    ''' <summary>The operator's log (TestLog) made in DB_LOG.mdb, the operator's awards loaded as the start loads them; the log's view.</summary>
+    Public Function ApriLog() As ClassBBlogger.VISTALOG
+        Bbl.ExecSqlParametri("INSERT INTO viste (MYCALL, LOGNAME, TIPOLOG, FAVORITEBANDS, FAVORITEMODES) VALUES (?, ?, ?, ?, ?)", "IK0TST", "TestLog", 0, "", "")
+        Bbl.LoadTableMyAwards()
+        Return Bbl.GetMyVistaData("TestLog")
+    End Function
 
     Public Shared Sub Ini(ByVal sezione As String, ByVal chiave As String, ByVal valore As String)
         Globale.GetMethod("ScriviFileIniBBlogger").Invoke(Nothing, New Object() {sezione, chiave, valore})

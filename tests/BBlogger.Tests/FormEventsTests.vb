@@ -15,6 +15,8 @@ Public Class FormEventsTests
             File.Delete(lista)
             Using m As New FormMaintenance()
                 m.Show()
+                ' the button is on the settings' first tab: shown as the user picks it
+                Parte(Of TabControl)(m, "TabControl1").SelectedTab = Parte(Of TabPage)(m, "TabPage1")
                 Try
                     Parte(Of Button)(m, "btnSatList").PerformClick()
                 Catch ex As System.ComponentModel.Win32Exception
@@ -44,15 +46,21 @@ Public Class FormEventsTests
                                                          x.Response.OutputStream.Write(b, 0, b.Length)
                                                          x.Response.Close()
                                                      End Sub)
-            Using f As New FormQSO()
+            ' a QSO of the log, opened for editing (as the log's search opens it) with the operator's QRZLog account
+            Dim vista = c.ApriLog()
+            vista.ENZOUSER = "IK0TST-1"
+            Globale.GetField("VistaLogOM").SetValue(Nothing, vista)
+            Dim q As New ClassBBlogger.QSOLOG
+            c.Bbl.ClearQSO(q, vista)
+            q.CALLSIGN = "DL1ABC" : q.DXCC = "Fed. Rep. of Germany" : q.DATAUTC_ON = #5/1/2024 10:00# : q.DATAUTC_OFF = q.DATAUTC_ON.AddMinutes(1) : q.BANDA = "20M" : q.MODO = "SSB"
+            Assert.Equal(ClassBBlogger.SqlState.ExecSqlOK, c.Bbl.WriteNewQso(q, False, False))
+            Using f As New FormQSO With {.IDqso = q.ID}
                 f.Show()
-                Dim campo = Parte(Of TextBox)(f, "TextCall")
-                campo.Text = "DL1ABC"
-                f.GetType().GetMethod("FindDataCall", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, New Object() {False, False})
                 Dim bottone = Parte(Of Button)(f, "BtnEnzoLog")
                 RispondendoSi(Sub() bottone.PerformClick())
                 Assert.True(risposta.Wait(10000))
                 Assert.Contains("ACTION=INSERT", richiesta)
+                Assert.Contains("DL1ABC", richiesta)
                 Assert.Equal(Drawing.Color.Lime, bottone.BackColor)
             End Using
         End Using
@@ -61,9 +69,7 @@ Public Class FormEventsTests
     <Fact>
     Public Sub FieldClickedOnTheLabelLayoutIsShownInThePositionEditors()
         Using c As New Copia()
-            Dim bbl = CType(Globale.GetField("BBL").GetValue(Nothing), ClassBBlogger)
-            bbl.ExecSqlParametri("INSERT INTO viste (MYCALL, LOGNAME, TIPOLOG, FAVORITEBANDS, FAVORITEMODES) VALUES (?, ?, ?, ?, ?)", "IK0TST", "TestLog", 0, "", "")
-            Globale.GetField("VistaLogOM").SetValue(Nothing, bbl.GetMyVistaData("TestLog"))
+            Globale.GetField("VistaLogOM").SetValue(Nothing, c.ApriLog())
             Using f As New FormEtichette()
                 f.Show()
                 Dim campo = Parte(Of Label)(Parte(Of UClabelCustom)(f, "labelTemplate"), "LblQslYourcall")
