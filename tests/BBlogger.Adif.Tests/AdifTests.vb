@@ -20,10 +20,10 @@ Public Class AdifTests
                 ' a QSO already in the log: with "Check QSLr" only its received QSL is taken
                 Dim adif = Path.Combine(p.Cartella, "FilesAdif", "qslr.adi")
                 File.WriteAllText(adif, "<EOH><CALL:5>DL1AB <QSO_DATE:8>20230115 <TIME_ON:4>1230 <BAND:3>20m <MODE:3>SSB <QSL_RCVD:1>Y <EOR>")
-                Parte(Of TabControl)(f, "TabControl1").SelectedIndex = 0
-                Parte(Of CheckBox)(f, "CheckQslr").Checked = True
-                Parte(Of TextBox)(f, "TextPathImport").Text = adif
-                Parte(Of Button)(f, "BtnImportAdif").PerformClick()
+                Programma.Parte(Of TabControl)(f, "TabControl1").SelectedIndex = 0
+                Programma.Parte(Of CheckBox)(f, "CheckQslr").Checked = True
+                Programma.Parte(Of TextBox)(f, "TextPathImport").Text = adif
+                Programma.Parte(Of Button)(f, "BtnImportAdif").PerformClick()
                 Assert.Equal(3, p.Qso().Rows.Count)
                 Assert.Equal("Y", p.BBL.TabellaParametri("SELECT qslr FROM mylog WHERE callsign=?", "DL1AB").Rows(0)(0))
             End Using
@@ -36,11 +36,11 @@ Public Class AdifTests
             Using f = p.Importa()
                 Assert.Equal({"F5XYZ", "JA1XYZ"}, p.Esporta(f, 0, 0))
                 ' all QSOs within a date range
-                Parte(Of CheckBox)(f, "CheckDate").Checked = True
-                Parte(Of DateTimePicker)(f, "MinDate").Value = #1/15/2023#
-                Parte(Of DateTimePicker)(f, "TimeMin").Value = #1/1/2023 12:31:00#
-                Parte(Of DateTimePicker)(f, "MaxDate").Value = #1/17/2023#
-                Parte(Of DateTimePicker)(f, "TimeMax").Value = #1/1/2023 06:59:00#
+                Programma.Parte(Of CheckBox)(f, "CheckDate").Checked = True
+                Programma.Parte(Of DateTimePicker)(f, "MinDate").Value = #1/15/2023#
+                Programma.Parte(Of DateTimePicker)(f, "TimeMin").Value = #1/1/2023 12:31:00#
+                Programma.Parte(Of DateTimePicker)(f, "MaxDate").Value = #1/17/2023#
+                Programma.Parte(Of DateTimePicker)(f, "TimeMax").Value = #1/1/2023 06:59:00#
                 Assert.Equal({"F5XYZ"}, p.Esporta(f, 0, 1))
             End Using
         End Using
@@ -84,8 +84,8 @@ Public Class AdifTests
             Dim file = Path.Combine(p.Cartella, "FilesAdif", "scelti.adi")
             Using m As New MenuExportAdif With {.ListOfId = New ArrayList From {p.Qso().Rows(0)("id"), p.Qso().Rows(2)("id")}}
                 m.Show()
-                Parte(Of TextBox)(m, "TextPathExport").Text = file
-                Parte(Of Button)(m, "BtnExportAdif").PerformClick()
+                Programma.Parte(Of TextBox)(m, "TextPathExport").Text = file
+                Programma.Parte(Of Button)(m, "BtnExportAdif").PerformClick()
             End Using
             Assert.Equal({"<CALL:5>DL1AB", "<CALL:6>JA1XYZ"}, IO.File.ReadAllLines(file).Where(Function(r) r.StartsWith("<CALL:")))
         End Using
@@ -114,8 +114,8 @@ Public Class AdifTests
             Dim prima = Directory.GetFiles(cartella)
             Using q As New FormQslMan
                 q.Show()
-                Parte(Of ToolStripButton)(q, "ToolQslNotSent").PerformClick()
-                Parte(Of ToolStripButton)(q, "BtnPrint").PerformClick()
+                Programma.Parte(Of ToolStripButton)(q, "ToolQslNotSent").PerformClick()
+                Programma.Parte(Of ToolStripButton)(q, "BtnPrint").PerformClick()
             End Using
             Dim nuovo As String = Nothing
             For i = 1 To 50

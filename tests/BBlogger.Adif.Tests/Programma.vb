@@ -11,6 +11,10 @@ Imports BBlogger
 Public NotInheritable Class Programma
     Implements IDisposable
 
+    ' Application.StartupPath is the folder of the process's first argument: the copy's BBlogger.exe.
+    <DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
+    End Function
 
     Private Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
     Private ReadOnly argomenti As String() = Environment.GetCommandLineArgs()
@@ -54,6 +58,10 @@ Public NotInheritable Class Programma
         End Get
     End Property
 
+    ''' <summary>A designer control (a Friend member of BBlogger.exe), taken by name.</summary>
+    Public Shared Function Parte(Of T)(ByVal o As Object, ByVal nome As String) As T
+        Return CType(o.GetType().GetProperty(nome, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(o), T)
+    End Function
 
     ''' <summary>The QSOs of MAINLOG: call, DXCC code, mode, band.</summary>
     Public Function Qso() As DataTable

@@ -10,6 +10,10 @@ Imports BBlogger
 ''' holding an operator, a log with a few QSOs and a few award reference rows.</summary>
 Public Class AwardsTests
 
+    ' Application.StartupPath is the folder of the process's first argument: set to the copy's BBlogger.exe.
+    <DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
+    End Function
 
     Private Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
 

@@ -10,10 +10,17 @@ Imports BBlogger
 ''' DX cluster stand-in (stubs/DxCluster) listens; a copy of the program's folder holds operator I1TEST.</summary>
 Public Class ClusterTests
 
+    ' Application.StartupPath is the folder of the process's first argument: set to the copy's BBlogger.exe.
+    <DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
+    End Function
 
     Private Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
 
     ' The designer's controls are Friend members of BBlogger.exe: taken by name.
+    Private Shared Function Parte(Of T)(ByVal o As Object, ByVal nome As String) As T
+        Return CType(o.GetType().GetProperty(nome, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(o), T)
+    End Function
 
     Private Shared Sub Riga(ByVal db As String, ByVal tabella As String, ByVal colonne As String, ParamArray valori As Object())
         Using c As New SqliteConnection("Data Source=" & db)

@@ -11,6 +11,9 @@ Imports BBlogger
 Public Class PrintTests
     Implements IDisposable
 
+    <DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
+    End Function
 
     Private Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
     Private ReadOnly cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerPrint" & Guid.NewGuid().ToString("N"))
@@ -63,6 +66,9 @@ Public Class PrintTests
         Directory.Delete(cartella, True)
     End Sub
 
+    Private Shared Function Parte(Of T)(ByVal o As Object, ByVal nome As String) As T
+        Return CType(o.GetType().GetProperty(nome, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(o), T)
+    End Function
 
     Private Shared Sub Attendi(ByVal condizione As Func(Of Boolean))
         Dim fine As Date = Now.AddSeconds(20)

@@ -13,6 +13,10 @@ Imports BBlogger
 ''' its own code from a copy of the program's folder, and the files the two sides exchange.</summary>
 Public Class ProgramsTests
 
+    ' Application.StartupPath is the folder of the process's first argument: it is set to the copy's BBlogger.exe.
+    <DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
+    End Function
 
     Private Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
 

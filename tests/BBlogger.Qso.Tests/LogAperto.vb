@@ -11,6 +11,10 @@ Imports BBlogger
 Public Class LogAperto
     Implements IDisposable
 
+    ' Application.StartupPath is the folder of the process's first argument: the copy's BBlogger.exe.
+    <DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
+    End Function
 
     Public Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
     Public ReadOnly Cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerQso" & Guid.NewGuid().ToString("N"))
@@ -48,6 +52,10 @@ Public Class LogAperto
         End Get
     End Property
 
+    ''' <summary>The controls of the program's forms are Friend members: taken by name.</summary>
+    Public Shared Function Parte(Of T)(ByVal o As Object, ByVal nome As String) As T
+        Return CType(o.GetType().GetProperty(nome, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(o), T)
+    End Function
 
     Public Shared Function Chiama(ByVal o As Object, ByVal nome As String, ParamArray argomenti() As Object) As Object
         Return o.GetType().GetMethod(nome, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(o, argomenti)

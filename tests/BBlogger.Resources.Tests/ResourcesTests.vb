@@ -8,6 +8,11 @@ Imports BBlogger
 ''' <summary>BBlogger's windows built from their embedded resources, in every language the program offers.</summary>
 Public Class ResourcesTests
 
+    ' Application.StartupPath is the folder of the process's first argument: set to a copy of the program's
+    ' folder, where ClassBBlogger finds its settings and database.
+    <DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
+    End Function
 
     Private Shared Sub NellaCartellaDelProgramma(ByVal prova As Action(Of ClassBBlogger))
         Dim programma As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger"))

@@ -8,7 +8,15 @@ Imports BBlogger
 ''' <summary>The start of the program through its own main window (FormBase), from a copy of the program's folder.</summary>
 Public Class StartTests
 
+    ' Application.StartupPath is the folder of the process's first argument: it is set to the copy's BBlogger.exe,
+    ' as when the program is started from there.
+    <DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
+    End Function
 
+    Private Shared Function Parte(Of T)(ByVal o As Object, ByVal nome As String) As T
+        Return CType(o.GetType().GetProperty(nome, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(o), T)
+    End Function
 
     Private Shared Sub Copia(ByVal da As String, ByVal a As String)
         Directory.CreateDirectory(a)

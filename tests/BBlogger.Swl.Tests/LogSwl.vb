@@ -11,6 +11,10 @@ Imports BBlogger
 Public Class LogSwl
     Implements IDisposable
 
+    ' Application.StartupPath is the folder of the process's first argument: the copy's BBlogger.exe.
+    <DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
+    End Function
 
     Public Const Ascoltatore As String = "I1-12345"
     Public Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
@@ -55,6 +59,10 @@ Public Class LogSwl
         End Get
     End Property
 
+    ''' <summary>The controls of the program's forms are Friend members: taken by name.</summary>
+    Public Shared Function Parte(Of T)(ByVal o As Object, ByVal nome As String) As T
+        Return CType(o.GetType().GetProperty(nome, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(o), T)
+    End Function
 
     Public Shared Sub Attendi(ByVal condizione As Func(Of Boolean), ByVal secondi As Integer)
         Dim fine = Now.AddSeconds(secondi)

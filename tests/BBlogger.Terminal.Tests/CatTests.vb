@@ -15,7 +15,7 @@ Public Class CatTests
                 f.Show()
                 Application.DoEvents()
                 ' no radio answers: the menu stays unchecked, the rig is not in use
-                Assert.False(Parte(Of ToolStripMenuItem)(f, "MenuCATic7300").Checked)
+                Assert.False(Terminale.Parte(Of ToolStripMenuItem)(f, "MenuCATic7300").Checked)
                 Dim bbl = CType(Terminale.Globale.GetField("BBL").GetValue(Nothing), ClassBBlogger)
                 Assert.False(bbl.usaCATic7300)
                 Terminale.Globale.GetField("ChiudiSubito").SetValue(Nothing, True)

@@ -33,9 +33,9 @@ Public Class TerminalTests
             Terminale.Durante(Sub() Terminale.Chiama(t.Term, "Macro1MouseDown", macro1, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0)),
                               "FormMacro",
                               Sub(f)
-                                  Parte(Of TextBox)(f, "TextHeader").Text = "ANS"
-                                  Parte(Of TextBox)(f, "TextMacro").Text = "<HISCALL> de <MYCALL> tnx <HISNAME> ur <MYRSQ>"
-                                  Parte(Of Button)(f, "BtnOk").PerformClick()
+                                  Terminale.Parte(Of TextBox)(f, "TextHeader").Text = "ANS"
+                                  Terminale.Parte(Of TextBox)(f, "TextMacro").Text = "<HISCALL> de <MYCALL> tnx <HISNAME> ur <MYRSQ>"
+                                  Terminale.Parte(Of Button)(f, "BtnOk").PerformClick()
                               End Sub)
             Assert.Equal("ANS", macro1.Text)
             t.Parte(Of RichTextBox)("Rxwindow").Text = "IK2ABC name Luigi"
@@ -94,9 +94,9 @@ Public Class TerminalTests
             ' SETTING: reports with a contest number
             Terminale.Durante(Sub() t.Parte(Of ToolStripButton)("Btnsetting").PerformClick(), "FormSetBBterm",
                               Sub(f)
-                                  Parte(Of ComboBox)(f, "ComboPort").Text = "NONE"
-                                  Parte(Of RadioButton)(f, "OptRptNumber").Checked = True
-                                  Parte(Of Button)(f, "BtnSet").PerformClick()
+                                  Terminale.Parte(Of ComboBox)(f, "ComboPort").Text = "NONE"
+                                  Terminale.Parte(Of RadioButton)(f, "OptRptNumber").Checked = True
+                                  Terminale.Parte(Of Button)(f, "BtnSet").PerformClick()
                               End Sub)
             Assert.Equal("1", t.Ini("MainConfiguration", "RsqType"))
             Assert.Equal("NONE", t.Ini("MainConfiguration", "Comport"))
@@ -104,10 +104,10 @@ Public Class TerminalTests
             ' MY TAG: the station data of the macros
             Terminale.Durante(Sub() t.Parte(Of ToolStripButton)("BtnMytag").PerformClick(), "FormUserBBterm",
                               Sub(f)
-                                  Dim dati = Parte(Of DataGridView)(f, "DataTag")
+                                  Dim dati = Terminale.Parte(Of DataGridView)(f, "DataTag")
                                   dati.Rows(1).Cells(1).Value = "Marco"
                                   dati.Rows(5).Cells(1).Value = "FT-991"
-                                  Parte(Of Button)(f, "BtnStart").PerformClick()
+                                  Terminale.Parte(Of Button)(f, "BtnStart").PerformClick()
                               End Sub)
             Assert.Equal("Marco", t.Ini("MainConfiguration", "MYNAME"))
             ' mode and band stay for the next time the tab opens
@@ -136,11 +136,11 @@ Public Class TerminalTests
             Assert.Equal("2", t.Parte(Of Label)("LblPoints").Text)
             Using p As New FormPontScore()
                 p.Show()
-                Dim griglia = Parte(Of DataGridView)(p, "DGrid")
+                Dim griglia = Terminale.Parte(Of DataGridView)(p, "DGrid")
                 Assert.Equal(1, griglia.Rows(1).Cells(1).Value)
                 Assert.Equal("Tot. QSOs", griglia.Rows(9).Cells(0).Value)
                 Assert.Equal(2, griglia.Rows(9).Cells(3).Value)
-                Assert.Equal("Final Points : 2", Parte(Of Label)(p, "LblFinPoint").Text)
+                Assert.Equal("Final Points : 2", Terminale.Parte(Of Label)(p, "LblFinPoint").Text)
             End Using
         End Using
     End Sub

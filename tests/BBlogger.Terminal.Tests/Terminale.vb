@@ -11,6 +11,10 @@ Imports BBlogger
 Public Class Terminale
     Implements IDisposable
 
+    ' Application.StartupPath is the folder of the process's first argument: the copy's BBlogger.exe.
+    <DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
+    End Function
 
     Public Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
     Public ReadOnly Cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerTerm" & Guid.NewGuid().ToString("N"))
@@ -39,7 +43,7 @@ Public Class Terminale
         Globale.GetField("MyLogger").SetValue(Nothing, logger)
         finestra.Controls.Add(logger)
         finestra.Show()
-        Attendi(Function() ProgrammaCopiato.Parte(Of DataGridView)(logger, "GridLog").DataSource IsNot Nothing, 20)
+        Attendi(Function() Parte(Of DataGridView)(logger, "GridLog").DataSource IsNot Nothing, 20)
         Apri()
     End Sub
 
@@ -59,9 +63,13 @@ Public Class Terminale
         Return CStr(Globale.GetMethod("LeggeFileIniBBTerm").Invoke(Nothing, New Object() {sezione, chiave}))
     End Function
 
+    ''' <summary>The controls of the program's forms are Friend members: taken by name.</summary>
+    Public Shared Function Parte(Of T)(ByVal o As Object, ByVal nome As String) As T
+        Return CType(o.GetType().GetProperty(nome, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(o), T)
+    End Function
 
     Public Function Parte(Of T)(ByVal nome As String) As T
-        Return ProgrammaCopiato.Parte(Of T)(Term, nome)
+        Return Parte(Of T)(Term, nome)
     End Function
 
     Public Shared Function Chiama(ByVal o As Object, ByVal nome As String, ParamArray argomenti() As Object) As Object

@@ -8,6 +8,10 @@ Imports BBlogger
 Public Class Copia
     Implements IDisposable
 
+    ' Application.StartupPath is the folder of the process's first argument: the copy's BBlogger.exe.
+    <DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
+    End Function
 
     Public Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
     Public ReadOnly Cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerEv" & Guid.NewGuid().ToString("N"))
@@ -33,6 +37,10 @@ Public Class Copia
         Globale.GetMethod("ScriviFileIniBBlogger").Invoke(Nothing, New Object() {sezione, chiave, valore})
     End Sub
 
+    ''' <summary>The designer's controls are Friend members of BBlogger.exe: taken by name.</summary>
+    Public Shared Function Parte(Of T)(ByVal o As Object, ByVal nome As String) As T
+        Return CType(o.GetType().GetProperty(nome, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(o), T)
+    End Function
 
     ''' <summary>Raises a control's event as a user's action does, through its protected On... method.</summary>
     Public Shared Sub Solleva(ByVal c As Control, ByVal metodo As String, ByVal e As EventArgs)

@@ -12,6 +12,10 @@ Imports BBlogger
 ''' stand-in server of stubs/WebServices (started here on a free port of 127.0.0.1, with its data folder).</summary>
 Public Class WebTests
 
+    ' Application.StartupPath is the folder of the process's first argument: it is set to the copy's BBlogger.exe.
+    <DllImport("__Internal")>
+    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
+    End Function
 
     Private Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
     Private Shared ReadOnly Radice As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
@@ -70,6 +74,9 @@ Public Class WebTests
         Globale.GetField("VistaLogOM").SetValue(Nothing, vista)
     End Sub
 
+    Private Shared Function Parte(Of T)(ByVal o As Object, ByVal nome As String) As T
+        Return CType(o.GetType().GetProperty(nome, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(o), T)
+    End Function
 
     Private Shared Sub Chiama(ByVal o As Object, ByVal nome As String, ParamArray argomenti As Object())
         o.GetType().GetMethod(nome, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(o, argomenti)
