@@ -98,14 +98,12 @@ namespace LogOM.BL
                     // progress value sent is 2.
                     int i = 1;
 
-                    // The file opens with <EOH> and a preamble of free text. The header fields
-                    // follow, and the header is closed again at the final AppendLine below.
-                    StringBuilder stringBuilder = new StringBuilder("<EOH>");
-                    stringBuilder.AppendLine();
+                    // The file opens with a preamble of free text. The header fields follow, and
+                    // the header is closed by the one <EOH> at the final AppendLine below.
+                    StringBuilder stringBuilder = new StringBuilder();
                     stringBuilder.AppendLine("ADIF EXPORTED BY " + Assembly.GetExecutingAssembly().GetName().Version.ToString());
                     stringBuilder.AppendLine("Copyright VALDEVEX");
                     stringBuilder.AppendLine("Date: " + DateTime.Now.ToLongDateString());
-                    stringBuilder.AppendLine("<EOH>");
                     stringBuilder.AppendLine();
 
                     stringBuilder.Append(AddHeaderElement(Constants.ADIFV_ADIF_VER, version, string.Empty));
@@ -953,9 +951,6 @@ namespace LogOM.BL
                                 if (chunkData.Trim() != Constants.ADIF_RECORD_SEPARATOR)
                                 {
                                     int startIndex = chunkData.IndexOf(Constants.ADIFV_SEP_CHAR, iHeaderCharCountStart);
-                                    // Text before the first tag, such as an exported file's preamble, is skipped.
-                                    chunkData = chunkData.Substring(startIndex);
-                                    startIndex = 0;
                                     // A field runs from one tag character up to the next one. A
                                     // value that contains that character is cut short there, which
                                     // is why export replaces angle brackets with spaces. If no
@@ -1223,9 +1218,6 @@ namespace LogOM.BL
                         if (qsoChunk.Trim() != Constants.ADIF_RECORD_SEPARATOR)
                         {
                             int startIndex = qsoChunk.IndexOf(Constants.ADIFV_SEP_CHAR, iHeaderCharCountStart);
-                            // Text before the first tag, such as an exported file's preamble, is skipped.
-                            qsoChunk = qsoChunk.Substring(startIndex);
-                            startIndex = 0;
                             // Same slicing rule as the bulk import: a value ends at the next tag
                             // character, and a missing next tag character makes Substring throw.
                             headerBodySplitter = qsoChunk.Substring(startIndex, qsoChunk.IndexOf(Constants.ADIFV_SEP_CHAR, startIndex + 1) - startIndex);
@@ -1437,19 +1429,19 @@ namespace LogOM.BL
                         // constants.
                         if (element.EndsWith(Constants.CALLSIGN_MOBILE_TAG))
                         {
-                            q.Portable = true;
+                            q.Mobile = true;
                             if (element.EndsWith(Constants.CALLSIGN_MOBILE_QRP_TAG))
                             {
                                 q.Qrp = true;
                             }
                         }
 
-                        // This test checks the portable suffix constants and sets Mobile. It is
+                        // This test checks the portable suffix constants and sets Portable. It is
                         // the mirror of the test above, which checks the mobile suffix and sets
-                        // Portable.
+                        // Mobile.
                         if ((element.EndsWith(Constants.CALLSIGN_PORTABLE_TAG)) || (element.EndsWith(Constants.CALLSIGN_PORTABLE_QRP_TAG)))
                         {
-                            q.Mobile = true;
+                            q.Portable = true;
                             if (element.EndsWith(Constants.CALLSIGN_MOBILE_QRP_TAG))
                             {
                                 q.Qrp = true;
@@ -1463,12 +1455,12 @@ namespace LogOM.BL
                             q.Qrp = true;
                             if (element.EndsWith(Constants.CALLSIGN_MOBILE_TAG))
                             {
-                                q.Portable = true;
+                                q.Mobile = true;
                             }
 
                             if ((element.EndsWith(Constants.CALLSIGN_PORTABLE_TAG)) || (element.EndsWith(Constants.CALLSIGN_PORTABLE_QRP_TAG)))
                             {
-                                q.Mobile = true;
+                                q.Portable = true;
                             }
                         }
 
@@ -2564,8 +2556,7 @@ namespace LogOM.BL
                 stringBuilder.Append(AddHeaderElement(Constants.ADIFV_QSLSDATE, qso.Qslsdate, string.Empty)); //nob4
                 stringBuilder.Append(AddHeaderElement(Constants.ADIFV_QSL_RCVD, qso.QslRcvd, string.Empty)); //nob4
                 stringBuilder.Append(AddHeaderElement(Constants.ADIFV_QSLRDATE, qso.Qslrdate, string.Empty)); //nob4
-                // The QSL_VIA tag here carries the QslSentVia value.
-                stringBuilder.Append(AddHeaderElement(Constants.ADIFV_QSL_VIA, qso.QslSentVia, string.Empty)); //nob4
+                stringBuilder.Append(AddHeaderElement(Constants.ADIFV_QSL_VIA, qso.QslVia, string.Empty)); //nob4
                 stringBuilder.Append(AddHeaderElement(Constants.ADIFV_IOTA, qso.Iota, string.Empty)); //nob4
                 // Power is written through the plain element builder, so the decimal text uses the
                 // current culture separator instead of the ADIF one.

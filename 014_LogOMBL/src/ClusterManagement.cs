@@ -341,7 +341,7 @@ namespace LogOM.BL
                 if (string.IsNullOrEmpty(callsign) || string.IsNullOrEmpty(freq))
                     return LogOM.Storage.Storage.TheResourceStrings.GetString("labelStatusInvalidCommand");
                 else
-                    SendMessage("dx " + callsign.Trim() + ":" + freq + ":" + note.Trim());
+                    SendMessage("DX " + freq + " " + callsign.Trim() + " " + note.Trim());
                 return string.Empty;
             }
             catch (Exception ex)

@@ -161,9 +161,8 @@ namespace LogOM.BL
                             sb.Append(qso.MySotaRef + ",");
                             sb.Append(Functions.ConvertDateTime(qso.QsoDate).ToString("dd/MM/yyyy") + ",");
                             sb.Append(qso.TimeOn.Substring(0, 4) + ",");
-                            // This test is true for "0" as well, so "0" is parsed and written as
-                            // 0. Only null or empty falls back to the lower edge of the band.
-                            if (!string.IsNullOrEmpty(qso.Freq) || qso.Freq == "0")
+                            // Null, empty or "0" falls back to the lower edge of the band.
+                            if (!string.IsNullOrEmpty(qso.Freq) && qso.Freq != "0")
                             {
                                 // Dots are converted to the current decimal separator before
                                 // parsing, and commas are turned back into dots afterwards. The
@@ -285,7 +284,7 @@ namespace LogOM.BL
                             sb.Append(qso.MySotaRef + ",");
                             sb.Append(Functions.ConvertDateTime(qso.QsoDate).ToString("dd/MM/yyyy") + ",");
                             sb.Append(qso.TimeOn.Substring(0, 4) + ",");
-                            if (!string.IsNullOrEmpty(qso.Freq) || qso.Freq == "0")
+                            if (!string.IsNullOrEmpty(qso.Freq) && qso.Freq != "0")
                             {
                                 sb.Append((decimal.Parse(qso.Freq.Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)) / 1000).ToString().Replace(',', '.') + ",");
                             }

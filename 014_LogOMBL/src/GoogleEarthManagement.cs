@@ -37,6 +37,10 @@ namespace LogOM.BL
                 if (log.Count == 0)
                     return;
 
+                // Must run before any LocatorToLatLong or LocatorCoordinates call below, with the
+                // same level used to truncate locators.
+                MaidenheadLocator.GenerateLocators(gridsquareLevel / 2, string.Empty);
+
                 var locators = new Dictionary<string, string>();
                 var kmlList = new KmlList(locators);
 

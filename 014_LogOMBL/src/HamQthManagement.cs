@@ -52,10 +52,9 @@ namespace LogOM.BL
                     XmlNamespaceManager namespaces = new XmlNamespaceManager(xmlResponse.NameTable);
                     namespaces.AddNamespace("hn", hamqthSearchNamespace);
                     XmlElement root = xmlResponse.DocumentElement;
-                    // XmlElement.Name is the qualified name as written in the reply, so this test
-                    // needs the reply to use the "hn" prefix itself. The prefix registered with
-                    // the namespace manager does not affect it.
-                    if ((root == null) || (root.Name != "hn" + ":" + "HamQTH"))
+                    // The root is compared by local name and namespace, so the reply may use any
+                    // prefix or none.
+                    if ((root == null) || (root.LocalName != "HamQTH") || (root.NamespaceURI != hamqthSearchNamespace))
                     {
                         throw new Exception("Invalid return data.");
                     }
@@ -63,12 +62,12 @@ namespace LogOM.BL
                     // An empty session id means the login was refused. The stored id is cleared so
                     // later searches do not reuse a stale one, and the service's error text
                     // becomes the exception message.
-                    string hamQthSession = Functions.GetXMLKey(root, "hn" + ":" + "session_id", namespaces);
+                    string hamQthSession = Functions.GetXMLKey(root, "hn:session/hn:session_id", namespaces);
 
                     if (hamQthSession == String.Empty)
                     {
                         Storage.Storage.TheUserConfiguration.HamQthSessionId = String.Empty;
-                        throw new Exception(Functions.GetXMLKey(root, "hn" + ":" + "error", namespaces));
+                        throw new Exception(Functions.GetXMLKey(root, "hn:session/hn:error", namespaces));
                     }
                     else
                     {
@@ -128,14 +127,14 @@ namespace LogOM.BL
                 namespaces = new XmlNamespaceManager(xmlResponse.NameTable);
                 namespaces.AddNamespace("hn", HamQTHSearchNamespace);
                 root = xmlResponse.DocumentElement;
-                if ((root == null) || (root.Name != "hn" + ":" + "HamQTH"))
+                if ((root == null) || (root.LocalName != "HamQTH") || (root.NamespaceURI != HamQTHSearchNamespace))
                 {
                     throw new Exception("Invalid return data.");
                 }
 
                 // An empty string here means the reply carried no error element, so the callsign
                 // fields below are read.
-                string error = Functions.GetXMLKey(root, "hn" + ":" + "error", namespaces);
+                string error = Functions.GetXMLKey(root, "hn:session/hn:error", namespaces);
 
                 if (error.Length > 0)
                 {
@@ -165,6 +164,8 @@ namespace LogOM.BL
                     }
                 }
 
+                // The callsign's fields are the children of the reply's search element.
+                root = root["search", HamQTHSearchNamespace];
                 data.Call = Functions.GetXMLKey(root, "hn" + ":" + "callsign", namespaces);
                 bool NormalizeCharacterCasing = Storage.Storage.TheUserConfiguration.NormalizeCharacterCasing;
                 data.Name = Functions.GetXMLKey(root, "hn" + ":" + "nick", namespaces);
@@ -525,7 +526,7 @@ namespace LogOM.BL
                     // each stream read or write.
                     myHttpWebRequest.Timeout = 5000;
                     myHttpWebRequest.ReadWriteTimeout = 20000;
-                    myHttpWebRequest.Method = "GET";
+                    myHttpWebRequest.Method = "POST";
                     myHttpWebRequest.ContentType = "application/x-www-form-urlencoded";
 
                     AdifManagement adi = new AdifManagement();

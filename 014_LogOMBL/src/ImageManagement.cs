@@ -403,7 +403,7 @@ namespace LogOM.BL
                                                     (radius * 2) + 1, (radius * 2) + 1);
                             }
 
-                            var dateTime = DateTime.ParseExact(item.Time.ToString().Substring(0, 4), @"yyyy/MM/dd HH:mm:ss", System.Globalization.CultureInfo.CurrentCulture);
+                            var dateTime = DateTime.ParseExact(item.Time.ToString().Substring(0, 4), @"HHmm", System.Globalization.CultureInfo.CurrentCulture);
                             // A time later than now is taken to belong to the previous day, so it
                             // is moved back one day.
                             if (dateTime > DateTime.UtcNow)

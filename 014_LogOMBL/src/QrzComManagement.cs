@@ -64,14 +64,14 @@ namespace LogOM.BL
                 nsmanager.AddNamespace("ns", QRZSearchNamespace);
 
                 XmlElement xRoot = xDoc.DocumentElement;
-                // The root is checked by name against the literal "ns"; a response whose root has
-                // another name is treated as a failed parse.
-                if ((xRoot == null) || (xRoot.Name != "ns"))
+                // The root must be QRZDatabase in the QRZ namespace; any other reply is treated as
+                // a failed parse.
+                if ((xRoot == null) || (xRoot.LocalName != "QRZDatabase") || (xRoot.NamespaceURI != QRZSearchNamespace))
                 {
                     throw new Exception("QRZ.COM getting root of document failed!");
                 }
 
-                string message = Functions.GetXMLKey(xRoot, "ns:Error", nsmanager);
+                string message = Functions.GetXMLKey(xRoot, "ns:Session/ns:Error", nsmanager);
                 if (message.Length > 0)
                 {
                     LogWriter.Write("QRZ.COM Error...Message..." + message, LogWriter.Log4OmLogLevel.Warning);
@@ -104,6 +104,8 @@ namespace LogOM.BL
                 }
 
                 string opName = "";
+                // The callsign's fields are the children of the reply's Callsign element.
+                xRoot = xRoot["Callsign", QRZSearchNamespace];
                 
                 bool normalizeCharacterCasing = LogOM.Storage.Storage.TheUserConfiguration.NormalizeCharacterCasing;
 
@@ -194,9 +196,9 @@ namespace LogOM.BL
                 qso.Email = Functions.GetXMLKey(xRoot, "ns:email", nsmanager);            
                 qso.Iota = Functions.GetXMLKey(xRoot, "ns:iota", nsmanager);
                 qso.HomepageUrl = Functions.GetXMLKey(xRoot, "ns:url", nsmanager);            
-                qso.QslVia = Functions.GetXMLKey(xRoot, "ns:mqsl", nsmanager);
+                qso.QslVia = Functions.GetXMLKey(xRoot, "ns:qslmgr", nsmanager);
                 // When a manager source is configured, its answer is appended to the callbook's
-                // own QSL route, e.g. "W1ABC - K2XYZ (note) - 2020.". If mqsl is empty the result
+                // own QSL route, e.g. "W1ABC - K2XYZ (note) - 2020.". If qslmgr is empty the result
                 // starts with " - ".
                 if (!string.IsNullOrEmpty (ExternalManagerSourceUrl))
                 {
@@ -277,18 +279,18 @@ namespace LogOM.BL
                 nsmanager.AddNamespace("ns", QRZSearchNamespace);
 
                 XmlElement xRoot = xDoc.DocumentElement;
-                if ((xRoot == null) || (xRoot.Name != "ns"))
+                if ((xRoot == null) || (xRoot.LocalName != "QRZDatabase") || (xRoot.NamespaceURI != QRZSearchNamespace))
                 {
                     throw new Exception("QRZ.COM getting root of document failed!");
                 }
 
-                string sessionKey = Functions.GetXMLKey(xRoot, "ns:Key", nsmanager);
+                string sessionKey = Functions.GetXMLKey(xRoot, "ns:Session/ns:Key", nsmanager);
                 // An empty Key means the login was refused; the service's Error text becomes the
                 // exception message.
                 if (sessionKey == string.Empty)
                 {
                     LogOM.Storage.Storage.TheUserConfiguration.QrzComSessionId = string.Empty;
-                    throw new Exception(Functions.GetXMLKey(xRoot, "ns:Error", nsmanager));
+                    throw new Exception(Functions.GetXMLKey(xRoot, "ns:Session/ns:Error", nsmanager));
                 }
                 
                 LogOM.Storage.Storage.TheUserConfiguration.QrzComSessionId = sessionKey;

@@ -87,9 +87,7 @@ namespace LogOM.BL
                     // so a bare "/" is not taken as a portable prefix.
                     hasPrefix = prefix.Replace("/", string.Empty).Length > 0;
                 }
-                // Inside this branch searchCallsign is always false, so this test never passes
-                // here and CheckQSOCountry is always the one that runs.
-                if (hasPrefix && searchCallsign)
+                if (hasPrefix)
                 {
                     try
                     {

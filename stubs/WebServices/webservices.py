@@ -8,6 +8,7 @@
 #   eqsl/<USER>.adi   the user's eQSL inbox (ADIF; QSLRDATE is the date the card came in)
 #   versions.txt   "<NAME> <yyyymmdd>" per line, the versions the start notice answers with ("#" lines are notes)
 # Uploaded QSOs go, for as long as the server runs, into the inbox of the call they were made with.
+# A HamQTH upload (POST to /hamqth/..., the station's call and the QSO's ADIF row) is written to standard error.
 # Usage: webservices.py <data folder> [port, default 80]; it listens on 127.0.0.1 only. Paths (the defaults of
 # BBLconfig.ini's [WebServices] and [QRZ.COM] LinkToQRZ): /qrz/ /hamqth/xml.php /eqsl/ /info/
 import hashlib, os, re, sys, threading, datetime
@@ -77,6 +78,16 @@ def hamqth(q):
     return head + "<search>" + "".join("<%s>%s</%s>" % (t, escape(v), t) for t, v in zip(
         ("callsign", "nick", "adr_name", "adr_street1", "adr_city", "us_state", "adr_zip", "grid", "email", "qsl_via"),
         (c[0].lower(), c[1], (c[1] + " " + c[2]).strip()) + tuple(c[3:])) if v) + "</search></HamQTH>"
+
+def hamqth_upload(f):   # certkey and id are the user's HamQTH account; adif is the station's call, a space, the ADIF row
+    if not account("hamqth", f.get("certkey"), f.get("id")):
+        return "Wrong user name or password", 403
+    station, _, adif = f.get("adif", "").strip().partition(" ")
+    r = records(adif)
+    if len(r) != 1 or not tag(r[0], "CALL") or not tag(r[0], "QSO_DATE"):
+        return "QSO without CALL or QSO_DATE", 400
+    sys.stderr.write("hamqth upload by %s for %s: %s\n" % (f["certkey"].upper(), station.upper(), r[0]))
+    return "QSO inserted", 200
 
 def records(adif):
     body = re.split("<eoh>", adif, flags=re.I)[-1]
@@ -155,6 +166,8 @@ class Handler(BaseHTTPRequestHandler):
     def do_POST(self):
         f = fields(self.rfile.read(int(self.headers.get("Content-Length") or 0)).decode("utf-8", "replace"))
         p = urlsplit(self.path).path.lower()
+        if p.startswith("/hamqth"):
+            return self.answer(*hamqth_upload(f))
         if p.startswith("/eqsl"):
             return self.answer(eqsl_upload(f))
         if p.startswith("/info"):

@@ -51,5 +51,36 @@ namespace LogOMBLTests
                 listener.Stop();
             }
         }
+
+        [Fact]
+        public void SendSpot_ReachesTheNodeAsASpot()
+        {
+            var node = new DxClusterServer(0);
+            var rows = new List<string>();
+            ClusterManagement.ClusterRowHandler onRow = row => { lock (rows) rows.Add(row); };
+            ClusterManagement.ClusterRowEvent += onRow;
+            try
+            {
+                Assert.True(ClusterManagement.Connect("127.0.0.1", node.Port));
+                ClusterManagement.Login(2, new List<string> { "IZ0TST" });
+
+                Assert.Equal(string.Empty, ClusterManagement.SendSpot("K1ABC", "14025.0", "CQ test"));
+
+                string spot = null;
+                for (int i = 0; i < 50 && spot == null; i++)
+                {
+                    System.Threading.Thread.Sleep(100);
+                    lock (rows) spot = rows.FirstOrDefault(r => r.StartsWith("DX de IZ0TST:"));
+                }
+                Assert.NotNull(spot);
+                Assert.Matches(@"^DX de IZ0TST:\s+14025\.0\s+K1ABC\s+CQ test", spot);
+            }
+            finally
+            {
+                ClusterManagement.ClusterRowEvent -= onRow;
+                ClusterManagement.Disconnect();
+                node.Stop();
+            }
+        }
     }
 }
