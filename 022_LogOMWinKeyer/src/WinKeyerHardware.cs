@@ -203,10 +203,9 @@ namespace LogOM.WinKeyer
                 Storage.Storage.WinKeyerOpen = true;
 
                 WKVersion = bvalue;      //save winkey version in a variable for future inspection -
-                // The version byte is matched through its decimal string, so only versions 1, 2
-                // and 3 switch the keyer mode and set WinkeyerVersion; any other value leaves
-                // WinkeyerVersion at its previous value, which starts at 3.
-                switch (bvalue.ToString())
+                // The revision code's tens give the version (23 is a WK2, 31 a WK3); any other
+                // value leaves WinkeyerVersion at its previous value, which starts at 3.
+                switch ((bvalue / 10).ToString())
                 {
                     //put the winkeyer in native winkey-1 mode
                     case "1":
@@ -532,7 +531,7 @@ namespace LogOM.WinKeyer
                 WK_LeadIn = config.WK_LeadIn;
                 WK_Tail = config.WK_Tail;
                 WK_WpmMin = config.WK_WpmMin;
-                WK_WpmMax = config.WK_WpmMax;
+                WK_WpmMax = (byte)(config.WK_WpmMax - config.WK_WpmMin);
                 WK_X2mode = config.WK_X2mode;
                 WK_Kcomp = config.WK_Kcomp;
                 WK_Farns = config.WK_Farns;
@@ -1259,7 +1258,7 @@ namespace LogOM.WinKeyer
             try
             {
                 if (serialPort != null && serialPort.IsOpen)
-                    serialPort.Write(new byte[] { 1, 1 }, 0, 2);
+                    serialPort.Write(new byte[] { 0, 1 }, 0, 2);
             }
             catch (Exception ex)
             {
@@ -1301,7 +1300,7 @@ namespace LogOM.WinKeyer
         #endregion
 
         /// <summary>
-        /// Starts at 3 and is overwritten only when open receives version 1, 2 or 3; wk_sidetone
+        /// Starts at 3 and is overwritten only when open receives a revision code 1x, 2x or 3x; wk_sidetone
         /// uses it to pick the sidetone byte format.
         /// </summary>
         public static int WinkeyerVersion = 3;
