@@ -395,8 +395,8 @@ namespace DataGridViewCustom
                         newParameter.TableColumn = this.currentCF.ColumnId;
                         newParameter.ParamOperator = this.CBFilterOperator.Text.Split(' ')[0];
                         // This picker was set to UTC at load, and only its date part is stored,
-                        // e.g. "05 - Mar - 2024".
-                        newParameter.ParamValue = this.TBDateTime2.Value.ToString("dd - MMM - yyyy");
+                        // as the log stores it, e.g. "20240305".
+                        newParameter.ParamValue = this.TBDateTime2.Value.ToString("yyyyMMdd");
                         this.searchParameters.Add(newParameter);
                         break;
 

@@ -987,9 +987,9 @@ namespace DataGridViewCustom
                             if (string.IsNullOrEmpty(qp.Query))
                             {
                                 // Every merged parameter with an empty Query gets a sequential
-                                // name. For example, two such parameters become "0" and "1";
+                                // name. For example, two such parameters become "@0" and "@1";
                                 // parameters that have a Query keep their ParamName.
-                                qp.ParamName = "" + cnt++;
+                                qp.ParamName = "@" + cnt++;
                             }
                         }
 
@@ -1506,7 +1506,7 @@ namespace DataGridViewCustom
                 el.Name = instanceGuid.ToString();
                 el.MultiSelect = dataGridViewMain.MultiSelect;
                 el.AllowUserToDeleteRows = dataGridViewMain.AllowUserToDeleteRows;
-                el.ReadOnly = dataGridViewMain.ReadOnly;
+                el.ReadOnly = readOnly;
                 el.MaxItems = maxitems;
                 el.ConfigType = configType;
                 el.ShowEdit = showEdit;

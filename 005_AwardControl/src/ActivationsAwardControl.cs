@@ -139,7 +139,7 @@ namespace AwardControl {
                 // This uses the same pattern as the code-column search, narrowed below to the
                 // clicked band and the selected mode.
                 tempSearchParameters.Add(new QueryParameter(string.Empty, "QsoAwards", "LIKE", "%" + mThisActivationProgram.RealProgramCode + "@%" + tempActivationStatistic.TheActivation.ActivationCode));
-                tempSearchParameters.Add(new QueryParameter("Band", "Band", "Band", tempBand.BandName));
+                tempSearchParameters.Add(new QueryParameter(string.Empty, "Band", "=", tempBand.BandName));
                 // The mode radios share one group box, so at most one of these filters is added.
                 // "All" adds none.
                 if (m_RadioModeCw.Checked)

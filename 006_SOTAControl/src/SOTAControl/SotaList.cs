@@ -342,15 +342,14 @@ namespace SOTAControl
             try
             {
                 // The pattern needs one or two word characters, a slash, two word characters, then
-                // a hyphen and three word characters. Group 3 keeps its leading hyphen, so the
-                // region part of the query string is sent with the hyphen included.
+                // a hyphen and three word characters: group 1 is the association, group 2 the region.
                 Regex regex = new Regex(@"([\w]{1,2})\/(\w{2})(\-\w{3})", RegexOptions.IgnoreCase | RegexOptions.Singleline);
                 Match m = regex.Match(code);
 
                 if (m.Success)
                 {
                     string assCode = m.Groups[1].ToString();
-                    string regCode = m.Groups[3].ToString();
+                    string regCode = m.Groups[2].ToString();
                     return ExternalUrl + "Summit.aspx?association=" + assCode + "&region=" + regCode + "&code=" + code;
                 }
                 else
