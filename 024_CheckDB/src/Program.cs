@@ -157,9 +157,7 @@ namespace CheckDB
             ExecSqlOnDBLogThreadExec("UPDATE mylog SET waip='[SS] SASSARI' where (waip='[OT] OLBIA-TEMPIO' and DATAUTC>= #1/1/2017#)");  // Correzione waip per il 2017
             ExecSqlOnDBLogThreadExec("UPDATE mylog SET waip='[NU] NUORO' where (waip='[OG] OGLIASTRA' and DATAUTC>= #1/1/2017#)");  // Correzione waip per il 2017
             ExecSqlOnDBLogThreadExec("UPDATE mylog SET waip='[SU] SUD SARDEGNA' where (waip='[VS] MEDIO CAMPIDANO' and DATAUTC>= #1/1/2017#)");  // Correzione waip per il 2017
-            // Unlike the other Sardinian provinces, CARBONIA-IGLESIAS is remapped without any date
-            // condition.
-            ExecSqlOnDBLogThreadExec("UPDATE mylog SET waip='[SU] SUD SARDEGNA' where waip='[CI] CARBONIA-IGLESIAS'");  // Correzione waip per il 2017
+            ExecSqlOnDBLogThreadExec("UPDATE mylog SET waip='[SU] SUD SARDEGNA' where (waip='[CI] CARBONIA-IGLESIAS' and DATAUTC>= #1/1/2017#)");  // Correzione waip per il 2017
             ExecSqlOnDBLogThreadExec("UPDATE mylog SET waip='[OT] OLBIA-TEMPIO (DELETED)' where (waip='[OT] OLBIA-TEMPIO' and DATAUTC< #1/1/2017#)");  // Correzione waip per il 2017
             ExecSqlOnDBLogThreadExec("UPDATE mylog SET waip='[OG] OGLIASTRA (DELETED)' where (waip='[OG] OGLIASTRA' and DATAUTC< #1/1/2017#)");  // Correzione waip per il 2017
             ExecSqlOnDBLogThreadExec("UPDATE mylog SET waip='[VS] MEDIO CAMPIDANO (DELETED)' where (waip='[VS] MEDIO CAMPIDANO' and DATAUTC<#1/1/2017#)");  // Correzione waip per il 2017
