@@ -254,16 +254,12 @@ namespace Log4OmCommunicator.BL
                 }
                 else
                 {
-                    // Without authentication the Windows credentials of the current user are
-                    // offered to the server.
-                    client.UseDefaultCredentials = true;
+                    // Without authentication no credentials are offered to the server.
+                    client.UseDefaultCredentials = false;
                 }
 
                 client.Port = StorageFile.TheProgramConfig.SmtpServerPort;
                 client.EnableSsl = StorageFile.TheProgramConfig.SmtpSSL;
-                // A 1 ms idle time makes the pooled connection close almost immediately after
-                // sending instead of staying open.
-                client.ServicePoint.MaxIdleTime = 1;
 
                 client.Send(message);
                 // Skipped when Send throws, so the message is only disposed on success.
