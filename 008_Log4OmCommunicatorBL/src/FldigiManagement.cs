@@ -96,6 +96,22 @@ namespace Log4OmCommunicator.BL
         }
 
         /// <summary>
+        /// Get FlDigi Mode (the rig mode); empty when it can't be read
+        /// </summary>
+        public static string GetMode()
+        {
+            try
+            {
+                return _TheFldigiManagement.GetMode();
+            }
+            catch (System.Exception ex)
+            {
+                LogWriter.Write(ex);
+                return string.Empty;
+            }
+        }
+
+        /// <summary>
         /// Set FlDigi Frequency
         /// </summary>
         /// <param name="frequency"></param>

@@ -26,6 +26,9 @@ namespace Log4OmCommunicator.BL {
         [XmlRpcMethod("rig.set_mode")]
         string SetMode(string mode);
 
+        [XmlRpcMethod("rig.get_mode")]
+        string GetMode();
+
         [XmlRpcMethod("rig.get_modes")]
         string GetModes();
 

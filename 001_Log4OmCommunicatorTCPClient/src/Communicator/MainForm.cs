@@ -87,7 +87,7 @@ namespace LogOM.Communicator
         }
 
         /// <summary>
-        /// The ADIF monitor and the fldigi poll: new ADIF goes to the server, as does fldigi's frequency.
+        /// The ADIF monitor and the fldigi poll: new ADIF goes to the server, as do fldigi's frequency and mode.
         /// </summary>
         private void Poll(object sender, EventArgs e)
         {
@@ -100,6 +100,8 @@ namespace LogOM.Communicator
                 StorageFile.FldigiTx = FldigiManagement.FldigiTx();
                 var message = new TCPMessage { MessageType = MessageTypeEnum.Rig, MessageAction = "Info" };
                 message.Items.Add(new TCPMessageItem("Frequency", (decimal)FldigiManagement.GetFrequency()));
+                var mode = FldigiManagement.GetMode();
+                if (mode != string.Empty) message.Items.Add(new TCPMessageItem("Mode", mode));
                 TCPClientManager.SendMessage(message);
             }
         }
