@@ -14,9 +14,11 @@ using Xunit;
 
 public class EmailDigestTests
 {
+    // One settings folder for the assembly, the one CommunicatorLinkTests sets before the
+    // Communicator's paths are first read.
     static EmailDigestTests()
     {
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(Path.GetTempPath(), "communicator-tests-" + Guid.NewGuid().ToString("N")));
+        System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(CommunicatorLinkTests).TypeHandle);
     }
 
     // A small SMTP receiver on the loopback: offers AUTH PLAIN / LOGIN, records each mail with the

@@ -12,9 +12,11 @@ using Xunit;
 
 public class TCPServerMessagesTests
 {
+    // One settings folder for the assembly, the one CommunicatorLinkTests sets before the
+    // Communicator's paths are first read.
     static TCPServerMessagesTests()
     {
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(Path.GetTempPath(), "communicator-tests-" + Guid.NewGuid().ToString("N")));
+        System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(CommunicatorLinkTests).TypeHandle);
     }
 
     private static int FreePort()
