@@ -90,9 +90,7 @@ Partial Public Class ClassBBlogger
                 SqlBufferSelect += "COMMENT,"
                 SqlBufferSelect += "LOCATOR,"
                 Select Case QslDestination
-                    Case TipoOM.OM
-                        SqlBufferSelect += "OPERATOR"
-                    Case TipoOM.SWL, TipoOM.CLUB_STATION
+                    Case TipoOM.OM, TipoOM.SWL, TipoOM.CLUB_STATION
                         SqlBufferSelect += "OPERATOR,SWL"
                 End Select
                 SqlBufferSelect += " from qslbuffer where ("

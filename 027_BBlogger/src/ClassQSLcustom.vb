@@ -42,8 +42,10 @@ Public Class ClassQSLcustom
                         Dim mPictureGet As New PictureBox
                         mPictureGet = DirectCast(mCtrl, PictureBox)
                         e.Graphics.DrawImage(mPictureGet.Image, mCtrl.Location.X, mCtrl.Location.Y, mCtrl.Width, mCtrl.Height)
-                    ElseIf mCtrl.GetType().ToString() = "System.Windows.Forms.Label" Or mCtrl.GetType().ToString() = "System.Windows.Forms.RichTextBox" Then
+                    ElseIf mCtrl.GetType().ToString() = "System.Windows.Forms.Label" Or mCtrl.GetType().ToString() = "System.Windows.Forms.RichTextBox" Or mCtrl.GetType().ToString() = "System.Windows.Forms.TextBox" Then
                         e.Graphics.DrawString(mCtrl.Text, mCtrl.Font, New SolidBrush(mCtrl.ForeColor), mCtrl.Location.X, mCtrl.Location.Y)
+                    ElseIf mCtrl.GetType().ToString() = "System.Windows.Forms.DataGridView" Then
+                        DrawTable(e.Graphics, mCtrl)
                     End If
                 Next
                 sheet += 1
@@ -66,5 +68,30 @@ Public Class ClassQSLcustom
         Catch ex As Exception
 
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Draws a standard card's QSO table: the header and the rows, each cell framed, in the
+    ''' table's own fonts and column widths.
+    ''' </summary>
+    Private Sub DrawTable(ByVal g As Graphics, ByVal Table As DataGridView)
+        Dim y As Integer = Table.Top
+        Dim h As Integer = Table.ColumnHeadersHeight
+        For Row As Integer = -1 To Table.Rows.Count - 1
+            Dim x As Integer = Table.Left
+            For Each Col As DataGridViewColumn In Table.Columns
+                If Col.Visible Then
+                    g.DrawRectangle(Pens.Black, x, y, Col.Width, h)
+                    If Row < 0 Then
+                        g.DrawString(Col.HeaderText, If(Table.ColumnHeadersDefaultCellStyle.Font, Table.Font), Brushes.Black, x + 2, y + 2)
+                    Else
+                        g.DrawString(Table.Rows(Row).Cells(Col.Index).Value & "", If(Table.RowsDefaultCellStyle.Font, Table.Font), Brushes.Black, x + 2, y + 2)
+                    End If
+                    x += Col.Width
+                End If
+            Next
+            y += h
+            h = Table.RowTemplate.Height
+        Next
     End Sub
 End Class

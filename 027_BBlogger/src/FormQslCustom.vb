@@ -10,7 +10,9 @@ Public Class FormQslCustom
     Private Stampante As PrinterSettings
     Private QsoSelected As Integer
     Private QslCounter As Integer
-    Private mDoc As ClassQSLcustom
+    Protected mDoc As ClassQSLcustom
+    ' The buffer rows listed: every kind for the custom card, one kind for each standard card (FormQsl).
+    Protected Destinazione As ClassBBlogger.TipoOM = ClassBBlogger.TipoOM.CLUB_STATION
     Private WithEvents qslTemplate As UCqslCustom
 #Region " lista proprietà oggetto "
     ''' <summary>
@@ -210,8 +212,9 @@ Public Class FormQslCustom
                     If GridQsl.Rows(Row).Cells(2).Value = True Then 'sono quelle selezionate
                         ' Rows without an SWL call update the contact with the Y or D from the
                         ' qsls column and today's date. SWL rows are removed from the buffer and
-                        ' recorded as an SWL confirmation instead.
-                        If GridQsl.Rows(Row).Cells("swl").Value = "" Then
+                        ' recorded as an SWL confirmation instead. In an SWL log the swl column
+                        ' holds the heard station's correspondent, so its rows are contacts too.
+                        If GridQsl.Rows(Row).Cells("swl").Value = "" OrElse VistaLogOM.TIPOLOG = ClassBBlogger.TipoLOG.SWL Then
                             swl = GridQsl.Rows(Row).Cells("qsls").Value
                             Bbl.UpdateQslRSent(GridQsl.Rows(Row).Cells(0).Value, swl)
                             Bbl.UpdateDateQsl(GridQsl.Rows(Row).Cells(0).Value, True, todate, False)
@@ -279,7 +282,7 @@ Public Class FormQslCustom
             If Bbl.ExchangeDataForQSLbuffer(LogSelected, FilterQslrRcv) Then '***** aggiornamento dati per la qsl 
                 Dim FilterCountryName As String = CmbFilterDxcc.Text
                 BufferTable = Nothing
-                Bbl.GetDataForQSLbuffer(LogSelected, FilterCountryName, ClassBBlogger.TipoOM.CLUB_STATION, BufferTable, FilterQslrRcv)
+                Bbl.GetDataForQSLbuffer(LogSelected, FilterCountryName, Destinazione, BufferTable, FilterQslrRcv)
                 GridQsl.DataSource = BufferTable
                 ' The country list is rebuilt from the rows just loaded, and then the previous
                 ' choice is selected again.
@@ -309,7 +312,7 @@ Public Class FormQslCustom
         FilterQslrRcv = False
     End Sub
 
-    Private Sub CreaQSLGeneric()
+    Protected Overridable Sub CreaQSLGeneric()
         Try
             Cursor = Cursors.WaitCursor
             Dim sqString As String = String.Empty
@@ -531,7 +534,7 @@ Public Class FormQslCustom
     ''' <summary>
     ''' verifica se la qso sia quella listata nei dati della qsl che si è caricata e salvata
     ''' </summary>
-    Private Function QslQsoIsValid(ParRow() As String, Parcall As String) As Boolean
+    Protected Function QslQsoIsValid(ParRow() As String, Parcall As String) As Boolean
         ' Returns True unless some card in mDoc.Qsls has a row equal to the first four fields of
         ' ParRow and a call equal to Parcall. Any exception leaves it True.
         Dim IsValid As Boolean = True
@@ -1009,7 +1012,7 @@ Public Class FormQslCustom
                 PrintPreview.Document = mDoc
                 PrintPreview.WindowState = FormWindowState.Maximized
                 PrintPreview.PrintPreviewControl.Zoom = 1
-                PrintPreview.ShowDialog()
+                Stampa(PrintPreview)
                 mDoc.Dispose()
                 ' Runs after the preview closes whether or not anything was printed.
                 ' UpdateQSLbuffer asks the user before marking anything.
@@ -1021,6 +1024,9 @@ Public Class FormQslCustom
         Cursor = Cursors.Default
     End Sub
 #End Region
+    Protected Overridable Sub Stampa(ByVal PrintPreview As PrintPreviewDialog)
+        PrintPreview.ShowDialog()
+    End Sub
     Private Sub Btnreset_Click(sender As Object, e As EventArgs) Handles Btnreset.Click
         ResetToDefault()
     End Sub
