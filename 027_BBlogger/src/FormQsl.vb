@@ -135,12 +135,15 @@ Public Class FormQsl
 
     ''' <summary>
     ''' After the preview the cards go to the printer chosen here: under Mono the preview's own
-    ''' print button prints nothing.
+    ''' print button prints nothing, and the preview leaves its own print controller on the document.
     ''' </summary>
     Protected Overrides Sub Stampa(ByVal PrintPreview As PrintPreviewDialog)
         MyBase.Stampa(PrintPreview)
         Using d As New PrintDialog With {.Document = PrintPreview.Document}
-            If d.ShowDialog() = DialogResult.OK Then PrintPreview.Document.Print()
+            If d.ShowDialog() = DialogResult.OK Then
+                PrintPreview.Document.PrintController = New Drawing.Printing.StandardPrintController
+                PrintPreview.Document.Print()
+            End If
         End Using
     End Sub
 End Class

@@ -1024,6 +1024,7 @@ Public Class FormQslCustom
         Cursor = Cursors.Default
     End Sub
 #End Region
+    ' Shows the cards; the standard cards' forms (FormQsl) then print them.
     Protected Overridable Sub Stampa(ByVal PrintPreview As PrintPreviewDialog)
         PrintPreview.ShowDialog()
     End Sub

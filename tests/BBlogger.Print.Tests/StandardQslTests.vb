@@ -36,8 +36,8 @@ Partial Public Class PrintTests
         Dim righe = perCall("DL1ABC").TableQso.Rows.Cast(Of DataGridViewRow)().Select(Function(r) String.Join(" ", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) c.Value))).OrderBy(Function(s) s).ToArray()
         Assert.Equal(New String() {"01-05-2024 10:00 20M SSB 59 ", "02-05-2024 11:00 40M CW 59 "}, righe)
         Assert.Equal(1, perCall("F5XYZ").TableQso.Rows.Count)
-        ' the card's text and grid drawn on the page
-        Assert.True(pixelPagina > 200)
+        ' the card's text and its table's grid drawn on the page (the text alone makes some 600 dark points)
+        Assert.True(pixelPagina > 1000)
         For Each id As Integer In ids
             Assert.Equal("Y", bbl.GetDataQSo(id).QSLs)
         Next
