@@ -465,7 +465,7 @@ Partial Public Class ClassBBlogger
         Try
 
             dw = New System.Net.WebClient
-            Const eqslurlServer As String = "https://www.eqsl.cc/"
+            Dim eqslurlServer As String = New Uri(ClassWeb.Url("EQSL")).GetLeftPart(UriPartial.Authority) & "/"
 
             ' ParFileEqsl is a path relative to the eQSL server root. Any failure, including a bad
             ' path or a network error, is reported as ExecSqlError.

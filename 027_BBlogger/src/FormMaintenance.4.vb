@@ -496,11 +496,11 @@ Partial Public Class FormMaintenance
         "https://www.qrz.com", "QRZ")
     End Sub
 
-    ''' <summary>Opens the satellite list (Satlist.txt, one satellite per line) in the text editor.</summary>
+    ''' <summary>Opens the program's satellite list editor (satlist.txt, one satellite per line).</summary>
     Private Sub btnSatList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSatList.Click
-        Dim mFile As String = Application.StartupPath & "\Satlist.txt"
-        If Not IO.File.Exists(mFile) Then IO.File.Create(mFile).Close()
-        Process.Start(mFile)
+        Using f As New UCSATName
+            f.ShowDialog(Me)
+        End Using
     End Sub
 
     Private Sub BtnClearPreferred_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnClearPreferred.Click

@@ -224,6 +224,7 @@ Partial Public Class FormQSO
 
     Private Sub InviaQsoEnzoLog(ByVal ParQso As ClassBBlogger.QSOLOG)
         Try
+            AddHandler ClassWeb.InvioToQrzLog, AddressOf EventiAlravioLog
             ClassWeb.InvioDatiEnzoLog(ParQso)
         Catch ex As Exception
         End Try
@@ -312,6 +313,7 @@ Partial Public Class FormQSO
     End Sub
     Private Sub InviaQsoAlravioLog(ByVal ParQso As ClassBBlogger.QSOLOG)
         Try
+            AddHandler ClassWeb.InvioToQrzLog, AddressOf EventiAlravioLog
             AddHandler ClassWeb.InvioToQrzLog, AddressOf EventiQrzLog
             ClassWeb.InvioDatiQRZLOG(ParQso)
 
@@ -322,7 +324,7 @@ Partial Public Class FormQSO
         Cursor = Windows.Forms.Cursors.Default
     End Sub
 
-    Private Sub EventiAlravioLog(ByVal arg As ClassBBlogger.SqlState)
+    Private Sub EventiAlravioLog(ByVal arg As ClassBBlogger.SqlState, ByVal arg2 As String)
         Try
             Select Case arg
                 Case ClassBBlogger.SqlState.ExecSqlOK

@@ -278,7 +278,7 @@ Partial Public Class UCbbterm
     ''' The label blinks while auto-CQ text is set. Once the text is empty, the timer stops and the
     ''' label stays hidden.
     ''' </summary>
-    Private Sub WatchAutoCqTick(sender As Object, e As EventArgs)
+    Private Sub WatchAutoCqTick(sender As Object, e As EventArgs) Handles WatchAutoCq.Tick
         If AutoCqText <> "" Then
             LblAutocq.Visible = Not (LblAutocq.Visible)
         Else

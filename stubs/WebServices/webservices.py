@@ -1,16 +1,21 @@
 #!/usr/bin/env python3
 # Stand-in for the on-line services BBlogger's ClassWeb talks to: the QRZ.com XML callbook (session key and
 # callsign look-up), the HamQTH XML callbook, eQSL (ImportADIF upload, DownloadInBox and its downloadedfiles/,
-# answered as eQSL's ADIF and HTML result text) and the program's start notice (answered with the update list
+# answered as eQSL's ADIF and HTML result text, the inbox as a link to the file it built), the eQSL card image
+# (GeteQSL.cfm: a link to a PNG card of the QSO found in the inbox), the QSO uploads to HRDLog (answered
+# <insert>N</insert> or <error>), ClubLog ("QSO OK", "QSO Duplicate", HTTP 403 for a refused login) and QRZLog
+# ("RESULT=OK&LOGID=N&COUNT=1" or "RESULT=FAIL&REASON=...") and the program's start notice (answered with the update list
 # "<NAME>yyyymmdd<", one CRLF-ended line each). Every answer is computed from the data folder given:
-#   accounts.txt   "<service> <user> <password>" (service qrz, hamqth or eqsl); lines starting "#" are notes
+#   accounts.txt   "<service> <user> <password>" (service qrz, hamqth, eqsl, hrdlog (password: the upload code),
+#                  clublog (user: the e-mail) or qrzlog (password: the logbook's API key)); lines starting "#" are notes
 #   callbook.txt   tab-separated: call, first name, last name, street, city, state, zip, grid, email, QSL manager
 #   eqsl/<USER>.adi   the user's eQSL inbox (ADIF; QSLRDATE is the date the card came in)
 #   versions.txt   "<NAME> <yyyymmdd>" per line, the versions the start notice answers with ("#" lines are notes)
-# Uploaded QSOs go, for as long as the server runs, into the inbox of the call they were made with.
+# Uploaded QSOs go, for as long as the server runs, into the inbox of the call they were made with; the QSOs
+# uploaded to HRDLog, ClubLog and QRZLog are kept per account (a QSO sent twice is a duplicate) and logged on stderr.
 # Usage: webservices.py <data folder> [port, default 80]; it listens on 127.0.0.1 only. Paths (the defaults of
-# BBLconfig.ini's [WebServices] and [QRZ.COM] LinkToQRZ): /qrz/ /hamqth/xml.php /eqsl/ /info/
-import hashlib, os, re, sys, threading, datetime
+# BBLconfig.ini's [WebServices] and [QRZ.COM] LinkToQRZ): /qrz/ /hamqth/xml.php /eqsl/ /info/ /hrdlog/ /clublog/ /qrzlog/
+import hashlib, os, re, secrets, struct, sys, threading, datetime, zlib
 from http.server import BaseHTTPRequestHandler, ThreadingHTTPServer
 from urllib.parse import unquote_plus, urlsplit
 from xml.sax.saxutils import escape
@@ -18,7 +23,9 @@ from xml.sax.saxutils import escape
 DATA = sys.argv[1] if len(sys.argv) > 1 else os.path.join(os.path.dirname(os.path.abspath(__file__)), "data")
 LOCK = threading.Lock()
 UPLOADED = {}   # user (upper case) -> ADIF records sent to it
-BUILT = {}      # "adif": the inbox file built last, fetched from downloadedfiles/
+BUILT = {}      # name -> the inbox file built under that name, fetched from downloadedfiles/
+CARDS = {}      # name -> PNG card image, fetched from /CFFileServlet/_cf_image/
+LOGS = {}       # (service, account) -> the QSOs (call, date, time, band, mode) uploaded to it
 
 def read(name):
     try:
@@ -119,9 +126,72 @@ def eqsl_inbox(q):
     recs = [r for r in recs if tag(r, "QSLRDATE") >= since]
     adif = "ADIF 3 Export from eQSL.cc\r\nReceived eQSLs for %s\r\n<PROGRAMID:4>eQSL <EOH>\r\n%s" % (
         user, "".join(r + " <EOR>\r\n" for r in recs))
+    name = "%s%s.adi" % (re.sub(r"\W", "", user.lower()), secrets.token_hex(4))
     with LOCK:
-        BUILT["adif"] = adif
-    return adif
+        BUILT[name] = adif
+    return ('<HTML><BODY>Your ADIF log file has been built with %d records and is ready for download:<BR>'
+            '<LI><A HREF="../downloadedfiles/%s">.ADI file</A></BODY></HTML>' % (len(recs), name))
+
+def eqsl_card(q):
+    user = (q.get("username") or "").upper()
+    if not account("eqsl", user, q.get("password")):
+        return "<HTML><BODY>Error: No such Username/Password found</BODY></HTML>"
+    date = "%04d%02d%02d" % tuple(int(q.get(k) or 0) for k in ("qsoyear", "qsomonth", "qsoday"))
+    with LOCK:
+        recs = records(read(os.path.join("eqsl", user + ".adi"))) + UPLOADED.get(user, [])
+    card = next((r for r in recs if tag(r, "CALL").upper() == (q.get("callsignfrom") or "").upper() and tag(r, "QSO_DATE") == date
+                 and tag(r, "BAND").upper() == (q.get("qsoband") or "").upper() and tag(r, "MODE").upper() == (q.get("qsomode") or "").upper()), None)
+    if card is None:
+        return "<HTML><BODY>Error: No match on the QSO in the Inbox of %s</BODY></HTML>" % escape(user)
+    name = "_cfimg%s.png" % secrets.token_hex(6)
+    with LOCK:
+        CARDS[name] = png(320, 200, hashlib.sha1(card.encode()).digest()[:3])
+    return '<HTML><BODY><CENTER><img src="/CFFileServlet/_cf_image/%s" alt="" /></CENTER></BODY></HTML>' % name
+
+def png(w, h, rgb):   # a card of one colour, taken from the QSO
+    chunk = lambda t, d: struct.pack(">I", len(d)) + t + d + struct.pack(">I", zlib.crc32(t + d))
+    rows = b"".join(b"\0" + bytes(rgb) * w for _ in range(h))
+    return b"\x89PNG\r\n\x1a\n" + chunk(b"IHDR", struct.pack(">IIBBBBB", w, h, 8, 2, 0, 0, 0)) + chunk(b"IDAT", zlib.compress(rows)) + chunk(b"IEND", b"")
+
+def keep(service, user, adif):   # (new QSOs, duplicates, bad records) of the upload, kept under the account
+    recs = records(adif)
+    ids = [tuple(tag(r, t).upper() for t in ("CALL", "QSO_DATE", "TIME_ON", "BAND", "MODE")) for r in recs]
+    with LOCK:
+        log = LOGS.setdefault((service, user.upper()), [])
+        new = [i for i in ids if i[0] and i[1] and i not in log]
+        log.extend(new)
+    sys.stderr.write("%s %s: %r\n" % (service, user, new))
+    return len(new), len([i for i in ids if i in log]) - len(new), len([i for i in ids if not (i[0] and i[1])])
+
+def owner(service, password):
+    return next((p[1] for p in (l.split() for l in read("accounts.txt").splitlines())
+                 if len(p) >= 3 and p[0] == service and p[2] == (password or "")), None)
+
+def hrdlog(f):
+    head = '<?xml version="1.0" encoding="utf-8"?>\n<NewEntryResponse xmlns="http://xml.hrdlog.net">'
+    if not account("hrdlog", f.get("callsign"), f.get("code")):
+        return head + "<error>Unknown user or wrong upload code</error></NewEntryResponse>"
+    new, dup, bad = keep("hrdlog", f["callsign"], f.get("adifdata", ""))
+    return head + "<insert>%d</insert>%s</NewEntryResponse>" % (new, "<error>%d QSO already in the log</error>" % dup if dup else "")
+
+def clublog(f):   # (status, text)
+    if not account("clublog", f.get("email"), f.get("password")):
+        return 403, "Login rejected"
+    new, dup, bad = keep("clublog", f["email"], f.get("adif", ""))
+    return (200, "QSO OK") if new else (200, "QSO Duplicate") if dup else (400, "Rejected: no CALL or QSO_DATE")
+
+def qrzlog(f):
+    user = owner("qrzlog", f.get("key"))
+    if user is None:
+        return "RESULT=FAIL&REASON=invalid api key %s&EXTENDED=" % f.get("key", "")
+    if (f.get("action") or "").upper() != "INSERT":
+        return "RESULT=FAIL&REASON=invalid action&EXTENDED="
+    new, dup, bad = keep("qrzlog", user, f.get("adif", ""))
+    if new:
+        with LOCK:
+            n = len(LOGS[("qrzlog", user.upper())])
+        return "RESULT=OK&LOGID=%d&COUNT=%d" % (n, new)
+    return "RESULT=FAIL&REASON=Unable to add QSO to database: duplicate&EXTENDED=" if dup else "RESULT=FAIL&REASON=no CALL or QSO_DATE&EXTENDED="
 
 def info(f):
     lines = (l.split() for l in read("versions.txt").splitlines())
@@ -145,11 +215,23 @@ class Handler(BaseHTTPRequestHandler):
         if p.startswith("/hamqth"):
             return self.answer(hamqth(q), kind="text/xml")
         if p.endswith("/downloadinbox.cfm"):
-            return self.answer(eqsl_inbox(q), kind="text/plain")
+            return self.answer(eqsl_inbox(q))
+        if p.endswith("/geteqsl.cfm"):
+            return self.answer(eqsl_card(q))
         if "/downloadedfiles/" in p:
             with LOCK:
-                f = BUILT.get("adif")
+                f = BUILT.get(u.path.rsplit("/", 1)[-1])
             return self.answer(f, kind="text/plain") if f is not None else self.answer("Not found", 404)
+        if p.startswith("/cffileservlet/_cf_image/"):
+            with LOCK:
+                c = CARDS.get(u.path.rsplit("/", 1)[-1])
+            if c is None:
+                return self.answer("Not found", 404)
+            self.send_response(200)
+            self.send_header("Content-Type", "image/png")
+            self.send_header("Content-Length", str(len(c)))
+            self.end_headers()
+            return self.wfile.write(c)
         self.answer("Not found", 404)
 
     def do_POST(self):
@@ -159,6 +241,13 @@ class Handler(BaseHTTPRequestHandler):
             return self.answer(eqsl_upload(f))
         if p.startswith("/info"):
             return self.answer(info(f), kind="text/plain")
+        if p.startswith("/hrdlog"):
+            return self.answer(hrdlog(f), kind="text/xml")
+        if p.startswith("/clublog"):
+            status, text = clublog(f)
+            return self.answer(text, status, kind="text/plain")
+        if p.startswith("/qrzlog"):
+            return self.answer(qrzlog(f), kind="text/plain")
         self.answer("Not found", 404)
 
 if __name__ == "__main__":
