@@ -1,0 +1,81 @@
+Imports System.IO
+Imports System.Net.Sockets
+Imports System.Windows.Forms
+Imports Xunit
+Imports BBlogger
+Imports BBlogger.Qso.Tests.LogAperto
+
+''' <summary>The uploads of the QSOs saved in the open log to HRDLog, ClubLog and QRZLog with the operator's accounts,
+''' against the stand-in server of stubs/WebServices (started here on a free port of 127.0.0.1, with its data folder).</summary>
+Public Class OnlineLogTests
+
+    Private Shared Sub ConServizi(ByVal prova As Action)
+        Dim t As New TcpListener(Net.IPAddress.Loopback, 0)
+        t.Start()
+        Dim porta As Integer = CType(t.LocalEndpoint, Net.IPEndPoint).Port
+        t.Stop()
+        Dim stub As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "WebServices"))
+        Dim server As Process = Process.Start(New ProcessStartInfo("python3", """" & Path.Combine(stub, "webservices.py") & """ """ & Path.Combine(stub, "data") & """ " & porta) With {.UseShellExecute = False})
+        Try
+            Attendi(Function()
+                        Try
+                            Using c As New TcpClient("127.0.0.1", porta)
+                            End Using
+                            Return True
+                        Catch ex As SocketException
+                            Return False
+                        End Try
+                    End Function, 10)
+            For Each s As String In {"HRDLOG", "CLUBLOG", "QRZLOG"}
+                Globale.GetMethod("ScriviFileIniBBlogger").Invoke(Nothing, New Object() {"WebServices", s, "http://127.0.0.1:" & porta & "/" & s.ToLower() & "/"})
+            Next
+            prova()
+        Finally
+            server.Kill()
+            server.WaitForExit()
+        End Try
+    End Sub
+
+    ' The operator's accounts as FormOM stores them, the log's uploads as FormLog sets them, then the log's data read again.
+    Private Shared Sub Account(ByVal l As LogAperto, ByVal codiceHrd As String, ByVal chiaveQrz As String, ByVal passwordClub As String)
+        l.Bbl.ExecSqlParametri("UPDATE tabellauser SET CodeHRDNet=?, ENZOUSER=?, clublogmail=?, clublogpsw=? WHERE MYCALL=?", codiceHrd, chiaveQrz, "iz0tst@example.org", passwordClub, "IK0TST")
+        l.Bbl.ExecSqlParametri("UPDATE viste SET HRDLOG=?, ENZOLOG=?, CLUBLOG=? WHERE LOGNAME=?", "Y", "Y", "Y", "TestLog")
+        Globale.GetField("VistaLogOM").SetValue(Nothing, l.Bbl.GetMyVistaData("TestLog"))
+    End Sub
+
+    <Fact>
+    Public Sub QsoSavedIsUploadedWithTheOperatorsKeysAndMarkedOnlyWhenTheServiceTakesIt()
+        Using l As New LogAperto()
+            ConServizi(Sub()
+                           Dim tasti = {"BtnHrdNet", "BtnEnzoLog", "BtnClubLog"}
+                           Account(l, "wrong", "AB12-0000-0000-0000", "wrong")
+                           Dim f = l.Logga("DL1ABC")
+                           Assert.Equal({False, False, False}, tasti.Select(Function(b) Parte(Of Button)(f, b).BackColor = Drawing.Color.Lime))
+                           f.Close()
+                           Account(l, "hrdcode", "AB12-CD34-EF56-7890", "clubpass")
+                           f = l.Logga("OE1XYZ")
+                           Assert.Equal({True, True, True}, tasti.Select(Function(b) Parte(Of Button)(f, b).BackColor = Drawing.Color.Lime))
+                           f.Close()
+                       End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub QsoSentAgainToQrzLogIsADuplicateRecordedUnderEnzoLog()
+        Using l As New LogAperto()
+            ConServizi(Sub()
+                           Account(l, "", "AB12-CD34-EF56-7890", "")
+                           l.Logga("OE1XYZ").Close()
+                           Dim id = CInt(l.Qso("OE1XYZ").Rows(0)("ID"))
+                           Dim riga = l.Griglia.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("ID").Value) = id)
+                           l.Griglia.CurrentCell = riga.Cells("CALLSIGN")
+                           l.Logger.ModificaQSO()
+                           Dim f = Application.OpenForms("FormQSO")
+                           ' QRZLog's button: Yes to the question, then the warning of the duplicate
+                           Durante(Sub() Chiama(f, "BtnAlravioLog_Click", f, EventArgs.Empty))
+                           Assert.Equal("Y", CStr(l.Bbl.TabellaParametri("SELECT enzolog FROM eqsl WHERE eid=?", id).Rows(0)(0)))
+                           f.Close()
+                       End Sub)
+        End Using
+    End Sub
+End Class
