@@ -310,7 +310,7 @@ Public Class FormOM
 
         TextCodeHrdnet.Text = OMuser.CodeHRDNet
         TextPwAlravioLog.Text = OMuser.ALRAVIO_PW
-        TextUserAlravioLog.Text = OMuser.ALRAVIO_USER
+        TextUserAlravioLog.Text = OMuser.ENZO_USER
         TextMailClubLog.Text = OMuser.CLUBLOG_MAIL
         TextPswClubLog.Text = OMuser.CLUBLOG_PSW
         TextPwTQSL.Text = OMuser.TQSL_PW
