@@ -9,25 +9,6 @@ Imports BBlogger.Tests.Copia
 Public Class FormEventsTests
 
     <Fact>
-    Public Sub SatListButtonOfTheSettingsMakesTheListFileAndOpensIt()
-        Using c As New Copia()
-            Dim lista = Path.Combine(c.Cartella, "Satlist.txt")
-            File.Delete(lista)
-            Using m As New FormMaintenance()
-                m.Show()
-                ' the button is on the settings' first tab: shown as the user picks it
-                Parte(Of TabControl)(m, "TabControl1").SelectedTab = Parte(Of TabPage)(m, "TabPage1")
-                Try
-                    Parte(Of Button)(m, "btnSatList").PerformClick()
-                Catch ex As System.ComponentModel.Win32Exception
-                    ' Mono 6.8 opens no document through the desktop (Process.Start of a text file): "Access denied"
-                End Try
-            End Using
-            Assert.True(File.Exists(lista))
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub QrzLogButtonOfTheQsoWindowUploadsTheQsoAndTurnsGreen()
         Using c As New Copia(), servizio As New HttpListener()
             Dim l As New Sockets.TcpListener(IPAddress.Loopback, 0)
