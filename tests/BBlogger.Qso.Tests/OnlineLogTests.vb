@@ -5,9 +5,9 @@ Imports Xunit
 Imports BBlogger
 Imports BBlogger.Qso.Tests.LogAperto
 
-''' <summary>The uploads of the QSOs saved in the open log to HRDLog, ClubLog and QRZLog with the operator's accounts,
-''' against the stand-in server of stubs/WebServices (started here on a free port of 127.0.0.1, with its data folder).</summary>
-Public Class OnlineLogTests
+' The uploads of the QSOs saved in the open log to HRDLog, ClubLog and QRZLog with the operator's accounts, the eQSL cards,
+' against the stand-in server of stubs/WebServices (started here on a free port of 127.0.0.1, with its data folder).
+Partial Public Class QsoTests
 
     Private Shared Sub ConServizi(ByVal prova As Action)
         Dim t As New TcpListener(Net.IPAddress.Loopback, 0)
@@ -26,7 +26,7 @@ Public Class OnlineLogTests
                             Return False
                         End Try
                     End Function, 10)
-            For Each s As String In {"HRDLOG", "CLUBLOG", "QRZLOG"}
+            For Each s As String In {"HRDLOG", "CLUBLOG", "QRZLOG", "EQSL"}
                 Globale.GetMethod("ScriviFileIniBBlogger").Invoke(Nothing, New Object() {"WebServices", s, "http://127.0.0.1:" & porta & "/" & s.ToLower() & "/"})
             Next
             prova()
@@ -67,14 +67,34 @@ Public Class OnlineLogTests
                            Account(l, "", "AB12-CD34-EF56-7890", "")
                            l.Logga("OE1XYZ").Close()
                            Dim id = CInt(l.Qso("OE1XYZ").Rows(0)("ID"))
-                           Dim riga = l.Griglia.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("ID").Value) = id)
-                           l.Griglia.CurrentCell = riga.Cells("CALLSIGN")
+                           Seleziona(l.Griglia, "OE1XYZ")
                            l.Logger.ModificaQSO()
                            Dim f = Application.OpenForms("FormQSO")
                            ' QRZLog's button: Yes to the question, then the warning of the duplicate
                            Durante(Sub() Chiama(f, "BtnAlravioLog_Click", f, EventArgs.Empty))
                            Assert.Equal("Y", CStr(l.Bbl.TabellaParametri("SELECT enzolog FROM eqsl WHERE eid=?", id).Rows(0)(0)))
                            f.Close()
+                       End Sub)
+        End Using
+    End Sub
+    <Fact>
+    Public Sub EqslCardOfAQsoInTheInboxFileIsDownloadedIntoTheQslImages()
+        Using l As New LogAperto()
+            ConServizi(Sub()
+                           Dim vista = CType(Globale.GetField("VistaLogOM").GetValue(Nothing), ClassBBlogger.VISTALOG)
+                           vista.EQSLUSER = "IZ0TST"
+                           vista.EQSLPSW = "eqslpass"
+                           vista.CustomModes = New ArrayList From {"FT8"}
+                           Globale.GetField("VistaLogOM").SetValue(Nothing, vista)
+                           Dim q As New ClassBBlogger.QSOLOG
+                           l.Bbl.ClearQSO(q, vista)
+                           q.CALLSIGN = "DL1AA" : q.DATAUTC_ON = #1/2/2024 10:15# : q.DATAUTC_OFF = q.DATAUTC_ON.AddMinutes(1) : q.BANDA = "20m" : q.MODO = "FT8"
+                           l.Bbl.WriteNewQso(q, False, False)
+                           ' the inbox file eQSL built for IZ0TST, with the card of that QSO
+                           Dim adi = Path.Combine(l.Cartella, "inbox.adi")
+                           File.WriteAllText(adi, "ADIF 3 Export from eQSL.cc" & vbCrLf & "<PROGRAMID:4>eQSL <EOH>" & vbCrLf & "<CALL:5>DL1AA <QSO_DATE:8>20240102 <TIME_ON:4>1015 <BAND:3>20M <MODE:3>FT8 <QSLRDATE:8>20240105 <EOR>" & vbCrLf)
+                           Durante(Sub() l.Bbl.ImportImageFromAdifEQSL(adi, 0))
+                           Assert.Single(Directory.GetFiles(Path.Combine(l.Cartella, "QslImage"), q.ID & "_F.png"))
                        End Sub)
         End Using
     End Sub

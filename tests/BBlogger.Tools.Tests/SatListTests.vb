@@ -4,8 +4,8 @@ Imports Xunit
 Imports BBlogger
 Imports BBlogger.Tools.Tests.Programma
 
-''' <summary>The settings window's SAT List: the program's own satellite list editor, which saves the list sorted.</summary>
-Public Class SatListTests
+' The settings window's SAT List: the program's own satellite list editor, which saves the list sorted.
+Partial Public Class ToolsTests
 
     <Fact>
     Public Sub SatListButtonOpensTheEditorWhoseChangesAreSaved()
