@@ -1362,7 +1362,7 @@ namespace LogOM.BL
                 if (results.CountryList.Count > 0)
                 {
                     LogWriter.Write("FileManagement:ImportCountries Saving results...", LogWriter.Log4OmLogLevel.TRACE);
-                    System.IO.Stream pStream = File.Open(Constants.Log4OMFolder + "\\Countries.xml", FileMode.Create);
+                    System.IO.Stream pStream = File.Open(Constants.Log4OMFolder + "\\countries.xml", FileMode.Create);
                     XmlSerializer xmlSerializer = new XmlSerializer(typeof(Countries));
                     xmlSerializer.Serialize(pStream, results);
                     pStream.Close();
@@ -1383,7 +1383,7 @@ namespace LogOM.BL
             LogWriter.Write("FileManagement:SaveCountries Start", LogWriter.Log4OmLogLevel.DEBUG);
             try
             {
-                System.IO.Stream pStream = File.Open(Constants.Log4OMFolder + "\\Countries.xml", FileMode.Create);
+                System.IO.Stream pStream = File.Open(Constants.Log4OMFolder + "\\countries.xml", FileMode.Create);
                 XmlSerializer xmlSerializer = new XmlSerializer(typeof(Countries));
                 xmlSerializer.Serialize(pStream, countries);
                 pStream.Close();

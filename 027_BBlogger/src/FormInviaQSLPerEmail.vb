@@ -439,18 +439,19 @@ Public Class FormInviaQSLPerEmail
         End If
 
         Cursor.Current = Cursors.WaitCursor
-        Dim nomeQsl As String = CostruisciNomeQSL()
+        ' The card is written by Bitmap.Save, which takes no backslash path under Mono.
+        Dim nomeQsl As String = Path.Combine(Application.StartupPath, "QslEmail", "Temp", CostruisciNomeQSL())
         ' Removes any card left in Temp from an earlier run.
-        If File.Exists(Application.StartupPath + "\QslEmail\Temp\" & nomeQsl) Then
-            File.Delete(Application.StartupPath + "\QslEmail\Temp\" & nomeQsl)
+        If File.Exists(nomeQsl) Then
+            File.Delete(nomeQsl)
         End If
-        SalvaImmagine(Application.StartupPath + "\QslEmail\Temp\" & nomeQsl)
+        SalvaImmagine(nomeQsl)
 
         BBL.GetMyDataOM(OmSender)
         corpo = BBL.InviaEmail(OmSender, txtSendTo.Text, CostruisciOggetto,
-                                corpo, Application.StartupPath + "\QslEmail\Temp\" & nomeQsl, 15000)
-        If File.Exists(Application.StartupPath + "\QslEmail\Temp\" & nomeQsl) Then
-            File.Delete(Application.StartupPath + "\QslEmail\Temp\" & nomeQsl)
+                                corpo, nomeQsl, 15000)
+        If File.Exists(nomeQsl) Then
+            File.Delete(nomeQsl)
         End If
         Cursor.Current = Cursors.Default
 

@@ -129,8 +129,8 @@ namespace BackupRestore
 
         private void btnStartBBLogger_Click(object sender, EventArgs e)
         {
-            if (File.Exists(sPathBB + "\\BBLogger.exe"))
-                Process.Start(sPathBB + "\\BBLogger.exe");
+            if (File.Exists(Path.Combine(sPathBB, "BBlogger.exe")))
+                Process.Start(Path.Combine(sPathBB, "BBlogger.exe"));
             Close();
         }
 
