@@ -19,7 +19,7 @@ Public Class UCSATName
 
     Private Sub UCSATName_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
-        filePath = Application.StartupPath & "\satlist.txt"
+        filePath = Application.StartupPath & "\Satlist.txt"
 
         If System.IO.File.Exists(filePath) Then
             TextBox1.Text = System.IO.File.ReadAllText(filePath)

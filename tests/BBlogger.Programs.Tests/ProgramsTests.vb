@@ -22,7 +22,7 @@ Public Class ProgramsTests
 
     Private Shared Sub NellaCopia(ByVal prova As Action(Of String))
         Dim cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerProgs" & Guid.NewGuid().ToString("N"))
-        FileIO.FileSystem.CopyDirectory(Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger")), cartella)
+        System.Diagnostics.Process.Start("cp", "-a """ & Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger")) & """ """ & cartella & """").WaitForExit()
         Dim argomenti As String() = Environment.GetCommandLineArgs()
         mono_runtime_set_main_args(1, New String() {Path.Combine(cartella, "BBlogger.exe")})
         Try

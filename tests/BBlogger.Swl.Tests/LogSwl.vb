@@ -26,12 +26,8 @@ Public Class LogSwl
 
     Public Sub New()
         Dim programma As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger"))
-        For Each d In Directory.GetDirectories(programma, "*", SearchOption.AllDirectories).Concat({programma})
-            Directory.CreateDirectory(d.Replace(programma, Cartella))
-        Next
-        For Each f In Directory.GetFiles(programma, "*", SearchOption.AllDirectories)
-            File.Copy(f, f.Replace(programma, Cartella))
-        Next
+        ' cp -a keeps the build's letter-case links as links (copied file by file, each folder came twice)
+        System.Diagnostics.Process.Start("cp", "-a """ & programma & """ """ & Cartella & """").WaitForExit()
         mono_runtime_set_main_args(1, New String() {Path.Combine(Cartella, "BBlogger.exe")})
         Bbl = New ClassBBlogger()
         Globale.GetField("BBL").SetValue(Nothing, Bbl)

@@ -19,7 +19,7 @@ Public Class Copia
     Private ReadOnly argomenti As String() = Environment.GetCommandLineArgs()
 
     Public Sub New()
-        FileIO.FileSystem.CopyDirectory(Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger")), Cartella)
+        System.Diagnostics.Process.Start("cp", "-a """ & Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger")) & """ """ & Cartella & """").WaitForExit()
         mono_runtime_set_main_args(1, New String() {Path.Combine(Cartella, "BBlogger.exe")})
         Bbl = New ClassBBlogger()
         Globale.GetField("BBL").SetValue(Nothing, Bbl)

@@ -27,7 +27,7 @@ Public Class WebTests
     ' Runs prova in a copy of out/BBlogger whose [WebServices] and [QRZ.COM] settings point at the stand-in.
     Private Shared Sub ConServizi(ByVal prova As Action(Of String))
         Dim cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerWeb" & Guid.NewGuid().ToString("N"))
-        FileIO.FileSystem.CopyDirectory(Path.Combine(Radice, "out", "BBlogger"), cartella)
+        System.Diagnostics.Process.Start("cp", "-a """ & Path.Combine(Radice, "out", "BBlogger") & """ """ & cartella & """").WaitForExit()
         Dim l As New TcpListener(Net.IPAddress.Loopback, 0)
         l.Start()
         Dim porta As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port

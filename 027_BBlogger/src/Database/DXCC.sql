@@ -1,4 +1,4 @@
--- FilesDataBase\DXCC.mdb (dxcc.mdb links to it): DXCC entities by prefix, QSL bureaus, modes and submodes, DXCC Diamond names
+-- FilesDataBase\DXCC.mdb (as the updater names it): DXCC entities by prefix, QSL bureaus, modes and submodes, DXCC Diamond names
 -- (SQLite, opened through the OleDb stand-in in stubs/OleDb). A plain working set of entities: one row per prefix.
 CREATE TABLE dxcc (ID INTEGER PRIMARY KEY AUTOINCREMENT, PREFIX Text(20), COUNTRY Text(100), CONT Text(2), CQ_ZONE INT, ITU_ZONE INT,
   ID_PREF Text(10), LOCATOR Text(10), CODE INT, DELETED Text(1), VALID_FROM datetime, VALID_UNTIL datetime, OFFSET Text(10), LEGAL_H Text(2),
