@@ -19,10 +19,10 @@ Partial Public Class UpgradeTests
         Dim argomenti As String() = Environment.GetCommandLineArgs()
         mono_runtime_set_main_args(1, New String() {Path.Combine(cartella, "bbloggerupgrade.exe")})
         Try
-            ' the folder as BBlogger and the updater spell it (their database stand-in matches the file name's case)
+            ' the folder as BBlogger and the updater read it (their database stand-in matches the file name's case)
             Dim db As String = Path.Combine(cartella, "filesdatabase")
             ' a personal manager in the log, to be merged into the new manager list
-            Sql(Path.Combine(db, "DB_LOG.mdb"), "INSERT INTO MYMANAGERS (CALL, MANAG, ANNO, INFO) VALUES ('9A1XX', 'IK2AAA', '2025', 'direct')")
+            Sql(Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb"), "INSERT INTO MYMANAGERS (CALL, MANAG, ANNO, INFO) VALUES ('9A1XX', 'IK2AAA', '2025', 'direct')")
             Dim f As New FormAutoDownload()
             Dim campo = Function(nome As String) GetType(FormAutoDownload).GetField(nome, BindingFlags.Instance Or BindingFlags.NonPublic)
             campo("BBLupgrade").SetValue(f, New ClassBBloggerUpd())
@@ -32,7 +32,7 @@ Partial Public Class UpgradeTests
                 ' the package as the download leaves it beside the program
                 Dim nuovo As String = Path.Combine(Path.GetTempPath(), nome & ".mdb")
                 File.Delete(nuovo)
-                File.Copy(Path.Combine(db, nome & ".mdb"), nuovo)
+                File.Copy(Path.Combine(cartella, "FilesDataBase", nome & ".mdb"), nuovo)
                 ' a new table, and random bytes so that the package passes the updater's 1000-byte check
                 Sql(nuovo, "CREATE TABLE nuovo(x BLOB)", "INSERT INTO nuovo VALUES (randomblob(3000))")
                 If nome = "MANAGER" Then Sql(nuovo, "INSERT INTO managers (CALL, MANAG, ANNO, INFO, INFO2) VALUES ('ZS9NEW', 'W9MGR', '2026', '', '')")

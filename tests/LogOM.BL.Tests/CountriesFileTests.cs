@@ -14,13 +14,15 @@ namespace LogOMBLTests
         {
             Directory.CreateDirectory(Constants.Log4OMFolder);
             var countries = new Countries();
-            countries.CountryList.Add(new Country { CountryName = "AUSTRIA", Dxcc = "206", ArrlPrefix = "OE" });
+            // a name of this run, so that a list saved before doesn't pass for it
+            string name = "AUSTRIA " + System.Guid.NewGuid().ToString("N");
+            countries.CountryList.Add(new Country { CountryName = name, Dxcc = "206", ArrlPrefix = "OE" });
             countries.CountryList.Add(new Country { CountryName = "ITALY", Dxcc = "248", ArrlPrefix = "I" });
             var files = new FileManagement();
 
             files.SaveCountries(countries);
 
-            Assert.Equal(new[] { "AUSTRIA", "ITALY" }, files.LoadCountries().CountryList.Select(c => c.CountryName).ToArray());
+            Assert.Equal(new[] { name, "ITALY" }, files.LoadCountries().CountryList.Select(c => c.CountryName).ToArray());
         }
     }
 }
