@@ -10,7 +10,7 @@ Partial Public Class ToolsTests
     <Fact>
     Public Sub SatListButtonOpensTheEditorWhoseChangesAreSaved()
         Using p As New Programma()
-            Dim lista As String = Path.Combine(p.Cartella, "satlist.txt")
+            Dim lista As String = Path.Combine(p.Cartella, "Satlist.txt")
             File.WriteAllText(lista, "SO-50" & vbCrLf & "AO-91" & vbCrLf)
             Dim letto As String = Nothing
             Using f As New FormMaintenance()
