@@ -60,9 +60,7 @@ Partial Public Class ClassBBlogger
                         Wf.Show()
                         Wf.PB1.Style = ProgressBarStyle.Blocks
                         Wf.PB1.Maximum = r.Length
-                        ' Only GetNumAdi(r) records are visited, while the progress bar maximum is
-                        ' r.Length. The bar may therefore stop short of full.
-                        For n = 0 To NumAdifEqsl - 1
+                        For n = 0 To r.Length - 1
                             Wf.PB1.PerformStep()
                             MsgBuffer = String.Empty
                             Sub_Mode = ""

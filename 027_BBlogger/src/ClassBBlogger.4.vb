@@ -659,7 +659,7 @@ Partial Public Class ClassBBlogger
     Private Sub CheckNewStandardDigiMode()
         Try
             Dim MyReader As OleDbDataReader = Nothing
-            Dim sql As String = "SELECT custommodes from viste"
+            Dim sql As String = "SELECT id, custommodes from viste"
             Dim customodes As String = ""
             If OpenReaderOnDataBase(sql, MyReader) = SqlState.ExecSqlOK Then
                 If MyReader.HasRows Then
@@ -668,10 +668,7 @@ Partial Public Class ClassBBlogger
                         customodes = CStr(NTV(MyReader("CUSTOMMODES"), ""))
                         If InStr(customodes, "FT8") = 0 Then
                             customodes += "FT8;"
-                            ' The value quoted here has its single quotes doubled so the SQL
-                            ' literal stays valid.
-                            sql = "UPDATE viste SET custommodes='" & Replace(customodes, "'", "''") & "'"
-                            ExecSqlOnDBLog(sql)
+                            ExecSqlParametri("UPDATE viste SET custommodes=? WHERE id=?", customodes, MyReader("ID"))
                         End If
                     Loop
                 End If

@@ -43,7 +43,7 @@ Partial Public Class ClassBBlogger
             ' Every stored value comes out upper-case as well.
             ContenutoAdif = wSR.ReadToEnd.ToUpper()
             NomeAdiflog = NomeAdif(ContenutoAdif)
-            If NomeAdiflog.Contains("LoTW") Then
+            If NomeAdiflog.Contains("LOTW") Then
                 MsgBox(GetResource("Msgfilecontiene") & " QSOs ARRL LoTW", vbExclamation)
                 ' Returning from inside the Try skips everything after it, including the summary
                 ' messages and F1.Dispose. The same is true for the returns at 53 and 61.
@@ -73,8 +73,7 @@ Partial Public Class ClassBBlogger
             ' Each piece holds one record. Empty pieces, for example after the last "<EOR>", are
             ' dropped here.
             Dim DatiEsportaz() As String = ContenutoAdif.Split(New String() {"<EOR>"}, StringSplitOptions.RemoveEmptyEntries)
-            ' The loop indexes DatiEsportaz up to NumAdif - 1, so NumAdif must never be larger
-            ' than DatiEsportaz.Length.
+            ' NumAdif counts the records with CALL and QSO_DATE; the loop walks every piece.
             NumAdif = GetNumAdi(DatiEsportaz)
             If NumAdif > 0 Then
                 If MsgBox((GetResource("Msgfilecontiene") & " : " & NumAdif & " Qso" & vbCrLf & GetResource("Msg3importadif")), vbYesNo) = vbYes Then
@@ -83,7 +82,7 @@ Partial Public Class ClassBBlogger
                     F1.PB1.Style = ProgressBarStyle.Blocks
 
                     F1.PB1.Maximum = DatiEsportaz.Length
-                    For Q1 As Integer = 0 To NumAdif - 1
+                    For Q1 As Integer = 0 To DatiEsportaz.Length - 1
 
 
                         F1.PB1.PerformStep()
@@ -440,7 +439,7 @@ Partial Public Class ClassBBlogger
                                 If QsoinAdif.BANDA <> "" And QsoinAdif.FREQ = "" Then
                                     QsoinAdif.FREQ = FrequencyToString(CStr(BandToFrequency(QsoinAdif.BANDA, QsoinAdif.MODO) / 1000))
                                 ElseIf QsoinAdif.BANDA = "" And QsoinAdif.FREQ <> "" Then
-                                    QsoinAdif.BANDA = FreqToBand(CSng(QsoinAdif.FREQ.Replace(".", ",")))
+                                    QsoinAdif.BANDA = FreqToBand(Val(QsoinAdif.FREQ))
                                 End If
                                 ' A missing report, or "0", defaults to 59 for SSB, AM and FM and
                                 ' to 599 for every other mode. This also uses the mode before

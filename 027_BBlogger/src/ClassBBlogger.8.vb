@@ -69,7 +69,7 @@ Partial Public Class ClassBBlogger
                 RaiseEvent ProcessAdifImport(Progress)
 
 
-                For Counter = 0 To NumAdi - 1
+                For Counter = 0 To StringReader.Length - 1
                     Progress = String.Empty
                     ArrayAdi = Split(StringReader(Counter), "<") 'pulisco la stringa
                     'riinizializza
@@ -315,9 +315,9 @@ Partial Public Class ClassBBlogger
                                 RecQso.FREQ = FrequencyToString(BandToFrequency(RecQso.BANDA, RecQso.MODO) / 1000)
 
                             ElseIf RecQso.BANDA = "" And RecQso.FREQ <> "" Then
-                                ' The frequency text is passed with a comma as its decimal
-                                ' separator.
-                                RecQso.BANDA = FreqToBand(RecQso.FREQ.Replace(".", ","))
+                                ' The frequency text is read by Val, with a point as its decimal
+                                ' separator whatever the culture.
+                                RecQso.BANDA = FreqToBand(Val(RecQso.FREQ))
 
                             End If
 

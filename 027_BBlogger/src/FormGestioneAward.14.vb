@@ -149,6 +149,9 @@ Partial Public Class FormGestioneAward
                                                 MyRow.Cells("_2190M").Style.BackColor = Color.LightGreen
 
                                             End If
+                                        Else
+                                            ParBand.N2190 += 1
+                                            MyRow.Cells("_2190M").Style.BackColor = Color.OrangeRed
                                         End If
                                     ElseIf Qslvalue1 = "N" Or Qslvalue2 = "I" Then
                                         ' In the N/I mode only statuses "N" and "I" are counted,
@@ -471,6 +474,9 @@ Partial Public Class FormGestioneAward
                                                 MyRow.Cells("_80M").Tag = "Y"
                                                 MyRow.Cells("_80M").Style.BackColor = Color.LightGreen
                                             End If
+                                        Else
+                                            ParBand.N80 += 1
+                                            MyRow.Cells("_80M").Style.BackColor = Color.OrangeRed
                                         End If
                                     ElseIf Qslvalue1 = "N" Or Qslvalue2 = "I" Then
                                         ' Only "N" and "I" statuses are counted, both into N80.
@@ -1652,7 +1658,7 @@ Partial Public Class FormGestioneAward
                                     If Qslvalue1 = "A" Or Qslvalue2 = "P" Then
                                         Dim OKQSO As Boolean = QsoIsConfirmed(ChildRow)        'call per eqslP o A
                                         If ChildRow.Item(QslLeft) & "" = "A" Then   'call per eqslP
-                                            ParBand.Y230 += 1
+                                            ParBand.Acc230 += 1
                                             MyRow.Cells("_23CM").Style.BackColor = Color.Cyan
                                         ElseIf ChildRow.Item(QslLeft) & "" = "P" Then
                                             MyRow.Cells("_23CM").Style.BackColor = Color.Plum

@@ -544,10 +544,8 @@ Partial Public Class FormGestioneAward
                                     End If
 
                                 End If
-                                ' The ID cell and counter names do not follow the column name
-                                ' here: 70cm writes ID70 but counts into Acc700, Y700 and N700.
                                 If R.Cells("_70CM").Value = String.Empty And Myrow("70cm") <> "" Then
-                                    R.Cells("ID70").Value = Myrow("ID")
+                                    R.Cells("ID700").Value = Myrow("ID")
                                     R.Cells("_70CM").Value = Myrow("70cm")
                                     R.Cells("_70CM").Style.BackColor = ParColor
                                     If QslRight = "A" Then
@@ -598,10 +596,8 @@ Partial Public Class FormGestioneAward
                                     End If
 
                                 End If
-                                ' For 23cm, the ID cell is ID23, while the counters are Acc230,
-                                ' Y230 and N230.
                                 If R.Cells("_23CM").Value = String.Empty And Myrow("23cm") <> "" Then
-                                    R.Cells("ID23").Value = Myrow("ID")
+                                    R.Cells("ID230").Value = Myrow("ID")
                                     R.Cells("_23CM").Value = Myrow("23cm")
                                     R.Cells("_23CM").Style.BackColor = ParColor
                                     If QslRight = "A" Then
@@ -625,10 +621,8 @@ Partial Public Class FormGestioneAward
 
                                 End If
 
-                                ' For 13cm, the ID cell is ID13, while the counters are Acc130,
-                                ' Y130 and N130.
                                 If R.Cells("_13CM").Value = String.Empty And Myrow("13cm") <> "" Then
-                                    R.Cells("ID13").Value = Myrow("ID")
+                                    R.Cells("ID130").Value = Myrow("ID")
                                     R.Cells("_13CM").Value = Myrow("13cm")
                                     R.Cells("_13CM").Style.BackColor = ParColor
                                     If QslRight = "A" Then
@@ -731,11 +725,8 @@ Partial Public Class FormGestioneAward
 
                                 End If
 
-                                ' For 12mm, the ID cell is ID120 and the counters are Acc1200,
-                                ' Y1200 and N1200. The suffixes differ from each other as well as
-                                ' from the column name.
                                 If R.Cells("_12MM").Value = String.Empty And Myrow("12mm") <> "" Then
-                                    R.Cells("ID120").Value = Myrow("ID")
+                                    R.Cells("ID1200").Value = Myrow("ID")
                                     R.Cells("_12MM").Value = Myrow("12mm")
                                     R.Cells("_12MM").Style.BackColor = ParColor
                                     If QslRight = "A" Then

@@ -195,9 +195,7 @@ Partial Public Class FormGestioneAward
                         Application.DoEvents()
                         esito = String.Empty
                         esito = TraslateC19D(item.Cells("ref").Value.ToString)
-                        ' C19D checks LightGreen and Yellow but not Cyan, so a Cyan row gets no
-                        ' suffix.
-                        If item.Cells("callsign").Style.BackColor = Color.LightGreen Then
+                        If item.Cells("callsign").Style.BackColor = Color.Cyan Then
                             esito &= "verde"
                         ElseIf item.Cells("callsign").Style.BackColor = Color.LightGreen Or item.Cells("callsign").Style.BackColor = Color.Yellow Then
                             esito &= "verde"

@@ -232,8 +232,8 @@ Partial Public Class FormMaintenance
             For i As Int16 = 0 To CShort(LogFileResult.Count - 1)
                 ListResult.Items.Add(LogFileResult(i))
             Next
-            ' The reload is requested only when the total is greater than 1.
-            If TotAw > 1 Then
+            ' The reload is requested when at least one QSO was updated.
+            If TotAw > 0 Then
                 RaiseEvent ReloadLog()
             End If
             frmwaiting.Close()

@@ -1163,12 +1163,11 @@ Public Class FormPrinting
                                 Case "FREQ"
                                     If Not row.IsNull(i) Then
                                         Dim valore As Decimal = Nothing
-                                        Decimal.TryParse(row(i).ToString, valore)
-                                        ' A positive stored FREQ is divided by 10000 and written
-                                        ' with four decimals, so 142000 becomes 14.2000. A value
-                                        ' that TryParse rejects leaves valore at 0, and the field
-                                        ' prints as 0.0000.
-                                        If valore > 0 Then valore = valore / 10000
+                                        Decimal.TryParse(row(i).ToString, NumberStyles.Number, CultureInfo.InvariantCulture, valore)
+                                        ' The stored FREQ is text in MHz with a "." decimal point,
+                                        ' written with four decimals, so 14.2 becomes 14.2000. A
+                                        ' value that TryParse rejects leaves valore at 0, and the
+                                        ' field prints as 0.0000.
                                         Dim cultureUSA As CultureInfo = CultureInfo.InvariantCulture
                                         ' The invariant culture always produces a "." decimal
                                         ' point, which is then replaced by the chosen decimal

@@ -453,8 +453,8 @@ Partial Public Class FormQSO
             ClassCallbook.GetaddressForPortable(editQso, True)
 
             ' And binds before Or. TextQth is overwritten when it is blank, or for a portable call
-            ' when the looked-up QTH is blank.
-            If TextCall.Text.Contains("/") And String.IsNullOrWhiteSpace(editQso.QTH) Or String.IsNullOrWhiteSpace(TextQth.Text) Then
+            ' when a QTH is looked up.
+            If TextCall.Text.Contains("/") And Not String.IsNullOrWhiteSpace(editQso.QTH) Or String.IsNullOrWhiteSpace(TextQth.Text) Then
                 TextQth.Text = editQso.QTH
             End If
         Catch ex As Exception

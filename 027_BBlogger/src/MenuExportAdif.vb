@@ -107,21 +107,21 @@ Public Class MenuExportAdif
                 Return
             End If
 
-            Select Case CmbEsport.SelectedIndex
-                Case 0
+            Select Case CmbEsport.SelectedItem.ToString()
+                Case "ADIF Log Generic"
                     BBL.ExportLogAdifGeneric("", "", VistaLogOM, TextPathExport.Text, ClassBBlogger.EsportAdif.ALLQSO,
                         ListOfId)
 
-                Case 1
+                Case "ADIF Confirm eQSL"
                     BBL.ExportLogAdifEQSL("",
                         TextEqslComment.Text,
                         VistaLogOM, TextPathExport.Text, ClassBBlogger.EsportAdif.ALLQSO, ListOfId)
 
-                Case 2
+                Case "ADIF Request LoTW"
                     BBL.ExportLogAdifLOTW("", VistaLogOM, TextPathExport.Text, ClassBBlogger.EsportAdif.ALLQSO, ListOfId)
-                ' From index 3 on, entries are matched by their text, because which optional
-                ' entries come before them depends on the configured accounts.
-                Case 3, 4, 5
+                ' Entries are matched by their text, because which optional entries are there
+                ' depends on the configured accounts.
+                Case Else
                     If CmbEsport.SelectedItem.ToString().Contains("HrdLog") Then
                         BBL.ExportLogAdifHrdLog("", VistaLogOM,
                             TextPathExport.Text, ClassBBlogger.EsportAdif.ALLQSO, ListOfId)
@@ -149,8 +149,8 @@ Public Class MenuExportAdif
     Private Sub CmbEsport_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CmbEsport.SelectedIndexChanged
         TextEqslComment.Visible = False
         LblEqsl.Visible = False
-        ' The message field shows only for index 1.
-        If CmbEsport.SelectedIndex = 1 Then
+        ' The message field shows only for the eQSL entry.
+        If CmbEsport.Text = "ADIF Confirm eQSL" Then
             TextEqslComment.Visible = True
             LblEqsl.Visible = True
         End If

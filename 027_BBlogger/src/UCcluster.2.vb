@@ -123,10 +123,10 @@ Partial Class UCcluster
     Private Sub Gridspot_RowsAdded(ByVal sender As Object, ByVal e As DataGridViewRowsAddedEventArgs) Handles Gridspot.RowsAdded
         Try
             ' Trimming starts once the grid holds more than twice numAutoClear rows, e.g. 201 rows
-            ' when numAutoClear is 100. It then removes numAutoClear + 1 rows near the top.
+            ' when numAutoClear is 100. It then removes the numAutoClear + 1 oldest rows.
             If Gridspot.RowCount > numAutoClear * 2 Then
                 For i As Short = 0 To numAutoClear
-                    Gridspot.Rows.Remove(Gridspot.Rows(i))
+                    Gridspot.Rows.Remove(Gridspot.Rows(0))
                 Next
             End If
             ' onGrig is True only while the mouse is over a grid with CheckScroll checked. The
@@ -150,7 +150,7 @@ Partial Class UCcluster
         Try
             If GridBands.RowCount > numAutoClear * 2 Then
                 For i As Short = 0 To numAutoClear
-                    GridBands.Rows.Remove(GridBands.Rows(i))
+                    GridBands.Rows.Remove(GridBands.Rows(0))
                 Next
             End If
             If Not onGrig Then

@@ -345,7 +345,7 @@ Public Class UCinfoaward
         Try
             Select Case NomeColonna
                 'HF
-                Case "_2190" : ris = "ID2190"
+                Case "_2190M" : ris = "ID2190"
                 Case "_630M" : ris = "ID630"
                 Case "_560M" : ris = "ID560"
                 Case "_160M" : ris = "ID160"
@@ -358,6 +358,7 @@ Public Class UCinfoaward
                 Case "_15M" : ris = "ID15"
                 Case "_12M" : ris = "ID12"
                 Case "_10M" : ris = "ID10"
+                Case "_8M" : ris = "ID8"
                 'VHF
                 Case "_6M" : ris = "ID6"
                 Case "_4M" : ris = "ID4"
@@ -657,16 +658,12 @@ Public Class UCinfoaward
                             If nColonna = ClassAward.NomiColonne.Tutte Then
                                 If CELla.Value Is Nothing Then Continue For
                                 idQSO = RIGa.Cells("waz").Value.ToString
-                                ' The ID column is derived from the band column name. _20M loses
-                                ' its underscore, and Val reads the leading digits of "20M" as 20,
-                                ' giving ID20. Val stops at the first non-digit, so _2190 gives
-                                ' ID2190.
-                                Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                 Exit For
                             Else
                                 If CELla.Value IsNot Nothing AndAlso nVista.Columns(CELla.ColumnIndex).Name = nColonna.ToString Then
                                     idQSO = RIGa.Cells("waz").Value.ToString
-                                    Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                    Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                     Exit For
                                 End If
                             End If
@@ -686,11 +683,11 @@ Public Class UCinfoaward
                         If nVista.Columns(CELla.ColumnIndex).Index > COLonna Then
                             If nColonna = ClassAward.NomiColonne.Tutte Then
                                 If CELla.Value Is Nothing Then Continue For
-                                Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                 Exit For
                             Else
                                 If CELla.Value IsNot Nothing And nVista.Columns(CELla.ColumnIndex).Name = nColonna.ToString Then
-                                    Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                    Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                     Exit For
                                 End If
                             End If
@@ -713,13 +710,13 @@ Public Class UCinfoaward
                                 ' Yellow band. Plum is not counted for WAZ.
                                 If RIGa.Cells("waz").Tag = "Y" AndAlso (CELla.Value IsNot Nothing And (CELla.Style.BackColor = Color.LightGreen Or CELla.Style.BackColor = Color.Cyan Or CELla.Style.BackColor = Color.Yellow)) Then
                                     idQSO = RIGa.Cells("waz").Value.ToString
-                                    Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                    Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                     Exit For
                                 End If
                             Else
                                 If CELla.Value IsNot Nothing And (CELla.Style.BackColor = Color.LightGreen Or CELla.Style.BackColor = Color.Cyan Or CELla.Style.BackColor = Color.Yellow) And nVista.Columns(CELla.ColumnIndex).Name = nColonna.ToString Then
                                     idQSO = RIGa.Cells("waz").Value.ToString
-                                    Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                    Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                     Exit For
                                 End If
                             End If
@@ -761,13 +758,13 @@ Public Class UCinfoaward
                                 If nColonna = ClassAward.NomiColonne.Tutte Then
                                     If CELla.Value IsNot Nothing And CELla.Style.BackColor = Color.OrangeRed Then
                                         idQSO = RIGa.Cells("waz").Value.ToString
-                                        Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                        Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                         Exit For
                                     End If
                                 Else
                                     If CELla.Value IsNot Nothing And CELla.Style.BackColor = Color.OrangeRed And nVista.Columns(CELla.ColumnIndex).Name = nColonna.ToString Then
                                         idQSO = RIGa.Cells("waz").Value.ToString
-                                        Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                        Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                         Exit For
                                     End If
                                 End If
@@ -791,13 +788,13 @@ Public Class UCinfoaward
                             If nColonna = ClassAward.NomiColonne.Tutte Then
                                 If CELla.Value IsNot Nothing And CELla.Style.BackColor = Color.Cyan Then
                                     idQSO = RIGa.Cells("waz").Value.ToString
-                                    Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                    Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                     Exit For
                                 End If
                             Else
                                 If CELla.Value IsNot Nothing And CELla.Style.BackColor = Color.Cyan And nVista.Columns(CELla.ColumnIndex).Name = nColonna.ToString Then
                                     idQSO = RIGa.Cells("waz").Value.ToString
-                                    Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                    Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                     Exit For
                                 End If
                             End If
@@ -825,7 +822,7 @@ Public Class UCinfoaward
                                     ' LightGreen or Yellow band supplies the value.
                                     If CELla.Value IsNot Nothing And (CELla.Style.BackColor = Color.LightGreen Or CELla.Style.BackColor = Color.Yellow) Then
                                         idQSO = RIGa.Cells("waz").Value.ToString
-                                        Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                        Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                     End If
                                 End If
                             Else
@@ -837,7 +834,7 @@ Public Class UCinfoaward
                                     Else
                                         If CELla.Value IsNot Nothing And (CELla.Style.BackColor = Color.LightGreen Or CELla.Style.BackColor = Color.Yellow) Then
                                             idQSO = RIGa.Cells("waz").Value.ToString
-                                            Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                            Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                         End If
                                     End If
                                 End If
@@ -879,12 +876,12 @@ Public Class UCinfoaward
                             If nColonna = ClassAward.NomiColonne.Tutte Then
                                 If CELla.Value Is Nothing Then Continue For
                                 idQSO = RIGa.Cells("cont").Value.ToString
-                                Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                 Exit For
                             Else
                                 If CELla.Value IsNot Nothing AndAlso nVista.Columns(CELla.ColumnIndex).Name = nColonna.ToString Then
                                     idQSO = RIGa.Cells("cont").Value.ToString
-                                    Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                    Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                     Exit For
                                 End If
                             End If
@@ -910,7 +907,7 @@ Public Class UCinfoaward
                                 Exit For
                             Else
                                 If CELla.Value IsNot Nothing And nVista.Columns(CELla.ColumnIndex).Name = nColonna.ToString Then
-                                    Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                    Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                     Exit For
                                 End If
                             End If
@@ -931,13 +928,13 @@ Public Class UCinfoaward
                             If nColonna = ClassAward.NomiColonne.Tutte Then
                                 If CELla.Value IsNot Nothing And (CELla.Style.BackColor = Color.LightGreen Or CELla.Style.BackColor = Color.Cyan) Then
                                     idQSO = RIGa.Cells("cont").Value.ToString
-                                    Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                    Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                     Exit For
                                 End If
                             Else
                                 If CELla.Value IsNot Nothing And (CELla.Style.BackColor = Color.LightGreen Or CELla.Style.BackColor = Color.Cyan) And nVista.Columns(CELla.ColumnIndex).Name = nColonna.ToString Then
                                     idQSO = RIGa.Cells("cont").Value.ToString
-                                    Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                    Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                     Exit For
                                 End If
                             End If
@@ -977,13 +974,13 @@ Public Class UCinfoaward
                                 If nColonna = ClassAward.NomiColonne.Tutte Then
                                     If CELla.Value IsNot Nothing And CELla.Style.BackColor = Color.OrangeRed Then
                                         idQSO = RIGa.Cells("cont").Value.ToString
-                                        Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                        Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                         Exit For
                                     End If
                                 Else
                                     If CELla.Value IsNot Nothing And CELla.Style.BackColor = Color.OrangeRed And nVista.Columns(CELla.ColumnIndex).Name = nColonna.ToString Then
                                         idQSO = RIGa.Cells("cont").Value.ToString
-                                        Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                        Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                         Exit For
                                     End If
                                 End If
@@ -1005,13 +1002,13 @@ Public Class UCinfoaward
                             If nColonna = ClassAward.NomiColonne.Tutte Then
                                 If CELla.Value IsNot Nothing And CELla.Style.BackColor = Color.Cyan Then
                                     idQSO = RIGa.Cells("cont").Value.ToString
-                                    Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                    Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                     Exit For
                                 End If
                             Else
                                 If CELla.Value IsNot Nothing And CELla.Style.BackColor = Color.Cyan And nVista.Columns(CELla.ColumnIndex).Name = nColonna.ToString Then
                                     idQSO = RIGa.Cells("cont").Value.ToString
-                                    Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                    Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                     Exit For
                                 End If
                             End If
@@ -1040,7 +1037,7 @@ Public Class UCinfoaward
                                     ' accepts Plum.
                                     If CELla.Value IsNot Nothing And CELla.Style.BackColor = Color.LightGreen Then
                                         idQSO = RIGa.Cells("cont").Value.ToString
-                                        Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                        Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                     End If
                                 End If
                             Else
@@ -1052,7 +1049,7 @@ Public Class UCinfoaward
                                     Else
                                         If CELla.Value IsNot Nothing And CELla.Style.BackColor = Color.LightGreen Then
                                             idQSO = RIGa.Cells("cont").Value.ToString
-                                            Qsostring = RIGa.Cells("ID" & Val(nVista.Columns(CELla.ColumnIndex).Name.Replace("_", ""))).Value & "|" & CELla.Value.ToString
+                                            Qsostring = RIGa.Cells(GetIdQSO(nVista.Columns(CELla.ColumnIndex).Name.ToString)).Value & "|" & CELla.Value.ToString
                                         End If
                                     End If
                                 End If

@@ -53,15 +53,13 @@ Partial Public Class ClassBBlogger
                 ContenutoAdif = ContenutoAdif.Substring(ContenutoAdif.IndexOf("<EOH>") + 5)
                 'ricava lista qso
                 Dim Listaqso() As String = ContenutoAdif.Split(New String() {"<EOR>"}, StringSplitOptions.RemoveEmptyEntries) 'Separa ogni QSO
-                ' The loop indexes Listaqso up to NumEntry - 1, so this count must not exceed the
-                ' number of split records.
                 NumEntry = GetNumAdi(Listaqso)
                 If NumEntry > 0 Then
                     If MsgBox(GetResource("Msgfilecontiene") & " : " & NumEntry & " cfm LoTW" & ControlChars.NewLine & GetResource("Msg3importadif"), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                         PrgAvanzamento.Show()
                         PrgAvanzamento.PB1.Style = ProgressBarStyle.Blocks
                         PrgAvanzamento.PB1.Maximum = Listaqso.Length
-                        For ii As Integer = 0 To NumEntry - 1 'Legge di tutta la stringa <Call: >
+                        For ii As Integer = 0 To Listaqso.Length - 1 'Legge di tutta la stringa <Call: >
                             PrgAvanzamento.PB1.PerformStep()
                             ADifName = String.Empty
                             sql = ""
@@ -236,7 +234,7 @@ Partial Public Class ClassBBlogger
                         PrgAvanzamento.Show()
                         PrgAvanzamento.PB1.Style = ProgressBarStyle.Blocks
                         PrgAvanzamento.PB1.Maximum = Listaqso.Length
-                        For ii As Integer = 0 To NumEntry - 1 'Legge di tutta la stringa <Call: >
+                        For ii As Integer = 0 To Listaqso.Length - 1 'Legge di tutta la stringa <Call: >
                             PrgAvanzamento.PB1.PerformStep()
                             ADifName = String.Empty
                             DatoIn = Nothing
