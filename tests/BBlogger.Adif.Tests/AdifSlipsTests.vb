@@ -1,0 +1,52 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Xunit
+Imports BBlogger
+
+''' <summary>The File Manager's ADIF import and the log grid's ADIF export menu, on files that once went wrong.</summary>
+Public Class AdifSlipsTests
+
+    Private Shared Sub Importa(ByVal p As Programma, ByVal nome As String, ByVal testo As String)
+        Dim adif = Path.Combine(p.Cartella, "FilesAdif", nome)
+        File.WriteAllText(adif, testo)
+        Using f As New FormFile
+            f.Show()
+            Programma.Parte(Of TextBox)(f, "TextPathImport").Text = adif
+            Programma.Parte(Of Button)(f, "BtnImportAdif").PerformClick()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImportRefusesLotwReportsKeepsEveryGoodRecordAndExportMenuPicksLotwByItsText()
+        Using p As New Programma
+            ' a LoTW report is refused by the generic import
+            Importa(p, "lotw.adi", "ARRL Logbook of the World Status Report" & vbCrLf & "<PROGRAMID:4>LoTW" & vbCrLf & "<EOH>" & vbCrLf &
+                "<CALL:5>DL1AB <QSO_DATE:8>20230115 <TIME_ON:4>1230 <BAND:3>20m <MODE:3>SSB <QSL_RCVD:1>Y <EOR>")
+            Assert.Equal(0, p.Qso().Rows.Count)
+            ' a record with no date between two good ones; the first has FREQ and no BAND
+            Importa(p, "misto.adi", "<ADIF_VER:5>3.1.0 <EOH>" & vbCrLf &
+                "<CALL:5>DL1AB <QSO_DATE:8>20230115 <TIME_ON:4>1230 <FREQ:6>14.074 <MODE:3>FT8 <EOR>" & vbCrLf &
+                "<CALL:5>F5XYZ <TIME_ON:4>0830 <BAND:3>40m <MODE:2>CW <EOR>" & vbCrLf &
+                "<CALL:6>JA1XYZ <QSO_DATE:8>20230117 <TIME_ON:4>0700 <BAND:3>15m <MODE:2>CW <EOR>" & vbCrLf)
+            Dim q = p.Qso()
+            Assert.Equal({"DL1AB", "JA1XYZ"}, q.Rows.Cast(Of DataRow).Select(Function(r) r("callsign").ToString))
+            Assert.Equal("20m", q.Rows(0)("banda").ToString)
+            ' LoTW set up, eQSL not: the menu's LoTW entry writes the LoTW file
+            p.BBL.ExecSqlParametri("UPDATE tabellauser SET lotwuser=?, lotwpsw=? WHERE mycall=?", "IK0TST", "pw", "IK0TST")
+            Dim globale = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
+            globale.GetField("VistaLogOM").SetValue(Nothing, p.BBL.GetMyVistaData("MAINLOG"))
+            Dim ids As New ArrayList From {q.Rows(0)("id"), q.Rows(1)("id")}
+            Dim file = Path.Combine(p.Cartella, "FilesAdif", "richiesta.adi")
+            Using m As New MenuExportAdif With {.ListOfId = ids}
+                m.Show()
+                Dim voci = Programma.Parte(Of ComboBox)(m, "CmbEsport")
+                voci.SelectedIndex = voci.FindStringExact("ADIF Request LoTW")
+                Programma.Parte(Of TextBox)(m, "TextPathExport").Text = file
+                Programma.Parte(Of Button)(m, "BtnExportAdif").PerformClick()
+            End Using
+            Dim atteso = Path.Combine(p.Cartella, "FilesAdif", "atteso.adi")
+            p.BBL.ExportLogAdifLOTW("", CType(globale.GetField("VistaLogOM").GetValue(Nothing), ClassBBlogger.VISTALOG), atteso, ClassBBlogger.EsportAdif.ALLQSO, ids)
+            Assert.Equal(IO.File.ReadAllLines(atteso).Where(Function(r) r.StartsWith("<")), IO.File.ReadAllLines(file).Where(Function(r) r.StartsWith("<")))
+        End Using
+    End Sub
+End Class

@@ -1,0 +1,26 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Xunit
+Imports BBlogger
+
+''' <summary>The Print window's log in CSV, on the log of PrintTests.</summary>
+Partial Public Class PrintTests
+
+    <Fact>
+    Public Sub LogInCsvWritesTheFrequencyInMhz()
+        Risponditore.Start()
+        bbl.ExecSqlParametri("UPDATE mylog SET freq=? WHERE id=?", "14.2000", ids(0))
+        Using f As New FormPrinting()
+            f.Show()
+            Parte(Of TextBox)(f, "txtSeparatoreCsv").Text = ";"
+            Parte(Of TextBox)(f, "txtDecCSV").Text = ","
+            Dim campi As CheckedListBox = Parte(Of CheckedListBox)(f, "CheckedLog")
+            campi.SetItemChecked(campi.Items.IndexOf("FREQ"), True)
+            Parte(Of Button)(f, "btnLogInCsv").PerformClick()
+        End Using
+        Dim righe As String() = File.ReadAllLines(Path.Combine(cartella, "FilesLog", "TESTLOG.csv"))
+        Dim colonna As Integer = Array.IndexOf(righe(0).Split(";"c), "FREQ")
+        ' FREQ is stored as text in MHz
+        Assert.Equal("14,2000", righe.Single(Function(r) r.Contains("""SSB""")).Split(";"c)(colonna))
+    End Sub
+End Class
