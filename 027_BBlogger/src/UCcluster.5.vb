@@ -15,8 +15,9 @@ Partial Public Class UCcluster
     ''' </summary>
     Private Sub UpdateGridSpot(ByVal rowS() As String, ByVal ParDxcc As ClassDXCC.DXCC, ByVal SelectedString As String)
         Try
-            ' Read before Rows.Add, so nRow is the index of the row added below. Short limits this
-            ' to 32767; beyond that the conversion throws and the empty Catch drops the spot.
+            ' nRow is the index of the row added below, read again after Rows.Add, whose auto-clear
+            ' may remove older rows. Short limits this to 32767; beyond that the conversion throws
+            ' and the empty Catch drops the spot.
             Dim nRow As Short = Gridspot.RowCount
             Lblimg.Visible = False
             TextNewOne.Visible = False
@@ -31,6 +32,7 @@ Partial Public Class UCcluster
 
             With Gridspot
                 .Rows.Add()
+                nRow = .RowCount - 1
                 .Rows.Item(nRow).Cells("colfrq").Value = rowS(0)
                 .Rows.Item(nRow).Cells("colcall").Value = rowS(1)
                 .Rows.Item(nRow).Cells("colnote").Value = rowS(2)
@@ -205,13 +207,14 @@ Partial Public Class UCcluster
     ''' </summary>
     Private Sub UpdateGridBandRealTime(ByVal ParRiga As Short)
         Try
-            ' Read before Rows.Add, so nRow indexes the row added here.
+            ' nRow indexes the row added here, read again after Rows.Add (auto-clear).
             Dim nRow As Short = GridBands.RowCount
             If Gridspot.Rows(ParRiga).Cells("colband").Value = "" Or varTextBand = "" Then Exit Sub
             If Gridspot.Rows(ParRiga).Cells("colband").Value = varTextBand Then
                 Dim clonedRow As DataGridViewRow = CType(Gridspot.Rows(ParRiga).Clone, DataGridViewRow)
                 With GridBands
                     .Rows.Add(clonedRow)
+                    nRow = .RowCount - 1
                     ' Each value is copied by column name. GridBands columns carry the same names
                     ' with a "2" suffix.
                     .Rows.Item(nRow).Cells("colfrq2").Value = Gridspot.Rows(ParRiga).Cells("colfrq").Value
