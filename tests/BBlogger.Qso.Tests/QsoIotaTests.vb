@@ -6,7 +6,7 @@ Imports BBlogger
 Imports BBlogger.Qso.Tests.LogAperto
 
 ''' <summary>The IOTA reference of a portable call in the QSO window, on the log open in the log view.</summary>
-Public Class QsoIotaTests
+Partial Public Class QsoTests
 
     <Fact>
     Public Sub IotaOfAPortableCallPutsTheIslandInTheQth()

@@ -6,7 +6,7 @@ Imports BBlogger
 Imports BBlogger.Tools.Tests.Programma
 
 ''' <summary>The automatic award references of the Settings window, run from the main window's menu.</summary>
-Public Class MaintenanceTests
+Partial Public Class ToolsTests
 
     <Fact>
     Public Sub AwardReferenceFoundInOneQsoReloadsTheLogView()
