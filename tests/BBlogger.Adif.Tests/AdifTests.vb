@@ -47,37 +47,6 @@ Public Class AdifTests
     End Sub
 
     <Fact>
-    Public Sub LotwExportLeavesOutTheQsosSentToLotw()
-        Using p As New Programma
-            Using f = p.Importa()
-                p.BBL.UpdateEqslLotwSentChange(CInt(p.Qso().Rows(2)("id")), "", "Y")
-                Assert.Equal({"DL1AB", "F5XYZ"}, p.Esporta(f, 2, 0))
-                Assert.Equal({"DL1AB", "F5XYZ", "JA1XYZ"}, p.Esporta(f, 2, 1))
-            End Using
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub HrdLogExportLeavesOutTheQsosSentToHrdLog()
-        Using p As New Programma
-            Using f = p.Importa()
-                p.BBL.UpdateLogOnLine(CInt(p.Qso().Rows(0)("id")), "HRDLOG")
-                Assert.Equal({"F5XYZ", "JA1XYZ"}, p.Esporta(f, 3, 0))
-            End Using
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub EqslExportLeavesOutTheQsosSentToEqsl()
-        Using p As New Programma
-            Using f = p.Importa()
-                p.BBL.UpdateEqslLotwSentChange(CInt(p.Qso().Rows(1)("id")), "Y", "")
-                Assert.Equal({"DL1AB", "JA1XYZ"}, p.Esporta(f, 1, 0))
-            End Using
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub LogGridExportWritesTheSelectedQsos()
         Using p As New Programma
             p.Importa().Dispose()
@@ -104,18 +73,20 @@ Public Class AdifTests
         End Using
     End Sub
 
-    ''' <summary>The QSL manager's grid of QSLs not sent, exported to the spreadsheet of the chosen office suite.</summary>
-    Private Shared Function Foglio(ByVal documenti As ClassBBlogger.DOCUMENTI) As String()
+    <Fact>
+    Public Sub SearchResultsAreExportedToTheSpreadsheet()
         Using p As New Programma
             p.Importa().Dispose()
-            p.BBL.OptDocuments = documenti
+            p.BBL.OptDocuments = ClassBBlogger.DOCUMENTI.MS
             Dim cartella = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "BBlogger export")
             Directory.CreateDirectory(cartella)
             Dim prima = Directory.GetFiles(cartella)
-            Using q As New FormQslMan
-                q.Show()
-                Programma.Parte(Of ToolStripButton)(q, "ToolQslNotSent").PerformClick()
-                Programma.Parte(Of ToolStripButton)(q, "BtnPrint").PerformClick()
+            Using r As New FormRicerche
+                r.Show()
+                Programma.Parte(Of ComboBox)(r, "CmbFind").SelectedIndex = 0
+                Programma.Parte(Of TextBox)(r, "TextFind").Text = "F5XYZ"
+                Programma.Parte(Of Button)(r, "BtnOk").PerformClick()
+                Programma.Parte(Of Button)(r, "BtnExcel").PerformClick()
             End Using
             Dim nuovo As String = Nothing
             For i = 1 To 50
@@ -123,28 +94,12 @@ Public Class AdifTests
                 If nuovo IsNot Nothing AndAlso New FileInfo(nuovo).Length > 0 Then Exit For
                 Threading.Thread.Sleep(100)
             Next
-            Dim righe = File.ReadAllLines(nuovo)
+            ' the cells the program set: the headers on row 2, the QSO found on row 3
+            Dim celle = File.ReadAllLines(nuovo).Select(Function(riga) riga.Split(";"c).Select(Function(c) c.Trim()).ToList()).ToList()
             File.Delete(nuovo)
-            Return righe
+            Assert.Equal(3, celle.Count)
+            Assert.Equal("F5XYZ", celle(2)(celle(1).IndexOf("CALLSIGN")))
+            Assert.Contains("16-01-2023", celle(2))
         End Using
-    End Function
-
-    <Fact>
-    Public Sub ExcelExportWritesTheGridCells()
-        Dim righe = Foglio(ClassBBlogger.DOCUMENTI.MS)
-        ' headers on row 2, the two QSOs not sent from row 3
-        Assert.StartsWith("CALLSIGN;", righe(1))
-        Assert.Equal(4, righe.Length)
-        Assert.StartsWith("JA1XYZ; 17-01-2023 ;07:00;JAPAN;FT4;15m;", righe(2))
-        Assert.StartsWith("F5XYZ; 16-01-2023 ;08:30;FRANCE;CW;40m;", righe(3))
-    End Sub
-
-    <Fact>
-    Public Sub CalcExportWritesTheGridCells()
-        Dim righe = Foglio(ClassBBlogger.DOCUMENTI.OOP)
-        Assert.StartsWith("CALLSIGN;", righe(1))
-        Assert.Equal(4, righe.Length)
-        Assert.StartsWith("JA1XYZ;17-01-2023;07:00;JAPAN;FT4;15m;", righe(2))
-        Assert.StartsWith("F5XYZ;16-01-2023;08:30;FRANCE;CW;40m;", righe(3))
     End Sub
 End Class

@@ -9,28 +9,12 @@ Imports BBlogger
 ''' operator IK0TST (FormOM) and the log MAINLOG (FormLog). Message boxes are answered Yes / OK.
 ''' </summary>
 Public NotInheritable Class Programma
-    Implements IDisposable
-
-    ' Application.StartupPath is the folder of the process's first argument: the copy's BBlogger.exe.
-    <DllImport("__Internal")>
-    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
-    End Function
+    Inherits CartellaProgramma
 
     Private Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
-    Private ReadOnly argomenti As String() = Environment.GetCommandLineArgs()
     Private ReadOnly risponditore As New Timer With {.Interval = 100}
-    Public ReadOnly Cartella As String
 
     Public Sub New()
-        Dim programma = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger"))
-        Cartella = Path.Combine(Path.GetTempPath(), "BBloggerAdif" & Guid.NewGuid().ToString("N"))
-        For Each d In Directory.GetDirectories(programma, "*", SearchOption.AllDirectories)
-            Directory.CreateDirectory(d.Replace(programma, Cartella))
-        Next
-        For Each f In Directory.GetFiles(programma, "*", SearchOption.AllDirectories)
-            File.Copy(f, f.Replace(programma, Cartella))
-        Next
-        mono_runtime_set_main_args(1, New String() {Path.Combine(Cartella, "BBlogger.exe")})
         AddHandler risponditore.Tick, AddressOf Rispondi
         risponditore.Start()
         Globale.GetField("BBL").SetValue(Nothing, New ClassBBlogger())
@@ -101,13 +85,12 @@ Public NotInheritable Class Programma
         Next
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
             f.Dispose()
         Next
         risponditore.Dispose()
         BBL.CloseDBLog()
-        mono_runtime_set_main_args(argomenti.Length, argomenti)
-        Directory.Delete(Cartella, True)
+        MyBase.Dispose()
     End Sub
 End Class

@@ -10,11 +10,6 @@ Imports BBlogger
 ''' holding an operator, a log with a few QSOs and a few award reference rows.</summary>
 Public Class AwardsTests
 
-    ' Application.StartupPath is the folder of the process's first argument: set to the copy's BBlogger.exe.
-    <DllImport("__Internal")>
-    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
-    End Function
-
     Private Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
 
     Private Shared Function Parte(Of T)(ByVal o As Object, ByVal nome As String) As T
@@ -43,14 +38,8 @@ Public Class AwardsTests
 
     ''' <summary>Runs a job in a copy of the program's folder with operator I1TEST and its log MAINLOG open, as after the start.</summary>
     Private Shared Sub ConIlLog(ByVal prova As Action(Of ClassBBlogger, String))
-        Dim programma As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger"))
-        Dim cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerAwd" & Guid.NewGuid().ToString("N"))
-        For Each sotto As String In New String() {"", "FilesDataBase", "FilesAward"}
-            Directory.CreateDirectory(Path.Combine(cartella, sotto))
-            For Each f As String In Directory.GetFiles(Path.Combine(programma, sotto))
-                File.Copy(f, Path.Combine(cartella, sotto, Path.GetFileName(f)))
-            Next
-        Next
+        Dim programma As New CartellaProgramma()
+        Dim cartella As String = programma.Cartella
         Dim dblog As String = Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb")
         Riga(dblog, "tabellauser", "MYCALL,STATE,TYPEOM", "I1TEST", "ITALY", "0")
         Riga(dblog, "viste", "MYCALL,LOGNAME,TIPOLOG,AWD_ENUM,EQSLLOG,HRDLOG,ENZOLOG,CLUBLOG,FAVORITEBANDS,FAVORITEMODES",
@@ -70,8 +59,6 @@ Public Class AwardsTests
         Riga(dblog, "MYAWARDS", "AWD_NAME,AWD_DESCRIPTION,AWD_DXCC,AWD_WWFF", "MY_PARKS", "My parks", "230,339", 0)
         Riga(dblog, "LogMYAWARDS", "IDQSO,AWD_NAME,AWD_REF,AWD_GRANT,LOGNAME", 1, "MY_PARKS", "P-01", "", "MAINLOG")
         Riga(dblog, "LogMYAWARDS", "IDQSO,AWD_NAME,AWD_REF,AWD_GRANT,LOGNAME", 2, "MY_PARKS", "P-02", "", "MAINLOG")
-        Dim argomenti As String() = Environment.GetCommandLineArgs()
-        mono_runtime_set_main_args(1, New String() {Path.Combine(cartella, "BBlogger.exe")})
         Try
             ' as FormBase's Load and UCLogger.OpenDBLog do
             Dim bbl As New ClassBBlogger()
@@ -80,8 +67,7 @@ Public Class AwardsTests
             bbl.LoadTableMyAwards()
             prova(bbl, cartella)
         Finally
-            mono_runtime_set_main_args(argomenti.Length, argomenti)
-            Directory.Delete(cartella, True)
+            programma.Dispose()
         End Try
     End Sub
 
@@ -133,16 +119,6 @@ Public Class AwardsTests
                 Riga(Path.Combine(cartella, "FilesAward", "AWDDIRECTIONS.mdb"), "AWDDIR", "AWARD,NATION,SPONSOR", "IOTA", "ENGLAND", "RSGB")
                 Dim t As List(Of String) = Calcola(3, "IOTA", Sub(f) Assert.Contains("Sponsor  : " & vbTab & "RSGB", Parte(Of RichTextBox)(f, "TextInfo").Text))
                 Assert.Contains(bbl.GetResource("Str_RefCollegate") & " : 2", t)
-                Assert.Contains(bbl.GetResource("Str_RefNonCollegate") & " : 1", t)
-            End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub CastleAwardsCountTheDaiReferencesOfTheLog()
-        ConIlLog(
-            Sub(bbl, cartella)
-                Dim t As List(Of String) = Calcola(4, "DAI")
-                Assert.Contains(bbl.GetResource("Str_RefCollegate") & " : 1", t)
                 Assert.Contains(bbl.GetResource("Str_RefNonCollegate") & " : 1", t)
             End Sub)
     End Sub

@@ -10,11 +10,6 @@ Imports BBlogger
 ''' DX cluster stand-in (stubs/DxCluster) listens; a copy of the program's folder holds operator I1TEST.</summary>
 Public Class ClusterTests
 
-    ' Application.StartupPath is the folder of the process's first argument: set to the copy's BBlogger.exe.
-    <DllImport("__Internal")>
-    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
-    End Function
-
     Private Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
 
     ' The designer's controls are Friend members of BBlogger.exe: taken by name.
@@ -47,19 +42,11 @@ Public Class ClusterTests
 
     ''' <summary>Adds the node as the SETUP tab's "Add node" does, opens the panel and connects it to the stand-in.</summary>
     Private Shared Sub Connesso(ByVal prova As Action(Of UCcluster, DxClusterServer))
-        Dim programma As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger"))
-        Dim cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerCluster" & Guid.NewGuid().ToString("N"))
-        For Each sotto As String In New String() {"", "FilesDataBase"}
-            Directory.CreateDirectory(Path.Combine(cartella, sotto))
-            For Each f As String In Directory.GetFiles(Path.Combine(programma, sotto))
-                File.Copy(f, Path.Combine(cartella, sotto, Path.GetFileName(f)))
-            Next
-        Next
+        Dim programma As New CartellaProgramma()
+        Dim cartella As String = programma.Cartella
         Dim dblog As String = Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb")
         Riga(dblog, "tabellauser", "MYCALL,STATE,TYPEOM", "I1TEST", "ITALY", "0")
         Riga(dblog, "viste", "MYCALL,LOGNAME,TIPOLOG", "I1TEST", "MAINLOG", 0)
-        Dim argomenti As String() = Environment.GetCommandLineArgs()
-        mono_runtime_set_main_args(1, New String() {Path.Combine(cartella, "BBlogger.exe")})
         Dim server As New DxClusterServer(0)
         Try
             Dim bbl As New ClassBBlogger()
@@ -85,8 +72,7 @@ Public Class ClusterTests
             End Using
         Finally
             server.Stop()
-            mono_runtime_set_main_args(argomenti.Length, argomenti)
-            Directory.Delete(cartella, True)
+            programma.Dispose()
         End Try
     End Sub
 

@@ -9,15 +9,9 @@ Imports BBlogger
 
 ''' <summary>The Print menu's jobs and the log grid's QSL menus, on a copy of the program's folder with a log of three QSOs.</summary>
 Public Class PrintTests
-    Implements IDisposable
-
-    <DllImport("__Internal")>
-    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
-    End Function
+    Inherits CartellaProgramma
 
     Private Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
-    Private ReadOnly cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerPrint" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly argomenti As String() = Environment.GetCommandLineArgs()
     Private ReadOnly bbl As ClassBBlogger
     Private ReadOnly ids As New List(Of Integer)
     ' Answers the modal dialogs the jobs open (filter, message boxes, file dialog) and takes the print preview's document.
@@ -26,13 +20,6 @@ Public Class PrintTests
     Private pixelPagina As Integer
 
     Public Sub New()
-        Dim programma As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger"))
-        For Each d As String In New String() {"", "FilesDataBase", "FilesAward", "QslImage"}
-            Directory.CreateDirectory(Path.Combine(cartella, d))
-            For Each f As String In Directory.GetFiles(Path.Combine(programma, d))
-                File.Copy(f, Path.Combine(cartella, d, Path.GetFileName(f)))
-            Next
-        Next
         Dim ini As String = Path.Combine(cartella, "BBLconfig.ini")
         File.WriteAllText(ini, File.ReadAllText(ini).Replace("LastLogUsed=", "LastLogUsed=TESTLOG"))
         Using c As New SqliteConnection("Data Source=" & Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb"))
@@ -43,7 +30,6 @@ Public Class PrintTests
                 k.ExecuteNonQuery()
             End Using
         End Using
-        mono_runtime_set_main_args(1, New String() {Path.Combine(cartella, "BBlogger.exe")})
         bbl = New ClassBBlogger
         Globale.GetField("BBL").SetValue(Nothing, bbl)
         Dim vista As ClassBBlogger.VISTALOG = bbl.GetMyVistaData("TESTLOG")
@@ -59,11 +45,10 @@ Public Class PrintTests
         Next
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         Risponditore.Stop()
         bbl.CloseDBLog()
-        mono_runtime_set_main_args(argomenti.Length, argomenti)
-        Directory.Delete(cartella, True)
+        MyBase.Dispose()
     End Sub
 
     Private Shared Function Parte(Of T)(ByVal o As Object, ByVal nome As String) As T

@@ -13,23 +13,15 @@ Imports BBlogger
 ''' its own code from a copy of the program's folder, and the files the two sides exchange.</summary>
 Public Class ProgramsTests
 
-    ' Application.StartupPath is the folder of the process's first argument: it is set to the copy's BBlogger.exe.
-    <DllImport("__Internal")>
-    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
-    End Function
-
     Private Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
 
     Private Shared Sub NellaCopia(ByVal prova As Action(Of String))
-        Dim cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerProgs" & Guid.NewGuid().ToString("N"))
-        FileIO.FileSystem.CopyDirectory(Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger")), cartella)
-        Dim argomenti As String() = Environment.GetCommandLineArgs()
-        mono_runtime_set_main_args(1, New String() {Path.Combine(cartella, "BBlogger.exe")})
+        Dim programma As New CartellaProgramma()
+        Dim cartella As String = programma.Cartella
         Try
             prova(cartella)
         Finally
-            mono_runtime_set_main_args(argomenti.Length, argomenti)
-            Directory.Delete(cartella, True)
+            programma.Dispose()
         End Try
     End Sub
 

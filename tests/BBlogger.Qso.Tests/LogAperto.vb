@@ -9,29 +9,14 @@ Imports BBlogger
 ''' as the main window holds it: the ground of the logging jobs.
 ''' </summary>
 Public Class LogAperto
-    Implements IDisposable
-
-    ' Application.StartupPath is the folder of the process's first argument: the copy's BBlogger.exe.
-    <DllImport("__Internal")>
-    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
-    End Function
+    Inherits CartellaProgramma
 
     Public Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
-    Public ReadOnly Cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerQso" & Guid.NewGuid().ToString("N"))
     Public ReadOnly Bbl As ClassBBlogger
     Public ReadOnly Logger As UCLogger
     Private ReadOnly finestra As New Form()
-    Private ReadOnly argomenti As String() = Environment.GetCommandLineArgs()
 
     Public Sub New()
-        Dim programma As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger"))
-        For Each d In Directory.GetDirectories(programma, "*", SearchOption.AllDirectories).Concat({programma})
-            Directory.CreateDirectory(d.Replace(programma, Cartella))
-        Next
-        For Each f In Directory.GetFiles(programma, "*", SearchOption.AllDirectories)
-            File.Copy(f, f.Replace(programma, Cartella))
-        Next
-        mono_runtime_set_main_args(1, New String() {Path.Combine(Cartella, "BBlogger.exe")})
         Bbl = New ClassBBlogger()
         Globale.GetField("BBL").SetValue(Nothing, Bbl)
         ' what the start leaves behind: the operator, his log, the operator's own awards loaded
@@ -109,15 +94,11 @@ Public Class LogAperto
         Return f
     End Function
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             f.Close()
         Next
         finestra.Dispose()
-        mono_runtime_set_main_args(argomenti.Length, argomenti)
-        Try
-            Directory.Delete(Cartella, True)
-        Catch
-        End Try
+        MyBase.Dispose()
     End Sub
 End Class

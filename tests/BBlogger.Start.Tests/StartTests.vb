@@ -8,31 +8,14 @@ Imports BBlogger
 ''' <summary>The start of the program through its own main window (FormBase), from a copy of the program's folder.</summary>
 Public Class StartTests
 
-    ' Application.StartupPath is the folder of the process's first argument: it is set to the copy's BBlogger.exe,
-    ' as when the program is started from there.
-    <DllImport("__Internal")>
-    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
-    End Function
-
     Private Shared Function Parte(Of T)(ByVal o As Object, ByVal nome As String) As T
         Return CType(o.GetType().GetProperty(nome, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(o), T)
     End Function
 
-    Private Shared Sub Copia(ByVal da As String, ByVal a As String)
-        Directory.CreateDirectory(a)
-        For Each f As String In Directory.GetFiles(da)
-            File.Copy(f, Path.Combine(a, Path.GetFileName(f)))
-        Next
-    End Sub
-
     <Fact>
     Public Sub MainWindowLoadsTheSettingsAndTheLogDatabaseOfTheProgramFolder()
-        Dim programma As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger"))
-        Dim cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerStart" & Guid.NewGuid().ToString("N"))
-        Copia(programma, cartella)
-        Copia(Path.Combine(programma, "FilesDataBase"), Path.Combine(cartella, "FilesDataBase"))
-        Dim argomenti As String() = Environment.GetCommandLineArgs()
-        mono_runtime_set_main_args(1, New String() {Path.Combine(cartella, "BBlogger.exe")})
+        Dim programma As New CartellaProgramma()
+        Dim cartella As String = programma.Cartella
         Try
             Dim globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
             Dim caricato As Boolean = False
@@ -53,8 +36,7 @@ Public Class StartTests
                 f.Close()
             End Using
         Finally
-            mono_runtime_set_main_args(argomenti.Length, argomenti)
-            Directory.Delete(cartella, True)
+            programma.Dispose()
         End Try
     End Sub
 End Class

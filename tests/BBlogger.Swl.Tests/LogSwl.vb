@@ -9,30 +9,15 @@ Imports BBlogger
 ''' his SWL log open in the log view (UCLogger), as the main window holds it.
 ''' </summary>
 Public Class LogSwl
-    Implements IDisposable
-
-    ' Application.StartupPath is the folder of the process's first argument: the copy's BBlogger.exe.
-    <DllImport("__Internal")>
-    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
-    End Function
+    Inherits CartellaProgramma
 
     Public Const Ascoltatore As String = "I1-12345"
     Public Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
-    Public ReadOnly Cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerSwl" & Guid.NewGuid().ToString("N"))
     Public ReadOnly Bbl As ClassBBlogger
     Public Logger As UCLogger
     Private ReadOnly finestra As New Form()
-    Private ReadOnly argomenti As String() = Environment.GetCommandLineArgs()
 
     Public Sub New()
-        Dim programma As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger"))
-        For Each d In Directory.GetDirectories(programma, "*", SearchOption.AllDirectories).Concat({programma})
-            Directory.CreateDirectory(d.Replace(programma, Cartella))
-        Next
-        For Each f In Directory.GetFiles(programma, "*", SearchOption.AllDirectories)
-            File.Copy(f, f.Replace(programma, Cartella))
-        Next
-        mono_runtime_set_main_args(1, New String() {Path.Combine(Cartella, "BBlogger.exe")})
         Bbl = New ClassBBlogger()
         Globale.GetField("BBL").SetValue(Nothing, Bbl)
         ' the operator as FormOM saves a listener (TYPEOM: the index of TipoOM.SWL)
@@ -112,15 +97,11 @@ Public Class LogSwl
         Return f
     End Function
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             f.Close()
         Next
         finestra.Dispose()
-        mono_runtime_set_main_args(argomenti.Length, argomenti)
-        Try
-            Directory.Delete(Cartella, True)
-        Catch
-        End Try
+        MyBase.Dispose()
     End Sub
 End Class

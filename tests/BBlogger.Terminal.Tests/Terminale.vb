@@ -9,30 +9,15 @@ Imports BBlogger
 ''' BBTERMINAL tab (UCbbterm) made as the main window's LoadbbTERM makes it: the ground of the terminal's jobs.
 ''' </summary>
 Public Class Terminale
-    Implements IDisposable
-
-    ' Application.StartupPath is the folder of the process's first argument: the copy's BBlogger.exe.
-    <DllImport("__Internal")>
-    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
-    End Function
+    Inherits CartellaProgramma
 
     Public Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
-    Public ReadOnly Cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerTerm" & Guid.NewGuid().ToString("N"))
     Public ReadOnly Bbl As ClassBBlogger
     Public Term As UCbbterm
     Private ReadOnly finestra As New Form With {.Width = 1200, .Height = 800}
-    Private ReadOnly argomenti As String() = Environment.GetCommandLineArgs()
 
     ''' <summary>tipolog 1 is an expeditioner's log; awd_enum "portable;with score".</summary>
     Public Sub New(Optional ByVal tipolog As Integer = 0, Optional ByVal awdEnum As String = "")
-        Dim programma As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger"))
-        For Each d In Directory.GetDirectories(programma, "*", SearchOption.AllDirectories).Concat({programma})
-            Directory.CreateDirectory(d.Replace(programma, Cartella))
-        Next
-        For Each f In Directory.GetFiles(programma, "*", SearchOption.AllDirectories)
-            File.Copy(f, f.Replace(programma, Cartella))
-        Next
-        mono_runtime_set_main_args(1, New String() {Path.Combine(Cartella, "BBlogger.exe")})
         Bbl = New ClassBBlogger()
         Globale.GetField("BBL").SetValue(Nothing, Bbl)
         Bbl.ExecSqlParametri("INSERT INTO tabellauser (MYCALL, LOCATOR, MYNAME, STATE, TYPEOM) VALUES (?, ?, ?, ?, ?)", "IK0TST", "JN61FW", "Mario", "ITALY", "0")
@@ -114,15 +99,11 @@ Public Class Terminale
         Return Bbl.TabellaParametri("SELECT * FROM mylog WHERE LOGNAME=? AND CALLSIGN=?", "TestLog", callsign)
     End Function
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If f IsNot finestra Then f.Close()
         Next
         finestra.Dispose()
-        mono_runtime_set_main_args(argomenti.Length, argomenti)
-        Try
-            Directory.Delete(Cartella, True)
-        Catch
-        End Try
+        MyBase.Dispose()
     End Sub
 End Class

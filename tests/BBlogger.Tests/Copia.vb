@@ -6,21 +6,12 @@ Imports BBlogger
 
 ''' <summary>A copy of the program's folder with BBL and the log's view made as the start makes them.</summary>
 Public Class Copia
-    Implements IDisposable
-
-    ' Application.StartupPath is the folder of the process's first argument: the copy's BBlogger.exe.
-    <DllImport("__Internal")>
-    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
-    End Function
+    Inherits CartellaProgramma
 
     Public Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
-    Public ReadOnly Cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerEv" & Guid.NewGuid().ToString("N"))
     Public ReadOnly Bbl As ClassBBlogger
-    Private ReadOnly argomenti As String() = Environment.GetCommandLineArgs()
 
     Public Sub New()
-        FileIO.FileSystem.CopyDirectory(Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger")), Cartella)
-        mono_runtime_set_main_args(1, New String() {Path.Combine(Cartella, "BBlogger.exe")})
         Bbl = New ClassBBlogger()
         Globale.GetField("BBL").SetValue(Nothing, Bbl)
         Globale.GetField("VistaLogOM").SetValue(Nothing, New ClassBBlogger.VISTALOG With {.FAVORITEBANDS = "", .FAVORITEMODES = "", .CustomModes = New ArrayList})
@@ -60,14 +51,10 @@ Public Class Copia
         End Using
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             f.Close()
         Next
-        mono_runtime_set_main_args(argomenti.Length, argomenti)
-        Try
-            Directory.Delete(Cartella, True)
-        Catch
-        End Try
+        MyBase.Dispose()
     End Sub
 End Class

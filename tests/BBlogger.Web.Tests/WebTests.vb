@@ -12,11 +12,6 @@ Imports BBlogger
 ''' stand-in server of stubs/WebServices (started here on a free port of 127.0.0.1, with its data folder).</summary>
 Public Class WebTests
 
-    ' Application.StartupPath is the folder of the process's first argument: it is set to the copy's BBlogger.exe.
-    <DllImport("__Internal")>
-    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
-    End Function
-
     Private Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
     Private Shared ReadOnly Radice As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
 
@@ -26,16 +21,14 @@ Public Class WebTests
 
     ' Runs prova in a copy of out/BBlogger whose [WebServices] and [QRZ.COM] settings point at the stand-in.
     Private Shared Sub ConServizi(ByVal prova As Action(Of String))
-        Dim cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerWeb" & Guid.NewGuid().ToString("N"))
-        FileIO.FileSystem.CopyDirectory(Path.Combine(Radice, "out", "BBlogger"), cartella)
+        Dim programma As New CartellaProgramma()
+        Dim cartella As String = programma.Cartella
         Dim l As New TcpListener(Net.IPAddress.Loopback, 0)
         l.Start()
         Dim porta As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
         l.Stop()
         Dim stub As String = Path.Combine(Radice, "stubs", "WebServices")
         Dim server As Process = Process.Start(New ProcessStartInfo("python3", """" & Path.Combine(stub, "webservices.py") & """ """ & Path.Combine(stub, "data") & """ " & porta) With {.UseShellExecute = False})
-        Dim argomenti As String() = Environment.GetCommandLineArgs()
-        mono_runtime_set_main_args(1, New String() {Path.Combine(cartella, "BBlogger.exe")})
         Try
             For i As Integer = 1 To 50
                 Try
@@ -57,10 +50,9 @@ Public Class WebTests
             Scrivi("QRZ.COM", "KeyQRZ", ClassWeb.GetKeyQRZCOM())
             prova(cartella)
         Finally
-            mono_runtime_set_main_args(argomenti.Length, argomenti)
             server.Kill()
             server.WaitForExit()
-            Directory.Delete(cartella, True)
+            programma.Dispose()
         End Try
     End Sub
 

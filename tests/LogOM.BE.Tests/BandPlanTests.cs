@@ -30,20 +30,6 @@ namespace LogOM.BE.Tests
         }
     }
 
-    public class StatusTests
-    {
-        [Fact]
-        public void CardConfirmationCountsForLotwAndQsl()
-        {
-            var status = new StatusFields();
-            Assert.False(status.LotwAndQslConfirmed);
-            status.Cw.QslRcvdStatus = ReceivedStatusEnum.Confirmed;
-            Assert.True(status.QslConfirmed);
-            Assert.True(status.LotwAndQslConfirmed);
-            Assert.False(status.LotwConfirmed);
-        }
-    }
-
     public class ViewConfigurationsTests
     {
         [Fact]

@@ -1,7 +1,8 @@
 using System.IO;
-using System.Text.RegularExpressions;
+using System.Linq;
 using LogOM.BE;
 using LogOM.BL;
+using UglyToad.PdfPig;
 using Xunit;
 
 namespace LogOMBLTests
@@ -16,24 +17,29 @@ namespace LogOMBLTests
             return log;
         }
 
-        private static string Print(Log log, bool printHeader, int exportFiltered, string opCall)
+        // The words that PrintLogbook placed on each page of the file, as a PDF reader finds them.
+        private static string[][] Print(Log log, bool printHeader, int exportFiltered, string opCall)
         {
             string fileName = Path.GetTempFileName();
             new PrintManagement().PrintLogbook(log, fileName, printHeader, null, opCall, exportFiltered, 1, 1);
-            string pdf = File.ReadAllText(fileName);
-            File.Delete(fileName);
-            return pdf;
+            using (var pdf = PdfDocument.Open(fileName))
+            {
+                var pages = pdf.GetPages().Select(p => p.GetWords().Select(w => w.Text).ToArray()).ToArray();
+                File.Delete(fileName);
+                return pages;
+            }
         }
 
         [Fact]
         public void PrintLogbook_WritesAPdfWithAHeaderPageAndThirtyRowsAPage()
         {
-            string pdf = Print(LogOf(31, "I2XYZ"), true, 0, "I2XYZ");
+            var pages = Print(LogOf(31, "I2XYZ"), true, 0, "I2XYZ");
 
-            Assert.StartsWith("%PDF-1.4", pdf);
-            Assert.Contains("/Count 3 ", pdf);
-            Assert.Contains("(IK2AA) Tj", pdf);
-            Assert.Contains("(31) Tj", pdf);
+            Assert.Equal(3, pages.Length);
+            Assert.Contains("I2XYZ", pages[0]);
+            Assert.Equal(30, pages[1].Count(w => w.StartsWith("IK2A")));
+            Assert.Equal(new[] { "IK2AE" }, pages[2].Where(w => w.StartsWith("IK2A")));
+            Assert.Contains("31", pages[2]);
         }
 
         [Fact]
@@ -42,11 +48,11 @@ namespace LogOMBLTests
             var log = LogOf(2, "I2XYZ");
             log.Add(new QSO { Call = "W1AW", StationCallsign = "K1ABC", QsoDate = "20240315", TimeOn = "143200", Freq = "7030", Mode = "CW" });
 
-            string pdf = Print(log, false, 3, "I2XYZ");
+            var pages = Print(log, false, 3, "I2XYZ");
 
-            Assert.Contains("/Count 1 ", pdf);
-            Assert.DoesNotContain("(W1AW) Tj", pdf);
-            Assert.Equal(2, Regex.Matches(pdf, @"\(IK2A[AB]\) Tj").Count);
+            Assert.Single(pages);
+            Assert.DoesNotContain("W1AW", pages[0]);
+            Assert.Equal(new[] { "IK2AA", "IK2AB" }, pages[0].Where(w => w.StartsWith("IK2A")));
         }
     }
 }

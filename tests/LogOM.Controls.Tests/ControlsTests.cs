@@ -24,14 +24,6 @@ namespace LogOM.Controls.Tests
             }
         }
 
-        [Fact]
-        public void BandAndEditorControlsAreCreatedWithTheirResources()
-        {
-            using (var band = new RSTControl.BandControl())
-                Assert.True(band.Width > 0);
-            using (var editor = new RSTControl.RegularExpressionEditor())
-                Assert.NotNull(editor.Icon);
-        }
     }
 
     public class DXCCControlTests

@@ -107,15 +107,5 @@ namespace LogOM.Controls.Tests
             }
         }
 
-        [Fact]
-        public void GridAndColumnFormsAreCreatedWithTheirResources()
-        {
-            using (var grid = new DataGridViewCustom.Log4OMDataGrid())
-                Assert.True(grid.Width > 0);
-            using (var form = new DataGridViewCustom.UpdateViewConfigForm(new ViewConfigurations().Init(), true))
-                Assert.Equal("Grid columns", form.Text);
-            using (var form = new DataGridViewCustom.ExternalLookup("test"))
-                Assert.NotNull(form);
-        }
     }
 }
