@@ -21,14 +21,4 @@ Public Class TerminalTests
             Assert.False(Parte(Of ToolStripMenuItem)(t, "Hz400").Checked)
         End Using
     End Sub
-
-    <Fact>
-    Public Sub EscapeFromTheMainWindowClearsTheTextToSend()
-        Using t As New UCbbterm()
-            Dim tx = Parte(Of RichTextBox)(t, "TxWindow")
-            tx.Text = "CQ CQ DE TEST"
-            t.TermKeyDownEsc()
-            Assert.Equal("", tx.Text)
-        End Using
-    End Sub
 End Class

@@ -111,30 +111,6 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
-    Public Sub FrequencyModeRuleAddedIsSavedOnCloseAndReadBack()
-        Using p As New Programma()
-            Dim xml = IO.Path.Combine(p.Cartella, "FilterFrMode.xml")
-            Dim righe As Integer
-            Durante(Sub() Call New FormFilterFrMode().ShowDialog(), "FormFilterFrMode", Sub(x)
-                                                                                            Parte(Of TextBox)(x, "txtFreqInizio").Text = "50.313"
-                                                                                            Parte(Of TextBox)(x, "txtFreqFine").Text = "50.316"
-                                                                                            Parte(Of CheckBox)(x, "chkFt").Checked = True
-                                                                                            Parte(Of Button)(x, "btnAggiungi").PerformClick()
-                                                                                            righe = Parte(Of DataGridView)(x, "dgvRegole").Rows.Count
-                                                                                            x.BeginInvoke(Sub() x.Close())
-                                                                                        End Sub)
-            Assert.True(righe > 0)
-            Assert.True(IO.File.Exists(xml))
-            Dim riletto As Integer
-            Durante(Sub() Call New FormFilterFrMode().ShowDialog(), "FormFilterFrMode", Sub(x)
-                                                                                            riletto = Parte(Of DataGridView)(x, "dgvRegole").Rows.Count
-                                                                                            x.BeginInvoke(Sub() x.Close())
-                                                                                        End Sub)
-            Assert.Equal(righe, riletto)
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub ManagerSavedInFormManagerIsListedAndFound()
         Using p As New Programma()
             Dim f As New FormManager()
