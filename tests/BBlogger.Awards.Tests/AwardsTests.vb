@@ -216,19 +216,15 @@ Public Class AwardsTests
     Public Sub QsoCustomAwardReferenceIsShownAndSaved()
         ConIlLog(
             Sub(bbl, cartella)
-                Dim q As New ClassBBlogger.QSOLOG With {.ID = 1, .CODEDXCC = 230, .CALLSIGN = "DL1ABC"}
-                bbl.GetDataMyAwardsQSo(q)
-                Using u As New UCvariMyAwards()
-                    u.LoadControlAward(q)
-                    u.LoadAwardsOfQSO(q)
-                    Dim parchi As UCaward = Parte(Of FlowLayoutPanel)(u, "FlowAW").Controls.OfType(Of UCaward)().Single()
+                ' the QSO window as the log view's Edit opens it
+                Using f As New FormQSO With {.IDqso = 1}
+                    f.Show()
+                    Dim parchi As UCaward = Parte(Of FlowLayoutPanel)(Parte(Of UCvariMyAwards)(f, "varMyAwards"), "FlowAW").Controls.OfType(Of UCaward)().Single()
                     Assert.Equal("P-01", Parte(Of TextBox)(parchi, "TxtRefAW").Text)
                     Parte(Of TextBox)(parchi, "TxtRefAW").Text = "P-09"
-                    u.LoadAndCheckAward(q)
+                    Parte(Of Button)(f, "BtnSave").PerformClick()
                 End Using
-                Assert.Equal(ClassBBlogger.SqlState.ExecSqlOK, bbl.UpdateQsoLogMyAward(q))
-                bbl.GetDataMyAwardsQSo(q)
-                Assert.Equal("P-09", q.REF_MyAWD.Single().AWD_REF)
+                Assert.Equal("P-09", bbl.TabellaParametri("SELECT AWD_REF FROM LogMYAWARDS WHERE IDQSO=? AND AWD_NAME=?", 1, "MY_PARKS").Rows(0)(0))
             End Sub)
     End Sub
 

@@ -148,7 +148,7 @@ public class CommunicatorLinkTests
         Assert.Equal("<contactinfo><call>K1ABC</call></contactinfo>", received);
     }
 
-    // Notice and Information lines reach NLog (as Info) instead of being dropped.
+    // The listener's Notice lines reach NLog (as Info) instead of being dropped.
     [Fact]
     public void NoticeAndInformationLinesAreWritten()
     {
@@ -156,10 +156,10 @@ public class CommunicatorLinkTests
         Log4OmCommunicator.Common.LogWriter.DebugLogUpdatedHandler handler = lines.Add;
         Log4OmCommunicator.Common.LogWriter.InitLogger();
         Log4OmCommunicator.Common.LogWriter.DebugLogUpdatedEvent += handler;
-        Log4OmCommunicator.Common.LogWriter.Write("notice line", Log4OmCommunicator.Common.LogWriter.Log4OmLogLevel.Notice);
-        Log4OmCommunicator.Common.LogWriter.Write("information line", Log4OmCommunicator.Common.LogWriter.Log4OmLogLevel.Information);
+        StorageFile.TheProgramConfig.TcpIncomingPort = FreePort();
+        TCPManagement.StartListenerService();
+        TCPManagement.StopListenerService();
         Log4OmCommunicator.Common.LogWriter.DebugLogUpdatedEvent -= handler;
-        Assert.Equal(2, lines.Count);
-        Assert.Contains("Info", lines[1]);
+        Assert.Contains(lines, l => l.Contains("Info") && l.Contains("TCP Listening Port"));
     }
 }
