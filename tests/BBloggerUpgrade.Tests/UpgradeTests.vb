@@ -22,38 +22,82 @@ Public Class UpgradeTests
         End Using
     End Function
 
+    Private Shared ReadOnly Radice As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
+
+    Private Shared Function Parte(Of T)(ByVal o As Object, ByVal nome As String) As T
+        Return CType(o.GetType().GetProperty(nome, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(o), T)
+    End Function
+
     <Fact>
     Public Sub ManagerUpdateMergesPersonalManagersIntoManagerDb()
-        Dim dir = Path.Combine(Application.StartupPath, "filesdatabase")
-        If Directory.Exists(dir) Then Directory.Delete(dir, True)
-        Sql(Path.Combine(dir, "db_log.mdb"), "CREATE TABLE mymanagers(call TEXT, manag TEXT, anno TEXT, info TEXT)",
-            "INSERT INTO mymanagers VALUES('9A1XX','IK2AAA','2025','direct'),('K1OLD','W1MGR','2019','')")
-        Sql(Path.Combine(dir, "manager.mdb"), "CREATE TABLE managers(call TEXT, manag TEXT, anno TEXT, info TEXT, info2 TEXT)",
-            "INSERT INTO managers VALUES('K1OLD','W1MGR','2019','','')")
-        Sql(Path.Combine(dir, "dxcc.mdb"))
+        Using programma As New CartellaProgramma()
+            Dim dir = Path.Combine(programma.Cartella, "FilesDataBase")
+            Sql(Path.Combine(dir, "DB_LOG.mdb"), "INSERT INTO MYMANAGERS (CALL, MANAG, ANNO, INFO) VALUES ('9A1XX','IK2AAA','2025','direct'),('K1OLD','W1MGR','2019','')")
+            Sql(Path.Combine(dir, "manager.mdb"), "INSERT INTO managers (CALL, MANAG, ANNO, INFO, INFO2) VALUES ('K1OLD','W1MGR','2019','','')")
 
-        Dim upd As New ClassBBloggerUpd
-        upd.LoadPersonalManager()
+            Call New ClassBBloggerUpd().LoadPersonalManager()
 
-        Assert.Equal(2L, Scalar(Path.Combine(dir, "manager.mdb"), "SELECT count(*) FROM managers"))
-        Assert.Equal("direct", Scalar(Path.Combine(dir, "manager.mdb"), "SELECT info FROM managers WHERE call='9A1XX' AND manag='IK2AAA'"))
+            Assert.Equal(2L, Scalar(Path.Combine(dir, "manager.mdb"), "SELECT count(*) FROM managers"))
+            Assert.Equal("direct", Scalar(Path.Combine(dir, "manager.mdb"), "SELECT info FROM managers WHERE call='9A1XX' AND manag='IK2AAA'"))
+        End Using
     End Sub
 
     <Fact>
     Public Sub DownloadedPackageUnzipsAndAwardCountIsRead()
-        Dim award = Path.Combine(Application.StartupPath, "filesaward")
-        Dim temp = Path.Combine(Application.StartupPath, "TemporaryFile") & Path.DirectorySeparatorChar
-        Directory.CreateDirectory(temp)
-        Dim made = Path.Combine(Path.GetTempPath(), "IOTA.mdb")
-        File.Delete(made)
-        Sql(made, "CREATE TABLE IOTA(ID INTEGER PRIMARY KEY, ref TEXT)", "INSERT INTO IOTA(ref) VALUES('EU-001'),('EU-002'),('EU-003')")
-        Dim zip As New ClassZIP
-        zip.Compress(made, temp & "IOTA.zip")
-        File.Delete(temp & "IOTA.mdb")
-        zip.Uncompress(temp & "IOTA.zip", temp)
-        Directory.CreateDirectory(award)
-        File.Copy(temp & "IOTA.mdb", Path.Combine(award, "IOTA.mdb"), True)
-
-        Assert.Equal(3, New ClassBBloggerUpd().GetRecordCountAward("IOTA"))
+        Using programma As New CartellaProgramma()
+            Sql(Path.Combine(programma.Cartella, "FilesAward", "IOTA.mdb"), "INSERT INTO IOTA (IOTA_REF) VALUES ('EU-001')")
+            ' the update server's folder: its list and the package IOTA.zip, the build's IOTA.mdb with three islands
+            Dim server = Path.Combine(programma.Cartella, "server")
+            Directory.CreateDirectory(Path.Combine(server, "upd"))
+            Dim pacchetto = Path.Combine(server, "IOTA.mdb")
+            File.Copy(Path.Combine(Radice, "out", "BBlogger", "FilesAward", "IOTA.mdb"), pacchetto)
+            ' (the updater takes a package over 1000 bytes only: the islands have long names)
+            Dim nome = Function() String.Concat(Enumerable.Range(0, 30).Select(Function(i) Guid.NewGuid().ToString("N")))
+            Sql(pacchetto, "INSERT INTO IOTA (IOTA_REF, ISLAND_NAME) VALUES ('EU-001','" & nome() & "'),('EU-002','" & nome() & "'),('EU-003','" & nome() & "')")
+            Call New ClassZIP().Compress(pacchetto, Path.Combine(server, "upd", "IOTA.zip"))
+            File.WriteAllText(Path.Combine(server, "bbupd.txt"), "<IOTA>20991231<" & vbCrLf)
+            Dim libera As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            libera.Start()
+            Dim porta = CType(libera.LocalEndpoint, Net.IPEndPoint).Port
+            libera.Stop()
+            Dim impostazioni = CType(GetType(ClassZIP).Assembly.GetType("BBloggerUpgrade.My.MySettings").GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
+            impostazioni("UpdateListUrl") = "http://127.0.0.1:" & porta & "/bbupd.txt"
+            impostazioni("UpdatePackagesUrl") = "http://127.0.0.1:" & porta & "/upd/"
+            Dim servizio = Process.Start(New ProcessStartInfo("sh", """" & Path.Combine(Radice, "stubs", "UpdateServer", "serve.sh") & """ """ & server & """ " & porta) With {.UseShellExecute = False})
+            ' a message box of the updater (nothing to update, no network) is answered, so the test ends
+            Using risposta As New Timer With {.Interval = 500}
+                AddHandler risposta.Tick, Sub()
+                                              For Each m As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
+                                                  m.DialogResult = DialogResult.OK
+                                              Next
+                                          End Sub
+                risposta.Start()
+                Try
+                    For i = 1 To 50
+                        Try
+                            Using c As New Net.Sockets.TcpClient("127.0.0.1", porta)
+                            End Using
+                            Exit For
+                        Catch ex As Net.Sockets.SocketException
+                            Threading.Thread.Sleep(100)
+                        End Try
+                    Next
+                    Using f As New FormAutoDownload()
+                        f.Show()
+                        Dim fine = Now.AddSeconds(20)
+                        Do Until Parte(Of CheckedListBox)(f, "CheckFile").Items.Count > 0 OrElse Now > fine
+                            Application.DoEvents()
+                        Loop
+                        Parte(Of Button)(f, "BtnOk").PerformClick()
+                        ' one package: one added to the island already there, three now
+                        Assert.Matches("> IOTA \S+ 2 \S+ : 3$", CStr(Parte(Of ListBox)(f, "ListBox1").Items(0)))
+                    End Using
+                Finally
+                    servizio.Kill()
+                    servizio.WaitForExit()
+                End Try
+            End Using
+            Assert.Equal(3L, Scalar(Path.Combine(programma.Cartella, "FilesAward", "IOTA.mdb"), "SELECT count(*) FROM IOTA"))
+        End Using
     End Sub
 End Class
