@@ -160,6 +160,9 @@ public class CommunicatorLinkTests
         TCPManagement.StartListenerService();
         TCPManagement.StopListenerService();
         Log4OmCommunicator.Common.LogWriter.DebugLogUpdatedEvent -= handler;
+        // the listener's worker has ended before another test starts the listener again
+        var worker = (System.ComponentModel.BackgroundWorker)typeof(TCPManagement).GetField("_workerListener", BindingFlags.NonPublic | BindingFlags.Static).GetValue(null);
+        for (int i = 0; i < 50 && worker.IsBusy; i++) Thread.Sleep(100);
         Assert.Contains(lines, l => l.Contains("Info") && l.Contains("TCP Listening Port"));
     }
 }
