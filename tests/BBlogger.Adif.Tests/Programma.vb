@@ -9,24 +9,12 @@ Imports BBlogger
 ''' operator IK0TST (FormOM) and the log MAINLOG (FormLog). Message boxes are answered Yes / OK.
 ''' </summary>
 Public NotInheritable Class Programma
-    Implements IDisposable
-
-    ' Application.StartupPath is the folder of the process's first argument: the copy's BBlogger.exe.
-    <DllImport("__Internal")>
-    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
-    End Function
+    Inherits CartellaProgramma
 
     Private Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
-    Private ReadOnly argomenti As String() = Environment.GetCommandLineArgs()
     Private ReadOnly risponditore As New Timer With {.Interval = 100}
-    Public ReadOnly Cartella As String
 
     Public Sub New()
-        Dim programma = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger"))
-        Cartella = Path.Combine(Path.GetTempPath(), "BBloggerAdif" & Guid.NewGuid().ToString("N"))
-        ' cp -a keeps the build's letter-case links as links (copied file by file, each folder came twice)
-        System.Diagnostics.Process.Start("cp", "-a """ & programma & """ """ & Cartella & """").WaitForExit()
-        mono_runtime_set_main_args(1, New String() {Path.Combine(Cartella, "BBlogger.exe")})
         AddHandler risponditore.Tick, AddressOf Rispondi
         risponditore.Start()
         Globale.GetField("BBL").SetValue(Nothing, New ClassBBlogger())
@@ -97,13 +85,12 @@ Public NotInheritable Class Programma
         Next
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
             f.Dispose()
         Next
         risponditore.Dispose()
         BBL.CloseDBLog()
-        mono_runtime_set_main_args(argomenti.Length, argomenti)
-        Directory.Delete(Cartella, True)
+        MyBase.Dispose()
     End Sub
 End Class

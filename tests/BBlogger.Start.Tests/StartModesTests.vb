@@ -7,12 +7,7 @@ Partial Public Class StartTests
 
     <Fact>
     Public Sub StartAddsFt8ToTheCustomModesOfEachLogAlone()
-        Dim programma As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger"))
-        Dim cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerStart" & Guid.NewGuid().ToString("N"))
-        Copia(programma, cartella)
-        Copia(Path.Combine(programma, "FilesDataBase"), Path.Combine(cartella, "FilesDataBase"))
-        Dim argomenti As String() = Environment.GetCommandLineArgs()
-        mono_runtime_set_main_args(1, New String() {Path.Combine(cartella, "BBlogger.exe")})
+        Dim programma As New CartellaProgramma()
         Try
             Dim bbl As New ClassBBlogger()
             GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal").GetField("BBL").SetValue(Nothing, bbl)
@@ -24,8 +19,7 @@ Partial Public Class StartTests
             Assert.Equal({"JS8;FT8;", "VARA;FT8;"}, modi.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString))
             bbl.CloseDBLog()
         Finally
-            mono_runtime_set_main_args(argomenti.Length, argomenti)
-            Directory.Delete(cartella, True)
+            programma.Dispose()
         End Try
     End Sub
 End Class

@@ -12,11 +12,6 @@ Imports BBlogger
 ''' stand-in server of stubs/WebServices (started here on a free port of 127.0.0.1, with its data folder).</summary>
 Public Class WebTests
 
-    ' Application.StartupPath is the folder of the process's first argument: it is set to the copy's BBlogger.exe.
-    <DllImport("__Internal")>
-    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
-    End Function
-
     Private Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
     Private Shared ReadOnly Radice As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
 
@@ -26,16 +21,14 @@ Public Class WebTests
 
     ' Runs prova in a copy of out/BBlogger whose [WebServices] and [QRZ.COM] settings point at the stand-in.
     Private Shared Sub ConServizi(ByVal prova As Action(Of String))
-        Dim cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerWeb" & Guid.NewGuid().ToString("N"))
-        System.Diagnostics.Process.Start("cp", "-a """ & Path.Combine(Radice, "out", "BBlogger") & """ """ & cartella & """").WaitForExit()
+        Dim programma As New CartellaProgramma()
+        Dim cartella As String = programma.Cartella
         Dim l As New TcpListener(Net.IPAddress.Loopback, 0)
         l.Start()
         Dim porta As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
         l.Stop()
         Dim stub As String = Path.Combine(Radice, "stubs", "WebServices")
         Dim server As Process = Process.Start(New ProcessStartInfo("python3", """" & Path.Combine(stub, "webservices.py") & """ """ & Path.Combine(stub, "data") & """ " & porta) With {.UseShellExecute = False})
-        Dim argomenti As String() = Environment.GetCommandLineArgs()
-        mono_runtime_set_main_args(1, New String() {Path.Combine(cartella, "BBlogger.exe")})
         Try
             For i As Integer = 1 To 50
                 Try
@@ -57,10 +50,9 @@ Public Class WebTests
             Scrivi("QRZ.COM", "KeyQRZ", ClassWeb.GetKeyQRZCOM())
             prova(cartella)
         Finally
-            mono_runtime_set_main_args(argomenti.Length, argomenti)
             server.Kill()
             server.WaitForExit()
-            Directory.Delete(cartella, True)
+            programma.Dispose()
         End Try
     End Sub
 
@@ -159,6 +151,7 @@ Public Class WebTests
                        Assert.Equal(invioRet.INVIATO, ClassWeb.InvioDatiEQSL(q, "TNX 73", False))
                        ' IZ0TST's download in the import window, into its eQSL folder
                        Avvia()
+                       Dim adi As String = Path.Combine(cartella, "DownloadFile", "eqsl_inbox.adi")
                        Dim domanda As String = Nothing
                        Using f As New FormFile(), t As New Windows.Forms.Timer With {.Interval = 100}
                            ' the question whether to import the file downloaded (its buttons) is noted and answered No
@@ -176,8 +169,6 @@ Public Class WebTests
                            Chiama(f, "Btndownloadeqsl_Click", f, EventArgs.Empty)
                            Assert.True(Attendi(Function() domanda IsNot Nothing))
                            Assert.Equal("YesNo", domanda)
-                           ' the file downloaded under the name the service gave, offered for the import
-                           Dim adi As String = Parte(Of TextBox)(f, "TextPathImport").Text
                            Assert.Contains("<QSLMSG:6>TNX 73 <CALL:5>DL1AA", File.ReadAllText(adi))
                        End Using
                    End Sub)

@@ -1,23 +1,15 @@
 Imports System.Diagnostics
 Imports System.Reflection
-Imports System.Runtime.InteropServices
 Imports BBloggerUpgrade
 
 ' The downloaded MANAGER and DXCC packages replace the databases in a copy of the built program folder (its links kept);
 ' in UpgradeTests, whose tests also move Application.StartupPath, so that they don't run at the same time.
 Partial Public Class UpgradeTests
 
-    ' Application.StartupPath is the folder of the process's first argument: the copy's bbloggerupgrade.exe.
-    <DllImport("__Internal")>
-    Private Shared Function mono_runtime_set_main_args(ByVal argc As Integer, ByVal argv As String()) As Integer
-    End Function
-
     <Fact>
     Public Sub DownloadedManagerAndDxccReplaceTheDatabasesTheProgramsRead()
-        Dim cartella As String = Path.Combine(Path.GetTempPath(), "BBloggerUpd" & Guid.NewGuid().ToString("N"))
-        Process.Start("cp", "-a """ & Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "BBlogger")) & """ """ & cartella & """").WaitForExit()
-        Dim argomenti As String() = Environment.GetCommandLineArgs()
-        mono_runtime_set_main_args(1, New String() {Path.Combine(cartella, "bbloggerupgrade.exe")})
+        Dim programma As New CartellaProgramma()
+        Dim cartella As String = programma.Cartella
         Try
             ' the folder as BBlogger and the updater read it (their database stand-in matches the file name's case)
             Dim db As String = Path.Combine(cartella, "filesdatabase")
@@ -44,8 +36,7 @@ Partial Public Class UpgradeTests
             Next
             Assert.Equal(2L, Scalar(Path.Combine(db, "MANAGER.mdb"), "SELECT count(*) FROM managers WHERE CALL IN ('ZS9NEW', '9A1XX')"))
         Finally
-            mono_runtime_set_main_args(argomenti.Length, argomenti)
-            Directory.Delete(cartella, True)
+            programma.Dispose()
         End Try
     End Sub
 End Class
