@@ -675,7 +675,7 @@ Public Class FormBase
             End If
             ' Menus depend on the log type. SWL gets only SWL-to-OM cards and no custom awards. OM
             ' gets all award menus. EXPEDITIONER gets no award menus, and the WHSA report only
-            ' when EXPTYPE is WHSA.
+            ' when EXPTYPE is WHSA (on the menu bar, since its award menu is hidden).
             If VistaLogOM.TIPOLOG = ClassBBlogger.TipoLOG.SWL Then
                 ToolCustomAwards.Visible = False
                 MenuQslSWLtoOM.Visible = True
@@ -713,6 +713,7 @@ Public Class FormBase
                 MenuQslOMtoOM.Visible = True
                 MenuQslOMtoSWL.Visible = True
                 If VistaLogOM.EXPTYPE = "WHSA" Then
+                    MenuStrip.Items.Insert(MenuStrip.Items.IndexOf(ToolAwardsManager), ToolWHSAExp)
                     ToolWHSAExp.Visible = True
 
                 End If

@@ -220,8 +220,10 @@ Public Class FormQslPicture
         Dim imageHeight As Integer = immagine.Width
         Dim imageWidth As Integer = immagine.Height
 
-        Dim maxHeight As Integer = CInt(e.PageSettings.PrintableArea.Width)
-        Dim maxWidth As Integer = CInt(e.PageSettings.PrintableArea.Height)
+        ' Where the printable area is empty (Mono reports 0 x 0) the margins bound the picture.
+        Dim area As RectangleF = If(e.PageSettings.PrintableArea.IsEmpty, e.MarginBounds, e.PageSettings.PrintableArea)
+        Dim maxHeight As Integer = CInt(area.Width)
+        Dim maxWidth As Integer = CInt(area.Height)
 
         If (imageHeight > maxHeight) Or (imageWidth > maxWidth) Then
 

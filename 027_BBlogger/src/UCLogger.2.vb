@@ -5,6 +5,8 @@ Partial Public Class UCLogger
 
 
     Private logTable As DataTable
+    ' The IDs selected when MenuGridLog2 opened.
+    Private IdMenu As New ArrayList
 
     ''' <summary>
     ''' here you change the color of the cells in relation of QSLr,Qsls eQSLr, LOTW
@@ -181,8 +183,19 @@ Partial Public Class UCLogger
                     ' Several selected rows get the bulk menu MenuGridLog2; a single row gets
                     ' MenuGridLog.
                     If GridLog.SelectedRows.Count > 1 Then
+                        ' Mono's grid reduces the selection to the clicked row after this event:
+                        ' the IDs selected now are selected again while the menu is open.
+                        IdMenu = New ArrayList
+                        For Each r As DataGridViewRow In GridLog.SelectedRows
+                            IdMenu.Add(CInt(r.Cells(0).Value))
+                        Next
                         GridLog.ContextMenuStrip = MenuGridLog2
                         MenuGridLog2.Show(GridLog, New Point(e.X, e.Y))
+                        BeginInvoke(New MethodInvoker(Sub()
+                                                          For Each r As DataGridViewRow In GridLog.Rows
+                                                              r.Selected = IdMenu.Contains(CInt(r.Cells(0).Value))
+                                                          Next
+                                                      End Sub))
                     Else
                         GridLog.ContextMenuStrip = MenuGridLog
                         MenuGridLog.Show(GridLog, New Point(e.X, e.Y))

@@ -39,9 +39,8 @@ Partial Public Class UCLogger
 #Region "ModificaQso"
 
     ''' <summary>
-    ''' The change form is modeless and every handler re-reads the grid selection when its event
-    ''' fires. The selection at that moment is the one updated, not the one present when the form
-    ''' opened.
+    ''' The change form is modeless; while it is open its handlers update the QSOs selected when
+    ''' MenuGridLog2 opened (GetMySelectedID).
     ''' </summary>
     Private Sub MenuModQso_Click(sender As Object, e As EventArgs) Handles MenuModQso.Click
         Dim FrmcQso As FormQsoChange
@@ -71,10 +70,14 @@ Partial Public Class UCLogger
     ''' <summary>
     ''' Cell 0 of each selected row must hold the numeric record ID. An empty selection leaves the
     ''' list empty. If one cell fails to convert, collection stops there, and the IDs already added
-    ''' stay in the list.
+    ''' stay in the list. While FormQsoChange is open the IDs kept when MenuGridLog2 opened count.
     ''' </summary>
     Private Sub GetMySelectedID(ByRef ParArray As ArrayList)
         Dim TmpQsoId As Integer
+        If Application.OpenForms.OfType(Of FormQsoChange).Any() Then
+            ParArray.AddRange(IdMenu)
+            Exit Sub
+        End If
         Try
             TmpQsoId = 0
             For Each r As DataGridViewRow In GridLog.SelectedRows

@@ -51,9 +51,11 @@ Partial Public Class UCLogger
         Try
             Dim mysqlu As String = String.Empty
             Dim NewQso As New ClassBBlogger.QSOLOG
-            For Each riga As DataGridViewRow In GridLog.SelectedRows
+            Dim ids As New ArrayList
+            GetMySelectedID(ids)
+            For Each id As Integer In ids
                 NewQso = New ClassBBlogger.QSOLOG
-                NewQso = BBL.GetDataQSo(CInt(Val(riga.Cells(0).Value)), 0)
+                NewQso = BBL.GetDataQSo(id, 0)
                 Application.DoEvents()
                 ' Only the calendar day changes. Each contact keeps its own hour and minute, and
                 ' seconds drop to zero. For example, 14:37:22 on 3 March set to 10 June becomes
@@ -63,7 +65,7 @@ Partial Public Class UCLogger
                 mysqlu = "UPDATE mylog SET DATAUTC=" & DTsql(NewQso.DATAUTC_ON) & ","
                 mysqlu = mysqlu & "DATAUTCOFF=" & DTsql(NewQso.DATAUTC_OFF)
 
-                mysqlu &= " WHERE ID = " & riga.Cells(0).Value & ""
+                mysqlu &= " WHERE ID = " & id & ""
                 BBL.ExecSqlOnDBLog(mysqlu)
             Next
         Catch ex As Exception

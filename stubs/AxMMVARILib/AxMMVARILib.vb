@@ -1,8 +1,10 @@
 ' Stand-in for the MMVARI sound-card modem ActiveX control (AxMMVARILib: AxMMVARI, AxXMMVView,
 ' AxXMMVLvl and their event types). There is no sound card modem here: the controls keep the
 ' settings the terminal gives them (per sub-channel where the control has them), take the text
-' to send character by character while transmitting into a queue, draw nothing and receive
-' nothing, so the terminal opens and runs.
+' to send character by character while transmitting into a queue and draw nothing. While active
+' the modem receives, on channel 0, the text written to the file named by the setting ModemRxFile
+' (BBlogger.exe.config, beside the program), and the view tells of a right-click with the
+' frequency under the mouse, so the terminal opens and runs.
 Namespace Global.AxMMVARILib
     Public Class _DMMVARIEvents_OnRxCharEvent
         Public nIndex As Short
@@ -69,7 +71,7 @@ Namespace Global.AxMMVARILib
             End Set
         End Property
         Protected Overrides Sub Dispose(disposing As Boolean)
-            If disposing Then txClock.Dispose()
+            If disposing Then txClock.Dispose() : rxClock.Dispose()
             MyBase.Dispose(disposing)
         End Sub
         Private Sub txClock_Tick(sender As Object, e As EventArgs) Handles txClock.Tick
@@ -85,7 +87,37 @@ Namespace Global.AxMMVARILib
         Public Property bCOMFSK As Boolean
         Public Property bCOMFSKINV As Boolean
         Public Property bNET As Boolean
+        ''' <summary>What is written to the input file after the modem is activated is received
+        ''' character by character (OnRxChar).</summary>
+        Private WithEvents rxClock As New System.Windows.Forms.Timer With {.Interval = 50}
+        Private rxPos As Long
+        Private Function RxFile() As String
+            Return IO.Path.Combine(Application.StartupPath, If(System.Configuration.ConfigurationManager.AppSettings("ModemRxFile"), "ModemRx.txt"))
+        End Function
         Public Property bActive As Boolean
+            Get
+                Return rxClock.Enabled
+            End Get
+            Set(value As Boolean)
+                rxPos = If(IO.File.Exists(RxFile()), New IO.FileInfo(RxFile()).Length, 0)
+                rxClock.Enabled = value
+            End Set
+        End Property
+        Private Sub rxClock_Tick(sender As Object, e As EventArgs) Handles rxClock.Tick
+            If Not IO.File.Exists(RxFile()) Then Return
+            Dim text As String
+            Using f As New IO.FileStream(RxFile(), IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
+                f.Position = Math.Min(rxPos, f.Length)
+                text = New IO.StreamReader(f, System.Text.Encoding.UTF8).ReadToEnd()
+                rxPos = f.Length
+            End Using
+            For Each c As Char In text
+                Try
+                    RaiseEvent OnRxChar(Me, New _DMMVARIEvents_OnRxCharEvent With {.nIndex = 0, .strChar = c})
+                Catch
+                End Try
+            Next
+        End Sub
         Public Property wTxCarrier As Short = 1750
         Public Property wCollectType As Short
         Public Property wBufferCount As Short
@@ -185,7 +217,8 @@ Namespace Global.AxMMVARILib
         Public Event OnDrawWave(ByVal sender As Object, ByVal e As _DMMVARIEvents_OnDrawWaveEvent)
     End Class
 
-    ''' <summary>The waterfall / spectrum view: keeps its settings, draws nothing.</summary>
+    ''' <summary>The waterfall / spectrum view: keeps its settings, draws nothing; its width spans
+    ''' 0 to wWidthFreq Hz.</summary>
     Public Class AxXMMVView
         Inherits ChannelSettings
         Public Property dwFreqHz As Integer
@@ -210,6 +243,12 @@ Namespace Global.AxMMVARILib
         Public Sub DrawSmallWater(ByVal handle As Integer, ByVal index As Short)
         End Sub
         Public Event OnRMouseDown(ByVal sender As Object, ByVal e As _DXMMVViewEvents_OnRMouseDownEvent)
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            MyBase.OnMouseDown(e)
+            If e.Button = MouseButtons.Right AndAlso Width > 0 Then
+                RaiseEvent OnRMouseDown(Me, New _DXMMVViewEvents_OnRMouseDownEvent With {.wFreq = CShort(e.X * CInt(wWidthFreq) \ Width)})
+            End If
+        End Sub
     End Class
 
     ''' <summary>The level meter: draws nothing.</summary>
