@@ -4,8 +4,8 @@ Imports System.Windows.Forms
 Imports Xunit
 Imports BBlogger.Qso.Tests.LogAperto
 
-''' <summary>The log view's actions on several selected QSOs, through its right-click menu.</summary>
-Public Class MultiRowTests
+' The log view's actions on several selected QSOs, through its right-click menu.
+Partial Public Class QsoTests
 
     <Fact>
     Public Sub TwoSelectedQsosBothGetTheChangeOfTheRightClickMenu()

@@ -6,8 +6,8 @@ Imports Xunit
 Imports BBlogger
 Imports BBlogger.Qso.Tests.LogAperto
 
-''' <summary>The QARTest interface: contest QSOs sent as UDP datagrams become QSOs of the open log.</summary>
-Public Class QARTestTests
+' The QARTest interface: contest QSOs sent as UDP datagrams become QSOs of the open log.
+Partial Public Class QsoTests
 
     <Fact>
     Public Sub TwoQarTestDatagramsBecomeQsosOnTheirBands()

@@ -3,8 +3,8 @@ Imports Xunit
 Imports BBlogger
 Imports BBlogger.Tools.Tests.Programma
 
-''' <summary>The WHSA report of an expedition log, from the main window's menu.</summary>
-Public Class WhsaTests
+' The WHSA report of an expedition log, from the main window's menu.
+Partial Public Class ToolsTests
 
     <Fact>
     Public Sub WhsaExpeditionLogOpensTheWhsaReportWithItsScore()
