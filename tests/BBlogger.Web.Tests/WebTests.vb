@@ -151,7 +151,6 @@ Public Class WebTests
                        Assert.Equal(invioRet.INVIATO, ClassWeb.InvioDatiEQSL(q, "TNX 73", False))
                        ' IZ0TST's download in the import window, into its eQSL folder
                        Avvia()
-                       Dim adi As String = Path.Combine(cartella, "DownloadFile", "eqsl_inbox.adi")
                        Dim domanda As String = Nothing
                        Using f As New FormFile(), t As New Windows.Forms.Timer With {.Interval = 100}
                            ' the question whether to import the file downloaded (its buttons) is noted and answered No
@@ -169,6 +168,8 @@ Public Class WebTests
                            Chiama(f, "Btndownloadeqsl_Click", f, EventArgs.Empty)
                            Assert.True(Attendi(Function() domanda IsNot Nothing))
                            Assert.Equal("YesNo", domanda)
+                           ' the file downloaded under the name the service gave, offered for the import
+                           Dim adi As String = Parte(Of TextBox)(f, "TextPathImport").Text
                            Assert.Contains("<QSLMSG:6>TNX 73 <CALL:5>DL1AA", File.ReadAllText(adi))
                        End Using
                    End Sub)

@@ -33,12 +33,12 @@ Public Class UpgradeTests
         Using programma As New CartellaProgramma()
             Dim dir = Path.Combine(programma.Cartella, "FilesDataBase")
             Sql(Path.Combine(dir, "DB_LOG.mdb"), "INSERT INTO MYMANAGERS (CALL, MANAG, ANNO, INFO) VALUES ('9A1XX','IK2AAA','2025','direct'),('K1OLD','W1MGR','2019','')")
-            Sql(Path.Combine(dir, "manager.mdb"), "INSERT INTO managers (CALL, MANAG, ANNO, INFO, INFO2) VALUES ('K1OLD','W1MGR','2019','','')")
+            Sql(Path.Combine(dir, "MANAGER.mdb"), "INSERT INTO managers (CALL, MANAG, ANNO, INFO, INFO2) VALUES ('K1OLD','W1MGR','2019','','')")
 
             Call New ClassBBloggerUpd().LoadPersonalManager()
 
-            Assert.Equal(2L, Scalar(Path.Combine(dir, "manager.mdb"), "SELECT count(*) FROM managers"))
-            Assert.Equal("direct", Scalar(Path.Combine(dir, "manager.mdb"), "SELECT info FROM managers WHERE call='9A1XX' AND manag='IK2AAA'"))
+            Assert.Equal(2L, Scalar(Path.Combine(dir, "MANAGER.mdb"), "SELECT count(*) FROM managers"))
+            Assert.Equal("direct", Scalar(Path.Combine(dir, "MANAGER.mdb"), "SELECT info FROM managers WHERE call='9A1XX' AND manag='IK2AAA'"))
         End Using
     End Sub
 
