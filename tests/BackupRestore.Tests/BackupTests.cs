@@ -45,6 +45,11 @@ public class BackupTests
                 // As BBlogger starts it: Backup "<db dir>" "<dest zip>" "<BBlogger dir>" "0"
                 var form = new BackupRestore.Backup("Backup", Path.Combine(bb, "FilesDataBase"), zipPath, bb, "0");
                 form.Shown += (s, e) => typeof(BackupRestore.Backup).GetMethod("btnStart_Click", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(form, new object[] { null, EventArgs.Empty });
+                // Application.Exit on the backup's worker thread posts its quit to the process's first UI thread, here maybe
+                // an earlier test's that has ended: a control of this thread passes the end on once the form is disposed
+                var wake = new Control();
+                wake.CreateControl();
+                form.Disposed += (s, e) => wake.BeginInvoke(new Action(Application.ExitThread));
                 Application.Run(form);
             }
             catch (Exception ex) { error = ex; }
