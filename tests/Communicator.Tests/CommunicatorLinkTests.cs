@@ -5,6 +5,7 @@ using System.Net;
 using System.Net.Sockets;
 using System.Reflection;
 using System.Text;
+using System.Linq;
 using System.Threading;
 using LogOM.Shared;
 using LogOM.TCPServer;
@@ -152,12 +153,14 @@ public class CommunicatorLinkTests
     [Fact]
     public void NoticeAndInformationLinesAreWritten()
     {
-        var lines = new System.Collections.Generic.List<string>();
-        Log4OmCommunicator.Common.LogWriter.DebugLogUpdatedHandler handler = lines.Add;
+        var lines = new System.Collections.Concurrent.ConcurrentQueue<string>();
+        Log4OmCommunicator.Common.LogWriter.DebugLogUpdatedHandler handler = lines.Enqueue;
         Log4OmCommunicator.Common.LogWriter.InitLogger();
         Log4OmCommunicator.Common.LogWriter.DebugLogUpdatedEvent += handler;
         StorageFile.TheProgramConfig.TcpIncomingPort = FreePort();
         TCPManagement.StartListenerService();
+        // the worker has opened its socket before the stop closes it (else its Receive would wait for ever)
+        for (int i = 0; i < 50 && !lines.Any(l => l.Contains("Started TCP")); i++) Thread.Sleep(100);
         TCPManagement.StopListenerService();
         Log4OmCommunicator.Common.LogWriter.DebugLogUpdatedEvent -= handler;
         // the listener's worker has ended before another test starts the listener again
