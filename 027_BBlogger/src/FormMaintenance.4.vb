@@ -496,7 +496,7 @@ Partial Public Class FormMaintenance
         "https://www.qrz.com", "QRZ")
     End Sub
 
-    ''' <summary>Opens the program's satellite list editor (satlist.txt, one satellite per line).</summary>
+    ''' <summary>Opens the program's satellite list editor (Satlist.txt, one satellite per line).</summary>
     Private Sub btnSatList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSatList.Click
         Using f As New UCSATName
             f.ShowDialog(Me)

@@ -112,10 +112,7 @@ Namespace Global.AxMMVARILib
                 rxPos = f.Length
             End Using
             For Each c As Char In text
-                Try
-                    RaiseEvent OnRxChar(Me, New _DMMVARIEvents_OnRxCharEvent With {.nIndex = 0, .strChar = c})
-                Catch
-                End Try
+                RaiseEvent OnRxChar(Me, New _DMMVARIEvents_OnRxCharEvent With {.nIndex = 0, .strChar = c})
             Next
         End Sub
         Public Property wTxCarrier As Short = 1750

@@ -24,7 +24,7 @@ public class CommunicatorLinkTests
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", home);
     }
 
-    private static int FreePort()
+    internal static int FreePort()
     {
         var listener = new TcpListener(IPAddress.Loopback, 0);
         listener.Start();

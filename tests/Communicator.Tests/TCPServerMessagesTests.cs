@@ -19,15 +19,6 @@ public class TCPServerMessagesTests
         System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(CommunicatorLinkTests).TypeHandle);
     }
 
-    private static int FreePort()
-    {
-        var listener = new TcpListener(IPAddress.Loopback, 0);
-        listener.Start();
-        int port = ((IPEndPoint)listener.LocalEndpoint).Port;
-        listener.Stop();
-        return port;
-    }
-
     // The server starts the Communicator, which polls fldigi (an XML-RPC stand-in on the loopback
     // answering 14074000 Hz, USB) and sends Rig Info: LogOM's storage takes the frequency and mode
     // and raises its events with them.
@@ -35,7 +26,7 @@ public class TCPServerMessagesTests
     public void FldigiFrequencyAndModeReachLogOMStorage()
     {
         var outDir = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../out/LogOM/"));
-        int port = FreePort(), fldigiPort = FreePort();
+        int port = CommunicatorLinkTests.FreePort(), fldigiPort = CommunicatorLinkTests.FreePort();
         var fldigi = new HttpListener();
         fldigi.Prefixes.Add("http://127.0.0.1:" + fldigiPort + "/");
         fldigi.Start();
