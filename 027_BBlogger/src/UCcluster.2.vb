@@ -205,9 +205,9 @@ Partial Class UCcluster
 
             If OptTelnet.Checked Then
                 ' BYE goes out before the socket disconnect starts, while the link can still carry
-                ' it.
-                SendDataIP("BYE")
+                ' it: sent to the end here, as Mono runs an asynchronous send beside BeginDisconnect.
                 If oTcpClient IsNot Nothing Then
+                    oTcpClient.Send(System.Text.Encoding.GetEncoding(1252).GetBytes("BYE" & ControlChars.CrLf))
                     oTcpClient.BeginDisconnect(True, New AsyncCallback(AddressOf AcceptConnection), oTcpClient)
                 End If
 
