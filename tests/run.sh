@@ -2,7 +2,8 @@
 # Runs every test assembly under tests/ with xunit's console runner under Mono and prints
 # the totals as the last line: "N passed, N failed". Build the solution first.
 # Each assembly gets its own X server: Xvfb picks a free display and writes its number once it accepts
-# connections (-displayfd), where xvfb-run's wait for its ready signal can miss it and hang for ever.
+# connections (-displayfd), where xvfb-run's wait for its ready signal can miss it and hang for ever; it
+# doesn't reset when a client leaves (-noreset), as a reset refused the next one about once in 15 runs.
 # An assembly that runs past 20 minutes is stopped and counted as failed (its output goes to a file,
 # which the servers that its tests started don't hold open as they would a pipe).
 cd "$(dirname "$0")/.."
@@ -11,7 +12,7 @@ RUNNER=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.cons
 passed=0; failed=0
 for dll in $(ls tests/*/bin/Debug/*.Tests.dll 2>/dev/null); do
   xd=$(mktemp); log=$(mktemp)
-  Xvfb -displayfd 3 -screen 0 1280x1024x24 -nolisten tcp 3>"$xd" 2>/dev/null &
+  Xvfb -displayfd 3 -screen 0 1280x1024x24 -nolisten tcp -noreset 3>"$xd" 2>/dev/null &
   xpid=$!
   for i in $(seq 100); do [ -s "$xd" ] && break; sleep 0.1; done
   DISPLAY=:$(head -1 "$xd") timeout 1200 mono "$RUNNER" "$dll" -nologo -noshadow >"$log" 2>&1
