@@ -645,11 +645,9 @@ namespace LogOM.BL
                 System.Text.RegularExpressions.Regex re1 = null;
                 System.Text.RegularExpressions.Match match1 = null;
                 tempCallsign = GetTempCallsign(tempCallsign);
-                // Matches a callsign inside free text: an optional prefix with a digit, then a
-                // base call, then an optional slash suffix of one to three letters and an optional
-                // trailing /O, /M, /P or /QRP. The match is case-insensitive, so lower-case input
-                // also matches, although GetTempCallsign has already upper-cased it.
-                re1 = new System.Text.RegularExpressions.Regex(@"(^|[\s+\n\r])((?:(?:(?:[0-9][A-Z]{1,2})|(?:[A-Z][0-9][A-Z]?)|(?:[A-Z]{2}[0-9][A-Z]?)))[0-9](?:M|P|QRP)?(?:/(?:[A-Z]{1,3}))?)(?:/(O|M|P|QRP))?", System.Text.RegularExpressions.RegexOptions.IgnoreCase | System.Text.RegularExpressions.RegexOptions.Compiled | System.Text.RegularExpressions.RegexOptions.Singleline | System.Text.RegularExpressions.RegexOptions.CultureInvariant);
+                // Matches the whole call: an optional prefix before a slash, the call, and an
+                // optional suffix after a slash (the shape of Constants.StandardCallsignRegexPattern1..3).
+                re1 = new System.Text.RegularExpressions.Regex(@"^(?<CALLSIGNPREFIX>[A-Z0-9]+/)?(?<CALLSIGN>[A-Z0-9]+)(?<CALLSIGNSUFFIX>/[A-Z0-9]+)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase | System.Text.RegularExpressions.RegexOptions.Compiled | System.Text.RegularExpressions.RegexOptions.Singleline | System.Text.RegularExpressions.RegexOptions.CultureInvariant);
                 match1 = re1.Match(tempCallsign);
                 if (match1.Success)
                 {

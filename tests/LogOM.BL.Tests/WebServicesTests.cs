@@ -21,36 +21,15 @@ namespace LogOMBLTests
         [Fact]
         public void CallbookSearchesFillTheQsoAndTheHamQthUploadReachesTheService()
         {
-            string root = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."));
-            string stub = Path.Combine(root, "stubs", "WebServices");
-            var listener = new TcpListener(IPAddress.Loopback, 0);
-            listener.Start();
-            int port = ((IPEndPoint)listener.LocalEndpoint).Port;
-            listener.Stop();
             var serverLines = new List<string>();
-            var server = Process.Start(new ProcessStartInfo("python3", "\"" + Path.Combine(stub, "webservices.py") + "\" \"" + Path.Combine(stub, "data") + "\" " + port)
-                { UseShellExecute = false, RedirectStandardError = true });
-            server.ErrorDataReceived += (s, e) => { if (e.Data != null) lock (serverLines) serverLines.Add(e.Data); };
-            server.BeginErrorReadLine();
+            string url;
+            var server = StartWebServices(serverLines, out url);
             var config = LogOM.Storage.Storage.TheUserConfiguration;
             var uploaded = new ManualResetEvent(false);
             HamQthManagement.QsoUploadCompletedHandler onUploaded = () => uploaded.Set();
             HamQthManagement.QsoUploadCompletedEvent += onUploaded;
             try
             {
-                for (int i = 0; i < 50; i++)
-                {
-                    try { using (new TcpClient("127.0.0.1", port)) { } break; }
-                    catch (SocketException) { Thread.Sleep(100); }
-                }
-                string url = "http://127.0.0.1:" + port + "/";
-                config.QrzComUser = "IZ0TST";
-                config.QrzComPassword = "qrzpass";
-                config.QrzComSessionId = string.Empty;
-                config.HamQthUser = "IZ0TST";
-                config.HamQthPassword = "hamqthpass";
-                config.HamQthSessionId = string.Empty;
-
                 QSO qrz = QrzComManagement.Search("K1ABC", url + "qrz/", "http://xmldata.qrz.com");
                 Assert.False(qrz.IsError, qrz.ErrorMessage);
                 Assert.Equal("John Smith", qrz.Name);
@@ -85,6 +64,70 @@ namespace LogOMBLTests
                 server.Kill();
                 server.WaitForExit();
             }
+        }
+
+        [Fact]
+        public void UpdateQsoFillsEmptyFieldsForPlainCallsAndLeavesTheLocatorOfPrefixedCalls()
+        {
+            string url;
+            var server = StartWebServices(new List<string>(), out url);
+            try
+            {
+                Assert.Equal("K1ABC", SharedFunctionsManagement.ExtractRealCallsign("K1ABC/P"));
+                string callsign, prefix;
+                Assert.True(SharedFunctionsManagement.ExtractCallsign("DL/K1ABC", out callsign, out prefix));
+                Assert.Equal("K1ABC", callsign);
+                Assert.Equal("DL", prefix);
+
+                var updates = new Func<QSO, QSO>[] { q => QrzComManagement.UpdateQSO(q, url + "qrz/", "http://xmldata.qrz.com"),
+                    q => HamQthManagement.UpdateQSO(q, url + "hamqth/xml.php", "https://www.hamqth.com") };
+                foreach (var update in updates)
+                {
+                    QSO plain = update(new QSO { Call = "DL1AA", QsoDate = "20240315" });
+                    Assert.StartsWith("Hans", plain.Name);
+                    // The HamQTH stand-in sends the city as adr_city, not as the qth its parser reads.
+                    if (update == updates[0]) Assert.Equal("Muenchen", plain.Qth);
+                    Assert.Equal("JN58TD", plain.Gridsquare);
+                    QSO away = update(new QSO { Call = "DL/K1ABC", QsoDate = "20240315" });
+                    Assert.StartsWith("John", away.Name);
+                    Assert.True(string.IsNullOrEmpty(away.Gridsquare));
+                    Assert.ThrowsAny<Exception>(() => update(new QSO { Call = "", QsoDate = "20240315" }));
+                }
+            }
+            finally
+            {
+                server.Kill();
+                server.WaitForExit();
+            }
+        }
+
+        /// <summary>Starts stubs/WebServices on a free port with its data folder and logs in to its QRZ.com and HamQTH accounts.</summary>
+        private static Process StartWebServices(List<string> serverLines, out string url)
+        {
+            string root = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."));
+            string stub = Path.Combine(root, "stubs", "WebServices");
+            var listener = new TcpListener(IPAddress.Loopback, 0);
+            listener.Start();
+            int port = ((IPEndPoint)listener.LocalEndpoint).Port;
+            listener.Stop();
+            var server = Process.Start(new ProcessStartInfo("python3", "\"" + Path.Combine(stub, "webservices.py") + "\" \"" + Path.Combine(stub, "data") + "\" " + port)
+                { UseShellExecute = false, RedirectStandardError = true });
+            server.ErrorDataReceived += (s, e) => { if (e.Data != null) lock (serverLines) serverLines.Add(e.Data); };
+            server.BeginErrorReadLine();
+            for (int i = 0; i < 50; i++)
+            {
+                try { using (new TcpClient("127.0.0.1", port)) { } break; }
+                catch (SocketException) { Thread.Sleep(100); }
+            }
+            url = "http://127.0.0.1:" + port + "/";
+            var config = LogOM.Storage.Storage.TheUserConfiguration;
+            config.QrzComUser = "IZ0TST";
+            config.QrzComPassword = "qrzpass";
+            config.QrzComSessionId = string.Empty;
+            config.HamQthUser = "IZ0TST";
+            config.HamQthPassword = "hamqthpass";
+            config.HamQthSessionId = string.Empty;
+            return server;
         }
     }
 }
