@@ -83,8 +83,8 @@ def hamqth(q):
     if c is None:
         return head + "<session><error>Callsign not found</error></session></HamQTH>"
     return head + "<search>" + "".join("<%s>%s</%s>" % (t, escape(v), t) for t, v in zip(
-        ("callsign", "nick", "adr_name", "adr_street1", "adr_city", "us_state", "adr_zip", "grid", "email", "qsl_via"),
-        (c[0].lower(), c[1], (c[1] + " " + c[2]).strip()) + tuple(c[3:])) if v) + "</search></HamQTH>"
+        ("callsign", "nick", "adr_name", "adr_street1", "adr_city", "us_state", "adr_zip", "grid", "email", "qsl_via", "qth"),
+        (c[0].lower(), c[1], (c[1] + " " + c[2]).strip()) + tuple(c[3:]) + (c[4],)) if v) + "</search></HamQTH>"
 
 def hamqth_upload(f):   # certkey and id are the user's HamQTH account; adif is the station's call, a space, the ADIF row
     if not account("hamqth", f.get("certkey"), f.get("id")):

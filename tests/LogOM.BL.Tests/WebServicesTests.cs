@@ -85,8 +85,7 @@ namespace LogOMBLTests
                 {
                     QSO plain = update(new QSO { Call = "DL1AA", QsoDate = "20240315" });
                     Assert.StartsWith("Hans", plain.Name);
-                    // The HamQTH stand-in sends the city as adr_city, not as the qth its parser reads.
-                    if (update == updates[0]) Assert.Equal("Muenchen", plain.Qth);
+                    Assert.Equal("Muenchen", plain.Qth);
                     Assert.Equal("JN58TD", plain.Gridsquare);
                     QSO away = update(new QSO { Call = "DL/K1ABC", QsoDate = "20240315" });
                     Assert.StartsWith("John", away.Name);
