@@ -2,8 +2,8 @@
 ''' The standard QSL cards: FormQsl (OM to OM), FormQslaSWL (OM to SWL) and FormSWLQsl (SWL to
 ''' OM). Each is the QSL buffer screen of FormQslCustom on the buffer rows of its kind, with its
 ''' standard card in place of the custom template: the card on screen carries the user's data and
-''' can be edited in place, R turns it between horizontal and vertical, and each call gets a copy
-''' of it with its QSOs in the card's table.
+''' can be edited in place, R turns it between horizontal and vertical, and each call (on an SWL's
+''' card each call and station worked) gets a copy of it with its QSOs in the card's table.
 ''' </summary>
 Public Class FormQsl
     Inherits FormQslCustom
@@ -68,8 +68,8 @@ Public Class FormQsl
     End Sub
 
     ''' <summary>
-    ''' One card per call for the ticked rows, the call's QSOs in its table; a QSO already on the
-    ''' call's card is not repeated.
+    ''' One card per call and station worked (an SWL's) for the ticked rows, its QSOs in its table;
+    ''' a QSO already on a card of the call is not repeated.
     ''' </summary>
     Protected Overrides Sub CreaQSLGeneric()
         mDoc.Qsls = New List(Of Control)
@@ -78,10 +78,11 @@ Public Class FormQsl
                 Dim chiamata As String = Destinatario(riga)
                 Dim carta As Control = Nothing
                 For Each c As Control In mDoc.Qsls
-                    If Elemento(c, "LblQslYourcall").Text = chiamata Then carta = c
+                    If Elemento(c, "LblQslYourcall").Text = chiamata AndAlso c.Tag = riga.Cells("swl").Value & "" Then carta = c
                 Next
                 If carta Is Nothing Then
                     carta = Copia(riga, chiamata)
+                    carta.Tag = riga.Cells("swl").Value & ""
                     mDoc.Qsls.Add(carta)
                 End If
                 Dim qso As String() = RigaQso(riga)
@@ -92,7 +93,7 @@ Public Class FormQsl
 
     ''' <summary>
     ''' A card for one call: the layout, texts, fonts and pictures the user gave the card on screen
-    ''' (elements removed from it stay off), then the data of the call's first QSO.
+    ''' (elements removed from it stay off), then the data of the card's first QSO.
     ''' </summary>
     Private Function Copia(ByVal riga As DataGridViewRow, ByVal chiamata As String) As Control
         Dim carta As Control = CType(Activator.CreateInstance(Card.GetType()), Control)
