@@ -212,6 +212,7 @@ Partial Public Class FormQSO
 
     Private Sub InviaQsoHrdNet(ByVal ParQso As ClassBBlogger.QSOLOG)
         Try
+            idQsoInviato = ParQso.ID
             AddHandler ClassWeb.InvioToHrdLog, AddressOf EventiHrdNet
             ClassWeb.InvioDatiHRDLOG(ParQso, False)
 
@@ -224,6 +225,7 @@ Partial Public Class FormQSO
 
     Private Sub InviaQsoEnzoLog(ByVal ParQso As ClassBBlogger.QSOLOG)
         Try
+            idQsoInviato = ParQso.ID
             AddHandler ClassWeb.InvioToQrzLog, AddressOf EventiAlravioLog
             ClassWeb.InvioDatiEnzoLog(ParQso)
         Catch ex As Exception
@@ -237,6 +239,7 @@ Partial Public Class FormQSO
             Select Case arg
                 Case ClassBBlogger.SqlState.ExecSqlOK
                     BtnHrdNet.BackColor = System.Drawing.Color.Lime
+                    If idQsoInviato > 0 Then BBL.UpdateLogOnLine(idQsoInviato, "HRDLOG")
                     If usaMsgHrdLog Then MsgBox(BBL.GetResource("StringSuccesso") & " HRDLog Service", vbOKOnly + vbInformation)
                 Case ClassBBlogger.SqlState.ExecSqlDuplicate
                     ' On a duplicate, the button turns lime and the saved contact is marked for
@@ -256,6 +259,7 @@ Partial Public Class FormQSO
         End Try
         TopMost = True
         usaMsgHrdLog = False
+        idQsoInviato = 0
     End Sub
 
     Private Sub BtnAlravioLog_Click(sender As Object, e As EventArgs) Handles BtnEnzoLog.Click
@@ -313,6 +317,7 @@ Partial Public Class FormQSO
     End Sub
     Private Sub InviaQsoAlravioLog(ByVal ParQso As ClassBBlogger.QSOLOG)
         Try
+            idQsoInviato = ParQso.ID
             AddHandler ClassWeb.InvioToQrzLog, AddressOf EventiAlravioLog
             AddHandler ClassWeb.InvioToQrzLog, AddressOf EventiQrzLog
             ClassWeb.InvioDatiQRZLOG(ParQso)
@@ -329,6 +334,7 @@ Partial Public Class FormQSO
             Select Case arg
                 Case ClassBBlogger.SqlState.ExecSqlOK
                     BtnEnzoLog.BackColor = System.Drawing.Color.Lime
+                    If idQsoInviato > 0 Then BBL.UpdateLogOnLine(idQsoInviato, "ENZOLOG")
                     If usaMsgAlravioLog Then MsgBox(BBL.GetResource("StringSuccesso") & " in QRZLog Service", vbOKOnly + vbInformation)
                 Case ClassBBlogger.SqlState.ExecSqlDuplicate
                     If usaMsgAlravioLog Then
@@ -344,6 +350,7 @@ Partial Public Class FormQSO
         Catch ex As Exception
         End Try
         usaMsgAlravioLog = False
+        idQsoInviato = 0
         TopMost = True
     End Sub
 
@@ -369,6 +376,7 @@ Partial Public Class FormQSO
             If CmbCreditDxcc.Text.ToUpper.Substring(0, 2) = "AW" Then
                 ParQso.QSLr = "A"
             End If
+            idQsoInviato = ParQso.ID
             AddHandler ClassWeb.InvioToClubLog, AddressOf EventiClubLog
             ClassWeb.InvioDatiCLUBLOG(ParQso)
 
@@ -384,6 +392,7 @@ Partial Public Class FormQSO
             Select Case arg
                 Case ClassBBlogger.SqlState.ExecSqlOK
                     BtnClubLog.BackColor = System.Drawing.Color.Lime
+                    If idQsoInviato > 0 Then BBL.UpdateLogOnLine(idQsoInviato, "CLUBLOG")
                     If usaMsgClubLog Then MsgBox(BBL.GetResource("StringSuccesso") & " in ClubLog Service", vbOKOnly + vbInformation)
                 Case ClassBBlogger.SqlState.ExecSqlDuplicate
                     If usaMsgClubLog Then
@@ -397,6 +406,7 @@ Partial Public Class FormQSO
         Catch ex As Exception
         End Try
         usaMsgClubLog = False
+        idQsoInviato = 0
         TopMost = True
     End Sub
 

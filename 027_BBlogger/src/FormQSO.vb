@@ -194,6 +194,8 @@ Partial Public Class FormQSO
     Dim usaMsgAlravioLog As Boolean
     Dim usaMsgEnzoLog As Boolean
     Dim usaMsgClubLog As Boolean
+    ' The ID of the QSO being sent to HRDLog, QRZLog or ClubLog, marked in the log by the result handler when taken.
+    Dim idQsoInviato As Integer
     ''' <summary>
     ''' These flags start False when the form is created.
     ''' </summary>

@@ -43,6 +43,11 @@ Partial Public Class QsoTests
         Globale.GetField("VistaLogOM").SetValue(Nothing, l.Bbl.GetMyVistaData("TestLog"))
     End Sub
 
+    ' The marks of the uploads in the QSO's eqsl row, as the "not sent" exports read them.
+    Private Shared Function Segnati(ByVal l As LogAperto, ByVal callsign As String) As String()
+        Return l.Bbl.TabellaParametri("SELECT eqsl.hrdnet, eqsl.enzolog, eqsl.clublog FROM mylog LEFT JOIN eqsl ON eqsl.eid=mylog.ID WHERE mylog.CALLSIGN=?", callsign).Rows(0).ItemArray.Select(Function(v) v.ToString()).ToArray()
+    End Function
+
     <Fact>
     Public Sub QsoSavedIsUploadedWithTheOperatorsKeysAndMarkedOnlyWhenTheServiceTakesIt()
         Using l As New LogAperto()
@@ -56,23 +61,28 @@ Partial Public Class QsoTests
                            f = l.Logga("OE1XYZ")
                            Assert.Equal({True, True, True}, tasti.Select(Function(b) Parte(Of Button)(f, b).BackColor = Drawing.Color.Lime))
                            f.Close()
+                           Assert.Equal({"", "", ""}, Segnati(l, "DL1ABC"))
+                           Assert.Equal({"Y", "Y", "Y"}, Segnati(l, "OE1XYZ"))
                        End Sub)
         End Using
     End Sub
 
     <Fact>
-    Public Sub QsoSentAgainToQrzLogIsADuplicateRecordedUnderEnzoLog()
+    Public Sub QsoSentAgainToQrzLogOrHrdLogIsADuplicateRecordedUnderEnzoLogAndHrdNet()
         Using l As New LogAperto()
             ConServizi(Sub()
-                           Account(l, "", "AB12-CD34-EF56-7890", "")
+                           Account(l, "hrdcode", "AB12-CD34-EF56-7890", "")
                            l.Logga("OE1XYZ").Close()
                            Dim id = CInt(l.Qso("OE1XYZ").Rows(0)("ID"))
+                           ' the QSO the services hold, not marked sent in the log
+                           l.Bbl.ExecSqlParametri("UPDATE eqsl SET hrdnet=NULL, enzolog=NULL WHERE eid=?", id)
                            Seleziona(l.Griglia, "OE1XYZ")
                            l.Logger.ModificaQSO()
                            Dim f = Application.OpenForms("FormQSO")
-                           ' QRZLog's button: Yes to the question, then the warning of the duplicate
+                           ' QRZLog's and HRDLog's buttons: Yes to the question, then the warning of the duplicate
                            Durante(Sub() Chiama(f, "BtnAlravioLog_Click", f, EventArgs.Empty))
-                           Assert.Equal("Y", CStr(l.Bbl.TabellaParametri("SELECT enzolog FROM eqsl WHERE eid=?", id).Rows(0)(0)))
+                           Durante(Sub() Chiama(f, "BtnHrdNet_Click", f, EventArgs.Empty))
+                           Assert.Equal({"Y", "Y", ""}, Segnati(l, "OE1XYZ"))
                            f.Close()
                        End Sub)
         End Using
