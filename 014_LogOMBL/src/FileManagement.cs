@@ -422,7 +422,7 @@ namespace LogOM.BL
         {
             try
             {
-                Scl currentDb = this.LoadSclXml(Constants.Log4OMFolder + "\\Scl.dat");
+                Scl currentDb = this.LoadScl();
                 Scl sclDb = this.LoadSclXml(fileNameInput);
 
                 foreach (SCLItem sclItem in currentDb.Items)

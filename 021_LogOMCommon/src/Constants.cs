@@ -21,7 +21,7 @@ namespace LogOM.Common
         /// <summary>
         /// Network control folder under Log4OMFolder.
         /// </summary>
-        public static String Log4OMNetControlFolder = String.Concat(Log4OMFolder, @"\NetControl");
+        public static String Log4OMNetControlFolder = String.Concat(Log4OMFolder, @"\NetControl\");
 
         /// <summary>
         /// Hamlib folder under Log4OMFolder.
