@@ -3,9 +3,11 @@
 # callsign look-up), the HamQTH XML callbook, eQSL (ImportADIF upload, DownloadInBox and its downloadedfiles/,
 # answered as eQSL's ADIF and HTML result text, the inbox as a link to the file it built), the eQSL card image
 # (GeteQSL.cfm: a link to a PNG card of the QSO found in the inbox), the QSO uploads to HRDLog (answered
-# <insert>N</insert> or <error>), ClubLog ("QSO OK", "QSO Duplicate", HTTP 403 for a refused login) and QRZLog
-# ("RESULT=OK&LOGID=N&COUNT=1" or "RESULT=FAIL&REASON=...") and the program's start notice (answered with the update list
-# "<NAME>yyyymmdd<", one CRLF-ended line each). Every answer is computed from the data folder given:
+# <insert>N</insert> or <error>), ClubLog ("QSO OK", "QSO Duplicate", HTTP 403 for a refused login; a post with call,
+# bandid, date and time and no adif deletes that QSO: "OK", or HTTP 404 when it isn't kept) and QRZLog (POST with
+# ACTION=INSERT or GET with cmd=UPLOAD: "RESULT=OK&LOGID=N&COUNT=1" or "RESULT=FAIL&REASON=...") and the program's
+# start notice (answered with the update list "<NAME>yyyymmdd<", one CRLF-ended line each). Every answer is
+# computed from the data folder given:
 #   accounts.txt   "<service> <user> <password>" (service qrz, hamqth, eqsl, hrdlog (password: the upload code),
 #                  clublog (user: the e-mail) or qrzlog (password: the logbook's API key)); lines starting "#" are notes
 #   callbook.txt   tab-separated: call, first name, last name, street, city, state, zip, grid, email, QSL manager
@@ -188,6 +190,14 @@ def hrdlog(f):
 def clublog(f):   # (status, text)
     if not account("clublog", f.get("email"), f.get("password")):
         return 403, "Login rejected"
+    if "call" in f and "adif" not in f:
+        when = (f.get("date", "").replace("-", ""), f.get("time", "").replace(":", ""))
+        with LOCK:
+            log = LOGS.setdefault(("clublog", f["email"].upper()), [])
+            gone = [i for i in log if i[0] == f["call"].upper() and (i[1], i[2].ljust(6, "0")) == when and re.sub("[CMG]", "", i[3]) == f.get("bandid")]
+            log[:] = [i for i in log if i not in gone]
+        sys.stderr.write("clublog %s log: %r\n" % (f["email"], log))
+        return (200, "OK") if gone else (404, "QSO not found")
     new, dup, bad = keep("clublog", f["email"], f.get("adif", ""))
     return (200, "QSO OK") if new else (200, "QSO Duplicate") if dup else (400, "Rejected: no CALL or QSO_DATE")
 
@@ -195,7 +205,7 @@ def qrzlog(f):
     user = owner("qrzlog", f.get("key"))
     if user is None:
         return "RESULT=FAIL&REASON=invalid api key %s&EXTENDED=" % f.get("key", "")
-    if (f.get("action") or "").upper() != "INSERT":
+    if (f.get("action") or f.get("cmd") or "").upper() not in ("INSERT", "UPLOAD"):
         return "RESULT=FAIL&REASON=invalid action&EXTENDED="
     new, dup, bad = keep("qrzlog", user, f.get("adif", ""))
     if new:
@@ -221,6 +231,8 @@ class Handler(BaseHTTPRequestHandler):
     def do_GET(self):
         u = urlsplit(self.path)
         p, q = u.path.lower(), fields(u.query)
+        if p.startswith("/qrzlog"):
+            return self.answer(qrzlog(q), kind="text/plain")
         if p.startswith("/qrz"):
             return self.answer(qrz(q), kind="text/xml")
         if p.startswith("/hamqth"):

@@ -100,6 +100,79 @@ namespace LogOMBLTests
             }
         }
 
+        [Fact]
+        public void QrzLogUploadByGetIsKeptOnceAndNeedsTheKey()
+        {
+            var serverLines = new List<string>();
+            var answers = new List<string>();
+            string url;
+            var server = StartWebServices(serverLines, out url);
+            LogOM.Common.LogWriter.DebugLogUpdatedHandler onLog = (m, l) => { lock (answers) answers.Add(m); };
+            LogOM.Common.LogWriter.InitLogger();
+            LogOM.Common.LogWriter.DebugLogUpdatedEvent += onLog;
+            try
+            {
+                var qso = new QSO { Call = "K1ABC", QsoDate = "20240315", TimeOn = "143200", Band = "20m", Freq = "14074", Mode = "FT8", StationCallsign = "IZ0TST" };
+                var upload = new QrzComUpload();
+                upload.UploadQso(url + "qrzlog/", "AB12-CD34-EF56-7890", qso, false);
+                Assert.True(Seen(serverLines, "qrzlog IZ0TST: [('K1ABC', '20240315'"));
+                upload.UploadQso(url + "qrzlog/", "AB12-CD34-EF56-7890", qso, false);
+                Assert.True(Seen(answers, "RESULT=FAIL&REASON=Unable to add QSO to database: duplicate"));
+                upload.UploadQso(url + "qrzlog/", "AB12-CD34-EF56-0000", qso, false);
+                Assert.True(Seen(answers, "RESULT=FAIL&REASON=invalid api key"));
+            }
+            finally
+            {
+                LogOM.Common.LogWriter.DebugLogUpdatedEvent -= onLog;
+                server.Kill();
+                server.WaitForExit();
+            }
+        }
+
+        [Fact]
+        public void ClubLogRemoveTakesTheUploadedQsoOutOnceAndNeedsThePassword()
+        {
+            var serverLines = new List<string>();
+            var answers = new List<string>();
+            string url;
+            var server = StartWebServices(serverLines, out url);
+            LogOM.Common.LogWriter.DebugLogUpdatedHandler onLog = (m, l) => { lock (answers) answers.Add(m); };
+            LogOM.Common.LogWriter.InitLogger();
+            LogOM.Common.LogWriter.DebugLogUpdatedEvent += onLog;
+            try
+            {
+                var qso = new QSO { Call = "K1ABC", QsoDate = "20240315", TimeOn = "143200", Band = "20m", Freq = "14074", Mode = "FT8", StationCallsign = "IZ0TST" };
+                // ClubLogManagement never closes its answers, and Mono keeps a connection busy until then (two a host)
+                ServicePointManager.FindServicePoint(new Uri(url)).ConnectionLimit = 4;
+                var clubLog = new ClubLogManagement();
+                clubLog.UploadQso(qso, url + "clublog/", "iz0tst@example.org", "IZ0TST", "clubpass", "api", false);
+                Assert.True(Seen(serverLines, "clublog iz0tst@example.org: [('K1ABC'"));
+                clubLog.Remove(qso, url + "clublog/", "iz0tst@example.org", "IZ0TST", "wrongpass", "api");
+                Assert.True(Seen(answers, "(403)"));
+                clubLog.Remove(qso, url + "clublog/", "iz0tst@example.org", "IZ0TST", "clubpass", "api");
+                Assert.True(Seen(serverLines, "clublog iz0tst@example.org log: []"));
+                clubLog.Remove(qso, url + "clublog/", "iz0tst@example.org", "IZ0TST", "clubpass", "api");
+                Assert.True(Seen(answers, "(404)"));
+            }
+            finally
+            {
+                LogOM.Common.LogWriter.DebugLogUpdatedEvent -= onLog;
+                server.Kill();
+                server.WaitForExit();
+            }
+        }
+
+        /// <summary>Waits up to 15 s for a line holding part.</summary>
+        private static bool Seen(List<string> lines, string part)
+        {
+            for (int i = 0; i < 150; i++)
+            {
+                lock (lines) if (lines.Exists(l => l.Contains(part))) return true;
+                Thread.Sleep(100);
+            }
+            return false;
+        }
+
         /// <summary>Starts stubs/WebServices on a free port with its data folder and logs in to its QRZ.com and HamQTH accounts.</summary>
         private static Process StartWebServices(List<string> serverLines, out string url)
         {
