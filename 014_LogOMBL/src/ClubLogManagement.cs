@@ -192,7 +192,7 @@ namespace LogOM.BL
                 // catches it, so the body of that reply is never read.
                 HttpWebResponse response = (HttpWebResponse)request.GetResponse();
                 StreamReader reader = new StreamReader(response.GetResponseStream());
-                return reader.ReadToEnd();
+                using (response) return reader.ReadToEnd();
             }
 
             catch
@@ -329,7 +329,7 @@ namespace LogOM.BL
 
                 HttpWebResponse response = (HttpWebResponse)request.GetResponse();
                 StreamReader reader = new StreamReader(response.GetResponseStream());
-                return reader.ReadToEnd();
+                using (response) return reader.ReadToEnd();
             }
 
             catch (Exception ex)

@@ -142,8 +142,6 @@ namespace LogOMBLTests
             try
             {
                 var qso = new QSO { Call = "K1ABC", QsoDate = "20240315", TimeOn = "143200", Band = "20m", Freq = "14074", Mode = "FT8", StationCallsign = "IZ0TST" };
-                // ClubLogManagement never closes its answers, and Mono keeps a connection busy until then (two a host)
-                ServicePointManager.FindServicePoint(new Uri(url)).ConnectionLimit = 4;
                 var clubLog = new ClubLogManagement();
                 clubLog.UploadQso(qso, url + "clublog/", "iz0tst@example.org", "IZ0TST", "clubpass", "api", false);
                 Assert.True(Seen(serverLines, "clublog iz0tst@example.org: [('K1ABC'"));
