@@ -415,6 +415,7 @@ namespace ClusterViewControl
             this.textBox_Highlight.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper;
             resources.ApplyResources(this.textBox_Highlight, "textBox_Highlight");
             this.textBox_Highlight.Name = "textBox_Highlight";
+            this.textBox_Highlight.TextChanged += new System.EventHandler(this.checkBox_FilterCW_CheckedChanged);
             // 
             // regularExpressionControl_ClusterFilter
             // 

@@ -524,7 +524,7 @@ namespace ActivationsControl
 			finally
 			{
 				// When exactly one reference remains, it is selected automatically, which also
-				// refreshes the labels through TextChanged.
+				// refreshes the labels.
 				if (this.CbActivationItemCode.Items.Count == 1)
 				{
 					this.CbActivationItemCode.SelectedIndex = 0;
@@ -1106,6 +1106,7 @@ namespace ActivationsControl
 			resources.ApplyResources(this.CbActivationItemCode, "CbActivationItemCode");
 			this.CbActivationItemCode.Name = "CbActivationItemCode";
 			this.CbActivationItemCode.TextChanged += new System.EventHandler(this.Updater);
+			this.CbActivationItemCode.SelectedIndexChanged += new System.EventHandler(this.Updater);
 			this.CbActivationItemCode.MouseDown += new System.Windows.Forms.MouseEventHandler(this.TbActivationCodes_MouseDown);
 			// 
 			// LabelDescription

@@ -291,10 +291,8 @@ namespace SOTAControl
 
             try
             {
-                // The search narrows the current selection, not the full SotaDb. Each keystroke
-                // filters what the previous keystroke left, so deleting characters cannot widen
-                // the result again.
-                _sotaDb = _sotaDb.GetBySummitCode(txtSummitCode.Text.ToUpper().Trim());
+                // Each search runs on the full SotaDb, so a corrected code can widen the result again.
+                _sotaDb = SotaDb.GetBySummitCode(txtSummitCode.Text.ToUpper().Trim());
 
                 // An empty result leaves the combos as they were instead of clearing them.
                 if (_sotaDb.Count > 0)

@@ -156,8 +156,8 @@ namespace RSTControl
 
                 _currentRegularExpressionFilter.RuleDescription = tbDescription.Text.Trim();
                 
-                //Reset the regular expression list before editing it
-                _currentRegularExpressionFilter.RegularExpressionValue.Clear();
+                //A new regular expression list: the old one is shared with the stored rule
+                _currentRegularExpressionFilter.RegularExpressionValue = new System.Collections.Generic.List<string>();
 
                 foreach (string regexExpression in regExpressions)
                 {
