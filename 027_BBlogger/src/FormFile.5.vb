@@ -361,10 +361,10 @@ Partial Public Class FormFile
                     LinkToLotw = LinkToLotw & """" & FileLotwUpload & """ -x"
                     Dim p As Process =
                     Process.Start(New ProcessStartInfo With {.FileName = TextPathTQSL.Text, .Arguments = LinkToLotw, .WindowStyle = ProcessWindowStyle.Hidden})
+                    AddHandler p.Exited, AddressOf ProcessExited
+                    p.EnableRaisingEvents = True
                     ' The form is blocked until the signing tool ends.
                     p.WaitForExit()
-                    p.EnableRaisingEvents = True
-                    AddHandler p.Exited, AddressOf ProcessExited
                 End If
             Else
                 TabControl1.Enabled = True
