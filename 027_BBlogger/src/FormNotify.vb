@@ -21,8 +21,8 @@ Public Class FormNotify
 End Class
 
 ''' <summary>
-''' The update message: the new version (versione) of the program (tipo 0) or of its data
-''' (tipo 1). Update starts the upgrader; Later is offered when posponi is set.
+''' The update message: the new version (versione) of the program, a release (tipo 1) or a
+''' preview (tipo 2). Update starts the upgrader; Later is offered when posponi is set.
 ''' </summary>
 Public Class FormUpdate
     Inherits Form
@@ -44,7 +44,7 @@ Public Class FormUpdate
     End Sub
 
     Private Sub FormUpdate_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        LblMessage.Text = If(tipo = 0, "BBlogger ", "BBlogger data ") & versione
+        LblMessage.Text = "BBlogger " & BBL.GetResource(If(tipo = 2, "UpdatePreview", "UpdateRelease")) & " " & versione
         BtnLater.Visible = posponi
     End Sub
 

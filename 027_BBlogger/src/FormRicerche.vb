@@ -1082,8 +1082,19 @@ Public Class FormRicerche
             End If
             If e.Button = Windows.Forms.MouseButtons.Right Then
                 If GridFound.SelectedRows.Count > 1 Then
+                    ' Mono's grid reduces the selection to the clicked row after this event:
+                    ' the IDs selected now are selected again while the menu is open.
+                    Dim IdMenu As New ArrayList
+                    For Each r As DataGridViewRow In GridFound.SelectedRows
+                        IdMenu.Add(CInt(r.Cells(1).Value))
+                    Next
                     GridFound.ContextMenuStrip = MenuGridLog2
                     MenuGridLog2.Show(GridFound, New Point(e.X, e.Y))
+                    BeginInvoke(New MethodInvoker(Sub()
+                                                      For Each r As DataGridViewRow In GridFound.Rows
+                                                          r.Selected = IdMenu.Contains(CInt(r.Cells(1).Value))
+                                                      Next
+                                                  End Sub))
                 Else
                     GridFound.ContextMenuStrip = MenuGridLog
                     MenuGridLog.Show(GridFound, New Point(e.X, e.Y))
