@@ -910,13 +910,13 @@ namespace LogOM.BL
                     iotaGroup.Dxcc = Functions.GetXMLKey(myXmlNode, "DXCC");
                     iotaGroup.DxccId = Functions.GetXMLAttrib(myXmlNode, "DXCC", "Id");
 
-                    XmlNodeList innerNodes = myXmlNode.SelectNodes("Islands/def:Island");
+                    XmlNodeList innerNodes = myXmlNode.SelectNodes("Islands/Island");
 
                     foreach (XmlNode innerNode in innerNodes)
                     {
                         IotaIsland iotaIsland = new IotaIsland();
-                        iotaIsland.IslandId = Functions.GetXMLAttrib(innerNode, "def:Island", "Id");
-                        iotaIsland.IslandName = Functions.GetXMLKey(innerNode, "def:Island");
+                        iotaIsland.IslandId = Functions.GetXMLAttrib(innerNode, "Island", "Id");
+                        iotaIsland.IslandName = Functions.GetXMLKey(innerNode, "Island");
 
                         if (innerNode.HasChildNodes)
                         {
@@ -931,8 +931,8 @@ namespace LogOM.BL
                     foreach (XmlNode innerNode in innerNodes)
                     {
                         IotaIsland iotaIsland = new IotaIsland();
-                        iotaIsland.IslandId = Functions.GetXMLAttrib(innerNode, "def:Island", "Id");
-                        iotaIsland.IslandName = Functions.GetXMLKey(innerNode, "def:Island");
+                        iotaIsland.IslandId = Functions.GetXMLAttrib(innerNode, "Island", "Id");
+                        iotaIsland.IslandName = Functions.GetXMLKey(innerNode, "Island");
                         iotaIsland.IsExcluded = true;
 
                         if (innerNode.HasChildNodes)
@@ -951,11 +951,11 @@ namespace LogOM.BL
                         iotaSub.SubGroupId = Functions.GetXMLAttrib(innerNode, "IslandSubgroup", "Id");
                         iotaSub.SubGroupName = Functions.GetXMLAttrib(innerNode, "IslandSubgroup", "Name");
 
-                        foreach (XmlNode innerInnerNode in innerNode.SelectNodes("def:Island"))
+                        foreach (XmlNode innerInnerNode in innerNode.SelectNodes("Island"))
                         {
                             IotaIsland iotaIsland = new IotaIsland();
-                            iotaIsland.IslandId = Functions.GetXMLAttrib(innerInnerNode, "def:Island", "Id");
-                            iotaIsland.IslandName = Functions.GetXMLKey(innerInnerNode, "def:Island");
+                            iotaIsland.IslandId = Functions.GetXMLAttrib(innerInnerNode, "Island", "Id");
+                            iotaIsland.IslandName = Functions.GetXMLKey(innerInnerNode, "Island");
                             iotaIsland.IsSubGroupIsland = true;
                             iotaIsland.SubGroup = iotaSub.SubGroupName;
 
@@ -978,11 +978,11 @@ namespace LogOM.BL
                         iotaSub.SubGroupId = Functions.GetXMLAttrib(innerNode, "IslandSubgroup", "Id");
                         iotaSub.SubGroupName = Functions.GetXMLAttrib(innerNode, "IslandSubgroup", "Name");
 
-                        foreach (XmlNode innerInnerNode in innerNode.SelectNodes("def:Island"))
+                        foreach (XmlNode innerInnerNode in innerNode.SelectNodes("Island"))
                         {
                             IotaIsland iotaIsland = new IotaIsland();
-                            iotaIsland.IslandId = Functions.GetXMLAttrib(innerInnerNode, "def:Island", "Id");
-                            iotaIsland.IslandName = Functions.GetXMLKey(innerInnerNode, "def:Island");
+                            iotaIsland.IslandId = Functions.GetXMLAttrib(innerInnerNode, "Island", "Id");
+                            iotaIsland.IslandName = Functions.GetXMLKey(innerInnerNode, "Island");
                             iotaIsland.IsSubGroupIsland = true;
                             iotaIsland.IsExcluded = true;
                             iotaIsland.SubGroup = iotaSub.SubGroupName;

@@ -115,6 +115,7 @@ namespace LogOM.BL
                                     callSigns += currQso.Call + ": </u>" + currQso.ShortLogInformations() + "<br/>";
 
                                 callSigns += "]]>";
+                                sw.WriteLine("\t<Placemark>");
                                 sw.WriteLine("\t\t<name>" + kml.Locator + "</name>");
                                 // The locator string is written as the TimeStamp value.
                                 sw.WriteLine("\t\t<TimeStamp><when>" + kml.Locator + "</when></TimeStamp>");
@@ -221,23 +222,28 @@ namespace LogOM.BL
                         }
 
                         // The final placemark centres the view on the user's own grid square from
-                        // the configuration.
+                        // the configuration, when one is set.
                         var locator = MaidenheadLocator.LocatorToLatLong(Storage.Storage.TheUserConfiguration.My_gridsquare);
-                        sw.WriteLine("<Placemark>");
-                        sw.WriteLine("	<LookAt>");
-                        sw.WriteLine("		<longitude>" + locator.Long.ToString().Replace(',', '.') + "</longitude>");
-                        sw.WriteLine("		<latitude>" + locator.Lat.ToString().Replace(',', '.') + "</latitude>");
-                        sw.WriteLine("		<altitude>30000</altitude>");
-                        sw.WriteLine("	</LookAt>");
+                        if (locator != null)
+                        {
+                            sw.WriteLine("<Placemark>");
+                            sw.WriteLine("	<LookAt>");
+                            sw.WriteLine("		<longitude>" + locator.Long.ToString().Replace(',', '.') + "</longitude>");
+                            sw.WriteLine("		<latitude>" + locator.Lat.ToString().Replace(',', '.') + "</latitude>");
+                            sw.WriteLine("		<altitude>30000</altitude>");
+                            sw.WriteLine("	</LookAt>");
 
-                        sw.WriteLine("	<styleUrl>#Placemark</styleUrl>");
-                        sw.WriteLine("	<Point>");
-                        sw.WriteLine("		<extrude>1</extrude>");
-                        sw.WriteLine("		<altitudeMode>clampToGround</altitudeMode>");
-                        sw.WriteLine("		<coordinates>");
-                        sw.WriteLine("		</coordinates>");
-                        sw.WriteLine("	</Point>");
-                        sw.WriteLine("</Placemark>");
+                            sw.WriteLine("	<styleUrl>#Placemark</styleUrl>");
+                            sw.WriteLine("	<Point>");
+                            sw.WriteLine("		<extrude>1</extrude>");
+                            sw.WriteLine("		<altitudeMode>clampToGround</altitudeMode>");
+                            sw.WriteLine("		<coordinates>");
+                            sw.WriteLine("		</coordinates>");
+                            sw.WriteLine("	</Point>");
+                            sw.WriteLine("</Placemark>");
+                        }
+                        sw.WriteLine("</Document>");
+                        sw.WriteLine("</kml>");
                     }
                 }
             }

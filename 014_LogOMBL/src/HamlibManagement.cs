@@ -425,17 +425,16 @@ namespace LogOM.BL
             TcpClient TCPServer;
                     //connect to the TCPIP connection
             LogWriter.Write("Connect to Rigctld using IP " + _adressTcp +":"+ _portTcp, LogWriter.Log4OmLogLevel.Info);
+            TCPServer = new TcpClient(_adressTcp, _portTcp);
 
-            // Connected is reported as true before the TcpClient is created. If the connect
-            // throws, listeners see connected=true followed by a completion with connected=false.
+            // Connected is reported as true once the TcpClient is connected. If the connect
+            // throws, listeners only see the completion with connected=false.
             _connected = true;
             // Throw connection information to parent
             if (_commConnected != null)
                     {
                         _commConnected(_connected, false);
                     }
-
-            TCPServer = new TcpClient(_adressTcp, _portTcp);
 
             try  {
             _radioInformations.Updated = true;
@@ -452,7 +451,7 @@ namespace LogOM.BL
                             if (_syncLock)
                                 break;
 
-                            UpdateFrequency(SendTcpIpCommande(TCPServer, @"f"), false);
+                            UpdateFrequency(SendTcpIpCommande(TCPServer, @"+f"), false);
 
                             System.Threading.Thread.Sleep(_delayPolling);
 
@@ -461,7 +460,7 @@ namespace LogOM.BL
                             if (_syncLock)
                                 break;
 
-                            UpdateFrequency(SendTcpIpCommande(TCPServer, @"m"), true);
+                            UpdateFrequency(SendTcpIpCommande(TCPServer, @"+m"), true);
 
                             System.Threading.Thread.Sleep(_delayPolling);
 
@@ -535,7 +534,7 @@ namespace LogOM.BL
                 foreach (string action in tempCommandes)
                 {
                     // A newline is appended to each queued command before it is sent.
-                    SendTcpIpCommande(_tcpclient, action + @"\n");
+                    SendTcpIpCommande(_tcpclient, action + "\n");
                     System.Threading.Thread.Sleep(_delayPolling);
                 }
             }
@@ -556,9 +555,9 @@ namespace LogOM.BL
                 if (String.IsNullOrEmpty(rx))
                     return;
 
-                // Every reply is tried against this pattern first, with "RPRT 0" stripped, and
-                // only the first match is used. Whatever lands in group v is read as a frequency
-                // in Hz and divided by 1000, so a reply of "14074000" is stored as 14074 kHz.
+                // A frequency reply is tried against this pattern first, with "RPRT 0" stripped,
+                // and only the first match is used. Group v is read as a frequency in Hz and
+                // divided by 1000, so "Frequency: 14074000" is stored as 14074 kHz.
                 string pattern = @"Frequency: (?<v>\d{1,9}|\d{1,3}\.\d{1,6})";
                 pattern += @"|Mode: (?<v>[\S]*?)($|\n)";
                 pattern += @"|Passband: (?<v>\d{1,9})";
@@ -566,7 +565,7 @@ namespace LogOM.BL
                 pattern += @"|Stop";
                 Regex rg = new Regex(pattern, RegexOptions.Compiled | RegexOptions.IgnoreCase | RegexOptions.Singleline);
                 Match foo = rg.Match(rx.Replace(@"RPRT 0", string.Empty));
-                if (foo.Success)
+                if (foo.Success && !isMode)
                 {
                     _dataReceived = true;
                     _watchDog = 0;
@@ -582,10 +581,10 @@ namespace LogOM.BL
                     return;
                 }
 
-                        // This second pattern is reached only when the first found nothing. It
-                        // takes the text after "]: " up to the end or a newline as the mode name.
-                        // It returns early, so it never adds to the watchdog.
-                        pattern = @"]: (?<v>[\S]*?)($|\n)";
+                        // A mode reply, or a reply the first pattern did not match, is tried here.
+                        // It takes the text after "Mode: " up to the end or a newline as the mode
+                        // name. It returns early, so it never adds to the watchdog.
+                        pattern = @"Mode: (?<v>[\S]*?)($|\n)";
                         pattern += @"|Passband: (?<p>\d{1,9})";
                         rg = new Regex(pattern, RegexOptions.Compiled | RegexOptions.IgnoreCase | RegexOptions.Singleline);
                         foo = rg.Match(rx.Replace(@"RPRT 0", string.Empty));
