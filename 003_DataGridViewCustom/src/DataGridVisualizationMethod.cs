@@ -20,6 +20,6 @@ namespace DataGridViewCustom
         /// </summary>
         UseQueryParameters,
         // Other names callers use for the same values.
-        UseLogs = UseLog, InHost = UseLog, Standard = UseQueryParameters
+        UseLogs = UseLog, InHost = UseQueryParameters, Standard = UseQueryParameters
     }
 }

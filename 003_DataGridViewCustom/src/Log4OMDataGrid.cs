@@ -710,6 +710,8 @@ namespace DataGridViewCustom
                 // With no open database, the grid stays cleared and no worker is started.
                 if (DatabaseManagement.CurrentDatabase == null)
                 {
+                    dataGridViewMain.ResumeLayout();
+                    Busy(false);
                     return;
                 }
                 

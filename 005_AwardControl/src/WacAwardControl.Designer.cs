@@ -95,7 +95,7 @@ namespace AwardControl
             try
             {
                 FileManagement _file = new FileManagement();
-                var listCodesWac = _file.LoadTextFile(Constants.Log4OMFolder + @"DataFiles\Waca.dat");
+                var listCodesWac = _file.LoadTextFile(Constants.Log4OMFolder + @"\DataFiles\Waca.dat");
                 foreach (string str in listCodesWac)
                 {
                     try

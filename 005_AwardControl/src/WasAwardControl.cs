@@ -102,7 +102,7 @@ namespace AwardControl
             try
             {
                 FileManagement fileManagement = new FileManagement();
-                List<string> lines = fileManagement.LoadTextFile(Constants.Log4OMFolder + "was_list.csv");
+                List<string> lines = fileManagement.LoadTextFile(Constants.Log4OMFolder + "\\was_list.csv");
                 foreach (string line in lines)
                 {
                     try
