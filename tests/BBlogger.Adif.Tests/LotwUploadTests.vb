@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports System.Text.RegularExpressions
 Imports System.Windows.Forms
 Imports Xunit
@@ -19,8 +18,6 @@ Public Class LotwUploadTests
                 Programma.Parte(Of TextBox)(f, "TextPathImport").Text = adif
                 Programma.Parte(Of Button)(f, "BtnImportAdif").PerformClick()
             End Using
-            ' from here the boxes are answered by Invia, which keeps their texts
-            CType(GetType(Programma).GetField("risponditore", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(p), Timer).Stop()
             Dim tq8 = Path.Combine(p.Cartella, "FilesAdif", "LOTWUpload_" & Now.ToString("yyyyMMdd") & ".tq8")
             Dim inviati = Function() p.BBL.TabellaParametri("SELECT count(*) FROM eqsl WHERE lotwqsls=?", "Y").Rows(0)(0)
             ' no station location: TQSL writes nothing, the program says so and marks nothing
@@ -46,15 +43,8 @@ Public Class LotwUploadTests
     ''' <summary>Start UpLoad in a new File Manager for the user's TQSL station location given; the texts of the message boxes, each answered Yes.</summary>
     Private Shared Function Invia(ByVal p As Programma, ByVal stazione As String) As List(Of String)
         p.BBL.ExecSqlParametri("UPDATE tabellauser SET lotwuser=?, lotwpsw=?, tqslpw=?, tqslstation=? WHERE mycall=?", "IK0TST", "lotwpass", "tqslpw", stazione, "IK0TST")
-        Dim testi As New List(Of String)
-        Using f As New FormFile, t As New Timer With {.Interval = 50}
-            AddHandler t.Tick, Sub()
-                                   For Each m As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso x.DialogResult = DialogResult.None).ToList()
-                                       testi.Add(CStr(m.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(m)))
-                                       m.DialogResult = DialogResult.Yes
-                                   Next
-                               End Sub
-            t.Start()
+        p.Testi.Clear()
+        Using f As New FormFile
             f.Show()
             Programma.Parte(Of TextBox)(f, "TextPathTQSL").Text = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "tqsl.exe")
             Dim schede = Programma.Parte(Of TabControl)(f, "TabControl1")
@@ -66,6 +56,6 @@ Public Class LotwUploadTests
                 Threading.Thread.Sleep(20)
             Loop
         End Using
-        Return testi
+        Return p.Testi.ToList()
     End Function
 End Class

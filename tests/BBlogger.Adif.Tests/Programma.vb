@@ -6,13 +6,14 @@ Imports BBlogger
 
 ''' <summary>
 ''' A copy of the program's folder after a first run through the program's own windows: the
-''' operator IK0TST (FormOM) and the log MAINLOG (FormLog). Message boxes are answered Yes / OK.
+''' operator IK0TST (FormOM) and the log MAINLOG (FormLog). Message boxes are answered Yes / OK, their texts kept in Testi.
 ''' </summary>
 Public NotInheritable Class Programma
     Inherits CartellaProgramma
 
     Private Shared ReadOnly Globale As Type = GetType(FormBase).Assembly.GetType("BBlogger.ModuleGlobal")
     Private ReadOnly risponditore As New Timer With {.Interval = 100}
+    Public ReadOnly Testi As New List(Of String)
 
     Public Sub New()
         AddHandler risponditore.Tick, AddressOf Rispondi
@@ -80,6 +81,7 @@ Public NotInheritable Class Programma
     Private Sub Rispondi(sender As Object, e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
+                Testi.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
                 f.DialogResult = DialogResult.Yes
             End If
         Next

@@ -98,18 +98,8 @@ Partial Public Class ToolsTests
             f.Show()
             Parte(Of ComboBox)(f, "CmbFileImport").SelectedIndex = 6
             Parte(Of TextBox)(f, "TextPathImport").Text = csv
-            ' the registry holds no office suite here; the message boxes are read and answered Yes
-            Dim testi As New List(Of String)
-            Using t As New Timer With {.Interval = 100}
-                AddHandler t.Tick, Sub()
-                                       For Each m As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso x.DialogResult = DialogResult.None).ToList()
-                                           testi.Add(CStr(m.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(m)))
-                                           m.DialogResult = DialogResult.Yes
-                                       Next
-                                   End Sub
-                t.Start()
-                Parte(Of Button)(f, "BtnImportAdif").PerformClick()
-            End Using
+            ' the registry holds no office suite here
+            Dim testi = Durante(Sub() Parte(Of Button)(f, "BtnImportAdif").PerformClick())
             f.Close()
             Assert.Equal("Excel or OpenOffice Calc is needed", testi.Last())
             Assert.Equal(0, p.Bbl.TabellaParametri("SELECT * FROM awdtable WHERE aWFF='A'").Rows.Count)

@@ -54,15 +54,16 @@ Public Class Programma
         Return o.GetType().GetMethod(nome, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(o, argomenti)
     End Function
 
-    Public Shared Sub Durante(ByVal apri As Action, Optional ByVal nome As String = "", Optional ByVal dentro As Action(Of Form) = Nothing)
-        If nome = "" Then Durante(apri, New (String, Action(Of Form))() {}) Else Durante(apri, (nome, dentro))
-    End Sub
+    Public Shared Function Durante(ByVal apri As Action, Optional ByVal nome As String = "", Optional ByVal dentro As Action(Of Form) = Nothing) As List(Of String)
+        Return If(nome = "", Durante(apri, New (String, Action(Of Form))() {}), Durante(apri, (nome, dentro)))
+    End Function
 
     ''' <summary>
-    ''' Runs apri while a timer answers Yes/OK to the program's message boxes and, as each window of passi
-    ''' opens in turn (by its Name, class name or title; a modal one as well), runs its action on it.
+    ''' Runs apri while a timer answers Yes/OK to the program's message boxes, keeping their texts, and, as each window of
+    ''' passi opens in turn (by its Name, class name or title; a modal one as well), runs its action on it.
     ''' </summary>
-    Public Shared Sub Durante(ByVal apri As Action, ParamArray passi() As (nome As String, dentro As Action(Of Form)))
+    Public Shared Function Durante(ByVal apri As Action, ParamArray passi() As (nome As String, dentro As Action(Of Form))) As List(Of String)
+        Dim testi As New List(Of String)
         Dim i As Integer = 0
         Dim fine = Now.AddSeconds(60)
         Using t As New Timer With {.Interval = 200}
@@ -71,7 +72,10 @@ Public Class Programma
                                    ' a window left open past the minute (a job that broke) is closed, so the test ends and fails
                                    If Now > fine Then aperte.AsEnumerable().Reverse().ToList().ForEach(Sub(x) x.Close())
                                    For Each f As Form In aperte
-                                       If f.GetType().Name = "MessageBoxForm" Then f.DialogResult = DialogResult.Yes
+                                       If f.GetType().Name = "MessageBoxForm" AndAlso f.DialogResult = DialogResult.None Then
+                                           testi.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
+                                           f.DialogResult = DialogResult.Yes
+                                       End If
                                    Next
                                    If i < passi.Length AndAlso Not aperte.Any(Function(x) x.GetType().Name = "MessageBoxForm") Then
                                        Dim f = aperte.LastOrDefault(Function(x) x.Name = passi(i).nome OrElse x.GetType().Name = passi(i).nome OrElse x.Text = passi(i).nome)
@@ -84,7 +88,8 @@ Public Class Programma
             t.Start()
             apri()
         End Using
-    End Sub
+        Return testi
+    End Function
 
     ''' <summary>The main window shown as the program starts it, once its log view holds the last log used.</summary>
     Public Function Principale() As FormBase

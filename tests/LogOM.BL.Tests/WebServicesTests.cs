@@ -103,16 +103,8 @@ namespace LogOMBLTests
         [Fact]
         public void QrzLogUploadByGetIsKeptOnceAndNeedsTheKey()
         {
-            var serverLines = new List<string>();
-            var answers = new List<string>();
-            string url;
-            var server = StartWebServices(serverLines, out url);
-            LogOM.Common.LogWriter.DebugLogUpdatedHandler onLog = (m, l) => { lock (answers) answers.Add(m); };
-            LogOM.Common.LogWriter.InitLogger();
-            LogOM.Common.LogWriter.DebugLogUpdatedEvent += onLog;
-            try
+            WithServerAndLog((url, qso, serverLines, answers) =>
             {
-                var qso = new QSO { Call = "K1ABC", QsoDate = "20240315", TimeOn = "143200", Band = "20m", Freq = "14074", Mode = "FT8", StationCallsign = "IZ0TST" };
                 var upload = new QrzComUpload();
                 upload.UploadQso(url + "qrzlog/", "AB12-CD34-EF56-7890", qso, false);
                 Assert.True(Seen(serverLines, "qrzlog IZ0TST: [('K1ABC', '20240315'"));
@@ -120,17 +112,28 @@ namespace LogOMBLTests
                 Assert.True(Seen(answers, "RESULT=FAIL&REASON=Unable to add QSO to database: duplicate"));
                 upload.UploadQso(url + "qrzlog/", "AB12-CD34-EF56-0000", qso, false);
                 Assert.True(Seen(answers, "RESULT=FAIL&REASON=invalid api key"));
-            }
-            finally
-            {
-                LogOM.Common.LogWriter.DebugLogUpdatedEvent -= onLog;
-                server.Kill();
-                server.WaitForExit();
-            }
+            });
         }
 
         [Fact]
         public void ClubLogRemoveTakesTheUploadedQsoOutOnceAndNeedsThePassword()
+        {
+            WithServerAndLog((url, qso, serverLines, answers) =>
+            {
+                var clubLog = new ClubLogManagement();
+                clubLog.UploadQso(qso, url + "clublog/", "iz0tst@example.org", "IZ0TST", "clubpass", "api", false);
+                Assert.True(Seen(serverLines, "clublog iz0tst@example.org: [('K1ABC'"));
+                clubLog.Remove(qso, url + "clublog/", "iz0tst@example.org", "IZ0TST", "wrongpass", "api");
+                Assert.True(Seen(answers, "(403)"));
+                clubLog.Remove(qso, url + "clublog/", "iz0tst@example.org", "IZ0TST", "clubpass", "api");
+                Assert.True(Seen(serverLines, "clublog iz0tst@example.org log: []"));
+                clubLog.Remove(qso, url + "clublog/", "iz0tst@example.org", "IZ0TST", "clubpass", "api");
+                Assert.True(Seen(answers, "(404)"));
+            });
+        }
+
+        /// <summary>Runs test with the stand-in's address, the QSO K1ABC, the stand-in's standard error lines and the messages LogWriter logs.</summary>
+        private static void WithServerAndLog(Action<string, QSO, List<string>, List<string>> test)
         {
             var serverLines = new List<string>();
             var answers = new List<string>();
@@ -141,16 +144,7 @@ namespace LogOMBLTests
             LogOM.Common.LogWriter.DebugLogUpdatedEvent += onLog;
             try
             {
-                var qso = new QSO { Call = "K1ABC", QsoDate = "20240315", TimeOn = "143200", Band = "20m", Freq = "14074", Mode = "FT8", StationCallsign = "IZ0TST" };
-                var clubLog = new ClubLogManagement();
-                clubLog.UploadQso(qso, url + "clublog/", "iz0tst@example.org", "IZ0TST", "clubpass", "api", false);
-                Assert.True(Seen(serverLines, "clublog iz0tst@example.org: [('K1ABC'"));
-                clubLog.Remove(qso, url + "clublog/", "iz0tst@example.org", "IZ0TST", "wrongpass", "api");
-                Assert.True(Seen(answers, "(403)"));
-                clubLog.Remove(qso, url + "clublog/", "iz0tst@example.org", "IZ0TST", "clubpass", "api");
-                Assert.True(Seen(serverLines, "clublog iz0tst@example.org log: []"));
-                clubLog.Remove(qso, url + "clublog/", "iz0tst@example.org", "IZ0TST", "clubpass", "api");
-                Assert.True(Seen(answers, "(404)"));
+                test(url, new QSO { Call = "K1ABC", QsoDate = "20240315", TimeOn = "143200", Band = "20m", Freq = "14074", Mode = "FT8", StationCallsign = "IZ0TST" }, serverLines, answers);
             }
             finally
             {
