@@ -8,7 +8,8 @@
 # which the servers that its tests started don't hold open as they would a pipe).
 # Once every test has reported ("Finished:"), xunit unloads the tests' AppDomain, and Mono can hang there for good
 # when the unload aborts its timer thread in the middle of a sort: the runner then gets 60 s to end, is stopped,
-# and its tests are counted from the lines that each of them printed (-verbose).
+# and its tests are counted from the lines that each of them printed (-verbose). A hung Mono can ignore TERM, so
+# a runner still there 10 s after it was stopped (at 60 s or at 20 minutes) is killed (timeout -k).
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
 RUNNER=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
@@ -18,7 +19,7 @@ for dll in $(ls tests/*/bin/Debug/*.Tests.dll 2>/dev/null); do
   Xvfb -displayfd 3 -screen 0 1280x1024x24 -nolisten tcp -noreset 3>"$xd" 2>/dev/null &
   xpid=$!
   for i in $(seq 100); do [ -s "$xd" ] && break; sleep 0.1; done
-  DISPLAY=:$(head -1 "$xd") timeout 1200 mono "$RUNNER" "$dll" -nologo -noshadow -verbose >"$log" 2>&1 &
+  DISPLAY=:$(head -1 "$xd") timeout -k 10 1200 mono "$RUNNER" "$dll" -nologo -noshadow -verbose >"$log" 2>&1 &
   rpid=$!
   while kill -0 $rpid 2>/dev/null && ! grep -q '^  Finished: ' "$log"; do sleep 0.2; done
   for i in $(seq 300); do kill -0 $rpid 2>/dev/null || break; sleep 0.2; done
