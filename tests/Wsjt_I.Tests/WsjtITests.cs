@@ -15,7 +15,8 @@ public class WsjtITests
 
     static string WaitRecord()
     {
-        for (int i = 0; i < 50 && !File.Exists(Tmp); i++) Thread.Sleep(100);
+        // The record is written after the file is created: wait for its text, not the file alone.
+        for (int i = 0; i < 50 && !(File.Exists(Tmp) && new FileInfo(Tmp).Length > 0); i++) Thread.Sleep(100);
         return File.Exists(Tmp) ? File.ReadAllText(Tmp) : null;
     }
 
