@@ -170,14 +170,10 @@ namespace LogOM.WCF
                             if (smb == null)
                             {
                                 smb = new ServiceMetadataBehavior();
+                                serviceHost.Description.Behaviors.Add(smb);
                             }
 
                             smb.HttpGetEnabled = true;
-
-                            // Find returned an instance already in the collection, so this Add may
-                            // throw on a duplicate type; any exception lands in the catch and
-                            // leaves the host built but unopened.
-                            serviceHost.Description.Behaviors.Add(smb);
                         }
 
                         // Enable debugging
@@ -242,11 +238,11 @@ namespace LogOM.WCF
 
                 try
                 {
-                    // A Faulted host cannot close normally, so the reference is dropped and the
-                    // next RunServices builds a new host; Abort is not called, and no Closed event
-                    // is raised.
+                    // A Faulted host cannot close normally, so it is aborted and the reference is
+                    // dropped; the next RunServices builds a new host.
                     if (serviceHost.State == CommunicationState.Faulted)
                     {
+                        serviceHost.Abort();
                         serviceHost = null;
                     }
                     else
