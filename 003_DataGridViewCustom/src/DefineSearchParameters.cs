@@ -353,10 +353,10 @@ namespace DataGridViewCustom
                         newParameter.ParamName = this.currentCF.ColumnId;
                         newParameter.TableColumn = this.currentCF.ColumnId;
                         newParameter.ParamOperator = this.CBFilterOperator.Text.Split(' ')[0];
-                        // The value is stored as formatted text. With "hh" the hour is on a
-                        // 12-hour clock with no AM/PM, so 14:30 on 5 March 2024 becomes "05 - Mar
-                        // - 2024 02:30". The month abbreviation follows the current culture.
-                        newParameter.ParamValue = this.TBDateTime.Value.ToString("dd - MMM - yyyy hh:mm");
+                        // The value is stored as formatted text. With "HH" the hour is on a
+                        // 24-hour clock, so 14:30 on 5 March 2024 becomes "05 - Mar
+                        // - 2024 14:30". The month abbreviation follows the current culture.
+                        newParameter.ParamValue = this.TBDateTime.Value.ToString("dd - MMM - yyyy HH:mm");
                         this.searchParameters.Add(newParameter);
                         break;
 
@@ -439,6 +439,7 @@ namespace DataGridViewCustom
                     {
                         // The matching entry is replaced in place, so the order of saved sets is
                         // kept.
+                        this.searchParameters.SearchSetName = this.searchParametersSet[index].SearchSetName;
                         this.searchParametersSet[index] = this.searchParameters.Clone();
                         done = true;
                         break;

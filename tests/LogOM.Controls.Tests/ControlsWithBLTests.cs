@@ -76,6 +76,41 @@ namespace LogOM.Controls.Tests
             }
         }
 
+        // Saved set A, loaded and saved under the name of saved set B, replaces B's conditions and
+        // keeps both names.
+        [Fact]
+        public void LoadedSetSavedUnderAnotherSetsNameReplacesThatSet()
+        {
+            LogOM.Common.Constants.Log4OMFolder = System.IO.Directory.CreateDirectory(System.IO.Path.Combine(System.IO.Path.GetTempPath(), "search-" + Guid.NewGuid().ToString("N"))).FullName;
+            using (var form = new DataGridViewCustom.DefineSearchParameters(new QueryParameters()))
+            {
+                form.Show();
+                var name = form.Controls.Find("TBSaveWhichSearchInputBox", true)[0];
+                foreach (var set in new[] { "A:IK1%", "B:DL%" })
+                {
+                    ((Button)form.Controls.Find("BReset", true)[0]).PerformClick();
+                    var columns = (ComboBox)form.Controls.Find("CBColumnName", true)[0];
+                    foreach (ViewConfiguration vc in columns.Items)
+                        if (vc.ColumnId == "Call") columns.SelectedItem = vc;
+                    ((ComboBox)form.Controls.Find("CBFilterOperator", true)[0]).SelectedIndex = 6;
+                    form.Controls.Find("TBFilterValue", true)[0].Text = set.Split(':')[1];
+                    ((Button)form.Controls.Find("BAppend", true)[0]).PerformClick();
+                    name.Text = set.Split(':')[0];
+                    ((Button)form.Controls.Find("BSave", true)[0]).PerformClick();
+                }
+
+                var saved = (ComboBox)form.Controls.Find("CBParametersForsave", true)[0];
+                saved.SelectedIndex = saved.FindStringExact("A");
+                ((Button)form.Controls.Find("BLoad", true)[0]).PerformClick();
+                name.Text = "B";
+                ((Button)form.Controls.Find("BSave", true)[0]).PerformClick();
+            }
+
+            var sets = new LogOM.BL.FileManagement().LoadQueryParametersSet();
+            Assert.Equal(new[] { "A", "B" }, sets.ConvertAll(s => s.SearchSetName).ToArray());
+            Assert.Equal("IK1%", sets[1][0].ParamValue);
+        }
+
         [Fact]
         public void GivenQsosAreShownUnderTheDefaultViewAndAddedRowsGoOnTop()
         {
