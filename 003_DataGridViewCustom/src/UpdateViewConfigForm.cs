@@ -281,6 +281,17 @@ namespace DataGridViewCustom
             {
                 // Order follows list position: three assigned columns get 0, 1 and 2.
                 int pos = 0;
+                foreach (ViewConfiguration vc in lbAssignedColumns.Items)
+                {
+                    foreach (ViewConfiguration current in vcs)
+                    {
+                        if (current.ColumnId == vc.ColumnId)
+                        {
+                            vc.ColumnWidth = current.ColumnWidth;
+                            break;
+                        }
+                    }
+                }
                 vcs.Clear();
                 foreach (ViewConfiguration vc in lbAssignedColumns.Items)
                 {

@@ -80,6 +80,26 @@ namespace LogOM.Controls.Tests
             }
         }
 
+        // A width set in the preview after a column was moved is saved with the view.
+        [Fact]
+        public void PreviewWidthSetAfterAMoveIsSaved()
+        {
+            using (var host = new Form())
+            {
+                var grid = ShownGrid(host, new Log { new QSO { QsoId = 1, Call = "IK1ABC", Mode = "SSB" } });
+                WhenOpen<DataGridViewCustom.UpdateViewConfigForm>(editor =>
+                {
+                    var shown = Get<ListBox>(editor, "lbAssignedColumns");
+                    shown.SelectedItem = shown.Items.Cast<ViewConfiguration>().First(vc => vc.ColumnId == "Mode");
+                    Get<Button>(editor, "btnDown").PerformClick();
+                    Get<DataGridView>(editor, "dgvPreview").Columns["Call"].Width = 222;
+                    Get<Button>(editor, "btnAccept").PerformClick();
+                });
+                Button(grid, "buttonExternalView").PerformClick();
+                Assert.Equal(222, new LogOM.BL.FileManagement().LoadViewConfiguration(ConfigurationType.Full).First(vc => vc.ColumnId == "Call").ColumnWidth);
+            }
+        }
+
         [Fact]
         public void DetachedWindowShowsTheGridsRowsAndTheRowsAddedLater()
         {
