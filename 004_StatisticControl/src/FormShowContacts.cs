@@ -51,15 +51,17 @@ namespace StatisticControl
 
         /// <summary>
         /// This walks the whole control tree, because the count boxes sit inside the split
-        /// container panel and not directly on the form. Only controls whose type is exactly Label
-        /// and whose name starts with "lblCnt" are reset, so the coloured legend labels keep their
-        /// text.
+        /// container panel and not directly on the form. Only controls whose type is exactly Label,
+        /// whose name starts with "lblCnt" and names a received or sent count box are reset, so the
+        /// coloured legend labels, headings and totals keep their text.
         /// </summary>
         private void clearLabels(Control c)
         {
             foreach (Control item in c.Controls)
             {
-                if (item.GetType() == typeof(Label) && ((Label)item).Name.StartsWith("lblCnt"))
+                if (item.GetType() == typeof(Label) && ((Label)item).Name.StartsWith("lblCnt")
+                    && (((Label)item).Name.Contains("Rcvd") || ((Label)item).Name.Contains("Sent"))
+                    && ((Label)item).Name != "lblCntQslRcvdF")
                 {
                     ((Label)item).Text = string.Empty;
                     ((Label)item).Tag = null;
