@@ -108,8 +108,8 @@ namespace AwardControl {
                 if ((sender as DataGridView).Columns[e.ColumnIndex].Name == CommonAC.FieldAcCodeName) {
                     QueryParameters tempQueryParameters = new QueryParameters();
                     // Awards are stored in QsoAwards as "PROGRAM@CODE" entries joined by ';'. For
-                    // program "ABC" and code "X1" the pattern is "%ABC@%X1".
-                    tempQueryParameters.Add(new QueryParameter(string.Empty, "QsoAwards", "LIKE", "%" + mThisActivationProgram.RealProgramCode + "@%" + dGVPrograms.Rows[e.RowIndex].Cells[e.ColumnIndex].Value.ToString()));
+                    // program "ABC" and code "X1" the pattern is "%ABC@X1%".
+                    tempQueryParameters.Add(new QueryParameter(string.Empty, "QsoAwards", "LIKE", "%" + mThisActivationProgram.RealProgramCode + "@" + dGVPrograms.Rows[e.RowIndex].Cells[e.ColumnIndex].Value.ToString() + "%"));
                     using (FormShowQsl tempForm = new FormShowQsl(tempQueryParameters)) {
                         tempForm.ContextMenuClickEvent += new FormShowQsl.ContextMenuClickHandler(OnContextMenuClickDispatcher);
                         tempForm.ExportToAdifEvent += new FormShowQsl.ExportToAdifHandler(onExportToAdifDispatcher);
@@ -138,7 +138,7 @@ namespace AwardControl {
                 QueryParameters tempSearchParameters = new QueryParameters();
                 // This uses the same pattern as the code-column search, narrowed below to the
                 // clicked band and the selected mode.
-                tempSearchParameters.Add(new QueryParameter(string.Empty, "QsoAwards", "LIKE", "%" + mThisActivationProgram.RealProgramCode + "@%" + tempActivationStatistic.TheActivation.ActivationCode));
+                tempSearchParameters.Add(new QueryParameter(string.Empty, "QsoAwards", "LIKE", "%" + mThisActivationProgram.RealProgramCode + "@" + tempActivationStatistic.TheActivation.ActivationCode + "%"));
                 tempSearchParameters.Add(new QueryParameter(string.Empty, "Band", "=", tempBand.BandName));
                 // The mode radios share one group box, so at most one of these filters is added.
                 // "All" adds none.
