@@ -714,12 +714,7 @@ namespace AwardControl
 
                     foreach (var t1 in tempLog)
                     {
-                        foreach (var t in t1.GetCreditSubmitted(AwardSponsorEnum.ARRL, Storage.AwardsList))
-                        {
-                            t1.SetCreditGranted(t);
-                            t1.Dirty = true;
-                            t1.Action = QsoAction.Update;
-                        }
+                        UnSubmittedQso(t1);
                     }
 
                     DatabaseManagement.CurrentDatabase.SaveLog(tempLog);
