@@ -109,7 +109,7 @@ namespace AwardControl
         /// <summary>
         /// Takes the statistics to chart and selects the first award. The load runs through
         /// SelectedIndexChanged, which WinForms raises only when the index actually changes, so a
-        /// list already at index 0 does not reload here. With no awards, the out-of-range index is
+        /// list already at index 0 is reloaded directly here. With no awards, the out-of-range index is
         /// swallowed.
         /// </summary>
         public void LoadSubmissionList(CountryStatistics statistics)
@@ -117,7 +117,8 @@ namespace AwardControl
             try
             {
                 mStatistics = statistics;
-                mBxAwards.SelectedIndex = 0;
+                if (mBxAwards.SelectedIndex == 0) MBxAwards_SelectedIndexChanged(mBxAwards, EventArgs.Empty);
+                else mBxAwards.SelectedIndex = 0;
             }
             catch
             {

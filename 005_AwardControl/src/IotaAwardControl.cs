@@ -643,9 +643,10 @@ namespace AwardControl
             {
                 _statistics = statistics;
                 // Setting the index fires CbAwardsSelectedIndexChanged, which performs the redraw.
-                // If the index is already 0, no change event fires and the grid is not reloaded.
+                // If the index is already 0, no change event fires, so the redraw is called directly.
                 // An empty award list throws here, and the exception is swallowed.
-                _cbAwards.SelectedIndex = 0;
+                if (_cbAwards.SelectedIndex == 0) CbAwardsSelectedIndexChanged(_cbAwards, EventArgs.Empty);
+                else _cbAwards.SelectedIndex = 0;
             }
             catch
             {

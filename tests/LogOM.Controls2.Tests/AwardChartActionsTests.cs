@@ -53,6 +53,22 @@ namespace LogOM.Controls2.Tests
         }
 
         [Fact]
+        public void ChartLoadedAgainWithNewStatisticsShowsTheNewOnes()
+        {
+            Folder();
+            LogOM.BL.DatabaseManagement.CurrentDatabase = new LogDatabase();
+            LogOM.Storage.Storage.TheUserConfiguration.SelectedStatisticBand = new List<string> { "20m" };
+
+            using (var arrl = new AwardControl.ArrlAwardControl())
+            {
+                arrl.LoadSubmissionList(Italy("N"));
+                arrl.LoadSubmissionList(Italy("Y"));
+                var rows = ((DataGridView)arrl.Controls.Find("gridLog", true)[0]).Rows.Cast<DataGridViewRow>().ToDictionary(r => (string)r.Cells["gColCountry"].Value);
+                Assert.Equal("R", rows["Italy"].Cells["20m"].Value);
+            }
+        }
+
+        [Fact]
         public void RemoveCreditGrantedTakesTheSubmittedCreditAwayAndGrantsNone()
         {
             Folder();
