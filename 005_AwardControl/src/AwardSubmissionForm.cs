@@ -112,9 +112,9 @@ namespace AwardControl
                 Log log = new Log();
                 foreach (DataGridViewRow row in (IEnumerable) this.gridView.Rows)
                 {
-                    // Each row's CheckSubmitted cell must hold a non-null value, which the row
-                    // builder always sets to false at first.
-                    if (Convert.ToBoolean(row.Cells["CheckSubmitted"].Value.ToString()))
+                    // A row whose CheckSubmitted cell was never set holds null, which counts as
+                    // not ticked.
+                    if (Convert.ToBoolean(row.Cells["CheckSubmitted"].Value))
                     {
                         QSO tag = (QSO) row.Tag;
                         log.Add(tag);
@@ -875,8 +875,7 @@ namespace AwardControl
                 }
                 // Double-click reads this hidden qsoId cell, so it must be set for every row.
                 this.gridView.Rows[index].Cells["qsoId"].Value = userState.QsoId;
-                // The checkbox starts as false, not null, because the submit loop calls
-                // Value.ToString() on it, and a null value would throw there.
+                // The checkbox starts as false, so the row is shown as not ticked.
                 this.gridView.Rows[index].Cells["CheckSubmitted"].Value = false;
             }
             catch (Exception exception)
