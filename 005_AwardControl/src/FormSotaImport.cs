@@ -162,9 +162,9 @@ namespace AwardControl
                         catch (Exception err)
                         {
                             LogWriter.Write(err);
-                            // The error is only logged; the user gets no message, and completion
-                            // still restores the controls.
-                            e.Result = null;
+                            // The error is logged and handed to completion, which restores the
+                            // controls and tells the user.
+                            e.Result = err;
                         }
                     });
 
@@ -197,6 +197,13 @@ namespace AwardControl
             {
                 this.Cursor = Cursors.Default;
                 buttonBrowse.Enabled = true;
+
+                Exception importError = e.Error ?? e.Result as Exception;
+
+                if (importError != null)
+                {
+                    MessageBox.Show(importError.Message, Storage.TheResourceStrings.GetString("errImportingFile"), MessageBoxButtons.OK, MessageBoxIcon.Error);
+                }
             }
             catch (Exception err)
             {
