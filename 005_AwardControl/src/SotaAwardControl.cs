@@ -1455,13 +1455,12 @@ namespace AwardControl
                 Match match = regex.Match(strCode);
                 if (match.Success)
                 {
-                    // Group 1 is the literal "SM" text as it appears in the code and group 3 is
-                    // the literal "/", so the path is built from those captures and not from the
-                    // association or region parts.
+                    // Group 1 is the literal "SM" text as it appears in the code, and the region is
+                    // the part of group 4 before the dash.
                     string str = match.Groups[1].ToString();
-                    string str2 = match.Groups[3].ToString();
+                    string str2 = match.Groups[4].ToString().Split('-')[0];
                     // The result is the map base URL given to SotaMapsUrl, followed by
-                    // "SE/browse/", the captured prefix, a slash, the captured slash, "/summits/"
+                    // "SE/browse/", the captured prefix, a slash, the region, "/summits/"
                     // and the full summit code. The base URL is empty until SotaMapsUrl is called.
                     textArray1 = new string[] { this.m_sMapUrl, @"SE/browse/", str, @"/", str2, @"/summits/", strCode };
                     return string.Concat(textArray1);
