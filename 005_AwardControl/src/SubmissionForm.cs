@@ -491,7 +491,7 @@ namespace AwardControl
         // Only ticked rows are collected; the Tag set during load supplies the QSO to save.
         foreach (DataGridViewRow row in this.qslMessagesView.Rows)
         {
-          if (bool.Parse(row.Cells[StringLookup.cc(-553675601)].Value.ToString()))
+          if (row.Cells[StringLookup.cc(-553675601)].Value != null && bool.Parse(row.Cells[StringLookup.cc(-553675601)].Value.ToString()))
           {
             var qso = (LogOM.BE.QSO)row.Tag;
             selectedQsos.Add(qso);
