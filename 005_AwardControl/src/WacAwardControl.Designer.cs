@@ -164,7 +164,10 @@ namespace AwardControl
             {
                 _listOfSubmission = statistics;
 
-                _cbTransmitLocation.SelectedIndex = 0;
+                if (_cbTransmitLocation.SelectedIndex == 0)
+                    changeListSubmission(_cbTransmitLocation, EventArgs.Empty);
+                else
+                    _cbTransmitLocation.SelectedIndex = 0;
             }
             catch
             {

@@ -1799,7 +1799,10 @@ namespace AwardControl
             try
             {
                 this.stateStatistics = statistics;
-                this.ShowBandComboBox.SelectedIndex = 0;
+                if (this.ShowBandComboBox.SelectedIndex == 0)
+                    this.ShowBandComboBox_SelectedIndexChanged(this.ShowBandComboBox, EventArgs.Empty);
+                else
+                    this.ShowBandComboBox.SelectedIndex = 0;
             }
             catch
             { }
@@ -2342,7 +2345,7 @@ namespace AwardControl
                     if (!found)
                         found = this.FillRowWithQso(row, key, qso => IsLotwConfirmed(qso), true);
                     if (!found)
-                        this.FillRowWithQso(row, key, qso => qso.QslRcvd == "R", false);
+                        found = this.FillRowWithQso(row, key, qso => qso.QslRcvd == "R", false);
                     if (!found)
                         this.FillRowWithQso(row, key, qso => qso.QslRcvd == "Y", false);
                 }

@@ -2116,16 +2116,18 @@ namespace AwardControl
         #region Publics Methods
 
         /// <summary>
-        /// Stores the statistics given and selects the first award. SelectedIndexChanged fires only
-        /// if the index actually changes, and any load rebuilds _statisticList from the database
-        /// anyway.
+        /// Stores the statistics given and selects the first award. A list already at index 0 is
+        /// reloaded directly here, and any load rebuilds _statisticList from the database anyway.
         /// </summary>
         public void LoadSubmissionList(AwardStatistics statistics)
         {
             try
             {
                 _statisticList = statistics;
-                comboBoxWazAwardStatistics.SelectedIndex = 0;
+                if (comboBoxWazAwardStatistics.SelectedIndex == 0)
+                    comboBoxWazAwardStatistics_SelectedIndexChanged(comboBoxWazAwardStatistics, EventArgs.Empty);
+                else
+                    comboBoxWazAwardStatistics.SelectedIndex = 0;
             }
             catch
             {

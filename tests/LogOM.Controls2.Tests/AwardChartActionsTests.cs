@@ -100,5 +100,24 @@ namespace LogOM.Controls2.Tests
                 Assert.False(saved.GetCreditGranted("DXCC"));
             }
         }
+
+        [Fact]
+        public void LoadQslPrefersAPaperQslMarkedROverOneMarkedY()
+        {
+            var folder = Folder();
+            File.WriteAllLines(Path.Combine(folder, "was_list.csv"), new[] { "CA;California" });
+            var db = new LogDatabase();
+            db.Qsos.Add(new QSO { Call = "W6YYY", State = "CA", Band = "20m", Mode = "SSB", QslRcvd = "Y" });
+            db.Qsos.Add(new QSO { Call = "W6RRR", State = "CA", Band = "20m", Mode = "CW", QslRcvd = "R" });
+            LogOM.BL.DatabaseManagement.CurrentDatabase = db;
+            LogOM.Storage.Storage.TheUserConfiguration.SelectedStatisticBand = new List<string> { "20m" };
+
+            using (var was = new AwardControl.WasAwardControl())
+            {
+                Click(was, "LoadQslToolStripMenuItem");
+                var row = ((DataGridView)was.Controls.Find("SubmissionDataGridView", true)[0]).Rows.Cast<DataGridViewRow>().Single(r => (string)r.Cells["State"].Value == "CA");
+                Assert.Equal("W6RRR", row.Cells["Call"].Value);
+            }
+        }
     }
 }
