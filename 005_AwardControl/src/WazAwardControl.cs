@@ -2474,13 +2474,8 @@ namespace AwardControl
                     #region ZONE COLUMN
 
                     var aParam = _selectedAward.AwardSearchParameters.Clone();
-                    var aParamEngine = new QueryParameter
-                                           {
-                                               ParamName = Token.DXCC,
-                                               ParamOperator = Token.EQUALS,
-                                               ParamValue = aCell.Value.ToString(),
-                                               TableColumn = "Call"
-                                           };
+                    var aParamEngine = new QueryParameter("CQZ", "CQZ", Token.EQUALS,
+                                                          aCell.Value.ToString());
                     aParam.Add(aParamEngine);
 
                     var awardStatistics = new FormShowQsl(aParam);
@@ -2535,7 +2530,7 @@ namespace AwardControl
                     #region NOT VERIFIED
 
                     var aRequestedParameter = _selectedAward.AwardSearchParameters.Clone();
-                    aRequestedParameter.Add(new QueryParameter("CQZ", "COLLINS", Token.EQUALS,
+                    aRequestedParameter.Add(new QueryParameter("CQZ", "CQZ", Token.EQUALS,
                                                                dxccTag.Key.ToUpper().Trim()));
 
                     // Only the three mode awards add a mode filter and a label. Other awards pass
@@ -2590,9 +2585,9 @@ namespace AwardControl
                     // A band cell opens the QSOs for this zone on the tagged band, filtered by the
                     // award's mode where it has one.
                     var aRequestedParameter = _selectedAward.AwardSearchParameters.Clone();
-                    aRequestedParameter.Add(new QueryParameter("CQZ", "COLLINS", Token.EQUALS,
+                    aRequestedParameter.Add(new QueryParameter("CQZ", "CQZ", Token.EQUALS,
                                                                dxccTag.Key.ToUpper().Trim()));
-                    aRequestedParameter.Add(new QueryParameter(Token.BAND, "COLLINS", Token.EQUALS,
+                    aRequestedParameter.Add(new QueryParameter(Token.BAND, "BAND", Token.EQUALS,
                                                                bandTag.BandName));
 
                     switch (_selectedAward.AwardCode)
@@ -3035,7 +3030,7 @@ namespace AwardControl
                     aParam.Add(new QueryParameter(Token.LOTWCONFIRMED));
                 }
 
-                aParam.Add(new QueryParameter(Token.CQZONE, "COLLINS", Token.EQUALS, action.Key.ToUpper().Trim()));
+                aParam.Add(new QueryParameter(Token.CQZONE, "CQZ", Token.EQUALS, action.Key.ToUpper().Trim()));
 
                 // The mode filters apply only while the combo is enabled, which is only for
                 // single-band awards.
