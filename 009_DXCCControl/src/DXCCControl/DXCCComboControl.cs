@@ -308,6 +308,7 @@ namespace DXCCControl
         {
             // ItemCheck is first attached here, so changes made before Load are not counted one by
             // one.
+            this.dxccCheckDropDown.ItemCheck -= new ItemCheckEventHandler(this.dxccCheckDropDown_ItemCheck);
             this.dxccCheckDropDown.ItemCheck += new ItemCheckEventHandler(this.dxccCheckDropDown_ItemCheck);
         }
 
