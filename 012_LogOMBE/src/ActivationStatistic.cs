@@ -129,7 +129,7 @@ namespace LogOM.BE
         /// Check if the reference has almost one band in the band list
         /// </summary>
         [DataMemberAttribute]
-        public bool Worked { get { return theBands.Count > 0; } }
+        public bool Worked { get { return theBands.Count > 0; } private set { } }
 
         /// <summary>
         /// This is the status merged from every band and mode recorded for the reference.
