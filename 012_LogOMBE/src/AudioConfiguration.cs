@@ -138,9 +138,11 @@ namespace LogOM.BE
             // MemberwiseClone copies the device names and ids and would share the dictionary
             // reference with the source.
             AudioConfiguration cloned = (AudioConfiguration)this.MemberwiseClone();
-            // The clone gets a new empty dictionary instead of a copy, so stored audio files are
-            // never carried over to it.
-            cloned.audioFileDictionary = new Dictionary<int, string>();
+            // The clone gets its own copy of the dictionary, so stored audio files are carried
+            // over without sharing the source's dictionary.
+            cloned.audioFileDictionary = this.audioFileDictionary == null
+                ? new Dictionary<int, string>()
+                : new Dictionary<int, string>(this.audioFileDictionary);
 
             return cloned;
 		}
