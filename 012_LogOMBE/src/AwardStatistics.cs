@@ -76,7 +76,6 @@ namespace LogOM.BE
                                     if (TheMode.RadioModeName == newMode)
                                     {
                                         // Update mode worked status
-                                        TheMode.WorkedStatus = TheBand.WorkedStatus;
 
                                         if (TheMode.IsPhone)
                                         {
@@ -204,7 +203,6 @@ namespace LogOM.BE
                     newMo.RadioModeName = newMode;
 
                     // Update all worked status fields for the mode just added
-                    newMo.WorkedStatus = newBnd.WorkedStatus;
 
                     // Mode already worked
                     if (newMo.IsPhone)
