@@ -47,6 +47,7 @@ namespace LogOM.BE
         {
             // A band counts as worked only when it holds at least one mode.
             get { return this.TheModes.Count > 0; }
+            private set { }
         }
         [DataMember]
         public StatusFields WorkedStatus
