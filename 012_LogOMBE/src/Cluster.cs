@@ -121,6 +121,7 @@ namespace LogOM.BE
         public string IotaName
         {
             get { return iotaName; }
+            private set { iotaName = value; }
         }
 
         [DataMember]
@@ -146,10 +147,10 @@ namespace LogOM.BE
                             || m.Groups[1].ToString().ToUpper() == "AN"))
                             || n.ToUpper().Contains("-IOTA-"))
                         {
-                            // Built from group 3, not the group 2 number, so "EU-005" gives "EU-".
+                            // Built from group 1 and the group 2 number, so "EU-005" gives "EU-005".
                             // When only "-IOTA-" matched, the groups are empty and the name is
                             // "-".
-                            iotaName = m.Groups[1].ToString().ToUpper() + "-" + m.Groups[3].ToString();
+                            iotaName = m.Groups[1].ToString().ToUpper() + "-" + m.Groups[2].ToString();
                             return true;
                         }
                     }
@@ -160,7 +161,7 @@ namespace LogOM.BE
                         || match.Groups[1].ToString().ToUpper() == "AN"))
                         || note.ToUpper().Contains("-IOTA-"))
                     {
-                        iotaName = match.Groups[1].ToString().ToUpper() + "-" + match.Groups[3].ToString();
+                        iotaName = match.Groups[1].ToString().ToUpper() + "-" + match.Groups[2].ToString();
                         return true;
                     }
                     else
@@ -173,6 +174,7 @@ namespace LogOM.BE
                     return false;
                 }
             }
+            private set { }
         }
 
         [DataMember]
