@@ -9,7 +9,7 @@ using LogOM.Common;
 namespace LogOM.BE
 {
     [Serializable]
-    [CollectionDataContract(Namespace = "http//Log4OM/BE")]
+    [DataContract(Namespace = "http//Log4OM/BE")]
     public class Countries : ICloneable
 	{
 
@@ -393,11 +393,14 @@ namespace LogOM.BE
         }
 
         [DataMember()]
+        [XmlIgnore]
         public bool Valid
         {
             // A country counts as valid only when it has a name. The empty Country that lookups
             // return on a miss therefore reports false.
             get { return (this.CountryName.Length > 0); }
+            // The value is always computed from CountryName, so a stored value is ignored.
+            private set { }
         }
 
         private string startDate = string.Empty;
