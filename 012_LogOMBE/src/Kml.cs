@@ -12,8 +12,8 @@ namespace LogOM.BE
   {
     public Kml(String providedlocator)
     {
-      // Writes the field directly, so the Trim and ToUpper in the setter are skipped here.
-      locator = providedlocator;
+      // Normalised to trimmed upper case like the setter; a null value is kept as is.
+      locator = providedlocator == null ? null : providedlocator.Trim().ToUpper();
     }
 
     [DataMember]

@@ -48,9 +48,9 @@ namespace LogOM.BE
             // never returned.
             foreach (Kml kml in this)
             {
-                // Only the argument is upper-cased. Stored locators must already be upper case to
-                // match, and a null locator throws here.
-                if (kml.Locator == locator.ToUpper())
+                // The argument is trimmed and upper-cased like the stored locators; a null locator
+                // throws here.
+                if (kml.Locator == locator.Trim().ToUpper())
                 {
                     return kml;
                 }
