@@ -131,11 +131,12 @@ namespace LogOM.BE
                         {
                             manager = checkCall;                            
                             isManaged = true;
+                            break;
                         }
                         else
                         {
-                            // Each word overwrites the flag, so only the last word decides whether
-                            // the QSO is managed; the manager name keeps the last callsign found.
+                            // A word that is not a manager callsign leaves the QSO unmanaged unless a
+                            // later word is one; the search stops at the first manager found.
                             isManaged = false;
                         }
                     }
@@ -149,6 +150,7 @@ namespace LogOM.BE
             }
             catch
             {
+                qslVia = qslVia ?? string.Empty;
             }
 
             // A null argument makes the try block throw and be swallowed, leaving the QSO
