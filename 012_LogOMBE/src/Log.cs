@@ -163,22 +163,22 @@ namespace LogOM.BE
 
         private string StripSuffix(string originalCall)
         {
-            // The trailing trims remove fewer characters than the suffix is long. For example,
-            // "IK1ABCSOTA" loses 3 and becomes "IK1ABCS". The order matters because the first trim
+            // The DXPED trim removes fewer characters than the suffix is long. For example,
+            // "IK1ABCDXPED" loses 4 and becomes "IK1ABCD". The order matters because the first trim
             // feeds the later ones.
-            if (originalCall.EndsWith("P"))
-            {
-                originalCall = originalCall.Remove(originalCall.Length - 1, 1);
-            }
-
-            if (originalCall.EndsWith("MM") || originalCall.EndsWith("AM") || originalCall.EndsWith("QRP"))
+            if (originalCall.EndsWith("/P"))
             {
                 originalCall = originalCall.Remove(originalCall.Length - 2, 2);
             }
 
+            if (originalCall.EndsWith("/MM") || originalCall.EndsWith("/AM") || originalCall.EndsWith("/QRP"))
+            {
+                originalCall = originalCall.Remove(originalCall.LastIndexOf('/'));
+            }
+
             if (originalCall.EndsWith("SOTA") || originalCall.EndsWith("POTA") || originalCall.EndsWith("SIOTA"))
             {
-                originalCall = originalCall.Remove(originalCall.Length - 3, 3);
+                originalCall = originalCall.Remove(originalCall.Length - (originalCall.EndsWith("SIOTA") ? 5 : 4)).TrimEnd('/');
             }
 
             if (originalCall.EndsWith("DXPED"))
