@@ -9,7 +9,7 @@ namespace LogOM.BE
     /// A list of IOTA
     /// </summary>
     [Serializable]
-    [DataContract(Namespace = "http//Log4OM/BE")]
+    [CollectionDataContract(Namespace = "http//Log4OM/BE")]
     public class MissingIotas : List<MissingIota>
     {        
         /// <summary>
