@@ -38,6 +38,8 @@ namespace LogOM.BE
         [DataMember]
         public BandPlanEmissionTypeEnum ModeType
         {
+            private set { }
+
             get
             {
                 // Phone is checked before Digital because the two sets are disjoint; CW is only
@@ -67,6 +69,8 @@ namespace LogOM.BE
         [DataMember]
         public bool IsDigital
         {
+            private set { }
+
             get 
             {
                 // Anything not in the phone list and not CW counts as digital, including an empty
@@ -87,6 +91,8 @@ namespace LogOM.BE
         [DataMember]
         public bool IsCW
         {
+            private set { }
+
             get
             {
                 if (this.radioModeName == "CW")
@@ -105,6 +111,8 @@ namespace LogOM.BE
         [DataMember]
         public bool IsPhone
         {
+            private set { }
+
             get 
             {
                 // Only these five exact upper-case names count as phone.
@@ -135,6 +143,8 @@ namespace LogOM.BE
         [DataMember]
         public bool Worked
         {
+            private set { }
+
             // Worked only means a mode name is set; it does not look at WorkedStatus.
             get { return !string.IsNullOrEmpty(this.RadioModeName); }
         }

@@ -42,16 +42,19 @@ namespace LogOM.BE
         public bool QslConfirmed
         {
             get { return (QslRcvdStatus <= ReceivedStatusEnum.Bureau) ? true : false; }
+            private set { }
         }
         [DataMember]
         public bool EqslConfirmed
         {
             get { return (EqslRcvdStatus <= ReceivedStatusEnum.Bureau) ? true : false; }
+            private set { }
         }
         [DataMember]
         public bool LotwConfirmed
         {
             get { return (LotwRcvdStatus <= ReceivedStatusEnum.Bureau) ? true : false; }
+            private set { }
         }
 
         /// <summary>
@@ -63,6 +66,7 @@ namespace LogOM.BE
         {
             get 
             { return ((LotwRcvdStatus <= ReceivedStatusEnum.Bureau) || (QslRcvdStatus <= ReceivedStatusEnum.Bureau)) ? true : false; }
+            private set { }
         }
 
         /// <summary>
@@ -85,6 +89,7 @@ namespace LogOM.BE
                     digitalRcvdStatus = digital.LotwRcvdStatus;
                 return digitalRcvdStatus;
             }
+            private set { }
         }
         [DataMember]
         public ReceivedStatusEnum PhoneRcvdStatus
@@ -101,6 +106,7 @@ namespace LogOM.BE
                     phoneRcvdStatus = phone.LotwRcvdStatus;
                 return phoneRcvdStatus;
             }
+            private set { }
         }
         [DataMember]
         public ReceivedStatusEnum CWRcvdStatus
@@ -116,6 +122,7 @@ namespace LogOM.BE
                     cwRcvdStatus = cw.LotwRcvdStatus;
                 return cwRcvdStatus;
             }
+            private set { }
         }
         /// <summary>
         /// Same lowest-value rule as the received getters, applied to the sent channels of the
@@ -136,6 +143,7 @@ namespace LogOM.BE
                     digitalSentStatus = digital.LotwSentStatus;
                 return digitalSentStatus;
             }
+            private set { }
         }
 
         [DataMember]
@@ -152,6 +160,7 @@ namespace LogOM.BE
                     phoneSentStatus = phone.LotwSentStatus;
                 return phoneSentStatus;
             }
+            private set { }
         }
         [DataMember]
         public SentStatusEnum CWSentStatus
@@ -167,6 +176,7 @@ namespace LogOM.BE
                     cwSentStatus = cw.LotwSentStatus;
                 return cwSentStatus;
             }
+            private set { }
         }
         /// <summary>
         /// This is the reverse slice of the mode getters: one channel (paper) taken across the
@@ -187,6 +197,7 @@ namespace LogOM.BE
                     QslRcvdStatus = phone.QslRcvdStatus;
                 return QslRcvdStatus;
             }
+            private set { }
         }
         [DataMember]
         public ReceivedStatusEnum EqslRcvdStatus
@@ -203,6 +214,7 @@ namespace LogOM.BE
                     eqslRcvdStatus = phone.EqslRcvdStatus;
                 return eqslRcvdStatus;
             }
+            private set { }
         }
         [DataMember]
         public ReceivedStatusEnum LotwRcvdStatus
@@ -219,6 +231,7 @@ namespace LogOM.BE
                     lotwRcvdStatus = phone.LotwRcvdStatus;
                 return lotwRcvdStatus;
             }
+            private set { }
         }
         /// <summary>
         /// Takes the lowest of six values: LoTW and paper, each across all three modes. eQSL is
@@ -246,6 +259,7 @@ namespace LogOM.BE
                 return qslAndLotwRcvdStatus;
 
             }
+            private set { }
         }
 
         [DataMember]
@@ -263,6 +277,7 @@ namespace LogOM.BE
                     qslSentStatus = phone.QslSentStatus;
                 return qslSentStatus;
             }
+            private set { }
         }
         [DataMember]
         public SentStatusEnum EqslSentStatus
@@ -279,6 +294,7 @@ namespace LogOM.BE
                     eqslSentStatus = phone.EqslSentStatus;
                 return eqslSentStatus;
             }
+            private set { }
         }
         [DataMember]
         public SentStatusEnum LotwSentStatus
@@ -295,6 +311,7 @@ namespace LogOM.BE
                     lotwSentStatus = phone.LotwSentStatus;
                 return lotwSentStatus;
             }
+            private set { }
         }
         /// <summary>
         /// Builds a new StatusItem on every call. Changes made to the returned object never reach
@@ -354,6 +371,7 @@ namespace LogOM.BE
 
                 return mixed;
             }
+            private set { }
         }
         /// <summary>
         /// The setter replaces the whole object. A null assigned here makes the combined getters
@@ -393,6 +411,7 @@ namespace LogOM.BE
                 else
                     return true;
             }
+            private set { }
         }
         #endregion Properties 
         #region Methods (1) 

@@ -91,6 +91,7 @@ namespace LogOM.BE
                         return true;
                 }
             }
+            private set { }
         }
 
         /// <summary>
@@ -100,16 +101,19 @@ namespace LogOM.BE
         public bool QslConfirmed
         {
             get { return (QslRcvdStatus <= ReceivedStatusEnum.Bureau) ? true : false; }
+            private set { }
         }
         [DataMember]
         public bool EqslConfirmed
         {
             get { return (EqslRcvdStatus <= ReceivedStatusEnum.Bureau) ? true : false; }
+            private set { }
         }
         [DataMember]
         public bool LotwConfirmed
         {
             get { return (LotwRcvdStatus <= ReceivedStatusEnum.Bureau) ? true : false; }
+            private set { }
         }
 
         /// <summary>
@@ -120,6 +124,7 @@ namespace LogOM.BE
         {
             get
             { return ((LotwRcvdStatus <= ReceivedStatusEnum.Bureau) || (QslRcvdStatus <= ReceivedStatusEnum.Bureau)) ? true : false; }
+            private set { }
         }
         /// <summary>
         /// The lower of the paper and LoTW received values. eQSL is not considered.
@@ -136,6 +141,7 @@ namespace LogOM.BE
                     qslAndLotwStatus = lotwRcvdStatus;
                 return qslAndLotwStatus;
             }
+            private set { }
         }
         [DataMember]
         public SentStatusEnum QslAndLotwSentStatus
@@ -149,6 +155,7 @@ namespace LogOM.BE
                     qslAndLotwStatus = lotwSentStatus;
                 return qslAndLotwStatus;
             }
+            private set { }
         }
         #endregion Properties 
 
