@@ -118,15 +118,15 @@ namespace LogOM.BE
                 {
                     // The first pass needs both the mode and the sub-mode to match.
                     if (item.ModeV3 == modeV3.Trim().ToUpper())
-                        if (subModeV3.Trim().ToUpper() == item.SubModeV3)
+                        if (subModeV3 != null && subModeV3.Trim().ToUpper() == item.SubModeV3)
                             return item.Mode;
                 }
                 // The second pass accepts an entry for the mode only when the caller gave no
                 // sub-mode.
                 foreach (ModeConversion item in this)
                 {
-                    // A null sub-mode throws in the first pass before this point is reached, so it
-                    // falls to the catch and returns modeV3 unchanged.
+                    // A null sub-mode matches nothing in the first pass and is treated here as no
+                    // sub-mode.
                     if (item.ModeV3 == modeV3.Trim().ToUpper())
                         if (string.IsNullOrEmpty(subModeV3))
                             return item.Mode;
