@@ -110,7 +110,7 @@ namespace LogOM.BE
         {
             foreach (Mode TheMode in this.theModes)
             {
-                if (TheMode.ModeType == emissionType)
+                if (TheMode.ModeType == emissionType && TheMode.Worked)
                 {
                     return true;
                 }

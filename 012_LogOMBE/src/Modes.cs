@@ -68,10 +68,10 @@ namespace LogOM.BE
         /// <returns></returns>
         public bool EmissionTypeWorked(BandPlanEmissionTypeEnum emissionType)
         {
-            // This tests the mode type only; it does not look at the Worked flag.
+            // This tests the mode type and the Worked flag.
             foreach (Mode band in this)
             {
-                if (band.ModeType == emissionType)
+                if (band.ModeType == emissionType && band.Worked)
                     return true;
             }
             return false;
