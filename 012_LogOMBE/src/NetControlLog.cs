@@ -8,7 +8,7 @@ namespace LogOM.BE
     /// <summary>
     /// Structure for a log created/opened under Net Control 
     /// </summary>
-    [CollectionDataContract(Namespace = "http//Log4OM/BE")]
+    [DataContract(Namespace = "http//Log4OM/BE")]
     [Serializable()]
     public class NetControlLog
     {
