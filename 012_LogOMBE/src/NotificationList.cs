@@ -70,10 +70,9 @@ namespace LogOM.BE
                                     {
                                         if (an.ModeList == null || an.ModeList.Count == 0 || an.ModeList.Contains(ci.EmissionType))
                                         {
-                                            // The lookup uses the rule's callsign, not the spotted
-                                            // one, so it runs even when the rule's callsign is
-                                            // empty.
-                                            SCLItems sclitems = scl.GetActualByCallsign(an.DxCallsign);
+                                            // The lookup uses the spotted callsign, not the rule's
+                                            // one, which may be empty or only part of a call.
+                                            SCLItems sclitems = scl.GetActualByCallsign(ci.Callsign);
                                             // When the Scl flag is set, the rule passes only if
                                             // that lookup finds at least one entry.
                                             if (!an.Scl || sclitems.Count != 0)
@@ -85,6 +84,8 @@ namespace LogOM.BE
                                                     // the spot carries an IOTA reference.
                                                     if ((an.Iota) && (ci.Iota))
                                                         workedBefore = true;
+                                                    // Read after Iota, which fills the name from the notes.
+                                                    string iotaName = ci.IotaName;
 
                                                     // If the spot has no IOTA, the rule can still go on
                                                     // when one of the SCL entries holds an IOTA;
@@ -96,6 +97,7 @@ namespace LogOM.BE
                                                             if (!string.IsNullOrEmpty(item.Iota))
                                                             {
                                                                 workedBefore = true;
+                                                                iotaName = item.Iota;
                                                                 break;
                                                             }
                                                         }
@@ -105,7 +107,7 @@ namespace LogOM.BE
 
                                                     if (workedBefore)
                                                     {
-                                                        IotaStatistic iota = iotaStatistics.GetIotaStatistic(ci.IotaName);
+                                                        IotaStatistic iota = iotaStatistics.GetIotaStatistic(iotaName);
                                                         // If no IOTA statistic is found, the rule is skipped
                                                         // and not treated as a new one.
                                                         if (string.IsNullOrEmpty(iota.Iota))
@@ -337,7 +339,9 @@ namespace LogOM.BE
         {
             // The clone is shallow: it shares the SpotNotification objects, and EmailList is
             // copied as a reference to the same string.
-            NotificationList aSpotNotification = (NotificationList)this.MemberwiseClone();
+            NotificationList aSpotNotification = new NotificationList();
+            aSpotNotification.AddRange(this);
+            aSpotNotification.EmailList = this.EmailList;
             return aSpotNotification;
         }
 
