@@ -62,19 +62,23 @@ namespace LogOM.BE
             QSLOperator qm = (QSLOperator)obj;
             try
             {
-                // Text that is not numeric, or is empty, makes int.Parse throw, and the result is
-                // then -1.
-                if (int.Parse(this.shippingDxcc) < int.Parse(qm.ShippingDxcc))
+                // Text that is not numeric, or is empty, sorts after every numeric value, and such
+                // values are equal to each other.
+                int mine, theirs;
+                bool mineOk = int.TryParse(this.shippingDxcc, out mine);
+                bool theirsOk = int.TryParse(qm.ShippingDxcc, out theirs);
+                if (!mineOk || !theirsOk)
+                    return theirsOk.CompareTo(mineOk);
+                if (mine < theirs)
                     return 1;
-                if (int.Parse(this.shippingDxcc) == int.Parse(qm.ShippingDxcc))
+                if (mine == theirs)
                     return 0;
                 else
                     return -1;
             }
             catch
             {
-                // Because of this fallback, two operators with unparsable values each sort before
-                // the other, so sorting may give an unstable order or throw.
+                // Any other failure, such as a null argument, falls back to -1.
                 return -1;
             }
         }
