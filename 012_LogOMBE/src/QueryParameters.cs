@@ -125,10 +125,13 @@ namespace LogOM.BE
                 qp.Query += "MODE='CW' OR MODE= 'CWR'";
             }
 
+            // Digital alone with no digital mode in the list gets a term that matches nothing.
+            if (!first && !cw)
+                qp.Query += "1=0";
+
             qp.Query += ")";
 
-            // Nothing is added when all three flags are false. In that case Query would be an
-            // empty " AND ()".
+            // Nothing is added when all three flags are false.
             if (phone || digital || cw)
             {
                 this.Add(qp);
@@ -169,7 +172,7 @@ namespace LogOM.BE
         public void AddDigitalSearch(List<string> modes)
         {
             // A null modes list is swallowed by the catch and nothing is added. If no mode counts
-            // as digital, the fragment is " AND ()".
+            // as digital, the fragment is " AND (1=0)", which matches no QSO.
             try
             {
                 QueryParameter qp = new QueryParameter();
@@ -187,6 +190,8 @@ namespace LogOM.BE
 
                     }
                 }
+                if (!first)
+                    qp.Query += "1=0";
                 qp.Query += ")";
                 this.Add(qp);
             }
