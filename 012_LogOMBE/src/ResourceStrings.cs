@@ -11,7 +11,7 @@ namespace LogOM.BE
     /// <summary>
     /// One localized text, looked up by culture name and key.
     /// </summary>
-    [Serializable, CollectionDataContract(Namespace = "http//Log4OM/BE")]
+    [Serializable, DataContract(Namespace = "http//Log4OM/BE")]
     public class ResourceString
     {
         string culture = string.Empty;
