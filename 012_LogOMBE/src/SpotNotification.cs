@@ -316,7 +316,7 @@ namespace LogOM.BE
                 if (!string.IsNullOrEmpty(this.dxCallsign)) retValue += "Callsign: " + this.dxCallsign + " ";
 
                 // Bands are listed without a label.
-                if (this.dxBandList.Count > 0)
+                if (this.dxBandList != null && this.dxBandList.Count > 0)
                 {
                     foreach (string band in this.dxBandList)
                     {
