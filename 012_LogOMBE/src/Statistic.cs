@@ -48,6 +48,7 @@ namespace LogOM.BE
         public bool Worked
         {
             get { return theBands.Count > 0; }
+            private set { }
         }
         [DataMember]
         public StatusFields WorkedStatus
