@@ -3,7 +3,7 @@ using System.Runtime.Serialization;
 
 namespace LogOM.BE
 {
-    [CollectionDataContract(Namespace = "http//Log4OM/BE")]
+    [DataContract(Namespace = "http//Log4OM/BE")]
     [Serializable()]
     public class SuperClusterItem : ICloneable, IComparable
     {
