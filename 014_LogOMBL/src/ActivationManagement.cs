@@ -1040,7 +1040,14 @@ namespace LogOM.BL
                     LogWriter.Write(ex);
                     if (transaction != null)
                     {
-                        transaction.Rollback();
+                        try
+                        {
+                            transaction.Rollback();
+                        }
+                        catch (ObjectDisposedException)
+                        {
+                            // Disposing the using block has already rolled back the uncommitted transaction.
+                        }
                     }
                 }
             }

@@ -1041,7 +1041,14 @@ namespace LogOM.BL
             {
                 // With Journal Mode=Off, this Rollback cannot reliably undo writes already made.
                 if (transaction != null)
-                    transaction.Rollback();
+                    try
+                    {
+                        transaction.Rollback();
+                    }
+                    catch (ObjectDisposedException)
+                    {
+                        // Disposing the using block has already rolled back the uncommitted transaction.
+                    }
 
                 try
                 {
@@ -1314,7 +1321,14 @@ namespace LogOM.BL
             catch (Exception eR)
             {
                 if (transaction != null)
-                    transaction.Rollback();
+                    try
+                    {
+                        transaction.Rollback();
+                    }
+                    catch (ObjectDisposedException)
+                    {
+                        // Disposing the using block has already rolled back the uncommitted transaction.
+                    }
 
                 LogWriter.Write(ResourceStrings2.LoadString(-1311070383), eR);
                 OnOperationCompletedEvent(false, eR);
