@@ -200,12 +200,18 @@ namespace LogOM.BL
             {
                 if (_waveOut != null)
                 {
-                    // Stopping here raises PlaybackStopped, whose handler disposes the current
-                    // device and reader.
+                    // The current device is detached from PlaybackStopped, stopped and released
+                    // here, together with its reader.
+                    _waveOut.PlaybackStopped -= new EventHandler<StoppedEventArgs>(waveOut_PlaybackStopped);
                     if (_waveOut.PlaybackState == NAudio.Wave.PlaybackState.Playing || _waveOut.PlaybackState == NAudio.Wave.PlaybackState.Paused)
                     {
                         _waveOut.Stop();
+                        if (ReproductionStatusEvent != null)
+                        {
+                            ReproductionStatusEvent(false);
+                        }
                     }
+                    DisposeAudio();
                 }
 
                 if (!File.Exists(fileName))
