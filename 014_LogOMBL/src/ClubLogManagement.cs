@@ -75,10 +75,10 @@ namespace LogOM.BL
                             arguments.Item5, arguments.Item2, arguments.Item6, arguments.Item3);
                         e.Result = result;
 
-                        // The save step runs whenever PostQso returns, whatever text the server
-                        // replies with. It is skipped only when PostQso throws, because control
+                        // The save step runs only when the server replies that the QSO was
+                        // added or modified. It is also skipped when PostQso throws, because control
                         // then jumps to the outer catch.
-                        if (arguments.Item7)
+                        if (arguments.Item7 && (result.StartsWith("QSO OK") || result.StartsWith("QSO Modified")))
                         {
                             try
                             {
@@ -165,16 +165,16 @@ namespace LogOM.BL
                 AdifManagement adifManagement = new AdifManagement();
                 string postedAdif = adifManagement.CreateClubLogAdifRow(qso);
 
-                // Only the ADIF row is URL-encoded. Email, password, callsign and API key go into
-                // the form body as they are, so a '&' or '=' in them splits the field.
-                string postData = $"email={email}";
-                postData += $"&password={password}";
-                postData += $"&callsign={callsign}";
+                // Every field value is URL-encoded, so a '&' or '=' in email, password, callsign
+                // or API key does not split the field.
+                string postData = $"email={HttpUtility.UrlEncode(email)}";
+                postData += $"&password={HttpUtility.UrlEncode(password)}";
+                postData += $"&callsign={HttpUtility.UrlEncode(callsign)}";
                 postData += $"&adif={HttpUtility.UrlEncode(postedAdif)}";
-                postData += $"&api={apiKey}";
+                postData += $"&api={HttpUtility.UrlEncode(apiKey)}";
                 // Masks the password and API key before the body is logged at debug level. The
                 // replacement needs the exact same text as was appended above.
-                string logData = postData.Replace($"&password={password}", "&password=***").Replace($"&api={apiKey}", "&api=***");
+                string logData = postData.Replace($"&password={HttpUtility.UrlEncode(password)}", "&password=***").Replace($"&api={HttpUtility.UrlEncode(apiKey)}", "&api=***");
                 LogWriter.Write($"Posted ADIF is {logData}", LogWriter.Log4OmLogLevel.Debug);
 
                 // Turns off the "Expect: 100-continue" handshake for every request in the process,
@@ -296,10 +296,10 @@ namespace LogOM.BL
                 request.Method = "POST";
                 request.ContentType = "application/x-www-form-urlencoded";
 
-                String postData = $"email={email}";
-                postData += $"&password={password}";
-                postData += $"&callsign={callsign}";
-                postData += $"&call={qso.Call}";
+                String postData = $"email={HttpUtility.UrlEncode(email)}";
+                postData += $"&password={HttpUtility.UrlEncode(password)}";
+                postData += $"&callsign={HttpUtility.UrlEncode(callsign)}";
+                postData += $"&call={HttpUtility.UrlEncode(qso.Call)}";
                 // Strips the unit letters from the band name to get the band id. For example,
                 // "20m" gives "20", "70cm" gives "70" and "23cm" gives "23". Only 'm', 'c' and 'G'
                 // are removed.
@@ -316,10 +316,10 @@ namespace LogOM.BL
                 postData += $"&date={date}&time={time.Replace('.', ':')}";
                 // The password is masked, and the API key is added only after the debug log line,
                 // so the key never reaches the log.
-                string logData = postData.Replace($"&password={password}", "&password=***");
+                string logData = postData.Replace($"&password={HttpUtility.UrlEncode(password)}", "&password=***");
                 LogWriter.Write($"Posted ADIF is {logData}", LogWriter.Log4OmLogLevel.Debug);
 
-                postData += $"&api={apiKey}";
+                postData += $"&api={HttpUtility.UrlEncode(apiKey)}";
 
                 ServicePointManager.Expect100Continue = false;
                 request.ContentLength = postData.Length;

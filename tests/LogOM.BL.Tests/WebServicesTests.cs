@@ -132,6 +132,41 @@ namespace LogOMBLTests
             });
         }
 
+        [Fact]
+        public void ClubLogUploadMarksAndSavesTheQsoOnlyWhenTheServiceAddedIt()
+        {
+            WithServerAndLog((url, qso, serverLines, answers) =>
+            {
+                var saved = new SavedQsos();
+                var database = DatabaseManagement.CurrentDatabase;
+                DatabaseManagement.CurrentDatabase = saved;
+                try
+                {
+                    var clubLog = new ClubLogManagement();
+                    clubLog.UploadQso(qso, url + "clublog/", "iz0tst@example.org", "IZ0TST", "clubpass", "api", true);
+                    Assert.True(Seen(saved.Calls, "K1ABC"));
+                    Assert.Equal(LogOM.Common.Constants.ClublogQsoModified, qso.ClubLogQsoUploadStatus);
+
+                    var again = new QSO { Call = qso.Call, QsoDate = qso.QsoDate, TimeOn = qso.TimeOn, Band = qso.Band, Freq = qso.Freq, Mode = qso.Mode, StationCallsign = qso.StationCallsign };
+                    clubLog.UploadQso(again, url + "clublog/", "iz0tst@example.org", "IZ0TST", "clubpass", "api", true);
+                    Assert.True(Seen(answers, "QSO Duplicate"));
+                    Assert.Equal(string.Empty, again.ClubLogQsoUploadStatus);
+                    Assert.Single(saved.Calls);
+                }
+                finally
+                {
+                    DatabaseManagement.CurrentDatabase = database;
+                }
+            });
+        }
+
+        /// <summary>Keeps the calls of the QSOs saved to it.</summary>
+        private class SavedQsos : SQLiteDatabaseManagement
+        {
+            public readonly List<string> Calls = new List<string>();
+            public override void SaveQso(QSO qso) { lock (Calls) Calls.Add(qso.Call); }
+        }
+
         /// <summary>Runs test with the stand-in's address, the QSO K1ABC, the stand-in's standard error lines and the messages LogWriter logs.</summary>
         private static void WithServerAndLog(Action<string, QSO, List<string>, List<string>> test)
         {
