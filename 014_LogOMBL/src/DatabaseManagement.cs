@@ -312,7 +312,7 @@ namespace LogOM.BL
                 // the file.
                 SQLiteConnection con = new SQLiteConnection(GetSQLiteConnectionString(fileName));
                 con.Open();
-                con.Clone();
+                con.Close();
                 LogWriter.Write(ResourceStrings2.LoadString(-1311007077), LogWriter.Log4OmLogLevel.Debug);
                 return true;
             }
