@@ -301,7 +301,7 @@ namespace LogOM.BL
                                     LogWriter.Write($"SendSingleQso - QSO accepted: {qso.LogInformations()}", LogWriter.Log4OmLogLevel.Debug);
                                     // A different station callsign is only logged. It does not
                                     // stop the QSO from being marked as sent.
-                                    if (qso.StationCallsign.ToUpper() != stationCallsign && (!string.IsNullOrEmpty(qso.StationCallsign)))
+                                    if (!string.IsNullOrEmpty(qso.StationCallsign) && qso.StationCallsign.ToUpper() != stationCallsign)
                                     {
                                         LogWriter.Write($"SendSingleQso - QSO accepted but different callsigns found. Processing anyway.", LogWriter.Log4OmLogLevel.Debug);
                                     }
@@ -396,6 +396,7 @@ namespace LogOM.BL
                 eqslHome = home;
                 eqslUrl = URL;
                 eqslDownloadUrl = UrlDownload;
+                sinceLastDownload = false;
                 startDate = earlyDate;
                 endDate = lastDate;
 
@@ -524,7 +525,7 @@ namespace LogOM.BL
                     if (Storage.Storage.DebugMode) LogWriter.Write("Unable to retrieve the URL for file download. Probably, your account has not messages.", ex);
                     if (SendMessageEvent != null)
                     {
-                        SendMessageEvent("Unable to retrieve the download link from eQSL.cc: " + content);
+                        SendMessageEvent("Unable to retrieve the download link from eQSL.cc: " + content.Replace(@"&Password=" + HttpUtility.UrlEncode(eqslPassword), @"&Password=*****"));
                     }
 
                     // Give feedback to user (false is just a control parameter)
