@@ -48,7 +48,7 @@ namespace LogOM.BL
                 {
                     // Grid squares starting with RR are skipped, and so is any grid shorter than
                     // the requested level.
-                    if (!qso.Gridsquare.ToUpper().StartsWith("RR") && Functions.ValidateMaidenHead(qso.Gridsquare.Trim()) && !string.IsNullOrEmpty(qso.Gridsquare) && qso.Gridsquare.Length >= gridsquareLevel)
+                    if (!string.IsNullOrEmpty(qso.Gridsquare) && !qso.Gridsquare.ToUpper().StartsWith("RR") && Functions.ValidateMaidenHead(qso.Gridsquare.Trim()) && qso.Gridsquare.Length >= gridsquareLevel)
                     {
                         // A longer grid is cut down to the level, so "JN45AB12" at level 6 is
                         // grouped under "JN45AB".

@@ -86,6 +86,12 @@ namespace LogOMBLTests
         }
 
         [Fact]
+        public void QsoLocatorMapSkipsAQsoWithNoGridsquare()
+        {
+            Assert.Equal(3, Map("JN45AB", new QSO { Call = "K1ABC", Gridsquare = null, Band = "20m", Mode = "SSB" }).Length);
+        }
+
+        [Fact]
         public void IotaImportReadsTheIslandsOfAGroupAndOfItsSubgroups()
         {
             string fileName = Path.GetTempFileName();
@@ -107,8 +113,8 @@ namespace LogOMBLTests
             }
         }
 
-        /// <summary>Writes the map of three QSOs (JN58 twice, JN18) at square level in a folder of its own and returns its placemarks.</summary>
-        private static XElement[] Map(string myGridsquare)
+        /// <summary>Writes the map of three QSOs (JN58 twice, JN18) and any extra one at square level in a folder of its own and returns its placemarks.</summary>
+        private static XElement[] Map(string myGridsquare, QSO extra = null)
         {
             var config = LogOM.Storage.Storage.TheUserConfiguration;
             string myGrid = config.My_gridsquare, temporaryFolder = Constants.Log4OMTemporaryFolder;
@@ -117,6 +123,7 @@ namespace LogOMBLTests
             log.Add(new QSO { Call = "DL1AA", Gridsquare = "JN58TD", Band = "20m", Mode = "SSB" });
             log.Add(new QSO { Call = "DL2BB", Gridsquare = "JN58SC", Band = "20m", Mode = "SSB" });
             log.Add(new QSO { Call = "F5XYZ", Gridsquare = "JN18EU", Band = "40m", Mode = "CW" });
+            if (extra != null) log.Add(extra);
             try
             {
                 config.My_gridsquare = myGridsquare;
