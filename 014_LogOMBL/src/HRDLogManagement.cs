@@ -33,7 +33,7 @@ namespace LogOM.BL
     private BackgroundWorker threadClusterUpdateStatus;
     private BackgroundWorker threadClusterAnnounceNet;
     /// <summary>
-    /// The workers read these credentials when they run, not when they are queued. A later call
+    /// The upload workers read these credentials when they run, not when they are queued. A later call
     /// therefore changes the values an earlier queued upload will send.
     /// </summary>
     private string stationCallsign = string.Empty;
@@ -436,10 +436,6 @@ namespace LogOM.BL
           return;
         }
 
-        this.stationCallsign = callsign;
-        this.stationUploadCode = uploadCode;
-        this.apiUrl = URL;
-
         threadClusterUpdateStatus = new BackgroundWorker();
         threadClusterUpdateStatus.DoWork += new DoWorkEventHandler(threadClusterUpdateStatus_DoWork);
 
@@ -449,6 +445,9 @@ namespace LogOM.BL
         pars.Add("FREQUENCY", Math.Truncate(frequency).ToString());
         pars.Add("MODE", mode);
         pars.Add("RADIO", radio);
+        pars.Add("CALLSIGN", callsign);
+        pars.Add("CODE", uploadCode);
+        pars.Add("URL", URL);
         threadClusterUpdateStatus.RunWorkerAsync(pars);
       }
       catch (Exception exc)
@@ -464,13 +463,13 @@ namespace LogOM.BL
       try
       {
         Dictionary<string, string> pars = (Dictionary<string, string>)e.Argument;
-        HttpWebRequest hrdlogRequest = (HttpWebRequest)WebRequest.Create(apiUrl);
+        HttpWebRequest hrdlogRequest = (HttpWebRequest)WebRequest.Create(pars["URL"]);
         hrdlogRequest.Timeout = 5000;
         hrdlogRequest.ReadWriteTimeout = 20000;
         hrdlogRequest.Method = "POST";
         hrdlogRequest.ContentType = "application/x-www-form-urlencoded";
-        string responseAdif = "CALLSIGN=" + stationCallsign;
-        responseAdif = responseAdif + "&CODE=" + stationUploadCode;
+        string responseAdif = "CALLSIGN=" + pars["CALLSIGN"];
+        responseAdif = responseAdif + "&CODE=" + pars["CODE"];
         responseAdif = responseAdif + "&APP=LogOM";
         responseAdif = responseAdif + "&STN=" + pars["STATION"];
         responseAdif = responseAdif + "&QRG=" + pars["FREQUENCY"];
@@ -478,7 +477,7 @@ namespace LogOM.BL
         // '=' becomes a space and '&' becomes 'e', so a radio name cannot add or split form
         // fields. The other values are sent as they are.
         responseAdif = responseAdif + "&RADIO=" + pars["RADIO"].Replace('=', ' ').Replace('&', 'e');
-        LogWriter.Write(hideUploadCode(responseAdif, stationUploadCode), LogWriter.Log4OmLogLevel.Debug);
+        LogWriter.Write(hideUploadCode(responseAdif, pars["CODE"]), LogWriter.Log4OmLogLevel.Debug);
 
         // ContentLength is counted in characters. It matches the byte count because the writer
         // uses ASCII.
