@@ -371,7 +371,7 @@ namespace LogOM.BL
                             while (result.Read())
                             {
                                 record++;
-                                if (items <= 0 || record < items)
+                                if (items <= 0 || record <= items)
                                 {
                                     QSO qso = new QSO();
                                     qso.QsoId = long.Parse(result.GetString(0));
@@ -454,7 +454,7 @@ namespace LogOM.BL
                         string sql = "SELECT " + GetLogSelectQueryFields() +
                                      " WHERE Call = @Call" +
                                      " AND QsoDate = @QsoDate " +
-                                     " AND TimeOn = @TimeOn " +
+                                     " AND Time_On = @TimeOn " +
                                      " AND Mode = @Mode " +
                                      " AND Band = @Band";
 
@@ -2243,7 +2243,7 @@ namespace LogOM.BL
                                 result.GetString(6),
                                 result.GetString(7),
                                 result.GetString(8),
-                                SharedFunctionsManagement.GetSubmissionStatus(result.GetString(9), SubmissionTypeEnum.Country),
+                                SharedFunctionsManagement.GetSubmissionStatus(result.GetString(10), SubmissionTypeEnum.Country),
                                 Storage.Storage.TheCountries);
                         }
                         result.Close();

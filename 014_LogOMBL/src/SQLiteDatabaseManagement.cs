@@ -359,9 +359,9 @@ namespace LogOM.BL
                             rec++;
 
                             // rec is incremented before the test, so with a positive items the log
-                            // receives rows while rec < items; items = 5 yields 4 rows. items <= 0
+                            // receives rows while rec <= items; items = 5 yields 5 rows. items <= 0
                             // returns all rows.
-                            if (items <= 0 || rec < items)
+                            if (items <= 0 || rec <= items)
                             {
                                 QSO qso = new QSO();
 
