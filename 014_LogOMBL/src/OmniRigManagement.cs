@@ -51,10 +51,9 @@ namespace LogOM.BL
         {
             try
             {
-                // This assigns the shared engine field and then clears it, so calling this while
-                // OmniRig is running leaves OmniRigEngine null.
-                OmniRigEngine = new OmniRigX();
-                OmniRigEngine = null;
+                // A local instance is used, so the shared engine field is left untouched.
+                OmniRigX engine = new OmniRigX();
+                engine = null;
                 return true;
             }
             catch
@@ -502,6 +501,11 @@ namespace LogOM.BL
                         else
                             LogWriter.Write("OmniRigManagement.SetFrequency PM_VFOBB Could not set frequency, PM_FREQB not writeable", LogWriter.Log4OmLogLevel.Warning);
                     }
+                    else if (Rig1.Vfo == RigParamX.PM_VFOB || Rig1.Vfo == RigParamX.PM_VFOBA)
+                    {
+                        LogWriter.Write("OmniRigManagement.SetFrequency " + Rig1.Vfo.ToString() + " Frequency B written", LogWriter.Log4OmLogLevel.Warning);
+                        Rig1.FreqB = myFreq;
+                    }
                     else
                     {
                         LogWriter.Write("OmniRigManagement.SetFrequency " + Rig1.Vfo.ToString() + " Frequency A written", LogWriter.Log4OmLogLevel.Warning);
@@ -534,6 +538,11 @@ namespace LogOM.BL
                         }
                         else
                             LogWriter.Write("OmniRigManagement.SetFrequency PM_VFOBB Could not set frequency, PM_FREQB not writeable", LogWriter.Log4OmLogLevel.Warning);
+                    }
+                    else if (Rig2.Vfo == RigParamX.PM_VFOB || Rig2.Vfo == RigParamX.PM_VFOBA)
+                    {
+                        LogWriter.Write("OmniRigManagement.SetFrequency " + Rig2.Vfo.ToString() + " Frequency B written", LogWriter.Log4OmLogLevel.Warning);
+                        Rig2.FreqB = myFreq;
                     }
                     else
                     {
