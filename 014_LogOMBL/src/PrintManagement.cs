@@ -218,9 +218,9 @@ namespace LogOM.BL
                     createTableRow(table, ResourceStrings2.LoadString(-1311029325), ResourceStrings2.LoadString(-1311029368), userConfiguration.Station_callsign);
                     createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311029661), userConfiguration.TheOperator);
                     createTableRow(table, ResourceStrings2.LoadString(-1311029637), ResourceStrings2.LoadString(-1311029678), userConfiguration.QrzComUser);
-                    createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311029727), userConfiguration.QrzComPassword);
+                    createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311029727), maskSecret(userConfiguration.QrzComPassword));
                     createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311029704), userConfiguration.HamQthUser);
-                    createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311029746), userConfiguration.HamQthPassword);
+                    createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311029746), maskSecret(userConfiguration.HamQthPassword));
                     createTableRow(table, ResourceStrings2.LoadString(-1311029536), ResourceStrings2.LoadString(-1311029515), userConfiguration.IaruRegion.ToString());
                     createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311029557), userConfiguration.BackupFolder + ResourceStrings2.LoadString(-1311029537)+userConfiguration.AlternativeBackupFolder);
                     createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311029595), userConfiguration.BackupRotation.ToString());
@@ -233,21 +233,21 @@ namespace LogOM.BL
                     createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311030991), userConfiguration.LotwQslRcvd);
                     createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311031039), userConfiguration.EqslQslRcvd);
                     createTableRow(table, ResourceStrings2.LoadString(-1311031023), ResourceStrings2.LoadString(-1311031012), userConfiguration.EqslUserId);
-                    createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311030797), userConfiguration.EqslPassword);
+                    createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311030797), maskSecret(userConfiguration.EqslPassword));
                     createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311030841), userConfiguration.EqslHome);
                     createTableRow(table, ResourceStrings2.LoadString(-1311030824), ResourceStrings2.LoadString(-1311030873), userConfiguration.LotwUserId);
-                    createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311030854), userConfiguration.LotwPassword);
+                    createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311030854), maskSecret(userConfiguration.LotwPassword));
                     createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311030898), userConfiguration.LotwStationId);
-                    createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311031200), userConfiguration.LotwTQSLPassword);
+                    createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311031200), maskSecret(userConfiguration.LotwTQSLPassword));
                     createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311031175), userConfiguration.LotwExecutablePath);
                     createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311031223), userConfiguration.LotwTemporaryPath);
                     createTableRow(table, ResourceStrings2.LoadString(-1311031207), ResourceStrings2.LoadString(-1311031254), userConfiguration.HrdLogUser);
-                    createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311031233), userConfiguration.HrdUploadCode);
+                    createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311031233), maskSecret(userConfiguration.HrdUploadCode));
 
                     // This throws if any of the Clublog values is null, because ToString is called
                     // on each one.
                     createTableRow(table, ResourceStrings2.LoadString(-1311031276), ResourceStrings2.LoadString(-1311031066), userConfiguration.ClublogEmail.ToString());
-                    createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311031046), userConfiguration.ClublogPassword.ToString());
+                    createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311031046), maskSecret(userConfiguration.ClublogPassword.ToString()));
                     createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311031091), userConfiguration.ClublogCallsign.ToString());
 
                     // A database user is taken to mean a server database, so its address, name and
@@ -258,7 +258,7 @@ namespace LogOM.BL
                         createTableRow(table, ResourceStrings2.LoadString(-1311031132), ResourceStrings2.LoadString(-1311031120), userConfiguration.DbConfiguration.Address+ResourceStrings2.LoadString(-1311002095)+userConfiguration.DbConfiguration.Port);
                         createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311031164), userConfiguration.DbConfiguration.DatabaseName);
                         createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311031143), userConfiguration.DbConfiguration.User);
-                        createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311030418), userConfiguration.DbConfiguration.Password);
+                        createTableRow(table, string.Empty, ResourceStrings2.LoadString(-1311030418), maskSecret(userConfiguration.DbConfiguration.Password));
                     }
                     else
                     {
@@ -291,6 +291,14 @@ namespace LogOM.BL
             row[1].columnValue = str2;
             row[2].columnValue = str3;
             table.addRow(row);
+        }
+
+        /// <summary>
+        /// Hides a stored secret in the printout, while still showing whether one is set.
+        /// </summary>
+        private static string maskSecret(string value)
+        {
+            return string.IsNullOrEmpty(value) ? value : "********";
         }
 
         #endregion
