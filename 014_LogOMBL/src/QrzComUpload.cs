@@ -71,8 +71,8 @@ namespace LogOM.BL
                         
                         StreamReader reader = new StreamReader (dataStream);
                         
-                        // The response body is logged as is; a service-side rejection is not
-                        // detected, so the record below is still marked as uploaded.
+                        // The response body is logged as is; the record below is marked as
+                        // uploaded only when the service reports success.
                         string responseString = reader.ReadToEnd();
                         
                         LogWriter.Write (responseString, LogWriter.Log4OmLogLevel.Info);
@@ -83,7 +83,7 @@ namespace LogOM.BL
                         
                         // Item4 is the save flag: only then is the contact marked as uploaded with
                         // the current UTC time and written back to the database.
-                        if (tupleQso.Item4 == true)
+                        if (tupleQso.Item4 == true && responseString.IndexOf("RESULT=OK", StringComparison.OrdinalIgnoreCase) >= 0)
                         {
                             try
                             {
