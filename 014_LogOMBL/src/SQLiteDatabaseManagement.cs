@@ -635,8 +635,8 @@ namespace LogOM.BL
                 if (actualDb == Constants.ActualDatabaseVersion.ToString())
                     return false;
 
-                // For "2007000", the existing version row is removed first. A new row is inserted
-                // and raised to "2007002" only when the DELETE reported zero affected rows.
+                // For "2007000", the existing version row is removed first. A new row is then
+                // inserted and raised to "2007002".
                 if (actualDb == "2007000")
                 {
                     query = "DELETE FROM config WHERE id = 'DATABASE_VERSION'";
@@ -644,7 +644,7 @@ namespace LogOM.BL
                     {
                         int i = cmd.ExecuteNonQuery();
 
-                        if (i == 0)
+                        if (i >= 0)
                         {
                             query = "INSERT INTO config(ID, VALUE, DESCRIPTION) VALUES ('DATABASE_VERSION', '2007001', 'DATABASE VERSION')";
                             using (SQLiteCommand insertCmd = new SQLiteCommand(query, adapter))
@@ -2233,10 +2233,10 @@ namespace LogOM.BL
                             qso.QsoId = long.Parse(dr.GetString(0));
                             // The HRDLOG id is read as an integer and widened to long through its
                             // text form.
-                            qso.HrdLogId = long.Parse(dr.GetInt32(1).ToString());
-                            qso.OriginalCall = dr.GetString(2);
-                            qso.OriginalQsoDate = dr.GetString(3);
-                            qso.OriginalTimeOn = dr.GetString(4);
+                            qso.HrdLogId = dr.IsDBNull(1) ? 0 : long.Parse(dr.GetInt32(1).ToString());
+                            qso.OriginalCall = dr.IsDBNull(2) ? string.Empty : dr.GetString(2);
+                            qso.OriginalQsoDate = dr.IsDBNull(3) ? string.Empty : dr.GetString(3);
+                            qso.OriginalTimeOn = dr.IsDBNull(4) ? string.Empty : dr.GetString(4);
 
                             log.Add(qso);
                         }
@@ -2399,7 +2399,7 @@ namespace LogOM.BL
                     + "FROM LOG "
                     + "WHERE DXCC <> '' "
                     + "GROUP BY DXCC, MODE, SUBMODE "
-                    + "ORDER BY MODE, SUBMODE, BAND, DXCC";
+                    + "ORDER BY BAND, DXCC";
 
                 if (Storage.Storage.SQLDebugMode)
                     LogWriter.Write(query, LogWriter.Log4OmLogLevel.Debug);

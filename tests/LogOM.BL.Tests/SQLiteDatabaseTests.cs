@@ -12,12 +12,36 @@ namespace LogOMBLTests
     public class SQLiteDatabaseTests
     {
         [Fact]
+        public void UpgradeFrom2007000KeepsTheDatabaseVersion()
+        {
+            WithDatabase("CREATE TABLE config (ID, VALUE, DESCRIPTION); INSERT INTO config VALUES ('DATABASE_VERSION', '2007000', 'DATABASE VERSION')", (database, connectionString) =>
+            {
+                database.DatabaseUpgradeRequired();
+
+                Assert.NotNull(Scalar(connectionString, "SELECT VALUE FROM config WHERE id = 'DATABASE_VERSION'"));
+            });
+        }
+
+        [Fact]
         public void SmallLogHoldsAsManyQsosAsAsked()
         {
             WithDatabase(LogTable + "; " + LogRow(1) + "; " + LogRow(2) + "; " + LogRow(3), (database, connectionString) =>
             {
                 Assert.Equal(2, database.GetSmallLog(2).Count);
                 Assert.Equal(3, database.GetSmallLog(0).Count);
+            });
+        }
+
+        [Fact]
+        public void HrdLogListsAQsoNotYetOnHrdLog()
+        {
+            WithDatabase(LogTable + "; " + LogRow(1) + "; CREATE TABLE HRDLOG (ID, QSO_ID, CALL, QSO_DATE, TIME_ON)", (database, connectionString) =>
+            {
+                HrdLog hrdLog = database.GetHrdLog(new QueryParameters());
+
+                Assert.Single(hrdLog);
+                Assert.Equal(1L, hrdLog[0].QsoId);
+                Assert.Equal(0L, hrdLog[0].HrdLogId);
             });
         }
 
@@ -53,6 +77,15 @@ namespace LogOMBLTests
                 LogOM.Storage.Storage.Connected = connected;
                 SQLiteConnection.ClearAllPools();
                 File.Delete(fileName);
+            }
+        }
+
+        private static object Scalar(string connectionString, string query)
+        {
+            using (var connection = new SQLiteConnection(connectionString))
+            {
+                connection.Open();
+                return new SQLiteCommand(query, connection).ExecuteScalar();
             }
         }
     }
