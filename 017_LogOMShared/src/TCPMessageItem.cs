@@ -1,5 +1,6 @@
 using System;
 using System.Runtime.Serialization;
+using System.Xml.Serialization;
 
 namespace LogOM.Shared
 {
@@ -47,15 +48,21 @@ namespace LogOM.Shared
         }
 
         /// <summary>
-        /// Has no setter, so the data-contract serializer cannot write it back and deserialized
-        /// items read false unless Key is set.
+        /// Has only a private setter, which the data-contract serializer uses to write the value back
+        /// on deserialization. XmlIgnore keeps it out of the XML of the TCP message, as before, since
+        /// the XML serializer refuses a property without a public setter.
         /// </summary>
         [DataMember]
+        [XmlIgnore]
         public bool Valid
         {
             get
             {
                 return this.valid;
+            }
+            private set
+            {
+                this.valid = value;
             }
         }
 
