@@ -14,10 +14,10 @@ namespace Log4OmCommunicator.Common
 			Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + @"\Log4OmComunicator\Logs\";
         
         /// <summary>
-        /// CodeBase is a URI string, so this directory name keeps its file scheme prefix rather
-        /// than being a plain path.
+        /// CodeBase is a URI string, so it is converted to a local path before its directory
+        /// name is taken.
         /// </summary>
         public static string Log4OMCommunicatorApplicationPath = System.IO.Path.GetDirectoryName(
-			System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase);
+			new Uri(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase).LocalPath);
     }
 }
