@@ -937,9 +937,9 @@ namespace LogOM.Common
                 // Convert '/'
                 tempCallsign = tempCallsign.Replace("/QRP/", "/");
                 tempCallsign = tempCallsign.Replace("/MM/", "/");
-                // Every "/P" sequence is collapsed here, not just a whole "/P/" segment, and this
-                // runs before the "/P/" replacement at 857.
-                tempCallsign = tempCallsign.Replace("/P", "/");
+                // Only a whole "/P/" segment is collapsed here, so a location prefix beginning
+                // with P keeps its letter.
+                tempCallsign = tempCallsign.Replace("/P/", "/");
 
                 tempCallsign = tempCallsign.Replace("/AM/", "/");
                 tempCallsign = tempCallsign.Replace("/PM/", "/");

@@ -19,6 +19,18 @@ public class FunctionsTests
         Assert.Equal("F", prefix);
     }
 
+    // A location prefix starting with P after the slash keeps its P.
+    [Fact]
+    public void ExtractCallsign_KeepsLocationPrefixStartingWithP()
+    {
+        Assert.True(Functions.SimplifiedExtractCallsign("K1XYZ/PA", out string call, out string prefix));
+        Assert.Equal("K1XYZ", call);
+        Assert.Equal("PA", prefix);
+        Assert.True(Functions.SimplifiedExtractCallsign("F/PA1ABC", out call, out prefix));
+        Assert.Equal("PA1ABC", call);
+        Assert.Equal("F", prefix);
+    }
+
     [Fact]
     public void FixModeToV3_DigiIsLsbOnLowBandsAndUsbElsewhere()
     {
