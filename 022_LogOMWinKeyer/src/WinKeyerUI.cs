@@ -213,10 +213,13 @@ namespace LogOM.WinKeyer
             {
 				SaveSettings();
 				Storage.Storage.TheUserConfiguration.FormPositions.AddLocation(this);
-                // Closing only hides the form and cancels the close, so the same instance and its
-                // Storage event subscriptions live on for the next show.
-                Hide();
-                e.Cancel = true;
+                // A user close only hides the form and cancels the close, so the same instance and
+                // its Storage event subscriptions live on for the next show.
+                if (e.CloseReason == CloseReason.UserClosing)
+                {
+                    Hide();
+                    e.Cancel = true;
+                }
             }
             catch (Exception ex)
             {
@@ -806,7 +809,7 @@ namespace LogOM.WinKeyer
                 cwstring = cwstring.Replace("<FMRST>", userControlRST1.GetRSTValue().Replace('9', 'N'));
 
                 cwstring = cwstring.Replace("<RST>", userControlRST2.GetRSTValue());
-                cwstring = cwstring.Replace("<SNT>", userControlRST1.GetRSTValue());
+                cwstring = cwstring.Replace("<SNT>", userControlRST2.GetRSTValue());
 
                 cwstring = cwstring.Replace("<MYNAME>", Storage.Storage.TheUserConfiguration.My_name);
                 cwstring = cwstring.Replace("<MYCOUNTRY>", Storage.Storage.TheUserConfiguration.My_country);
@@ -2296,7 +2299,7 @@ namespace LogOM.WinKeyer
             // 
             this.LeadIn.Increment = new decimal(new int[] { 10, 0, 0, 0 });
             resources.ApplyResources(this.LeadIn, "LeadIn");
-            this.LeadIn.Maximum = new decimal(new int[] { 1000, 0, 0, 0 });
+            this.LeadIn.Maximum = new decimal(new int[] { 255, 0, 0, 0 });
             this.LeadIn.Name = "LeadIn";
             this.LeadIn.ReadOnly = true;
             // 
@@ -2314,7 +2317,7 @@ namespace LogOM.WinKeyer
             // 
             this.Tail.Increment = new decimal(new int[] { 10, 0, 0, 0 });
             resources.ApplyResources(this.Tail, "Tail");
-            this.Tail.Maximum = new decimal(new int[] { 1000, 0, 0, 0 });
+            this.Tail.Maximum = new decimal(new int[] { 255, 0, 0, 0 });
             this.Tail.Name = "Tail";
             this.Tail.ReadOnly = true;
             // 
@@ -2676,6 +2679,7 @@ namespace LogOM.WinKeyer
                     return;
                 }
 
+                var previousPinCfg = Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg;
                 var modeflags = SetModes();
 
                 // With the keyer closed, changes are only stored and reach the device on the next
@@ -2685,7 +2689,7 @@ namespace LogOM.WinKeyer
                     WinKeyerHardware.wk_setmode(Convert.ToByte(modeflags));
                     // SetModes may have changed pin-config bits 6 and 7, so the pin config is sent
                     // after the mode.
-                    if (Mode_Iambic_B.Checked || PTTType_Has_Actve.Checked || Key.Checked)
+                    if (Mode_Iambic_B.Checked || PTTType_Has_Actve.Checked || Key.Checked || previousPinCfg != Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg)
                     {
                         WinKeyerHardware.wk_pincfg(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg);
                     }
@@ -2746,11 +2750,12 @@ namespace LogOM.WinKeyer
             if (Mode_Iambic_B.Checked || PTTType_Has_Actve.Checked || Key.Checked)
             {
                 hmode = Functions.SetBit(hmode, 5);
-                var sielb = Convert.ToInt32(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg);
-                sielb = Functions.ToggleBit(sielb, 7, PTTType_Has_Actve.Checked);
-                sielb = Functions.ToggleBit(sielb, 6, Key.Checked);
-                Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg = Convert.ToByte(sielb);
             }
+
+            var sielb = Convert.ToInt32(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg);
+            sielb = Functions.ToggleBit(sielb, 7, PTTType_Has_Actve.Checked);
+            sielb = Functions.ToggleBit(sielb, 6, Key.Checked);
+            Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg = Convert.ToByte(sielb);
 
             Storage.Storage.TheUserConfiguration.WkConfiguration.WK_ModeReg = Convert.ToByte(hmode);
             return Storage.Storage.TheUserConfiguration.WkConfiguration.WK_ModeReg;

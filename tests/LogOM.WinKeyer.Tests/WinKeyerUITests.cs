@@ -56,6 +56,44 @@ namespace LogOM.WinKeyer.Tests
             }
         }
 
+        // The <SNT> macro token sends the report given to the station (RST_SENT), not the one
+        // received from it.
+        [Fact]
+        public void SentReportTokenSendsTheSentReport()
+        {
+            string dir = Path.Combine(Path.GetTempPath(), "wk" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(dir);
+            string port = Path.Combine(dir, "ttyWK0"), recv = Path.Combine(dir, "recv.bin");
+            string sim = Path.Combine(Path.GetDirectoryName(typeof(WinKeyerUITests).Assembly.Location), "WinKeyerSim.exe");
+            var socat = Process.Start(new ProcessStartInfo("socat", "PTY,link=" + port + ",rawer EXEC:\"mono " + sim + " " + recv + "\"") { UseShellExecute = false });
+            mono_dllmap_insert(IntPtr.Zero, "MonoPosixHelper", "set_signal", Path.Combine(Path.GetDirectoryName(sim), "libptysignals.so"), "set_signal");
+            var ui = new WinKeyerUI();
+            try
+            {
+                Wait(() => File.Exists(port) && File.Exists(recv));
+                ui.Show();
+                var portList = (ComboBox)ui.Controls.Find("cbCommPort", true)[0];
+                portList.Items.Add(port);
+                portList.SelectedItem = port;
+                ((Button)ui.Controls.Find("btnConnect", true)[0]).PerformClick();
+                Assert.True(LogOM.Storage.Storage.WinKeyerOpen);
+
+                ((RSTUserControl.RSTUserControl)ui.Controls.Find("RST_SENT", true)[0]).SetValue("579");
+                ((RSTUserControl.RSTUserControl)ui.Controls.Find("RST_RCVD", true)[0]).SetValue("559");
+                ui.Controls.Find("button", true)[0].Text = "ur <snt>";
+                ((Button)ui.Controls.Find("btnSend", true)[0]).PerformClick();
+
+                Wait(() => Encoding.ASCII.GetString(Read(recv)).Contains("UR 579"));
+                ((Button)ui.Controls.Find("btnClose", true)[0]).PerformClick();
+            }
+            finally
+            {
+                ui.Dispose();
+                if (!socat.HasExited) socat.Kill();
+                Directory.Delete(dir, true);
+            }
+        }
+
         private static byte[] Read(string path)
         {
             using (var f = new FileStream(path, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
