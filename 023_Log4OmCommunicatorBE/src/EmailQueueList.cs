@@ -82,14 +82,13 @@ namespace Log4OmCommunicator.BE
                     System.Collections.Generic.List<Guid> idToRemove = new System.Collections.Generic.List<Guid> ();
 
                     email.Header = this[0].Header;
-                    // The digest shares the head entry's address list rather than a copy. Entries
-                    // with the same header but other addresses are still merged under these
-                    // addresses.
+                    // The digest shares the head entry's address list rather than a copy. Only
+                    // entries with the same header and the same addresses are merged.
                     email.Addresses = this[0].Addresses;
 
                     foreach (EmailQueue eq in this)
                     {
-                        if (eq.Header == email.Header)
+                        if (eq.Header == email.Header && System.Linq.Enumerable.SequenceEqual (eq.Addresses, email.Addresses))
                         {
                             // Bodies are joined in queue order, each one followed by the same
                             // fixed string. For example, three queued entries with header "Spot"

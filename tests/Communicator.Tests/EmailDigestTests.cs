@@ -90,6 +90,26 @@ public class EmailDigestTests
         Log4OmCommunicator.TCPClient.TCPEventManager.DecodeMessage(message);
     }
 
+    // Entries with one header but other addresses are not merged: each body goes to its own
+    // addresses.
+    [Fact]
+    public void DigestMergesOnlyEntriesWithTheSameAddresses()
+    {
+        var queue = new Log4OmCommunicator.BE.EmailQueueList();
+        queue.Add(new Log4OmCommunicator.BE.EmailQueue { Header = "Spot alert", Body = "IK1ABC on 14.074", Addresses = new List<string> { "me@127.0.0.1" } });
+        queue.Add(new Log4OmCommunicator.BE.EmailQueue { Header = "Spot alert", Body = "DL1AAA on 7.074", Addresses = new List<string> { "you@127.0.0.1" } });
+        queue.Add(new Log4OmCommunicator.BE.EmailQueue { Header = "Spot alert", Body = "JA1AAA on 21.074", Addresses = new List<string> { "me@127.0.0.1" } });
+        var first = queue.GetEmailDigest();
+        Assert.Equal(new[] { "me@127.0.0.1" }, first.Addresses);
+        Assert.Contains("IK1ABC on 14.074", first.Body);
+        Assert.Contains("JA1AAA on 21.074", first.Body);
+        Assert.DoesNotContain("DL1AAA on 7.074", first.Body);
+        var second = queue.GetEmailDigest();
+        Assert.Equal(new[] { "you@127.0.0.1" }, second.Addresses);
+        Assert.Contains("DL1AAA on 7.074", second.Body);
+        Assert.Empty(queue);
+    }
+
     // Two e-mail notifications with one header go out as one digest, without and with SMTP
     // authentication.
     [Fact]
