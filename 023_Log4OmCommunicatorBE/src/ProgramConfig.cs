@@ -279,7 +279,7 @@ namespace Log4OmCommunicator.BE
         [DataMember]
         public bool EmailConfigured
         {
-            // This property has no setter but is still marked as a data member, so it is computed
+            // This property has an empty setter and is marked as a data member, so it is computed
             // again from the stored fields rather than restored.
             get
             {
@@ -296,6 +296,9 @@ namespace Log4OmCommunicator.BE
                 }
                 else
                     return true;
+            }
+            private set
+            {
             }
         }
 
