@@ -76,4 +76,42 @@ public class BackupTests
         Directory.Delete(bb, true);
         Directory.Delete(dest, true);
     }
+
+    // Without the optional test interface ini and satellite list the backup still writes its
+    // archive.
+    [Fact]
+    public void Backup_WithoutOptionalSettingsFiles_StillWritesTheArchive()
+    {
+        string bb = MakeProgramFolder();
+        File.Delete(Path.Combine(bb, "QARTestInterface.ini"));
+        File.Delete(Path.Combine(bb, "Satlist.txt"));
+        string dest = bb + "_BKP";
+        string zipPath = Path.Combine(dest, "Log_1.zip");
+        Exception error = null;
+        var ui = new Thread(() =>
+        {
+            try
+            {
+                var form = new BackupRestore.Backup("Backup", Path.Combine(bb, "FilesDataBase"), zipPath, bb, "0");
+                form.Shown += (s, e) => typeof(BackupRestore.Backup).GetMethod("btnStart_Click", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(form, new object[] { null, EventArgs.Empty });
+                var wake = new Control();
+                wake.CreateControl();
+                form.Disposed += (s, e) => wake.BeginInvoke(new Action(Application.ExitThread));
+                Application.Run(form);
+            }
+            catch (Exception ex) { error = ex; }
+        }) { IsBackground = true };
+        ui.SetApartmentState(ApartmentState.STA);
+        ui.Start();
+        Assert.True(ui.Join(TimeSpan.FromSeconds(60)), "backup did not finish");
+        Assert.Null(error);
+
+        using (var zip = ZipFile.Read(zipPath))
+        {
+            var names = zip.Entries.Select(e => e.FileName.TrimStart('/')).Where(n => !n.EndsWith("/")).OrderBy(n => n).ToArray();
+            Assert.Equal(new[] { "BBLconfig.ini", "BBTermconfig.ini", "DB_LOG.mdb", "FilesAward/f.txt", "MyAward/a.txt", "QslEmail/note.txt", "QslTemplate/t.qsl" }, names);
+        }
+        Directory.Delete(bb, true);
+        Directory.Delete(dest, true);
+    }
 }

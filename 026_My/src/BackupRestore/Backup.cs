@@ -88,7 +88,7 @@ namespace BackupRestore
                     return;
                 }
 
-                if (Directory.GetParent(sPathDB).ToString().Equals(sDestinazione, StringComparison.CurrentCultureIgnoreCase))
+                if (sPathDB.Equals(sDestinazione, StringComparison.CurrentCultureIgnoreCase) || Directory.GetParent(sPathDB).ToString().Equals(sDestinazione, StringComparison.CurrentCultureIgnoreCase))
                 {
                     MessageBox.Show(Localizza("Backup6"), "BBLogger", MessageBoxButtons.OK, MessageBoxIcon.Hand);
                     return;
@@ -424,8 +424,8 @@ namespace BackupRestore
                 Thread.Sleep(1000);
                 labelPath.Invoke(new DisplayCountDelegate(Visualizza), Localizza("Backup14"));
                 Thread.Sleep(500);
-                // These loose copies use File.Copy, which throws when a source file is missing.
-                // The zip below adds the same settings files only when they exist.
+                // These loose copies use File.Copy, which throws when a source file is missing, so
+                // optional settings files are copied only when they exist, as in the zip below.
                 string sNameFile = sDestinazione + "\\DB_LOG.MDB";
                 string sPathFile = sPathDB + "\\DB_LOG.mdb";
                 if (File.Exists(sNameFile))
@@ -442,19 +442,22 @@ namespace BackupRestore
                 sNameFile = sDestinazione + "\\BBTermconfig.ini";
                 if (File.Exists(sNameFile))
                     File.Delete(sNameFile);
-                File.Copy(sPathFile, sNameFile, true);
+                if (File.Exists(sPathFile))
+                    File.Copy(sPathFile, sNameFile, true);
 
                 sPathFile = sPathBB + "\\QARTestInterface.ini";
                 sNameFile = sDestinazione + "\\QARTestInterface.ini";
                 if (File.Exists(sNameFile))
                     File.Delete(sNameFile);
-                File.Copy(sPathFile, sNameFile, true);
+                if (File.Exists(sPathFile))
+                    File.Copy(sPathFile, sNameFile, true);
 
                 sPathFile = sPathBB + "\\satlist.txt";
                 sNameFile = sDestinazione + "\\satlist.txt";
                 if (File.Exists(sNameFile))
                     File.Delete(sNameFile);
-                File.Copy(sPathFile, sNameFile, true);
+                if (File.Exists(sPathFile))
+                    File.Copy(sPathFile, sNameFile, true);
 
                 sPathFile = sPathDB + "\\DB_LOG.mdb";
                 sNameFile = sDestinazione + "\\" + sFileBackup;
