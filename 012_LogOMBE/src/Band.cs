@@ -47,6 +47,7 @@ namespace LogOM.BE
         {
             // A band counts as worked only when it holds at least one mode.
             get { return this.TheModes.Count > 0; }
+            private set { }
         }
         [DataMember]
         public StatusFields WorkedStatus
@@ -109,7 +110,7 @@ namespace LogOM.BE
         {
             foreach (Mode TheMode in this.theModes)
             {
-                if (TheMode.ModeType == emissionType)
+                if (TheMode.ModeType == emissionType && TheMode.Worked)
                 {
                     return true;
                 }

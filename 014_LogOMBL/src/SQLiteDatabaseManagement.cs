@@ -359,9 +359,9 @@ namespace LogOM.BL
                             rec++;
 
                             // rec is incremented before the test, so with a positive items the log
-                            // receives rows while rec < items; items = 5 yields 4 rows. items <= 0
+                            // receives rows while rec <= items; items = 5 yields 5 rows. items <= 0
                             // returns all rows.
-                            if (items <= 0 || rec < items)
+                            if (items <= 0 || rec <= items)
                             {
                                 QSO qso = new QSO();
 
@@ -635,8 +635,8 @@ namespace LogOM.BL
                 if (actualDb == Constants.ActualDatabaseVersion.ToString())
                     return false;
 
-                // For "2007000", the existing version row is removed first. A new row is inserted
-                // and raised to "2007002" only when the DELETE reported zero affected rows.
+                // For "2007000", the existing version row is removed first. A new row is then
+                // inserted and raised to "2007002".
                 if (actualDb == "2007000")
                 {
                     query = "DELETE FROM config WHERE id = 'DATABASE_VERSION'";
@@ -644,7 +644,7 @@ namespace LogOM.BL
                     {
                         int i = cmd.ExecuteNonQuery();
 
-                        if (i == 0)
+                        if (i >= 0)
                         {
                             query = "INSERT INTO config(ID, VALUE, DESCRIPTION) VALUES ('DATABASE_VERSION', '2007001', 'DATABASE VERSION')";
                             using (SQLiteCommand insertCmd = new SQLiteCommand(query, adapter))
@@ -1041,7 +1041,14 @@ namespace LogOM.BL
             {
                 // With Journal Mode=Off, this Rollback cannot reliably undo writes already made.
                 if (transaction != null)
-                    transaction.Rollback();
+                    try
+                    {
+                        transaction.Rollback();
+                    }
+                    catch (ObjectDisposedException)
+                    {
+                        // Disposing the using block has already rolled back the uncommitted transaction.
+                    }
 
                 try
                 {
@@ -1314,7 +1321,14 @@ namespace LogOM.BL
             catch (Exception eR)
             {
                 if (transaction != null)
-                    transaction.Rollback();
+                    try
+                    {
+                        transaction.Rollback();
+                    }
+                    catch (ObjectDisposedException)
+                    {
+                        // Disposing the using block has already rolled back the uncommitted transaction.
+                    }
 
                 LogWriter.Write(ResourceStrings2.LoadString(-1311070383), eR);
                 OnOperationCompletedEvent(false, eR);
@@ -2219,10 +2233,10 @@ namespace LogOM.BL
                             qso.QsoId = long.Parse(dr.GetString(0));
                             // The HRDLOG id is read as an integer and widened to long through its
                             // text form.
-                            qso.HrdLogId = long.Parse(dr.GetInt32(1).ToString());
-                            qso.OriginalCall = dr.GetString(2);
-                            qso.OriginalQsoDate = dr.GetString(3);
-                            qso.OriginalTimeOn = dr.GetString(4);
+                            qso.HrdLogId = dr.IsDBNull(1) ? 0 : long.Parse(dr.GetInt32(1).ToString());
+                            qso.OriginalCall = dr.IsDBNull(2) ? string.Empty : dr.GetString(2);
+                            qso.OriginalQsoDate = dr.IsDBNull(3) ? string.Empty : dr.GetString(3);
+                            qso.OriginalTimeOn = dr.IsDBNull(4) ? string.Empty : dr.GetString(4);
 
                             log.Add(qso);
                         }
@@ -2385,7 +2399,7 @@ namespace LogOM.BL
                     + "FROM LOG "
                     + "WHERE DXCC <> '' "
                     + "GROUP BY DXCC, MODE, SUBMODE "
-                    + "ORDER BY MODE, SUBMODE, BAND, DXCC";
+                    + "ORDER BY BAND, DXCC";
 
                 if (Storage.Storage.SQLDebugMode)
                     LogWriter.Write(query, LogWriter.Log4OmLogLevel.Debug);
