@@ -12,7 +12,7 @@ Imports BBlogger.FormGrid
 
 Partial Public Class FormCluster
     Inherits UiExtender.Docking.DockContent
-    ' Fields moved here from BribeRio/FormCluster.vb (left out of the build: it repeats this class)
+    ' Fields moved here from FormCluster.Fields.vb (left out of the build: it repeats this class)
     Private components As System.ComponentModel.IContainer
     Private nText As String
     Private ComPort As String
