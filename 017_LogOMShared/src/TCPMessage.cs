@@ -33,9 +33,9 @@ namespace LogOM.Shared
                 str = str + this.messageAction + "\r\n";
                 // An item with a null key or string prints those parts as empty; a null Items list
                 // makes foreach throw, caught below.
-                foreach (TCPMessageItem items in this.items)
+                foreach (TCPMessageItem item in this.items)
                 {
-                    str = str + items.Key + ":" + items.ValueBoolean.ToString() + "," + items.ValueDecimal.ToString() + "," + items.ValueString + "\r\n";
+                    str = str + item.Key + ":" + item.ValueBoolean.ToString() + "," + item.ValueDecimal.ToString() + "," + item.ValueString + "\r\n";
                 }
             }
             catch
