@@ -11,10 +11,10 @@ namespace Log4OmCommunicator.BL
     {
         private static IFldigiManagement _TheFldigiManagement;
         /// <summary>
-        /// _CountERRxx counts failed reads (frequency, transmit state) and _CountERRset failed
+        /// _CountERRget counts failed reads (frequency, transmit state) and _CountERRset failed
         /// writes; each is reset by any success in its group.
         /// </summary>
-        private static int _CountERRxx, _CountERRset;
+        private static int _CountERRget, _CountERRset;
 
         /// <summary>
         ///Reset the error counters and initialize XML-RPC proxy
@@ -23,7 +23,7 @@ namespace Log4OmCommunicator.BL
         {
             try
             {
-                _CountERRxx = 0;
+                _CountERRget = 0;
                 _CountERRset = 0;
 
                 LogWriter.Write("Called Fldigi_Management.Initialize()", LogWriter.Log4OmLogLevel.Debug);
@@ -70,7 +70,7 @@ namespace Log4OmCommunicator.BL
             try
             {
                 var downCastFrequency = _TheFldigiManagement.GetFrequency();
-                _CountERRxx = 0;
+                _CountERRget = 0;
 
                 if (StorageFile.DebugMode) LogWriter.Write("Called Fldigi_Management.GetFrequency(), DownCast" + downCastFrequency, LogWriter.Log4OmLogLevel.Information);
 
@@ -84,9 +84,9 @@ namespace Log4OmCommunicator.BL
 
                 // Post-increment with "> 5" disables only on the seventh failure in a row without
                 // a success between.
-                if (_CountERRxx++ > 5)
+                if (_CountERRget++ > 5)
                 {
-                    _CountERRxx = 0;
+                    _CountERRget = 0;
                     LogWriter.Write("Called Fldigi_Management.GetFrequency() exception => Disabling 'Flidigi=>Log4OM' function", LogWriter.Log4OmLogLevel.Warning);
                     StorageFile.FlDigi2Log4OMRunning = false;
                 }
@@ -223,10 +223,10 @@ namespace Log4OmCommunicator.BL
         {
             try
             {
-                var xx = _TheFldigiManagement.GetTrxStatus() == "tx";
+                var transmitting = _TheFldigiManagement.GetTrxStatus() == "tx";
 
-                _CountERRxx = 0;
-                return xx;
+                _CountERRget = 0;
+                return transmitting;
             }
             catch (System.Exception ex)
             {
@@ -234,9 +234,9 @@ namespace Log4OmCommunicator.BL
 
                 // Shares the read counter with GetFrequency, so failures from both add up to the
                 // limit for the modem-to-Log4OM direction.
-                if (_CountERRxx++ > 5)
+                if (_CountERRget++ > 5)
                 {
-                    _CountERRxx = 0;
+                    _CountERRget = 0;
                     StorageFile.FlDigi2Log4OMRunning = false;
                     LogWriter.Write("Called Fldigi_Management.GetFrequency() exception => Disabling 'Flidigi=>Log4OM' function", LogWriter.Log4OmLogLevel.Warning);
                 }
