@@ -57,7 +57,7 @@ namespace LogOM.TCPServer
                     try
                     {
                         _TCPTimer.Enabled = false;
-                        _TCPTimer.Elapsed -= new ElapsedEventHandler(IntialiseTimer_Elapsed);
+                        _TCPTimer.Elapsed -= new ElapsedEventHandler(KeepAliveTimer_Elapsed);
                     }
                     catch { }
                 }
@@ -88,7 +88,7 @@ namespace LogOM.TCPServer
                     try
                     {
                         _TCPTimer.Enabled = false;
-                        _TCPTimer.Elapsed -= new ElapsedEventHandler(IntialiseTimer_Elapsed);
+                        _TCPTimer.Elapsed -= new ElapsedEventHandler(KeepAliveTimer_Elapsed);
                     }
                     catch { }
                 }
@@ -98,11 +98,11 @@ namespace LogOM.TCPServer
         /// <summary>
         /// appena il client si connette
         /// </summary>
-        /// <param name="Server"></param>
+        /// <param name="args"></param>
         /// <returns></returns>
-        private static void OnClientConnected(AsyncResultEventArgs<ServerChildTcpSocket> Server)
+        private static void OnClientConnected(AsyncResultEventArgs<ServerChildTcpSocket> args)
         {
-            if (Server.Error != null)
+            if (args.Error != null)
             {
                 //non posso fare niente, mi ha annunciato un errore, chiudo tutto e riparto.
                 OnServerDisconnected();
@@ -113,7 +113,7 @@ namespace LogOM.TCPServer
             try
             {
                 _serverTcp.AcceptAsync();               // Riaccetto connessioni
-                client = Server.Result;                 //Mi prendo il client coinvolto
+                client = args.Result;                   //Mi prendo il client coinvolto
                 // imposto il Frame Serializer sul client (cioè il descrittore)
                 var Protocol = new SocketPacketProtocol(client);
                 var wrap = new ChildSession();
@@ -246,7 +246,7 @@ namespace LogOM.TCPServer
                     TCPConnectedEvent(true);
 
                     _TCPTimer.Enabled = true;
-                    _TCPTimer.Elapsed += new ElapsedEventHandler(IntialiseTimer_Elapsed);
+                    _TCPTimer.Elapsed += new ElapsedEventHandler(KeepAliveTimer_Elapsed);
                 }
                 LogWriter.Write("TCPService -  CONNECTED sulla porta TCP=" + port.ToString(), LogOM.Common.LogWriter.Log4OmLogLevel.Info);
                 RunCommunicator();
@@ -464,7 +464,7 @@ namespace LogOM.TCPServer
         /// </summary>
         /// <param name="sender"></param>
         /// <param name="e"></param>
-        private static void IntialiseTimer_Elapsed(object sender, ElapsedEventArgs e)
+        private static void KeepAliveTimer_Elapsed(object sender, ElapsedEventArgs e)
         {
             try
             {
@@ -540,10 +540,10 @@ namespace LogOM.TCPServer
         {
             try
             {
-                TCPMessage mysh = new TCPMessage();
+                TCPMessage message = new TCPMessage();
 
-                mysh.MessageType = MessageTypeEnum.Close;
-                SendMessage(mysh);
+                message.MessageType = MessageTypeEnum.Close;
+                SendMessage(message);
             }
             catch (Exception ex)
             {
