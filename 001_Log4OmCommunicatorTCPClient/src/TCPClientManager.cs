@@ -333,7 +333,7 @@ namespace Log4OmCommunicator.TCPClient
 			}
 		}
 
-		public static void buttonSendComplexMessage_Click(string messageString)
+		public static void SendComplexMessage(string messageString)
 		{
 			try
 			{
