@@ -41,17 +41,17 @@ namespace Log4OmCommunicator.BE
                 {
                     // Clones the head so it stays available after removal, and matches on the id
                     // the clone kept.
-                    PushQueue task = (PushQueue)this[0].Clone ();
-                    foreach (PushQueue qTask in this)
+                    PushQueue push = (PushQueue)this[0].Clone ();
+                    foreach (PushQueue qPush in this)
                     {
-                        if (task.PushId == qTask.PushId)
+                        if (push.PushId == qPush.PushId)
                         {
-                            this.Remove (qTask);
+                            this.Remove (qPush);
                             break;
                         }
                     }
 
-                    return task;
+                    return push;
                 }
                 else
                     return null;
