@@ -287,10 +287,10 @@ namespace Log4OmCommunicator.BE
                 // authentication is required, a user and a password are also needed. For example,
                 // with a server and sender set, authentication on and an empty password, this
                 // returns false. The port and the SSL flag are not checked.
-                if (this.smtpFrom == (string)null || this.smtpFrom == string.Empty ||
-                    this.smtpServer == (string)null || this.smtpServer == string.Empty ||
-                    (this.smtpRequiresAuthentication == true && (this.smtpUser == (string)null || this.smtpUser == string.Empty ||
-                    this.smtpPassword == (string)null || this.smtpPassword == string.Empty)))
+                if (this.smtpFrom == null || this.smtpFrom == string.Empty ||
+                    this.smtpServer == null || this.smtpServer == string.Empty ||
+                    (this.smtpRequiresAuthentication == true && (this.smtpUser == null || this.smtpUser == string.Empty ||
+                    this.smtpPassword == null || this.smtpPassword == string.Empty)))
                 {
                     return false;
                 }
