@@ -130,8 +130,7 @@ namespace Log4OmCommunicator.BE
         {
             // Every field is a value type, so this shallow copy is fully independent of the
             // original.
-            PSTRotatorConfiguration r = this.MemberwiseClone () as PSTRotatorConfiguration;
-            return r;
+            return this.MemberwiseClone () as PSTRotatorConfiguration;
         }
 
         #endregion
