@@ -40,7 +40,7 @@ public class CommunicatorLinkTests
         return message;
     }
 
-    // Issue 18: a Rig Info message sent by the server is decoded by the client into StorageFile.
+    // A Rig Info message sent by the server is decoded by the client into StorageFile.
     [Fact]
     public void RigInfoSentByServerIsDecodedByClient()
     {
@@ -65,7 +65,7 @@ public class CommunicatorLinkTests
         }
     }
 
-    // Issue 19: the server starts LogOM.Communicator.exe, which connects, turns the rotator through
+    // The server starts LogOM.Communicator.exe, which connects, turns the rotator through
     // the PSTRotator UDP datagram and closes on the server's shutdown.
     [Fact]
     public void ServerStartsCommunicatorThatTurnsRotatorAndClosesOnShutdown()
