@@ -40,7 +40,7 @@ namespace Wsjt_I
         /// Selects which logging message makes a record: 5 uses QsoLogged, 12 uses LoggedAdif. The
         /// other one is ignored.
         /// </summary>
-        public static int msgId = 5;
+        public static int msgId = MessageTypeQsoLogged;
 
         /// <summary>
         /// While semaforo is set, any other incoming message is dropped, not queued. Every path,
@@ -174,7 +174,7 @@ namespace Wsjt_I
                         break;
                     case MessageTypeQsoLogged:
                         // Ignored unless QsoLogged was chosen as the logging source.
-                        if (msgId == 5)
+                        if (msgId == MessageTypeQsoLogged)
                         {
                             sout = node["MessageType"].ToString().Trim() + "|";
                             // Data qso inizio
@@ -213,7 +213,7 @@ namespace Wsjt_I
                         break;
                     case MessageTypeLoggedAdif:
                         // Ignored unless LoggedAdif was chosen as the logging source.
-                        if (msgId == 12)
+                        if (msgId == MessageTypeLoggedAdif)
                         {
                             CreaStringa(node["AdifText"].ToString().Trim(), node["Id"].ToString().ToUpper().Trim());
                             // Send status
