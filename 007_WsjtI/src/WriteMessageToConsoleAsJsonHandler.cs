@@ -57,7 +57,7 @@ namespace Wsjt_I
             {
                 semaforo = true;
                 string s = "";
-                string cMsgOld = "";
+                string cCallOld = "";
                 string cReportSentOld = "";
                 string cReportRecOld = "";
                 var options = new JsonSerializerOptions
@@ -123,7 +123,7 @@ namespace Wsjt_I
                         // Normal mode
                         else
                         {
-                            cMsgOld = node["DXCall"].ToString().Trim();
+                            cCallOld = node["DXCall"].ToString().Trim();
                             cReportSentOld = node["Report"].ToString().Trim();
                             s = node["TXMessage"].ToString().Trim();
                             cReportRecOld = "";
@@ -136,7 +136,7 @@ namespace Wsjt_I
                                 cReportRecOld = s.Substring(s.Length - cReportSentOld.Length);
                             }
                             // Se stiamo trasmettendo E se c'è un indicativo ed il report inviato corrisponde - questo serve a qualificare la trasmissione
-                            if (bTrasmetto == true && !string.IsNullOrWhiteSpace(cMsgOld))
+                            if (bTrasmetto == true && !string.IsNullOrWhiteSpace(cCallOld))
                             {
                                 // Se i report sono uguali o è JTDX
                                 if (cReportRecOld == cReportSentOld || swId == "JTDX")
@@ -151,7 +151,7 @@ namespace Wsjt_I
                                     // Modalità
                                     sout += node["Mode"].ToString().ToUpper().Trim() + "|";
                                     // Call
-                                    sout += cMsgOld + "|";
+                                    sout += cCallOld + "|";
                                     // Grid
                                     sout += node["DXGrid"].ToString().ToUpper().Trim() + "|";
                                     // Report inviato
