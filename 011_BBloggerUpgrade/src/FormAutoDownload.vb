@@ -70,11 +70,11 @@ Public Class FormAutoDownload
                         If File.Exists(filedbAB) Then
                             Dim Astmp As Assembly
                             Astmp = System.Reflection.Assembly.LoadFile(filedbAB)
-                            Dim strProcessorInfo() As String
+                            Dim strAssemblyNameParts() As String
 
                             Dim NVers As String
-                            strProcessorInfo = Astmp.FullName.Split(",")
-                            NVers = strProcessorInfo(1).Replace("Version=", "").Trim
+                            strAssemblyNameParts = Astmp.FullName.Split(",")
+                            NVers = strAssemblyNameParts(1).Replace("Version=", "").Trim
 
                             Dim iAB As Int16
                             Dim iDB As Int16
