@@ -138,9 +138,9 @@ namespace BackupRestore
 
                 // Background thread, so it cannot keep the process alive. Every UI update from it
                 // goes through Invoke.
-                Thread thrImport = new Thread(thrBackup);
-                thrImport.IsBackground = true;
-                thrImport.Start();
+                Thread backupThread = new Thread(thrBackup);
+                backupThread.IsBackground = true;
+                backupThread.Start();
             }
             catch (Exception ex)
             {
