@@ -45,7 +45,7 @@ internal sealed class ImageResources {
     /// <summary>
     ///   Поиск локализованного ресурса типа System.Drawing.Bitmap.
     /// </summary>
-    internal static System.Drawing.Bitmap GetBitmap1() {
+    internal static System.Drawing.Bitmap GetMarker() {
         object obj = GetResourceManager().GetObject("marker", resourceCulture);
         return ((System.Drawing.Bitmap)(obj));
     }
@@ -53,7 +53,7 @@ internal sealed class ImageResources {
     /// <summary>
     ///   Поиск локализованного ресурса типа System.Drawing.Bitmap.
     /// </summary>
-    internal static System.Drawing.Bitmap GetBitmap2() {
+    internal static System.Drawing.Bitmap GetMarkerB() {
         object obj = GetResourceManager().GetObject("marker_b", resourceCulture);
         return ((System.Drawing.Bitmap)(obj));
     }
@@ -61,7 +61,7 @@ internal sealed class ImageResources {
     /// <summary>
     ///   Поиск локализованного ресурса типа System.Drawing.Bitmap.
     /// </summary>
-    internal static System.Drawing.Bitmap GetBitmap3() {
+    internal static System.Drawing.Bitmap GetMarkerD() {
         object obj = GetResourceManager().GetObject("marker_d", resourceCulture);
         return ((System.Drawing.Bitmap)(obj));
     }
@@ -69,7 +69,7 @@ internal sealed class ImageResources {
     /// <summary>
     ///   Поиск локализованного ресурса типа System.Drawing.Bitmap.
     /// </summary>
-    internal static System.Drawing.Bitmap GetBitmap4() {
+    internal static System.Drawing.Bitmap GetMarkerT() {
         object obj = GetResourceManager().GetObject("marker_t", resourceCulture);
         return ((System.Drawing.Bitmap)(obj));
     }
@@ -77,7 +77,7 @@ internal sealed class ImageResources {
     /// <summary>
     ///   Поиск локализованного ресурса типа System.Drawing.Bitmap.
     /// </summary>
-    internal static System.Drawing.Bitmap GetBitmap5() {
+    internal static System.Drawing.Bitmap GetText() {
         object obj = GetResourceManager().GetObject("text", resourceCulture);
         return ((System.Drawing.Bitmap)(obj));
     }
@@ -85,7 +85,7 @@ internal sealed class ImageResources {
     /// <summary>
     ///   Поиск локализованного ресурса типа System.Drawing.Bitmap.
     /// </summary>
-    internal static System.Drawing.Bitmap GetBitmap6() {
+    internal static System.Drawing.Bitmap GetBtnReload() {
         object obj = GetResourceManager().GetObject("btnReload", resourceCulture);
         return ((System.Drawing.Bitmap)(obj));
     }

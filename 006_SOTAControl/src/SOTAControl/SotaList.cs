@@ -494,7 +494,7 @@ namespace SOTAControl
             // 
             // btnReload
             // 
-            this.btnReload.BackgroundImage = global::ImageResources.GetBitmap6();
+            this.btnReload.BackgroundImage = global::ImageResources.GetBtnReload();
             resources.ApplyResources(this.btnReload, "btnReload");
             this.btnReload.Name = "btnReload";
             this.btnReload.UseVisualStyleBackColor = true;
