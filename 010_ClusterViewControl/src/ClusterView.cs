@@ -33,7 +33,7 @@ namespace ClusterViewControl
         /// <summary>
         /// False until the grid columns have been created. It is reset so that they are rebuilt.
         /// </summary>
-        private Boolean myHide2Created;
+        private Boolean myColumnsCreated;
 
         /// <summary>
         /// Set while UpdateListThread runs, so that nested refresh requests are deferred.
@@ -43,7 +43,7 @@ namespace ClusterViewControl
         /// <summary>
         /// Records that a refresh was requested while one was running.
         /// </summary>
-        private Boolean myIsHiding;
+        private Boolean myRefreshPending;
         
         /// <summary>
         /// Chooses which flags colour the country, band and mode cells. It is set only by the
@@ -75,16 +75,16 @@ namespace ClusterViewControl
                 // UpdateListThread runs on the calling thread. It can be re-entered only through
                 // events it raises itself, such as LoadBands changing the band combo or
                 // ClusterUpdatedEvent handlers calling back. Such a nested request is not run; it
-                // is only recorded in myIsHiding.
+                // is only recorded in myRefreshPending.
                 if (!myIsUpdating)
                 {
                     UpdateListThread();
                     // If any refresh was requested during the first pass, exactly one more pass
                     // runs, so the grid reflects the latest filters. Several requests during one
                     // pass still give only one extra pass.
-                    if (myIsHiding)
+                    if (myRefreshPending)
                     {
-                        myIsHiding = false;
+                        myRefreshPending = false;
                         UpdateListThread();
                     }
                 }
@@ -92,7 +92,7 @@ namespace ClusterViewControl
                 {
                     // Calls that arrive during a refresh are folded into a single pending flag,
                     // which the outer call consumes.
-                    myIsHiding = true;
+                    myRefreshPending = true;
                 }
             }
             catch (Exception Ex)
@@ -114,13 +114,13 @@ namespace ClusterViewControl
                 myIsUpdating = true;
                 // This may change the band combo's items and selection. Once the handlers from
                 // ClusterView_Load are attached, that raises UpdateList, which here only sets
-                // myIsHiding.
+                // myRefreshPending.
                 LoadBands();
 
                 Int32 I;
                 Statistic C;
                 Band B;
-                Int64 TimeDelayed = 0;
+                Int64 SelectedReceivedDateTime = 0;
                 Int32 Row;
                 Int32 FirstRow = 0;
                 Int32 Column = 0;
@@ -128,7 +128,7 @@ namespace ClusterViewControl
 
                 RegularExpressionFilters Filters = regularExpressionControl_ClusterFilter.GetValues();
 
-                TimeDelayed = 0;
+                SelectedReceivedDateTime = 0;
                 try
                 {
                     // FirstDisplayedCell is null when the grid has no rows. The exception skips
@@ -143,12 +143,12 @@ namespace ClusterViewControl
                         {
                             // ReceivedDateTime serves as the row's identity. After the rebuild,
                             // the first row whose spot has the same value is selected again.
-                            TimeDelayed = ((ClusterItem)dataGridView_ClusterList.SelectedRows[0].Tag).ReceivedDateTime;
+                            SelectedReceivedDateTime = ((ClusterItem)dataGridView_ClusterList.SelectedRows[0].Tag).ReceivedDateTime;
                         }
                         catch
                         {
 
-                            TimeDelayed = 0;
+                            SelectedReceivedDateTime = 0;
                         }
                     }
                 }
@@ -286,13 +286,13 @@ namespace ClusterViewControl
                 myTempCluster.Sort();
                 
                 // Columns are built once. checkBox_LogVisualization_CheckedChanged clears
-                // myHide2Created so they are rebuilt, because the visibility of the log columns is
+                // myColumnsCreated so they are rebuilt, because the visibility of the log columns is
                 // only decided here. Each column's Name is the key later used in Cells[...], so
                 // every name used when filling rows must be created here.
-                if (!myHide2Created)
+                if (!myColumnsCreated)
                 {
                     I = 0;
-                    myHide2Created = true;
+                    myColumnsCreated = true;
                     dataGridView_ClusterList.Rows.Clear();
                     dataGridView_ClusterList.Columns.Clear();
                     
@@ -652,7 +652,7 @@ namespace ClusterViewControl
                 }
 
                 // Only the first row whose ReceivedDateTime equals the remembered value is
-                // reselected. If nothing was selected, TimeDelayed is 0, and a spot that carries 0
+                // reselected. If nothing was selected, SelectedReceivedDateTime is 0, and a spot that carries 0
                 // would be selected.
                 dataGridView_ClusterList.ClearSelection();
                 foreach (DataGridViewRow Z in dataGridView_ClusterList.Rows)
@@ -661,7 +661,7 @@ namespace ClusterViewControl
                     // ClusterItem is skipped.
                     if (Z.Tag.GetType() == typeof(ClusterItem))
                     {
-                        if (((ClusterItem)Z.Tag).ReceivedDateTime == TimeDelayed)
+                        if (((ClusterItem)Z.Tag).ReceivedDateTime == SelectedReceivedDateTime)
                         {
                             Z.Selected = true;
                             break;
@@ -680,7 +680,7 @@ namespace ClusterViewControl
 
                 // ForeColor and BackColor are passed by ref to MatchRule and are shared by every
                 // row. A row that matches uses whatever colours the matching rule wrote into them.
-                Boolean HasCharacters;
+                Boolean HasRanking;
                 Color ForeColor = Color.Black;
                 Color BackColor = Color.Orange;
                 ClusterItem N;
@@ -737,8 +737,8 @@ namespace ClusterViewControl
                     {
                         try
                         {
-                            HasCharacters = Int32.TryParse(Z.Cells[cRanking].Value.ToString(), out Int32 k);
-                            if (HasCharacters)
+                            HasRanking = Int32.TryParse(Z.Cells[cRanking].Value.ToString(), out Int32 k);
+                            if (HasRanking)
                             {
                                 // Only rankings from 1 to 100 are highlighted. For example, 37 is
                                 // coloured, while 0 and 150 are not.
@@ -1401,7 +1401,7 @@ namespace ClusterViewControl
         {
             try
             {
-                myHide2Created = false;
+                myColumnsCreated = false;
                 UpdateList();
             }
             catch
