@@ -259,7 +259,7 @@ namespace ActivationsControl
 						else
 						{
 							// Valid band
-							if (item.ValidBands.Count > 0 && !item.ValidBands.Contains(this._qsoBand.ToString()))
+							if (item.ValidBands.Count > 0 && !item.ValidBands.Contains(this._qsoBand))
 							{
 								continue;
 							}

@@ -157,7 +157,7 @@ namespace RSTControl
             // 
             // bDelete
             // 
-            this.bDelete.BackgroundImage = (System.Drawing.Image)ImageResources.Trashcan();
+            this.bDelete.BackgroundImage = ImageResources.Trashcan();
             this.bDelete.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch;
             this.bDelete.Font = new System.Drawing.Font("Microsoft Sans Serif", 8.25F);
             this.bDelete.ImeMode = System.Windows.Forms.ImeMode.NoControl;
@@ -171,7 +171,7 @@ namespace RSTControl
             // 
             // bNew
             // 
-            this.bNew.BackgroundImage = (System.Drawing.Image)ImageResources.DatabaseAdd();
+            this.bNew.BackgroundImage = ImageResources.DatabaseAdd();
             this.bNew.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch;
             this.bNew.Font = new System.Drawing.Font("Microsoft Sans Serif", 8.25F);
             this.bNew.ImeMode = System.Windows.Forms.ImeMode.NoControl;
@@ -210,7 +210,7 @@ namespace RSTControl
             // 
             // bOk
             // 
-            this.bOk.BackgroundImage = (System.Drawing.Image)ImageResources.Check();
+            this.bOk.BackgroundImage = ImageResources.Check();
             this.bOk.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch;
             this.bOk.DialogResult = System.Windows.Forms.DialogResult.OK;
             this.bOk.Font = new System.Drawing.Font("Microsoft Sans Serif", 8.25F);
@@ -225,7 +225,7 @@ namespace RSTControl
             // 
             // bTest
             // 
-            this.bTest.BackgroundImage = (System.Drawing.Image)ImageResources.Test();
+            this.bTest.BackgroundImage = ImageResources.Test();
             this.bTest.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom;
             this.bTest.Font = new System.Drawing.Font("Microsoft Sans Serif", 8.25F, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
             this.bTest.ImeMode = System.Windows.Forms.ImeMode.NoControl;
@@ -259,7 +259,7 @@ namespace RSTControl
             // 
             // bPattern
             // 
-            this.bPattern.BackgroundImage = (System.Drawing.Image)ImageResources.Apply();
+            this.bPattern.BackgroundImage = ImageResources.Apply();
             this.bPattern.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch;
             this.bPattern.Enabled = false;
             this.bPattern.Font = new System.Drawing.Font("Microsoft Sans Serif", 8.25F);
