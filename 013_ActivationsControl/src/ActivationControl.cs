@@ -622,7 +622,7 @@ namespace ActivationsControl
 		/// </summary>
 		/// <param name="sender">Standard AF parameter.</param>
 		/// <param name="e">Standard AF parameter.</param>
-		private void CblChosenReferences_RightClick(object sender, EventArgs e)
+		private void IButtonRemoveItemsClick(object sender, EventArgs e)
 		{
 			try
 			{
@@ -837,7 +837,7 @@ namespace ActivationsControl
 							List<string> comments = (List<string>)d.Argument;
 							LogOM.BL.ActivationManagement dataAccess = new LogOM.BL.ActivationManagement();
 
-							List<QsoActivation> settings = new List<QsoActivation>();
+							List<QsoActivation> foundReferences = new List<QsoActivation>();
 
 							// Create regex expression
 							// Simple shorthand expression
@@ -893,7 +893,7 @@ namespace ActivationsControl
 							}
 
 							// Filter from official calls
-							foreach (QsoActivationProgram calls in this._filteredActivationList)
+							foreach (QsoActivationProgram program in this._filteredActivationList)
 							{
 								// Check if cancelled
 								if (this._backgroundCheckComments.CancellationPending)
@@ -901,7 +901,7 @@ namespace ActivationsControl
 									return;
 								}
 
-								QsoActivationProgram selectedList = dataAccess.GetActivationProgram(calls.ActivationProgramCode, true);
+								QsoActivationProgram selectedList = dataAccess.GetActivationProgram(program.ActivationProgramCode, true);
 
 								foreach (QsoActivation item in selectedList.QsoActivationItems)
 								{
@@ -967,7 +967,7 @@ namespace ActivationsControl
 												{
 													if (commentValue == parsedComment.Item2)
 													{
-														settings.Add((QsoActivation)item.Clone());
+														foundReferences.Add((QsoActivation)item.Clone());
 														// The loop stops at the first matching comment, so
 														// one reference is added once even if several tokens
 														// match it. Duplicates across programs are removed
@@ -983,7 +983,7 @@ namespace ActivationsControl
 
 							// Result is set only when the scan completes. An early return on
 							// cancellation leaves it null.
-							d.Result = settings;
+							d.Result = foundReferences;
 						}
 						catch (Exception er)
 						{
@@ -1166,7 +1166,7 @@ namespace ActivationsControl
 			resources.ApplyResources(this._iButtonRemoveItems, "iButtonRemoveItems");
 			this._iButtonRemoveItems.Name = "iButtonRemoveItems";
 			this._iButtonRemoveItems.UseVisualStyleBackColor = true;
-			this._iButtonRemoveItems.Click += new System.EventHandler(this.CblChosenReferences_RightClick);
+			this._iButtonRemoveItems.Click += new System.EventHandler(this.IButtonRemoveItemsClick);
 			// 
 			// iButtonAddActivation
 			// 
