@@ -51,9 +51,9 @@ namespace IOTAControl
             this.cbGroup.FormattingEnabled = true;
             resources.ApplyResources(this.cbGroup, "cbGroup");
             this.cbGroup.Name = "cbGroup";
-            this.cbGroup.SelectedIndexChanged += new System.EventHandler(this.cbGroup_Enter);
-            this.cbGroup.Enter += new System.EventHandler(this.label1_EnabledChanged);
-            this.cbGroup.Leave += new System.EventHandler(this.label1_Leave);
+            this.cbGroup.SelectedIndexChanged += new System.EventHandler(this.cbGroup_SelectedIndexChanged);
+            this.cbGroup.Enter += new System.EventHandler(this.cbGroup_Enter);
+            this.cbGroup.Leave += new System.EventHandler(this.cbGroup_Leave);
             // 
             // cbIsland
             // 
@@ -61,9 +61,9 @@ namespace IOTAControl
             this.cbIsland.FormattingEnabled = true;
             resources.ApplyResources(this.cbIsland, "cbIsland");
             this.cbIsland.Name = "cbIsland";
-            this.cbIsland.SelectedIndexChanged += new System.EventHandler(this.cbIsland_Enter);
-            this.cbIsland.Enter += new System.EventHandler(this.label2_EnabledChanged);
-            this.cbIsland.Leave += new System.EventHandler(this.label2_Leave);
+            this.cbIsland.SelectedIndexChanged += new System.EventHandler(this.cbIsland_SelectedIndexChanged);
+            this.cbIsland.Enter += new System.EventHandler(this.cbIsland_Enter);
+            this.cbIsland.Leave += new System.EventHandler(this.cbIsland_Leave);
             // 
             // labelInfo
             // 

@@ -150,7 +150,7 @@ namespace IOTAControl
             }
         }
 
-        private void cbGroup_Enter(object sender, EventArgs e)
+        private void cbGroup_SelectedIndexChanged(object sender, EventArgs e)
         {
             // Bound to SelectedIndexChanged, so every change of group rebuilds the island list.
             FillIsalandComboBox();
@@ -200,7 +200,7 @@ namespace IOTAControl
             cbIsland.SelectedIndex = 0;
         }
 
-        private void cbIsland_Enter(object sender, EventArgs e)
+        private void cbIsland_SelectedIndexChanged(object sender, EventArgs e)
         {
             try
             {
@@ -256,24 +256,24 @@ namespace IOTAControl
             if (labelKey.Text.Length > 1) { MessageBox.Show(labelKey.Text); }
         }
 
-        private void label1_EnabledChanged(object sender, EventArgs e)
+        private void cbGroup_Enter(object sender, EventArgs e)
         {
-            // Attached to the combo box Enter event, not to EnabledChanged, so the label turns red
+            // Attached to the combo box Enter event, so the label turns red
             // while the group list has focus.
             label1.ForeColor = Color.Red;
         }
 
-        private void label1_Leave(object sender, EventArgs e)
+        private void cbGroup_Leave(object sender, EventArgs e)
         {
             label1.ForeColor = SystemColors.ControlText;
         }
 
-        private void label2_EnabledChanged(object sender, EventArgs e)
+        private void cbIsland_Enter(object sender, EventArgs e)
         {
             label2.ForeColor = Color.Red;
         }
 
-        private void label2_Leave(object sender, EventArgs e)
+        private void cbIsland_Leave(object sender, EventArgs e)
         {
             label2.ForeColor = SystemColors.ControlText;
         }
