@@ -564,13 +564,13 @@ namespace LogOM.BL
                 pattern += @"|Failed";
                 pattern += @"|Stop";
                 Regex rg = new Regex(pattern, RegexOptions.Compiled | RegexOptions.IgnoreCase | RegexOptions.Singleline);
-                Match foo = rg.Match(rx.Replace(@"RPRT 0", string.Empty));
-                if (foo.Success && !isMode)
+                Match match = rg.Match(rx.Replace(@"RPRT 0", string.Empty));
+                if (match.Success && !isMode)
                 {
                     _dataReceived = true;
                     _watchDog = 0;
 
-                        string tempValue = foo.Groups["v"].ToString();
+                        string tempValue = match.Groups["v"].ToString();
                         decimal tempFrequency = Decimal.Parse(tempValue) / 1000M;
                         if (tempFrequency != _radioInformations.Frequency)
                         {
@@ -587,14 +587,14 @@ namespace LogOM.BL
                         pattern = @"Mode: (?<v>[\S]*?)($|\n)";
                         pattern += @"|Passband: (?<p>\d{1,9})";
                         rg = new Regex(pattern, RegexOptions.Compiled | RegexOptions.IgnoreCase | RegexOptions.Singleline);
-                        foo = rg.Match(rx.Replace(@"RPRT 0", string.Empty));
+                        match = rg.Match(rx.Replace(@"RPRT 0", string.Empty));
 
-                        if (foo.Success)
+                        if (match.Success)
                         {
                             _dataReceived = true;
                             _watchDog = 0;
 
-                            string tempMode = foo.Groups["v"].ToString();
+                            string tempMode = match.Groups["v"].ToString();
                             if (_radioInformations.Mode != tempMode)
                             {
                                 _radioInformations.Mode = tempMode;
