@@ -72,12 +72,11 @@ namespace LogOM.BL
 
                 pdfDocument doc = new pdfDocument("Log4OM", "Paolo Verdi");
 
-                // The variables below are named as they stand. Note which format field feeds each
-                // one: the first argument of addPage comes from PageHeight, and the second from
-                // PageWidth.
-                var pageHeight = CmToPoints(lfor.PageWidth);
-                var labelWidth = CmToPoints(lfor.PageHeight);
-                var pageWidth = CmToPoints(lfor.labelWidth);
+                // Each variable below holds the format field of the same name, in points. The
+                // first argument of addPage is the page height, and the second the page width.
+                var pageWidth = CmToPoints(lfor.PageWidth);
+                var pageHeight = CmToPoints(lfor.PageHeight);
+                var labelWidth = CmToPoints(lfor.labelWidth);
                 var labelHeight = CmToPoints(lfor.labelHeight);
                 var topMargin = CmToPoints(lfor.TopMargin);
                 var leftMargin = CmToPoints(lfor.LeftMargin);
@@ -95,7 +94,7 @@ namespace LogOM.BL
                 // position of a page, that page stays empty in the PDF.
                 do
                 {
-                    currentPage = doc.addPage(labelWidth, pageHeight);
+                    currentPage = doc.addPage(pageHeight, pageWidth);
 
                     for (int rows = 1; rows <= lfor.Rows; rows++)
                     {
@@ -106,7 +105,7 @@ namespace LogOM.BL
                             // columns, column 3 moves 4 points in normal order. In inverted order,
                             // column 1 moves 4 points and column 3 does not move. A
                             // non-proportional correction moves every column by the same amount.
-                            posx = (leftMargin + ((cols - 1)*pageWidth));
+                            posx = (leftMargin + ((cols - 1)*labelWidth));
                             if (lfor.HorizontalProportional)
                             {
                                 if (lfor.HorizontalInverted)
@@ -127,7 +126,7 @@ namespace LogOM.BL
                             // down from the page top. Label content is then drawn at smaller y
                             // below posy. The vertical correction follows the same proportional or
                             // inverted rule as the horizontal one.
-                            posy = (labelWidth - printerTopMargin - topMargin - ((rows - 1)*labelHeight));
+                            posy = (pageHeight - printerTopMargin - topMargin - ((rows - 1)*labelHeight));
                             if (lfor.VerticalProportional)
                             {
                                 if (lfor.VerticalInverted)
@@ -163,7 +162,7 @@ namespace LogOM.BL
                                 // Column offsets below are percentages of 95% of the label width.
                                 // For example, a 200-point label gives a5 = 190, so Time starts at
                                 // 57 points and RST at 152 points.
-                                var a5 = (int) (pageWidth*0.95);
+                                var a5 = (int) (labelWidth*0.95);
 
                                 currentPage.addText(
                                     ls.TheQSODataList[0].StationCallsign + " running QSL Manager Software Log4OM",
@@ -171,20 +170,20 @@ namespace LogOM.BL
 
                                 if (blackWhite)
                                 {
-                                    currentPage.addText(ls.TheQSLOperators[0].Call, (posx + (pageWidth/2)),
+                                    currentPage.addText(ls.TheQSLOperators[0].Call, (posx + (labelWidth/2)),
                                                         (posy - (baseFontSize*2)), predefinedFont.csHelvetica,
                                                         baseFontSize*2);
                                 }
                                 else
                                 {
-                                    currentPage.addText(ls.TheQSLOperators[0].Call, (posx + (pageWidth/2)),
+                                    currentPage.addText(ls.TheQSLOperators[0].Call, (posx + (labelWidth/2)),
                                                         (posy - (baseFontSize*2)), predefinedFont.csHelvetica,
                                                         (baseFontSize*2), new pdfColor(predefinedColor.Red));
                                 }
 
                                 // Rule under the header line, three font sizes below the label
                                 // top.
-                                currentPage.drawLine((posx + 10), (posy - (baseFontSize*3)), (posx + pageWidth - 20),
+                                currentPage.drawLine((posx + 10), (posy - (baseFontSize*3)), (posx + labelWidth - 20),
                                                      (posy - (baseFontSize*3)));
 
                                 // Row j is drawn at 5 + j font sizes down, under one line of
@@ -270,7 +269,7 @@ namespace LogOM.BL
                                             if (blackWhite)
                                             {
                                                 currentPage.addText(ls.TheQSLOperators[0].Manager,
-                                                                    (posx + (pageWidth/2)),
+                                                                    (posx + (labelWidth/2)),
                                                                     (posy -
                                                                      (baseFontSize*(5 + (ls.TheQSODataList.Count))) - 5),
                                                                     predefinedFont.csHelvetica, baseFontSize + 3);
@@ -278,7 +277,7 @@ namespace LogOM.BL
                                             else
                                             {
                                                 currentPage.addText(ls.TheQSLOperators[0].Manager,
-                                                                    (posx + (pageWidth/2)),
+                                                                    (posx + (labelWidth/2)),
                                                                     (posy -
                                                                      (baseFontSize*(5 + (ls.TheQSODataList.Count))) - 5),
                                                                     predefinedFont.csHelvetica, baseFontSize + 3,
@@ -301,7 +300,7 @@ namespace LogOM.BL
                                             if (blackWhite)
                                             {
                                                 currentPage.addText(ls.TheQSLOperators[0].Manager,
-                                                                    (posx + (pageWidth/2)),
+                                                                    (posx + (labelWidth/2)),
                                                                     (posy -
                                                                      (baseFontSize*(5 + (ls.TheQSODataList.Count))) - 5),
                                                                     predefinedFont.csHelvetica, baseFontSize + 3);
@@ -309,7 +308,7 @@ namespace LogOM.BL
                                             else
                                             {
                                                 currentPage.addText(ls.TheQSLOperators[0].Manager,
-                                                                    (posx + (pageWidth/2)),
+                                                                    (posx + (labelWidth/2)),
                                                                     (posy -
                                                                      (baseFontSize*(5 + (ls.TheQSODataList.Count))) - 5),
                                                                     predefinedFont.csHelvetica, baseFontSize + 3,
@@ -576,10 +575,10 @@ namespace LogOM.BL
 
                 pdfDocument doc = new pdfDocument("Log4OM", "Paolo Verdi");
 
-                var pageHeight = CmToPoints(labelFormat.PageWidth);
-                var labelWidth = CmToPoints(labelFormat.PageHeight);
-                currentPage = doc.addPage(labelWidth, pageHeight);
-                var pageWidth = CmToPoints(labelFormat.labelWidth);
+                var pageWidth = CmToPoints(labelFormat.PageWidth);
+                var pageHeight = CmToPoints(labelFormat.PageHeight);
+                currentPage = doc.addPage(pageHeight, pageWidth);
+                var labelWidth = CmToPoints(labelFormat.labelWidth);
                 var labelHeight = CmToPoints(labelFormat.labelHeight);
                 var TopMargin = CmToPoints(labelFormat.TopMargin);
                 var LeftMargin = CmToPoints(labelFormat.LeftMargin);
@@ -592,7 +591,7 @@ namespace LogOM.BL
                     for (var cols = 1; cols <= labelFormat.Columns; cols++)
                     {
 
-                        posx = (LeftMargin + ((cols - 1) * pageWidth));
+                        posx = (LeftMargin + ((cols - 1) * labelWidth));
                         if (labelFormat.HorizontalProportional)
                         {
                             if (labelFormat.HorizontalInverted)
@@ -609,7 +608,7 @@ namespace LogOM.BL
                             posx = posx + corrHor;
                         }
 
-                        posy = (labelWidth - printerTopMargin - TopMargin - ((rows - 1) * labelHeight));
+                        posy = (pageHeight - printerTopMargin - TopMargin - ((rows - 1) * labelHeight));
                         if (labelFormat.VerticalProportional)
                         {
                             if (labelFormat.VerticalInverted)
@@ -629,26 +628,26 @@ namespace LogOM.BL
                         // Here the columns use integer tenths of 95% of the width, with no
                         // percentages. For example, a5 = 190 gives 19*3 = 57 for Time and 19*9 =
                         // 171 for RST.
-                        var a5 = (int)(pageWidth * 0.95);
+                        var a5 = (int)(labelWidth * 0.95);
                         // Placeholder offsets are fixed point values that do not depend on a font
                         // size, so the sample shows where the text starts, not how many lines fit.
                         currentPage.addText("my", (posx + 10), (posy - 10), predefinedFont.csHelvetica, 4);
                         if(BlackWhite)
                         {
-                            currentPage.addText("QSL", (posx + (pageWidth / 2)), (posy - 10), predefinedFont.csHelvetica, 9);
+                            currentPage.addText("QSL", (posx + (labelWidth / 2)), (posy - 10), predefinedFont.csHelvetica, 9);
                         }
                         else
                         {
-                        currentPage.addText("QSL", (posx + (pageWidth / 2)), (posy - 10), predefinedFont.csHelvetica, 9, new pdfColor(predefinedColor.Red));
+                        currentPage.addText("QSL", (posx + (labelWidth / 2)), (posy - 10), predefinedFont.csHelvetica, 9, new pdfColor(predefinedColor.Red));
                         }
 
                         if(BlackWhite)
                         {
-                            currentPage.drawLine((posx + 10), (posy - 15), (posx + pageWidth - 20), (posy - 15));
+                            currentPage.drawLine((posx + 10), (posy - 15), (posx + labelWidth - 20), (posy - 15));
                         }
                         else
                         {
-                            currentPage.drawLine((posx + 10), (posy - 15), (posx + pageWidth - 20), (posy - 15),
+                            currentPage.drawLine((posx + 10), (posy - 15), (posx + labelWidth - 20), (posy - 15),
                             new pdfColor(predefinedColor.Gray));
                         }
 

@@ -189,16 +189,15 @@ namespace LogOM.BL
             LogWriter.Write(ResourceStrings2.LoadString(-1311029456), LogWriter.Log4OmLogLevel.Information);
             try
             {
-                int pageHeigth = 595;
-                int pageWidth = 842;
+                int pageWidth = 595;
+                int pageHeigth = 842;
                 pdfDocument myDoc;
                 myDoc = new pdfDocument(ResourceStrings2.LoadString(-1311029488), ResourceStrings2.LoadString(-1311004507));
                 pdfTable table;
                 foreach (UserConfiguration userConfiguration in userConfigurations)
                 {
-                    // Here width is passed before height, which is the reverse of the order used
-                    // in PrintLogbook.
-                    pdfPage coverPage = myDoc.addPage(pageWidth, pageHeigth);
+                    // Unlike PrintLogbook's landscape pages, these pages are portrait.
+                    pdfPage coverPage = myDoc.addPage(pageHeigth, pageWidth);
                     coverPage.addText(ResourceStrings2.LoadString(-1311029276), 50, 750, Enumerators.predefinedFont.csHelvetica, 20);
                     coverPage.addText(Storage.Storage.TheResourceStrings.GetString(ResourceStrings2.LoadString(-1311030216)) + ResourceStrings2.LoadString(-1311001887) + DateTime.Now, 50, 730, Enumerators.predefinedFont.csHelvetica, 10);
                     coverPage.addText(ResourceStrings2.LoadString(-1311030264) + Assembly.GetExecutingAssembly().GetName().Version + ResourceStrings2.LoadString(-1311001887) + userConfiguration.UserConfigDescription, 50, 30, Enumerators.predefinedFont.csHelvetica, 8);
