@@ -2434,23 +2434,23 @@ namespace LogOM.BL
                         }
 
                         Dictionary<int, int> myIndexes = new Dictionary<int, int>();
-                        lastIndex = 0;
                         firstIndex = 0;
+                        lastIndex = 0;
                         index = 0;
                         do
                         {
                             if (mString.IndexOf('"', index) > 0)
                             {
-                                lastIndex = mString.IndexOf('"', index);
-                                index = lastIndex;
-                                firstIndex = mString.IndexOf('"', index + 1);
+                                firstIndex = mString.IndexOf('"', index);
+                                index = firstIndex;
+                                lastIndex = mString.IndexOf('"', index + 1);
 
-                                if (firstIndex > lastIndex)
+                                if (lastIndex > firstIndex)
                                 {
-                                    myIndexes.Add(lastIndex, firstIndex);
+                                    myIndexes.Add(firstIndex, lastIndex);
                                 }
 
-                                index = firstIndex + 1;
+                                index = lastIndex + 1;
                             }
                         }
                         while (mString.IndexOf('"', index) > 0);
