@@ -1721,14 +1721,14 @@ namespace LogOM.BL
             }
         }
 
-        private void ActualSaveAward(object labFormat, string fileName)
+        private void ActualSaveAward(object awards, string fileName)
         {
             try
             {
                 using (System.IO.Stream pStream = File.Open(fileName, FileMode.Create))
                 {
                     XmlSerializer xmlSerializer = new XmlSerializer(typeof(BE.Awards));
-                    xmlSerializer.Serialize(pStream, labFormat);
+                    xmlSerializer.Serialize(pStream, awards);
                     pStream.Close();
                 }
             }
@@ -1797,7 +1797,7 @@ namespace LogOM.BL
             }
         }
 
-        private void ActualSaveQueryParametersSet(object labFormat, string fileName)
+        private void ActualSaveQueryParametersSet(object queryParametersSet, string fileName)
         {
             try
             {
@@ -1809,7 +1809,7 @@ namespace LogOM.BL
                 using (System.IO.Stream pStream = File.Open(fileName, FileMode.Create))
                 {
                     BinaryFormatter bFormatter = new BinaryFormatter();
-                    bFormatter.Serialize(pStream, labFormat);
+                    bFormatter.Serialize(pStream, queryParametersSet);
                     pStream.Close();
                 }
             }
@@ -2088,14 +2088,14 @@ namespace LogOM.BL
             }
         }
 
-        private void ActualSaveMostWanted(object labFormat, string fileName)
+        private void ActualSaveMostWanted(object mostWantedRanking, string fileName)
         {
             try
             {
                 using (System.IO.Stream pStream = File.Open(fileName, FileMode.Create))
                 {
                     XmlSerializer xmlSerializer = new XmlSerializer(typeof(MostWantedRanking));
-                    xmlSerializer.Serialize(pStream, labFormat);
+                    xmlSerializer.Serialize(pStream, mostWantedRanking);
                     pStream.Close();
                 }
             }
@@ -2165,14 +2165,14 @@ namespace LogOM.BL
             }
         }
 
-        private void ActualSaveRegExpFilters(object labFormat)
+        private void ActualSaveRegExpFilters(object regExpFilters)
         {
             try
             {
                 using (System.IO.Stream pStream = File.Open(Constants.Log4OMFolder + "\\RegExpFilters.dat", FileMode.Create))
                 {
                     BinaryFormatter bFormatter = new BinaryFormatter();
-                    bFormatter.Serialize(pStream, labFormat);
+                    bFormatter.Serialize(pStream, regExpFilters);
                     pStream.Close();
                 }
             }
