@@ -103,7 +103,7 @@ namespace LogOM.BL
                     }
                 }
 
-                string opName = "";
+                string state = "";
                 // The callsign's fields are the children of the reply's Callsign element.
                 xRoot = xRoot["Callsign", QRZSearchNamespace];
                 
@@ -164,12 +164,11 @@ namespace LogOM.BL
                     count = qso.Address.Length;
                 }
 
-                // The state is appended with ". " instead of " - "; opName is only a scratch
-                // variable here.
-                opName = Functions.GetXMLKey(xRoot, "ns:state", nsmanager);
-                if (!string.IsNullOrEmpty(opName))
+                // The state is appended with ". " instead of " - ".
+                state = Functions.GetXMLKey(xRoot, "ns:state", nsmanager);
+                if (!string.IsNullOrEmpty(state))
                 {
-                    qso.Address += opName + ". ";
+                    qso.Address += state + ". ";
                     count = qso.Address.Length;
                 }
 
