@@ -364,7 +364,7 @@ namespace LogOM.BL
             try
             {
                 var radius = radiusRatio(imageW.Width);
-                using (var Imageimage = Graphics.FromImage(imageW))
+                using (var imageGraphics = Graphics.FromImage(imageW))
                 {
                     var clusterBrush = new SolidBrush(Color.Red);
                     var pWhite = new Pen(Color.White);
@@ -396,10 +396,10 @@ namespace LogOM.BL
                             if (!exists)
                             {
                                 addLocator.Add(item.Locator);
-                                Imageimage.FillRectangle(clusterBrush, (int)myCoords.Long - radius,
+                                imageGraphics.FillRectangle(clusterBrush, (int)myCoords.Long - radius,
                                                     (int)myCoords.Lat - radius,
                                                     (radius * 2) + 1, (radius * 2) + 1);
-                                Imageimage.DrawRectangle(pWhite, (int)myCoords.Long - radius, (int)myCoords.Lat - radius,
+                                imageGraphics.DrawRectangle(pWhite, (int)myCoords.Long - radius, (int)myCoords.Lat - radius,
                                                     (radius * 2) + 1, (radius * 2) + 1);
                             }
 
@@ -428,7 +428,7 @@ namespace LogOM.BL
 
                                 if (addFactor <= 5)
                                 {
-                                    Imageimage.FillEllipse(onlineBrush, (int)myCoords.Long - (radius * 8),
+                                    imageGraphics.FillEllipse(onlineBrush, (int)myCoords.Long - (radius * 8),
                                                (int)myCoords.Lat - (radius * 8),
                                                (radius * 16) + 1, (radius * 16) + 1);
                                 }
@@ -436,7 +436,7 @@ namespace LogOM.BL
 
                             if (item.Highlighted)
                             {
-                                Imageimage.FillEllipse(highlightBrush, (int)myCoords.Long - (radius * 4),
+                                imageGraphics.FillEllipse(highlightBrush, (int)myCoords.Long - (radius * 4),
                                                        (int)myCoords.Lat - (radius * 4),
                                                        (radius * 8) + 1, (radius * 8) + 1);
                             }
