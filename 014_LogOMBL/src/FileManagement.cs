@@ -22,7 +22,7 @@ namespace LogOM.BL
     public class FileManagement
     {
         public EventArgs EventData;
-        private bool run;
+        private bool report;
         private string downloadUrl = string.Empty;
 
         public FileManagement()
@@ -2737,7 +2737,7 @@ namespace LogOM.BL
         {
             try
             {
-                this.run = report;
+                this.report = report;
 
                 LogWriter.Write("FileManagement:UpdateActivationList START", LogWriter.Log4OmLogLevel.DEBUG);
 
@@ -2854,7 +2854,7 @@ namespace LogOM.BL
                         else
                         {
                             LogWriter.Write("FileManagement:UpdateActivationList no new update available", LogWriter.Log4OmLogLevel.DEBUG);
-                            if (this.run)
+                            if (this.report)
                             {
                                 Storage.RaisePopupMessage("No update available", "Award update");
                             }
@@ -2895,7 +2895,7 @@ namespace LogOM.BL
             try
             {
                 LogWriter.Write("FileManagement:UpdateActivationWorker completed", LogWriter.Log4OmLogLevel.DEBUG);
-                if (this.run == true)
+                if (this.report == true)
                 {
                     Storage.RaisePopupMessage("Award packages updated", "Award update");
                 }
