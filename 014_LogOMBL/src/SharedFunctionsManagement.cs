@@ -329,11 +329,11 @@ namespace LogOM.BL
 
             ExceptionRecord exceptionRecord;
             bool correctDateTime;
-            double wrkNumberQsl;
+            double wrkNumber;
             string wrkLatitude;
             string wrkLongitude;
-            string wrkLatDegree;
-            string wrkLongDegree;
+            string wrkDegrees;
+            string wrkMinutes;
 
 
             ///ClubLog Exceptions Lookup
@@ -380,33 +380,33 @@ namespace LogOM.BL
                                 // minutes part, padded to four characters, and the rest, without
                                 // the minus sign, becomes the degrees. For example, 5150 gives
                                 // 51º5000'N and -3420 gives 34º2000'S.
-                                wrkNumberQsl = exceptionRecord.Latitude;
-                                wrkLatitude = wrkNumberQsl.ToString();
+                                wrkNumber = exceptionRecord.Latitude;
+                                wrkLatitude = wrkNumber.ToString();
                                 // If the number has fewer than two digits, Substring throws, and
                                 // the empty catch leaves Latitude and Longitude unset.
-                                wrkLongDegree = wrkLatitude.Substring(wrkLatitude.Length - 2, 2).PadRight(4, '0');
-                                wrkLatDegree = wrkLatitude.Substring(0, wrkLatitude.Length - 2).Replace("-", string.Empty);
+                                wrkMinutes = wrkLatitude.Substring(wrkLatitude.Length - 2, 2).PadRight(4, '0');
+                                wrkDegrees = wrkLatitude.Substring(0, wrkLatitude.Length - 2).Replace("-", string.Empty);
                                 if (wrkLatitude.Contains("-"))
                                 {
-                                    country.Latitude = wrkLatDegree + "º" + wrkLongDegree + "'S";
+                                    country.Latitude = wrkDegrees + "º" + wrkMinutes + "'S";
                                 }
                                 else
                                 {
-                                    country.Latitude = wrkLatDegree + "º" + wrkLongDegree + "'N";
+                                    country.Latitude = wrkDegrees + "º" + wrkMinutes + "'N";
                                 }
                                 // The longitude uses the same split as the latitude. A minus sign
                                 // gives W, otherwise E.
                                 wrkLongitude = exceptionRecord.Longitude.ToString();
-                                wrkLongDegree = wrkLongitude.Substring(wrkLongitude.Length - 2, 2).PadRight(4, '0');
-                                wrkLatDegree = wrkLongitude.Substring(0, wrkLongitude.Length - 2).Replace("-", string.Empty);
+                                wrkMinutes = wrkLongitude.Substring(wrkLongitude.Length - 2, 2).PadRight(4, '0');
+                                wrkDegrees = wrkLongitude.Substring(0, wrkLongitude.Length - 2).Replace("-", string.Empty);
 
                                 if (wrkLongitude.Contains("-"))
                                 {
-                                    country.Longitude = wrkLatDegree + "º" + wrkLongDegree + "'W";
+                                    country.Longitude = wrkDegrees + "º" + wrkMinutes + "'W";
                                 }
                                 else
                                 {
-                                    country.Longitude = wrkLatDegree + "º" + wrkLongDegree + "'E";
+                                    country.Longitude = wrkDegrees + "º" + wrkMinutes + "'E";
                                 }
                             }
                             catch
@@ -421,20 +421,20 @@ namespace LogOM.BL
                     ///ZoneException Lookup
                     try
                     {
-                        wrkNumberQsl = 0;
+                        wrkNumber = 0;
                         if (historic)
                         {
-                            wrkNumberQsl = Storage.Storage.TheClubLogDatabase.GetZoneException(fullCallsign, date);
+                            wrkNumber = Storage.Storage.TheClubLogDatabase.GetZoneException(fullCallsign, date);
                         }
                         else
                         {
-                            wrkNumberQsl = Storage.Storage.TheClubLogDatabase.GetActualZoneException(fullCallsign);
+                            wrkNumber = Storage.Storage.TheClubLogDatabase.GetActualZoneException(fullCallsign);
                         }
                         // A positive ClubLog zone exception overrides the CQ zone from the
                         // exception record.
-                        if (wrkNumberQsl > 0)
+                        if (wrkNumber > 0)
                         {
-                            country.CqZone = wrkNumberQsl.ToString();
+                            country.CqZone = wrkNumber.ToString();
                         }
                     }
                     catch
