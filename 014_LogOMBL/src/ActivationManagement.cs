@@ -31,8 +31,7 @@ namespace LogOM.BL
         {
             // Every method opens a fresh connection on this file; the database lives in the
             // application's data folder.
-            string connString = @"Data Source=" + Constants.Log4OMFolder + @"\LogOM.sqlite";
-            return connString;
+            return @"Data Source=" + Constants.Log4OMFolder + @"\LogOM.sqlite";
         }
 
         /// <summary>
@@ -603,11 +602,10 @@ namespace LogOM.BL
             // The column order here is a contract: FillActivationObject reads these fifteen
             // columns by position, ActivationProgramCode at 0 through GridSquares at 14, so any
             // change must be mirrored there.
-            string query = "SELECT ActivationProgramCode,  ActivationCode,  CustomAward,  Dxcc,  ActivationCodeDescription "
+            return "SELECT ActivationProgramCode,  ActivationCode,  CustomAward,  Dxcc,  ActivationCodeDescription "
                            + ", ActivationCodeGroup,  ActivationCodeSubGroup,  ActivationScore,  ActivationBonusScore,  ActivationNote,  Valid,  ValidFrom,  ValidTo, "
                            + " ActivatorCalls, GridSquares "
                            + " From QsoActivationsItems";
-            return query;
         }
 
         /// <summary>
@@ -621,11 +619,10 @@ namespace LogOM.BL
             // The column order here is a contract: FillActivationProgramObject reads these columns
             // by position, so adding, removing or reordering a column means updating that reader
             // in step.
-            string query = "SELECT ActivationProgramCode, LastUpdate,ProgramUrl,ValidBands, RegExpSearch, CustomAward, "
+            return "SELECT ActivationProgramCode, LastUpdate,ProgramUrl,ValidBands, RegExpSearch, CustomAward, "
                            + "ActivationProgramDescription, DxccList, IsPhone, IsCw, IsDigital,ValidFrom,ValidTo,"
                            + "ActivationByCalls,Author "
                            + "From QsoActivationsPrograms";
-            return query;
         }
 
         /// <summary>
@@ -639,7 +636,7 @@ namespace LogOM.BL
             // The placeholders are positional "?" markers, so the names given to AddWithValue in
             // AddParametersActivationProgram do not bind anything. Only the order in which the
             // parameters are added must match this column list: 15 columns, 15 markers.
-            string query = "INSERT INTO QsoActivationsPrograms("
+            return "INSERT INTO QsoActivationsPrograms("
 
                            + "ActivationProgramCode, LastUpdate, ProgramUrl, ValidBands, RegExpSearch, CustomAward, "
                            + "ActivationProgramDescription, DxccList, IsPhone, IsCw, IsDigital, ValidFrom, ValidTo, "
@@ -649,7 +646,6 @@ namespace LogOM.BL
                            + "?,?,?,?,?,?,"
                            + "?,?,?,?,?,?,?,?,?"
                            + ")";
-            return query;
         }
 
         /// <summary>
@@ -663,7 +659,7 @@ namespace LogOM.BL
             // The placeholders are positional "?" markers, so AddParametersActivationItem must add
             // its 15 values in exactly this column order. The parameter names play no part in
             // binding.
-            string query = "INSERT INTO QsoActivationsItems("
+            return "INSERT INTO QsoActivationsItems("
 
                            + "ActivationProgramCode, ActivationCode, CustomAward, Dxcc, ActivationCodeDescription, "
                            + "ActivationCodeGroup, ActivationCodeSubGroup, ActivationScore, ActivationBonusScore, "
@@ -674,7 +670,6 @@ namespace LogOM.BL
                            + "?,?,?,?,?,?,"
                            + "?,?,?"
                            + ")";
-            return query;
         }
 
         /// <summary>

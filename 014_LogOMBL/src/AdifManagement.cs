@@ -604,10 +604,9 @@ namespace LogOM.BL
                     // is taken, so the length matches the text written. For example, " A<B " is
                     // written as "A B" with length 3.
                     element = element.Trim().Replace('<', ' ').Replace('>', ' ');
-                    string toreturn = Constants.ADIFV_SEP_CHAR + header.ToUpper().Trim() +
+                    return Constants.ADIFV_SEP_CHAR + header.ToUpper().Trim() +
                            Constants.ADIFV_SEPARATOR + element.Length.ToString() +
                            Constants.ADIF_SEP_CHAR_CLOSE + element + Constants.ADIFV_RECORD_SEPARATOR;
-                    return toreturn;
                 }
             }
             catch
@@ -725,9 +724,8 @@ namespace LogOM.BL
                 // written even when the list is empty, with length 0.
                 temp = Functions.ListToString(element, ';');
                 temp = temp.Trim().Replace(Constants.ADIFV_SEP_CHAR, string.Empty).Replace(Constants.ADIF_SEP_CHAR_CLOSE, string.Empty);
-                string toreturn = Constants.ADIFV_SEP_TAG + header.ToUpper().Trim() + Constants.ADIFV_SEPARATOR + temp.Length.ToString() +
+                return Constants.ADIFV_SEP_TAG + header.ToUpper().Trim() + Constants.ADIFV_SEPARATOR + temp.Length.ToString() +
                        Constants.ADIF_SEP_CHAR_CLOSE + temp + Constants.ADIFV_RECORD_SEPARATOR;
-                return toreturn;
             }
             catch
             {
@@ -752,10 +750,9 @@ namespace LogOM.BL
             else
             {
                 element = element.Trim().Replace('<', ' ').Replace('>', ' ');
-                string toreturn = Constants.ADIFV_SEP_TAG + header.ToUpper().Trim() +
+                return Constants.ADIFV_SEP_TAG + header.ToUpper().Trim() +
                        Constants.ADIFV_SEPARATOR + element.Length.ToString() +
                        Constants.ADIF_SEP_CHAR_CLOSE + element + Constants.ADIFV_RECORD_SEPARATOR;
-                return toreturn;
             }
         }
 

@@ -302,8 +302,7 @@ namespace LogOM.BL
                 openFileStream = File.Open(fileName, System.IO.FileMode.Open, System.IO.FileAccess.Read);
                 BinaryFormatter bFormatter = new BinaryFormatter();
 
-                ProgramConfiguration objectFromFile = (ProgramConfiguration)bFormatter.Deserialize(openFileStream);
-                return objectFromFile;
+                return (ProgramConfiguration)bFormatter.Deserialize(openFileStream);
             }
             catch (Exception ex)
             {
@@ -1492,8 +1491,7 @@ namespace LogOM.BL
                             File.Delete(fileName);
                         }
 
-                        ViewConfigurations result = this.ActualLoadViewConfiguration(configType, true);
-                        return result;
+                        return this.ActualLoadViewConfiguration(configType, true);
                     }
                     catch (Exception ex1)
                     {

@@ -288,9 +288,7 @@ namespace LogOM.BL
                 // in radians.
                 double sinC = Math.Atan(Math.Abs(Math.Sqrt(1 - cosC * cosC) / cosC)); if (cosC < 0) { sinC = Math.PI - sinC; }
                 // Example: a central angle of pi/2 gives 6367 * 1.5708, which is about 10001 km.
-                double dist = 6367 * sinC;
-
-                return dist;
+                return 6367 * sinC;
             }
             catch
             {
@@ -335,9 +333,7 @@ namespace LogOM.BL
                 // degrees.
                 if (cosAz < 0) { cosAz += 2 * Math.PI; }
 
-                double az = RadToDeg(cosAz);
-
-                return az;
+                return RadToDeg(cosAz);
             }
             catch
             {

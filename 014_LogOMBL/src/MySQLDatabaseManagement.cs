@@ -3690,8 +3690,7 @@ namespace LogOM.BL
 
         private string GetQsoDeleteSql()
         {
-            string sql = "DELETE FROM log WHERE Id = @Id";
-            return sql;
+            return "DELETE FROM log WHERE Id = @Id";
         }
 
         #endregion

@@ -37,8 +37,7 @@ namespace LogOM.BL
             // Journal and synchronous writes are off. With no rollback journal, SQLite cannot
             // reliably undo a transaction, so the Rollback calls in SaveLog and MergeLogs cannot
             // be counted on to restore the file. BinaryGUID=False stores GUIDs as text.
-            string conStr = "Data Source=" + Storage.Storage.TheUserConfiguration.DbConfiguration.Path + ";Version=3;BinaryGUID=False;Journal Mode=Off;Synchronous=Off;";
-            return conStr;
+            return "Data Source=" + Storage.Storage.TheUserConfiguration.DbConfiguration.Path + ";Version=3;BinaryGUID=False;Journal Mode=Off;Synchronous=Off;";
         }
 
         public override DatabaseTypes GetDatabaseType()
