@@ -22,7 +22,7 @@ namespace LogOM.BL
     public class FileManagement
     {
         public EventArgs EventData;
-        private bool run;
+        private bool report;
         private string downloadUrl = string.Empty;
 
         public FileManagement()
@@ -302,8 +302,7 @@ namespace LogOM.BL
                 openFileStream = File.Open(fileName, System.IO.FileMode.Open, System.IO.FileAccess.Read);
                 BinaryFormatter bFormatter = new BinaryFormatter();
 
-                ProgramConfiguration objectFromFile = (ProgramConfiguration)bFormatter.Deserialize(openFileStream);
-                return objectFromFile;
+                return (ProgramConfiguration)bFormatter.Deserialize(openFileStream);
             }
             catch (Exception ex)
             {
@@ -1492,8 +1491,7 @@ namespace LogOM.BL
                             File.Delete(fileName);
                         }
 
-                        ViewConfigurations result = this.ActualLoadViewConfiguration(configType, true);
-                        return result;
+                        return this.ActualLoadViewConfiguration(configType, true);
                     }
                     catch (Exception ex1)
                     {
@@ -1721,14 +1719,14 @@ namespace LogOM.BL
             }
         }
 
-        private void ActualSaveAward(object labFormat, string fileName)
+        private void ActualSaveAward(object awards, string fileName)
         {
             try
             {
                 using (System.IO.Stream pStream = File.Open(fileName, FileMode.Create))
                 {
                     XmlSerializer xmlSerializer = new XmlSerializer(typeof(BE.Awards));
-                    xmlSerializer.Serialize(pStream, labFormat);
+                    xmlSerializer.Serialize(pStream, awards);
                     pStream.Close();
                 }
             }
@@ -1797,7 +1795,7 @@ namespace LogOM.BL
             }
         }
 
-        private void ActualSaveQueryParametersSet(object labFormat, string fileName)
+        private void ActualSaveQueryParametersSet(object queryParametersSet, string fileName)
         {
             try
             {
@@ -1809,7 +1807,7 @@ namespace LogOM.BL
                 using (System.IO.Stream pStream = File.Open(fileName, FileMode.Create))
                 {
                     BinaryFormatter bFormatter = new BinaryFormatter();
-                    bFormatter.Serialize(pStream, labFormat);
+                    bFormatter.Serialize(pStream, queryParametersSet);
                     pStream.Close();
                 }
             }
@@ -2088,14 +2086,14 @@ namespace LogOM.BL
             }
         }
 
-        private void ActualSaveMostWanted(object labFormat, string fileName)
+        private void ActualSaveMostWanted(object mostWantedRanking, string fileName)
         {
             try
             {
                 using (System.IO.Stream pStream = File.Open(fileName, FileMode.Create))
                 {
                     XmlSerializer xmlSerializer = new XmlSerializer(typeof(MostWantedRanking));
-                    xmlSerializer.Serialize(pStream, labFormat);
+                    xmlSerializer.Serialize(pStream, mostWantedRanking);
                     pStream.Close();
                 }
             }
@@ -2165,14 +2163,14 @@ namespace LogOM.BL
             }
         }
 
-        private void ActualSaveRegExpFilters(object labFormat)
+        private void ActualSaveRegExpFilters(object regExpFilters)
         {
             try
             {
                 using (System.IO.Stream pStream = File.Open(Constants.Log4OMFolder + "\\RegExpFilters.dat", FileMode.Create))
                 {
                     BinaryFormatter bFormatter = new BinaryFormatter();
-                    bFormatter.Serialize(pStream, labFormat);
+                    bFormatter.Serialize(pStream, regExpFilters);
                     pStream.Close();
                 }
             }
@@ -2434,23 +2432,23 @@ namespace LogOM.BL
                         }
 
                         Dictionary<int, int> myIndexes = new Dictionary<int, int>();
-                        lastIndex = 0;
                         firstIndex = 0;
+                        lastIndex = 0;
                         index = 0;
                         do
                         {
                             if (mString.IndexOf('"', index) > 0)
                             {
-                                lastIndex = mString.IndexOf('"', index);
-                                index = lastIndex;
-                                firstIndex = mString.IndexOf('"', index + 1);
+                                firstIndex = mString.IndexOf('"', index);
+                                index = firstIndex;
+                                lastIndex = mString.IndexOf('"', index + 1);
 
-                                if (firstIndex > lastIndex)
+                                if (lastIndex > firstIndex)
                                 {
-                                    myIndexes.Add(lastIndex, firstIndex);
+                                    myIndexes.Add(firstIndex, lastIndex);
                                 }
 
-                                index = firstIndex + 1;
+                                index = lastIndex + 1;
                             }
                         }
                         while (mString.IndexOf('"', index) > 0);
@@ -2737,7 +2735,7 @@ namespace LogOM.BL
         {
             try
             {
-                this.run = report;
+                this.report = report;
 
                 LogWriter.Write("FileManagement:UpdateActivationList START", LogWriter.Log4OmLogLevel.DEBUG);
 
@@ -2854,7 +2852,7 @@ namespace LogOM.BL
                         else
                         {
                             LogWriter.Write("FileManagement:UpdateActivationList no new update available", LogWriter.Log4OmLogLevel.DEBUG);
-                            if (this.run)
+                            if (this.report)
                             {
                                 Storage.RaisePopupMessage("No update available", "Award update");
                             }
@@ -2895,7 +2893,7 @@ namespace LogOM.BL
             try
             {
                 LogWriter.Write("FileManagement:UpdateActivationWorker completed", LogWriter.Log4OmLogLevel.DEBUG);
-                if (this.run == true)
+                if (this.report == true)
                 {
                     Storage.RaisePopupMessage("Award packages updated", "Award update");
                 }
