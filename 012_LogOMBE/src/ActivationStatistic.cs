@@ -51,7 +51,7 @@ namespace LogOM.BE
         {
             // This cast throws InvalidCastException for a non-null object of another type before
             // the type check below is reached, and a null obj passes the cast but fails the check.
-            ActivationStatistic theClonedObject = (ActivationStatistic)obj;
+            ActivationStatistic other = (ActivationStatistic)obj;
 
             if (obj is ActivationStatistic)
             {

@@ -63,11 +63,11 @@ namespace LogOM.BE
         {
             string mode = string.Empty;
 
-            foreach (Mode band in this.theModes)
+            foreach (Mode TheMode in this.theModes)
             {
                 // Every name is followed by a comma, so a non-empty result ends with ",". Trim
                 // removes spaces only, not the trailing comma.
-                mode += band.RadioModeName + ",";
+                mode += TheMode.RadioModeName + ",";
             }
 
             return mode.Trim();

@@ -76,35 +76,35 @@ namespace LogOM.BE
 				            if(item.BandName == newBand)
 				            {
 				                // Found the band so we find the mode 
-				                foreach(Mode newX in item.TheModes)
+				                foreach(Mode itemMode in item.TheModes)
 				                {
 					                // The mode's WorkedStatus is replaced with the band's own
 					                // object, not a copy. From here on the mode and the band share
 					                // one status, so the merges below write into both at once.
-					                if(newX.RadioModeName == newMode)
+					                if(itemMode.RadioModeName == newMode)
 					                {
 						                // Merge in whatever status we have for this mode. 
-						                newX.WorkedStatus = item.WorkedStatus;
+						                itemMode.WorkedStatus = item.WorkedStatus;
 	
                                         // A mode can be phone, CW and digital at the same time,
                                         // and each true flag merges into its own category.
-                                        if (newX.IsPhone)
+                                        if (itemMode.IsPhone)
                                         {
-                                            MergeStatus(qslRcvd, eqslRcvd, lotwRcvd, qslSent, eqslSent, lotwSent, qslSubmissionStatus, newX.WorkedStatus.Phone);
+                                            MergeStatus(qslRcvd, eqslRcvd, lotwRcvd, qslSent, eqslSent, lotwSent, qslSubmissionStatus, itemMode.WorkedStatus.Phone);
                                         }
 	
-                                        if (newX.IsCW)
+                                        if (itemMode.IsCW)
                                         {
-                                            MergeStatus(qslRcvd, eqslRcvd, lotwRcvd, qslSent, eqslSent, lotwSent, qslSubmissionStatus, newX.WorkedStatus.Cw);
+                                            MergeStatus(qslRcvd, eqslRcvd, lotwRcvd, qslSent, eqslSent, lotwSent, qslSubmissionStatus, itemMode.WorkedStatus.Cw);
                                         }
 	
-                                        if (newX.IsDigital)
+                                        if (itemMode.IsDigital)
                                         {
-                                            MergeStatus(qslRcvd, eqslRcvd, lotwRcvd, qslSent, eqslSent, lotwSent, qslSubmissionStatus, newX.WorkedStatus.Digital);
+                                            MergeStatus(qslRcvd, eqslRcvd, lotwRcvd, qslSent, eqslSent, lotwSent, qslSubmissionStatus, itemMode.WorkedStatus.Digital);
                                         }
 
                                         // Update parent band with new mode status
-                                        item .WorkedStatus.Merge(newX.WorkedStatus);
+                                        item .WorkedStatus.Merge(itemMode.WorkedStatus);
 
                                         // Update parent country with new band status
                                         this [countryIndex].WorkedStatus.Merge (item.WorkedStatus);

@@ -69,9 +69,9 @@ namespace LogOM.BE
         public bool EmissionTypeWorked(BandPlanEmissionTypeEnum emissionType)
         {
             // This tests the mode type and the Worked flag.
-            foreach (Mode band in this)
+            foreach (Mode mode in this)
             {
-                if (band.ModeType == emissionType && band.Worked)
+                if (mode.ModeType == emissionType && mode.Worked)
                     return true;
             }
             return false;
@@ -83,9 +83,9 @@ namespace LogOM.BE
         /// <returns></returns>
         public bool WorkedDigital()
         {
-            foreach (Mode band in this)
+            foreach (Mode mode in this)
             {
-                if (band.IsDigital && band.Worked)
+                if (mode.IsDigital && mode.Worked)
                     return true;
             }
             return false;
@@ -97,9 +97,9 @@ namespace LogOM.BE
         /// <returns></returns>
         public bool WorkedPhone()
         {
-            foreach (Mode band in this)
+            foreach (Mode mode in this)
             {
-                if (band.IsPhone && band.Worked)
+                if (mode.IsPhone && mode.Worked)
                     return true;
             }
             return false;
@@ -110,9 +110,9 @@ namespace LogOM.BE
         /// <returns></returns>
         public bool WorkedCW()
         {
-            foreach (Mode band in this)
+            foreach (Mode mode in this)
             {
-                if (band.IsCW && band.Worked)
+                if (mode.IsCW && mode.Worked)
                     return true;
             }
             return false;

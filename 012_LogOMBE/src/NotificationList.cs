@@ -339,10 +339,10 @@ namespace LogOM.BE
         {
             // The clone is shallow: it shares the SpotNotification objects, and EmailList is
             // copied as a reference to the same string.
-            NotificationList aSpotNotification = new NotificationList();
-            aSpotNotification.AddRange(this);
-            aSpotNotification.EmailList = this.EmailList;
-            return aSpotNotification;
+            NotificationList clone = new NotificationList();
+            clone.AddRange(this);
+            clone.EmailList = this.EmailList;
+            return clone;
         }
 
         #endregion

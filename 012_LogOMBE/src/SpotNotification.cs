@@ -306,9 +306,9 @@ namespace LogOM.BE
                 if (this.modeList.Count > 0)
                 {
                     retValue += "Mode: Include ";
-                    foreach (BandPlanEmissionTypeEnum bandptemit in this.modeList)
+                    foreach (BandPlanEmissionTypeEnum emissionType in this.modeList)
                     {
-                        retValue += bandptemit.ToString() + " ";
+                        retValue += emissionType.ToString() + " ";
                     }
                     retValue = retValue.Trim() + "; ";
                 }

@@ -297,12 +297,12 @@ namespace LogOM.BE
         /// </summary>
         public int CompareTo(object obj)
         {
-            SuperClusterItem an2 = (SuperClusterItem)obj;
-            if (this.lastQSO < an2.LastQSO)
+            SuperClusterItem other = (SuperClusterItem)obj;
+            if (this.lastQSO < other.LastQSO)
             {
                 return 1;
             }
-            else if (this.lastQSO == an2.LastQSO)
+            else if (this.lastQSO == other.LastQSO)
             {
                 return 0;
             }

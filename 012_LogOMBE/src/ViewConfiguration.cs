@@ -78,11 +78,11 @@ namespace LogOM.BE
         public int CompareTo(object obj)
         {
             // A non-ViewConfiguration argument throws here, outside the try.
-            ViewConfiguration xx = (ViewConfiguration)obj;
+            ViewConfiguration other = (ViewConfiguration)obj;
             try
             {
-                if (this.order > xx.order) return 1;
-                if (this.order == xx.order) return 0;
+                if (this.order > other.order) return 1;
+                if (this.order == other.order) return 0;
                 return -1;
             }
             catch
