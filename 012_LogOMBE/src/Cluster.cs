@@ -616,7 +616,7 @@ namespace LogOM.BE
             {
                 if (item.Callsign == callsign)
                 {
-                    return (ClusterItem)item;
+                    return item;
                 }
             }
 

@@ -205,7 +205,7 @@ namespace LogOM.BE
         {
             try
             {
-                WindowPosition pos = this.GetLastLocation((object)theForm);
+                WindowPosition pos = this.GetLastLocation(theForm);
                 if (pos.WinState == FormWindowState.Maximized)
                     theForm.WindowState = FormWindowState.Maximized;
                 else
