@@ -34,8 +34,7 @@ namespace LogOM.BE
         {
             // MemberwiseClone is shallow: the clone shares the same activation, bands list and
             // status objects, so changing a band on the clone changes it on the original too.
-            ActivationStatistic clonedObject = MemberwiseClone() as ActivationStatistic;
-            return clonedObject;
+            return MemberwiseClone() as ActivationStatistic;
         }
 
         /// <summary>

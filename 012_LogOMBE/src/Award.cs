@@ -137,9 +137,7 @@ namespace LogOM.BE
 		{
             // This is a shallow copy, so the clone and the source share the same
             // AwardSearchParameters object, and a change made through one shows in the other.
-            Award objClone = (Award)this.MemberwiseClone();
-
-            return objClone;
+            return (Award)this.MemberwiseClone();
 		}
 
 

@@ -85,9 +85,7 @@ namespace LogOM.BE
 
 		public virtual object Clone() 
 		{
-            AwardStatistic objClone = (AwardStatistic)this.MemberwiseClone();
-
-            return objClone;
+            return (AwardStatistic)this.MemberwiseClone();
 		}
 
         /// <summary>

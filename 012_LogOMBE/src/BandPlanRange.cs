@@ -46,8 +46,7 @@ namespace LogOM.BE
         {
             // MemberwiseClone gives a shallow copy. Every field here is a value type, an enum or a
             // string, so the copy shares nothing that can be changed in place.
-            BandPlanRange bfi = this.MemberwiseClone() as BandPlanRange;
-            return bfi;
+            return this.MemberwiseClone() as BandPlanRange;
         }
 
         #endregion

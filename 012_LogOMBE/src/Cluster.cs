@@ -96,8 +96,7 @@ namespace LogOM.BE
         {
             // Shallow: NoteList is the same list object in the clone, so adding to one clone's
             // notes changes the other's.
-            ClusterItem bfi = this.MemberwiseClone() as ClusterItem;
-            return bfi;
+            return this.MemberwiseClone() as ClusterItem;
         }
 
         /// <summary>

@@ -413,8 +413,7 @@ namespace LogOM.BE
             }
 
             // Can't find it so we will create an empty default to send back.
-            Statistic returnObj = new Statistic();
-            return returnObj;
+            return new Statistic();
         }
 
         /// <summary>
@@ -432,8 +431,7 @@ namespace LogOM.BE
             }
 
             // Can't find it so we will create an empty default to send back.
-            Statistic returnObj = new Statistic();
-            return returnObj;
+            return new Statistic();
         }
 
         /// <summary>

@@ -110,8 +110,7 @@ namespace LogOM.BE
     {
       // A shallow copy is enough here because every field is a string, an integer or an enum
       // value.
-      DatabaseConfiguration clone = this.MemberwiseClone() as DatabaseConfiguration;
-      return clone;
+      return this.MemberwiseClone() as DatabaseConfiguration;
     }
   }
 }

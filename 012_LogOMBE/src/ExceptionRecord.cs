@@ -143,8 +143,7 @@ namespace LogOM.BE
     {
       // A shallow copy is enough because the fields are strings, numbers and nullable dates, all
       // copied by value or immutable.
-      ExceptionRecord clone = this.MemberwiseClone() as ExceptionRecord;
-      return clone;
+      return this.MemberwiseClone() as ExceptionRecord;
     }
 
     public override string ToString()

@@ -95,8 +95,7 @@ namespace LogOM.BE
     public object Clone()
     {
       // A shallow copy is enough because every field is a value type or an immutable string.
-      ExternalStartConfiguration clone = this.MemberwiseClone() as ExternalStartConfiguration;
-      return clone;
+      return this.MemberwiseClone() as ExternalStartConfiguration;
     }
   }
 }

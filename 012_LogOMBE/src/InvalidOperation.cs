@@ -53,8 +53,7 @@ namespace LogOM.BE
     public virtual object Clone()
     {
       // A shallow copy is enough because the fields are a string and nullable dates.
-      InvalidOperation clone = this.MemberwiseClone() as InvalidOperation;
-      return clone;
+      return this.MemberwiseClone() as InvalidOperation;
     }
 
   }

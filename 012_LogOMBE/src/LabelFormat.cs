@@ -49,8 +49,7 @@ namespace LogOM.BE
         {
             // MemberwiseClone is enough here because every field is a value type or an immutable
             // string, so the clone shares no mutable state.
-            LabelFormat o = this.MemberwiseClone() as LabelFormat;
-            return o;
+            return this.MemberwiseClone() as LabelFormat;
         }
 
         #endregion        

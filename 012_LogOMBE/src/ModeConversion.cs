@@ -83,8 +83,7 @@ namespace LogOM.BE
         public object Clone()
         {
             // A shallow copy is enough because all fields are strings.
-            ModeConversion retVal = (ModeConversion)this.MemberwiseClone();
-            return retVal;
+            return (ModeConversion)this.MemberwiseClone();
         }
 
         #endregion

@@ -91,13 +91,11 @@ namespace LogOM.BE
 
                 // An unknown DXCC gets a new rank with default values (Dxcc 0, Ranking 0) instead
                 // of null.
-                MostWantedRank newRank = new MostWantedRank();
-                return newRank;
+                return new MostWantedRank();
             }
             catch
             {
-                MostWantedRank newRank = new MostWantedRank();
-                return newRank;
+                return new MostWantedRank();
             }
         }
     }

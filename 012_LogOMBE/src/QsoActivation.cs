@@ -273,8 +273,7 @@ namespace LogOM.BE
         /// </summary>
         public object Clone()
         {
-            QsoActivation clone = (QsoActivation)this.MemberwiseClone();
-            return clone;
+            return (QsoActivation)this.MemberwiseClone();
         }
 
         #endregion

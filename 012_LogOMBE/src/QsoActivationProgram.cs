@@ -372,8 +372,7 @@ namespace LogOM.BE
         {
             // This is a shallow copy. The clone shares the item list, the filters and every list
             // with the original.
-            QsoActivationProgram clone = (QsoActivationProgram)this.MemberwiseClone();
-            return clone;
+            return (QsoActivationProgram)this.MemberwiseClone();
         }
 
 

@@ -51,8 +51,7 @@ namespace LogOM.BE
         public object Clone()
         {
             // A shallow copy, which is enough because all fields are values or strings.
-            RadioInformations rifo = this.MemberwiseClone() as RadioInformations;
-            return rifo;
+            return this.MemberwiseClone() as RadioInformations;
         }
         #endregion
     }

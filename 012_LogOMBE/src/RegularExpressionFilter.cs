@@ -153,8 +153,7 @@ namespace LogOM.BE
         /// </summary>
         public virtual object Clone()
         {
-            RegularExpressionFilter clone = this.MemberwiseClone() as RegularExpressionFilter;
-            return clone;
+            return this.MemberwiseClone() as RegularExpressionFilter;
         }
 
         #endregion

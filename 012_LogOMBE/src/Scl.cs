@@ -287,8 +287,7 @@ namespace LogOM.BE
         /// </summary>
         public virtual object Clone()
         {
-            SCLItem clone = MemberwiseClone() as SCLItem;
-            return clone;
+            return MemberwiseClone() as SCLItem;
         }
 
         public override string ToString()

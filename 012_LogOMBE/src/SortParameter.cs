@@ -55,8 +55,7 @@ namespace LogOM.BE
         /// </summary>
         public object Clone()
         {
-            SortParameter clone = MemberwiseClone() as SortParameter;
-            return clone;
+            return MemberwiseClone() as SortParameter;
         }
 
         #endregion Methods

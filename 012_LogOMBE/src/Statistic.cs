@@ -67,8 +67,7 @@ namespace LogOM.BE
         {
             // MemberwiseClone is shallow. The copy shares the same Country, Bands and StatusFields
             // instances, so changes through either one show in both.
-            Statistic copy = MemberwiseClone() as Statistic;
-            return copy;
+            return MemberwiseClone() as Statistic;
         }
 
         public int CompareTo(object obj)

@@ -132,8 +132,7 @@ namespace LogOM.BE
         {
             // Shallow copy: the Dxcc list is shared with the original, so adding to one list
             // changes both. The value fields and strings copy independently.
-            Summit copy = MemberwiseClone() as Summit;
-            return copy;
+            return MemberwiseClone() as Summit;
         }
         #region Methods (1) 
 

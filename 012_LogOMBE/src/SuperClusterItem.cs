@@ -373,8 +373,7 @@ namespace LogOM.BE
         /// </summary>
         public virtual object Clone()
         {
-            SuperClusterItem item = ((SuperClusterItem)(MemberwiseClone()));
-            return item;
+            return ((SuperClusterItem)(MemberwiseClone()));
         }
 
         public override string ToString()

@@ -2438,9 +2438,7 @@ namespace LogOM.BE {
                     
                     utf8Decode.GetChars(todecode_byte, 0, todecode_byte.Length, decoded_char, 0);
                     
-                    string result = new String(decoded_char);
-                    
-                    return result;
+                    return new String(decoded_char);
                 } catch {
                     // Any decoding failure reads as "no password" instead of throwing to the
                     // caller.
@@ -2557,9 +2555,7 @@ namespace LogOM.BE {
                     
                     utf8Decode.GetChars(todecode_byte, 0, todecode_byte.Length, decoded_char, 0);
                     
-                    string result = new String(decoded_char);
-                    
-                    return result;
+                    return new String(decoded_char);
                 } catch {
                     // A stored value that cannot be decoded reads back as an empty password.
                     return string.Empty;
@@ -2669,9 +2665,7 @@ namespace LogOM.BE {
                     
                     utf8Decode.GetChars(todecode_byte, 0, todecode_byte.Length, decoded_char, 0);
                     
-                    string result = new String(decoded_char);
-                    
-                    return result;
+                    return new String(decoded_char);
                 } catch {
                     // Decoding failures read as "no password" instead of raising.
                     return string.Empty;
@@ -2731,9 +2725,7 @@ namespace LogOM.BE {
                     
                     utf8Decode.GetChars(todecode_byte, 0, todecode_byte.Length, decoded_char, 0);
                     
-                    string result = new String(decoded_char);
-                    
-                    return result;
+                    return new String(decoded_char);
                 } catch {
                     // A value that cannot be decoded reads back as empty.
                     return string.Empty;

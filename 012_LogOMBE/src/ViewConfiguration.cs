@@ -99,8 +99,7 @@ namespace LogOM.BE
         {       
             // Shallow copy: every field value is copied as it stands, so changes to the copy's
             // properties do not change the original.
-            ViewConfiguration result = this.MemberwiseClone() as ViewConfiguration;            
-            return result;
+            return this.MemberwiseClone() as ViewConfiguration;
         }
 
         #endregion

@@ -93,8 +93,7 @@ namespace LogOM.BE
         /// </summary>
         public object Clone()
         {
-            object returnObj = this.MemberwiseClone() as object;
-            return returnObj;
+            return this.MemberwiseClone() as object;
         }
     }
 }

@@ -62,8 +62,7 @@ namespace LogOM.BE
         /// </summary>
         public object Clone()
         {
-            object returnObj = this.MemberwiseClone() as object;
-            return returnObj;
+            return this.MemberwiseClone() as object;
         }
 
         /// <summary>

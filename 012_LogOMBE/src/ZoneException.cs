@@ -53,8 +53,7 @@ namespace LogOM.BE
         /// </summary>
         public virtual object Clone()
         {
-            ZoneException info = this.MemberwiseClone() as ZoneException;
-            return info;
+            return this.MemberwiseClone() as ZoneException;
 
         }
     }
