@@ -93,7 +93,7 @@ namespace LogOM.BE
         /// </summary>
         public object Clone()
         {
-            return this.MemberwiseClone() as object;
+            return this.MemberwiseClone();
         }
     }
 }

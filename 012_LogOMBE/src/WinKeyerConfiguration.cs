@@ -62,7 +62,7 @@ namespace LogOM.BE
         /// </summary>
         public object Clone()
         {
-            return this.MemberwiseClone() as object;
+            return this.MemberwiseClone();
         }
 
         /// <summary>

@@ -41,7 +41,7 @@ namespace LogOM.BE
         /// </summary>
         public object Clone()
         {
-            return this.MemberwiseClone() as object;
+            return this.MemberwiseClone();
         }
 
         /// <summary>
