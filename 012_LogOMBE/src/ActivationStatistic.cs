@@ -34,8 +34,7 @@ namespace LogOM.BE
         {
             // MemberwiseClone is shallow: the clone shares the same activation, bands list and
             // status objects, so changing a band on the clone changes it on the original too.
-            ActivationStatistic clonedObject = MemberwiseClone() as ActivationStatistic;
-            return clonedObject;
+            return MemberwiseClone() as ActivationStatistic;
         }
 
         /// <summary>
@@ -51,7 +50,7 @@ namespace LogOM.BE
         {
             // This cast throws InvalidCastException for a non-null object of another type before
             // the type check below is reached, and a null obj passes the cast but fails the check.
-            ActivationStatistic theClonedObject = (ActivationStatistic)obj;
+            ActivationStatistic other = (ActivationStatistic)obj;
 
             if (obj is ActivationStatistic)
             {

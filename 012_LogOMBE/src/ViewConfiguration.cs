@@ -78,11 +78,11 @@ namespace LogOM.BE
         public int CompareTo(object obj)
         {
             // A non-ViewConfiguration argument throws here, outside the try.
-            ViewConfiguration xx = (ViewConfiguration)obj;
+            ViewConfiguration other = (ViewConfiguration)obj;
             try
             {
-                if (this.order > xx.order) return 1;
-                if (this.order == xx.order) return 0;
+                if (this.order > other.order) return 1;
+                if (this.order == other.order) return 0;
                 return -1;
             }
             catch
@@ -99,8 +99,7 @@ namespace LogOM.BE
         {       
             // Shallow copy: every field value is copied as it stands, so changes to the copy's
             // properties do not change the original.
-            ViewConfiguration result = this.MemberwiseClone() as ViewConfiguration;            
-            return result;
+            return this.MemberwiseClone() as ViewConfiguration;
         }
 
         #endregion
