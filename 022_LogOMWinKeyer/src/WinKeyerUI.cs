@@ -408,17 +408,17 @@ namespace LogOM.WinKeyer
                     // Pin-config bits 4 and 5 form a two-bit index into pinCfg: bit 4 adds 1 and
                     // bit 5 adds 2. For example, both set gives index 3. SetOtherFlags writes the
                     // same encoding back.
-                    var hib = Functions.IsBitSet(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg, 4);
-                    var lob = Functions.IsBitSet(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg, 5);
+                    var hangLowBit = Functions.IsBitSet(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg, 4);
+                    var hangHighBit = Functions.IsBitSet(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg, 5);
 
                     var hilo = 0;
 
-                    if (hib)
+                    if (hangLowBit)
                     {
                         hilo++;
                     }
 
-                    if (lob)
+                    if (hangHighBit)
                     {
                         hilo += 2;
                     }
@@ -2752,10 +2752,10 @@ namespace LogOM.WinKeyer
                 hmode = Functions.SetBit(hmode, 5);
             }
 
-            var sielb = Convert.ToInt32(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg);
-            sielb = Functions.ToggleBit(sielb, 7, PTTType_Has_Actve.Checked);
-            sielb = Functions.ToggleBit(sielb, 6, Key.Checked);
-            Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg = Convert.ToByte(sielb);
+            var pinConfig = Convert.ToInt32(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg);
+            pinConfig = Functions.ToggleBit(pinConfig, 7, PTTType_Has_Actve.Checked);
+            pinConfig = Functions.ToggleBit(pinConfig, 6, Key.Checked);
+            Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg = Convert.ToByte(pinConfig);
 
             Storage.Storage.TheUserConfiguration.WkConfiguration.WK_ModeReg = Convert.ToByte(hmode);
             return Storage.Storage.TheUserConfiguration.WkConfiguration.WK_ModeReg;
@@ -2795,38 +2795,38 @@ namespace LogOM.WinKeyer
         {
             try
             {
-                var lsb = Convert.ToInt32(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg);
+                var pinConfig = Convert.ToInt32(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg);
 
-                lsb = Functions.ToggleBit(lsb, 0, rb_Footswitch.Checked);
-                lsb = Functions.ToggleBit(lsb, 1, Serial_In.Checked);
-                lsb = Functions.ToggleBit(lsb, 2, rb_Cancel_Cw.Checked);
-                lsb = Functions.ToggleBit(lsb, 3, rb_WinKeyer_PTT.Checked);
-                lsb = Functions.ToggleBit(lsb, 6, Key.Checked);
-                lsb = Functions.ToggleBit(lsb, 7, PTTType_Has_Actve.Checked);
+                pinConfig = Functions.ToggleBit(pinConfig, 0, rb_Footswitch.Checked);
+                pinConfig = Functions.ToggleBit(pinConfig, 1, Serial_In.Checked);
+                pinConfig = Functions.ToggleBit(pinConfig, 2, rb_Cancel_Cw.Checked);
+                pinConfig = Functions.ToggleBit(pinConfig, 3, rb_WinKeyer_PTT.Checked);
+                pinConfig = Functions.ToggleBit(pinConfig, 6, Key.Checked);
+                pinConfig = Functions.ToggleBit(pinConfig, 7, PTTType_Has_Actve.Checked);
 
                 // pinCfg index 0..3 is written to bits 4 and 5 (bit 4 = 1, bit 5 = 2), the inverse
                 // of LoadSettings. With no selection (-1) both bits keep their stored values.
                 switch (pinCfg.SelectedIndex)
                 {
                     case 0:
-                        lsb = Functions.ToggleBit(lsb, 4, false);
-                        lsb = Functions.ToggleBit(lsb, 5, false);
+                        pinConfig = Functions.ToggleBit(pinConfig, 4, false);
+                        pinConfig = Functions.ToggleBit(pinConfig, 5, false);
                         break;
                     case 1:
-                        lsb = Functions.ToggleBit(lsb, 4, true);
-                        lsb = Functions.ToggleBit(lsb, 5, false);
+                        pinConfig = Functions.ToggleBit(pinConfig, 4, true);
+                        pinConfig = Functions.ToggleBit(pinConfig, 5, false);
                         break;
                     case 2:
-                        lsb = Functions.ToggleBit(lsb, 4, false);
-                        lsb = Functions.ToggleBit(lsb, 5, true);
+                        pinConfig = Functions.ToggleBit(pinConfig, 4, false);
+                        pinConfig = Functions.ToggleBit(pinConfig, 5, true);
                         break;
                     case 3:
-                        lsb = Functions.ToggleBit(lsb, 4, true);
-                        lsb = Functions.ToggleBit(lsb, 5, true);
+                        pinConfig = Functions.ToggleBit(pinConfig, 4, true);
+                        pinConfig = Functions.ToggleBit(pinConfig, 5, true);
                         break;
                 }
 
-                Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg = Convert.ToByte(lsb);
+                Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg = Convert.ToByte(pinConfig);
             }
             catch (Exception ex)
             {
