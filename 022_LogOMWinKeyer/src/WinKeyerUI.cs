@@ -520,8 +520,8 @@ namespace LogOM.WinKeyer
                 // textBoxF1..F10); Find with true searches nested containers such as the tab
                 // pages. The index i-1 throws if WkMacros holds fewer than ten entries, and the
                 // catch below then leaves the remaining boxes as they were.
-                TextBox a = (this.Controls.Find("button" + i, true)[0] as TextBox);
-                a.Text = Storage.Storage.TheUserConfiguration.WkConfiguration.WkMacros[i-1];
+                TextBox macroBox = (this.Controls.Find("button" + i, true)[0] as TextBox);
+                macroBox.Text = Storage.Storage.TheUserConfiguration.WkConfiguration.WkMacros[i-1];
                 }
                 }
                 catch (Exception ex)  {
@@ -971,8 +971,8 @@ namespace LogOM.WinKeyer
                 // The current reports are kept before the lists are reloaded and restored
                 // afterwards, so a mode change does not reset what the operator entered. SetValue
                 // receives the old value even when the new list may not contain it.
-                var previousFmRst = userControlRST2.GetRSTValue();
-                var previousToRst = userControlRST1.GetRSTValue();
+                var previousSentRst = userControlRST2.GetRSTValue();
+                var previousRcvdRst = userControlRST1.GetRSTValue();
 
                 // Trimmed because the mode comes from storage events. The digital check is a
                 // prefix test on the upper-cased mode, so every mode starting with MODE_DIG uses
@@ -984,24 +984,24 @@ namespace LogOM.WinKeyer
                     var toRST = Functions.loadTxtData(Constants.Log4OMFolder + @"\Templates\RST_Phone.txt");
                     userControlRST2.ResetList(toRST, "59");
                     userControlRST1.ResetList(toRST, "59");
-                    userControlRST2.SetValue(previousFmRst);
-                    userControlRST1.SetValue(previousToRst);
+                    userControlRST2.SetValue(previousSentRst);
+                    userControlRST1.SetValue(previousRcvdRst);
                 }
                 else if (mode == Constants.MODE_CW)
                 {
                     var toRST = Functions.loadTxtData(Constants.Log4OMFolder + @"\Templates\RST_CW.txt");
                     userControlRST2.ResetList(toRST, "599");
                     userControlRST1.ResetList(toRST, "599");
-                    userControlRST2.SetValue(previousFmRst);
-                    userControlRST1.SetValue(previousToRst);
+                    userControlRST2.SetValue(previousSentRst);
+                    userControlRST1.SetValue(previousRcvdRst);
                 }
                 else if (mode.ToUpper().StartsWith(Constants.MODE_DIG))
                 {
                     var toRST = Functions.loadTxtData(Constants.Log4OMFolder + @"\Templates\RST_Dig.txt");
                     userControlRST2.ResetList(toRST, "-20");
                     userControlRST1.ResetList(toRST, "-20");
-                    userControlRST2.SetValue(previousFmRst);
-                    userControlRST1.SetValue(previousToRst);
+                    userControlRST2.SetValue(previousSentRst);
+                    userControlRST1.SetValue(previousRcvdRst);
                 }
                 else
                 {
@@ -1009,8 +1009,8 @@ namespace LogOM.WinKeyer
                     var toRST = Functions.loadTxtData(Constants.Log4OMFolder + @"\Templates\RST_Phone.txt");
                     userControlRST2.ResetList(toRST, string.Empty);
                     userControlRST1.ResetList(toRST, string.Empty);
-                    userControlRST2.SetValue(previousFmRst);
-                    userControlRST1.SetValue(previousToRst);
+                    userControlRST2.SetValue(previousSentRst);
+                    userControlRST1.SetValue(previousRcvdRst);
                 }
             }
             catch (Exception ex)
@@ -1056,8 +1056,8 @@ namespace LogOM.WinKeyer
                 Storage.Storage.TheUserConfiguration.WkConfiguration.WkMacros = new List<string>();
                 for (int i = 1; i <= 10; i++)
                 {
-                    TextBox a = (this.Controls.Find("button" + i, true)[0] as TextBox);
-                    Storage.Storage.TheUserConfiguration.WkConfiguration.WkMacros.Add(a.Text.Trim().ToUpper());
+                    TextBox macroBox = (this.Controls.Find("button" + i, true)[0] as TextBox);
+                    Storage.Storage.TheUserConfiguration.WkConfiguration.WkMacros.Add(macroBox.Text.Trim().ToUpper());
                 }
 
                 try
@@ -1386,8 +1386,8 @@ namespace LogOM.WinKeyer
                     {
                         break;
                     }
-                    TextBox a = (this.Controls.Find("button" + i, true)[0] as TextBox);
-                    a.Text = allTexts[i-1].ToString().Trim().ToUpper();
+                    TextBox macroBox = (this.Controls.Find("button" + i, true)[0] as TextBox);
+                    macroBox.Text = allTexts[i-1].ToString().Trim().ToUpper();
                 }
             }
             }
