@@ -105,17 +105,17 @@ namespace LogOM.Common
 
                 // Delete old log files
 
-                string[] dirs = Directory.GetFiles(Constants.Log4OMLogFolder, "*.log");
+                string[] logFiles = Directory.GetFiles(Constants.Log4OMLogFolder, "*.log");
 
-                foreach (string dir in dirs)
+                foreach (string logFile in logFiles)
                 {
                     // Only the file for this session is kept; files that cannot be deleted stay
                     // and are retried on the next start.
-                    if (Path.GetFileName(dir) != logFileName)
+                    if (Path.GetFileName(logFile) != logFileName)
                     {
                         try
                         {
-                            System.IO.File.Delete(dir);
+                            System.IO.File.Delete(logFile);
                         }
                         catch
                         {
