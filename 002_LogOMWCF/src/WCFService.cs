@@ -183,8 +183,7 @@ namespace LogOM.WCF
 
                 AdifManagement a = new AdifManagement();
 
-                string adifText = a.WriteToADIF(l, true, AdifManagement.AdifVersion.Version3x);
-                return adifText;
+                return a.WriteToADIF(l, true, AdifManagement.AdifVersion.Version3x);
             }
             catch (Exception ex)
             {

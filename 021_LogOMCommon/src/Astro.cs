@@ -15,8 +15,6 @@ namespace LogOM.Common
         /// <param name="second">Seconds.</param>
         private static double jdate(long year, int month, int day, int hour, int minute, int second)
         {
-            double jd;
-
             int lmonth = month;
             long lyear = year;
             // January and February count as months 13 and 14 of the previous year, so the leap day
@@ -40,8 +38,7 @@ namespace LogOM.Common
             }
             // Worked example: 2000-01-01 12:00:00 gives lyear 1999 and lmonth 13, so 2452653 + 428
             // + 1 - 13 - 1524.5 + 0.5 = 2451545.0.
-            jd = ((long)(365.25 * (lyear + 4716)) + (int)(30.6001 * (lmonth + 1)) + day + b - 1524.5) + (double)(hour * 3600 + minute * 60 + second) / 86400.0d;
-            return jd;
+            return ((long)(365.25 * (lyear + 4716)) + (int)(30.6001 * (lmonth + 1)) + day + b - 1524.5) + (double)(hour * 3600 + minute * 60 + second) / 86400.0d;
         }
 
         /// <summary>

@@ -311,8 +311,7 @@ namespace LogOM.Common
 
             if (success)
             {
-                TimeSpan outputTimespan = outputtime.TimeOfDay;
-                return outputTimespan.ToString();
+                return outputtime.TimeOfDay.ToString();
             }
             else
             {
