@@ -434,7 +434,7 @@ namespace LogOM.WinKeyer
                 // SaveSettings and in Sidetone_Freq_SelectedIndexChanged must match the resource
                 // item texts exactly, or FindStringExact returns -1 and the selection is cleared.
                 // Any other code leaves the current selection unchanged.
-                switch (Convert.ToByte(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_Sidetone))
+                switch (Storage.Storage.TheUserConfiguration.WkConfiguration.WK_Sidetone)
                 {
                     case 10:
                         Sidetone_Freq.SelectedIndex = Sidetone_Freq.FindStringExact("7,812kHz");
