@@ -408,17 +408,17 @@ namespace LogOM.WinKeyer
                     // Pin-config bits 4 and 5 form a two-bit index into pinCfg: bit 4 adds 1 and
                     // bit 5 adds 2. For example, both set gives index 3. SetOtherFlags writes the
                     // same encoding back.
-                    var hib = Functions.IsBitSet(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg, 4);
-                    var lob = Functions.IsBitSet(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg, 5);
+                    var hangLowBit = Functions.IsBitSet(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg, 4);
+                    var hangHighBit = Functions.IsBitSet(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg, 5);
 
                     var hilo = 0;
 
-                    if (hib)
+                    if (hangLowBit)
                     {
                         hilo++;
                     }
 
-                    if (lob)
+                    if (hangHighBit)
                     {
                         hilo += 2;
                     }
@@ -434,7 +434,7 @@ namespace LogOM.WinKeyer
                 // SaveSettings and in Sidetone_Freq_SelectedIndexChanged must match the resource
                 // item texts exactly, or FindStringExact returns -1 and the selection is cleared.
                 // Any other code leaves the current selection unchanged.
-                switch (Convert.ToByte(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_Sidetone))
+                switch (Storage.Storage.TheUserConfiguration.WkConfiguration.WK_Sidetone)
                 {
                     case 10:
                         Sidetone_Freq.SelectedIndex = Sidetone_Freq.FindStringExact("7,812kHz");
@@ -520,8 +520,8 @@ namespace LogOM.WinKeyer
                 // textBoxF1..F10); Find with true searches nested containers such as the tab
                 // pages. The index i-1 throws if WkMacros holds fewer than ten entries, and the
                 // catch below then leaves the remaining boxes as they were.
-                TextBox a = (this.Controls.Find("button" + i, true)[0] as TextBox);
-                a.Text = Storage.Storage.TheUserConfiguration.WkConfiguration.WkMacros[i-1];
+                TextBox macroBox = (this.Controls.Find("button" + i, true)[0] as TextBox);
+                macroBox.Text = Storage.Storage.TheUserConfiguration.WkConfiguration.WkMacros[i-1];
                 }
                 }
                 catch (Exception ex)  {
@@ -971,8 +971,8 @@ namespace LogOM.WinKeyer
                 // The current reports are kept before the lists are reloaded and restored
                 // afterwards, so a mode change does not reset what the operator entered. SetValue
                 // receives the old value even when the new list may not contain it.
-                var previousFmRst = userControlRST2.GetRSTValue();
-                var previousToRst = userControlRST1.GetRSTValue();
+                var previousSentRst = userControlRST2.GetRSTValue();
+                var previousRcvdRst = userControlRST1.GetRSTValue();
 
                 // Trimmed because the mode comes from storage events. The digital check is a
                 // prefix test on the upper-cased mode, so every mode starting with MODE_DIG uses
@@ -984,24 +984,24 @@ namespace LogOM.WinKeyer
                     var toRST = Functions.loadTxtData(Constants.Log4OMFolder + @"\Templates\RST_Phone.txt");
                     userControlRST2.ResetList(toRST, "59");
                     userControlRST1.ResetList(toRST, "59");
-                    userControlRST2.SetValue(previousFmRst);
-                    userControlRST1.SetValue(previousToRst);
+                    userControlRST2.SetValue(previousSentRst);
+                    userControlRST1.SetValue(previousRcvdRst);
                 }
                 else if (mode == Constants.MODE_CW)
                 {
                     var toRST = Functions.loadTxtData(Constants.Log4OMFolder + @"\Templates\RST_CW.txt");
                     userControlRST2.ResetList(toRST, "599");
                     userControlRST1.ResetList(toRST, "599");
-                    userControlRST2.SetValue(previousFmRst);
-                    userControlRST1.SetValue(previousToRst);
+                    userControlRST2.SetValue(previousSentRst);
+                    userControlRST1.SetValue(previousRcvdRst);
                 }
                 else if (mode.ToUpper().StartsWith(Constants.MODE_DIG))
                 {
                     var toRST = Functions.loadTxtData(Constants.Log4OMFolder + @"\Templates\RST_Dig.txt");
                     userControlRST2.ResetList(toRST, "-20");
                     userControlRST1.ResetList(toRST, "-20");
-                    userControlRST2.SetValue(previousFmRst);
-                    userControlRST1.SetValue(previousToRst);
+                    userControlRST2.SetValue(previousSentRst);
+                    userControlRST1.SetValue(previousRcvdRst);
                 }
                 else
                 {
@@ -1009,8 +1009,8 @@ namespace LogOM.WinKeyer
                     var toRST = Functions.loadTxtData(Constants.Log4OMFolder + @"\Templates\RST_Phone.txt");
                     userControlRST2.ResetList(toRST, string.Empty);
                     userControlRST1.ResetList(toRST, string.Empty);
-                    userControlRST2.SetValue(previousFmRst);
-                    userControlRST1.SetValue(previousToRst);
+                    userControlRST2.SetValue(previousSentRst);
+                    userControlRST1.SetValue(previousRcvdRst);
                 }
             }
             catch (Exception ex)
@@ -1056,8 +1056,8 @@ namespace LogOM.WinKeyer
                 Storage.Storage.TheUserConfiguration.WkConfiguration.WkMacros = new List<string>();
                 for (int i = 1; i <= 10; i++)
                 {
-                    TextBox a = (this.Controls.Find("button" + i, true)[0] as TextBox);
-                    Storage.Storage.TheUserConfiguration.WkConfiguration.WkMacros.Add(a.Text.Trim().ToUpper());
+                    TextBox macroBox = (this.Controls.Find("button" + i, true)[0] as TextBox);
+                    Storage.Storage.TheUserConfiguration.WkConfiguration.WkMacros.Add(macroBox.Text.Trim().ToUpper());
                 }
 
                 try
@@ -1386,8 +1386,8 @@ namespace LogOM.WinKeyer
                     {
                         break;
                     }
-                    TextBox a = (this.Controls.Find("button" + i, true)[0] as TextBox);
-                    a.Text = allTexts[i-1].ToString().Trim().ToUpper();
+                    TextBox macroBox = (this.Controls.Find("button" + i, true)[0] as TextBox);
+                    macroBox.Text = allTexts[i-1].ToString().Trim().ToUpper();
                 }
             }
             }
@@ -2752,10 +2752,10 @@ namespace LogOM.WinKeyer
                 hmode = Functions.SetBit(hmode, 5);
             }
 
-            var sielb = Convert.ToInt32(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg);
-            sielb = Functions.ToggleBit(sielb, 7, PTTType_Has_Actve.Checked);
-            sielb = Functions.ToggleBit(sielb, 6, Key.Checked);
-            Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg = Convert.ToByte(sielb);
+            var pinConfig = Convert.ToInt32(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg);
+            pinConfig = Functions.ToggleBit(pinConfig, 7, PTTType_Has_Actve.Checked);
+            pinConfig = Functions.ToggleBit(pinConfig, 6, Key.Checked);
+            Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg = Convert.ToByte(pinConfig);
 
             Storage.Storage.TheUserConfiguration.WkConfiguration.WK_ModeReg = Convert.ToByte(hmode);
             return Storage.Storage.TheUserConfiguration.WkConfiguration.WK_ModeReg;
@@ -2795,38 +2795,38 @@ namespace LogOM.WinKeyer
         {
             try
             {
-                var lsb = Convert.ToInt32(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg);
+                var pinConfig = Convert.ToInt32(Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg);
 
-                lsb = Functions.ToggleBit(lsb, 0, rb_Footswitch.Checked);
-                lsb = Functions.ToggleBit(lsb, 1, Serial_In.Checked);
-                lsb = Functions.ToggleBit(lsb, 2, rb_Cancel_Cw.Checked);
-                lsb = Functions.ToggleBit(lsb, 3, rb_WinKeyer_PTT.Checked);
-                lsb = Functions.ToggleBit(lsb, 6, Key.Checked);
-                lsb = Functions.ToggleBit(lsb, 7, PTTType_Has_Actve.Checked);
+                pinConfig = Functions.ToggleBit(pinConfig, 0, rb_Footswitch.Checked);
+                pinConfig = Functions.ToggleBit(pinConfig, 1, Serial_In.Checked);
+                pinConfig = Functions.ToggleBit(pinConfig, 2, rb_Cancel_Cw.Checked);
+                pinConfig = Functions.ToggleBit(pinConfig, 3, rb_WinKeyer_PTT.Checked);
+                pinConfig = Functions.ToggleBit(pinConfig, 6, Key.Checked);
+                pinConfig = Functions.ToggleBit(pinConfig, 7, PTTType_Has_Actve.Checked);
 
                 // pinCfg index 0..3 is written to bits 4 and 5 (bit 4 = 1, bit 5 = 2), the inverse
                 // of LoadSettings. With no selection (-1) both bits keep their stored values.
                 switch (pinCfg.SelectedIndex)
                 {
                     case 0:
-                        lsb = Functions.ToggleBit(lsb, 4, false);
-                        lsb = Functions.ToggleBit(lsb, 5, false);
+                        pinConfig = Functions.ToggleBit(pinConfig, 4, false);
+                        pinConfig = Functions.ToggleBit(pinConfig, 5, false);
                         break;
                     case 1:
-                        lsb = Functions.ToggleBit(lsb, 4, true);
-                        lsb = Functions.ToggleBit(lsb, 5, false);
+                        pinConfig = Functions.ToggleBit(pinConfig, 4, true);
+                        pinConfig = Functions.ToggleBit(pinConfig, 5, false);
                         break;
                     case 2:
-                        lsb = Functions.ToggleBit(lsb, 4, false);
-                        lsb = Functions.ToggleBit(lsb, 5, true);
+                        pinConfig = Functions.ToggleBit(pinConfig, 4, false);
+                        pinConfig = Functions.ToggleBit(pinConfig, 5, true);
                         break;
                     case 3:
-                        lsb = Functions.ToggleBit(lsb, 4, true);
-                        lsb = Functions.ToggleBit(lsb, 5, true);
+                        pinConfig = Functions.ToggleBit(pinConfig, 4, true);
+                        pinConfig = Functions.ToggleBit(pinConfig, 5, true);
                         break;
                 }
 
-                Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg = Convert.ToByte(lsb);
+                Storage.Storage.TheUserConfiguration.WkConfiguration.WK_PinCfg = Convert.ToByte(pinConfig);
             }
             catch (Exception ex)
             {
