@@ -4,7 +4,6 @@ using LogOM.BE;
 using LogOM.Common;
 using LogOM.Resources;
 using LogOM.Storage;
-using Na = LogOM.Storage.Storage;
 using LogOM.BL;
 
 namespace DataGridViewCustom

@@ -9,7 +9,6 @@ using LogOM.Common;
 using LogOM.BL;
 using LogOM.BE;
 using LogOM.Storage;
-using Na = LogOM.Storage.Storage;
 
 namespace DataGridViewCustom
 {
@@ -61,7 +60,7 @@ namespace DataGridViewCustom
         {
             try
             {
-                Na.TheUserConfiguration.FormPositions.UpdateFormStatus(this);
+                Storage.TheUserConfiguration.FormPositions.UpdateFormStatus(this);
                 // Widths the user drags in the preview go straight into vcs by column name, which
                 // BuildPreview sets to the ColumnId.
                 dgvPreview.ColumnWidthChanged += delegate(object s, DataGridViewColumnEventArgs ea)
@@ -502,7 +501,7 @@ namespace DataGridViewCustom
                 catch (Exception ex)
                 {
                     LogWriter.Write(this.GetType().FullName, ex);
-                    if (Na.DebugMode)
+                    if (Storage.DebugMode)
                         MessageBox.Show(ex.Message, Resource.UI___Error, MessageBoxButtons.OK, MessageBoxIcon.Error);
                 }
             });
@@ -623,7 +622,7 @@ namespace DataGridViewCustom
             this.Name = "FrmColumnAssignment";
             this.FormClosed += new System.Windows.Forms.FormClosedEventHandler(delegate(object obj, FormClosedEventArgs ea)
             {
-                Na.TheUserConfiguration.FormPositions.AddLocation(this);
+                Storage.TheUserConfiguration.FormPositions.AddLocation(this);
                 base.Dispose();
             });
             this.Load += new System.EventHandler(this.UpdateViewConfigForm_Load);
