@@ -75,7 +75,7 @@ namespace AwardControl
                 cbTp.SelectedIndex = 0;
                 var fm = new FileManagement();
                 var awards = fm.LoadAwardList();
-                foreach (var t in (List<Award>)awards)
+                foreach (var t in awards)
                 {
                     if (t.AwardSponsor == AwardSponsorEnum.ARRL)
                         mBxAwards.Items.Add(t);

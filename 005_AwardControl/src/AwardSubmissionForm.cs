@@ -4,7 +4,6 @@ namespace AwardControl
     using LogOM.BL;
     using LogOM.Common;
     using System;
-    using System.Collections;
     using System.Collections.Generic;
     using System.ComponentModel;
     using System.Drawing;
@@ -60,7 +59,7 @@ namespace AwardControl
             this.currentStatistic = awardStatistic;
             this.AddFilter(parameters);
             // If several c.name parameters exist, the last one found is the one shown.
-            foreach (QueryParameter parameter in (List<QueryParameter>) parameters)
+            foreach (QueryParameter parameter in parameters)
             {
                 if (parameter.ParamName == "c.name")
                 {
@@ -110,7 +109,7 @@ namespace AwardControl
             try
             {
                 Log log = new Log();
-                foreach (DataGridViewRow row in (IEnumerable) this.gridView.Rows)
+                foreach (DataGridViewRow row in this.gridView.Rows)
                 {
                     // A row whose CheckSubmitted cell was never set holds null, which counts as
                     // not ticked.
@@ -160,7 +159,7 @@ namespace AwardControl
                         Log log2 = (Log) updates.Argument;
                         // Each QSO is saved separately. One failure is logged and skipped, and the
                         // others are still saved.
-                        foreach (QSO qso in (List<QSO>) log2)
+                        foreach (QSO qso in log2)
                         {
                             try
                             {
@@ -230,7 +229,7 @@ namespace AwardControl
                     column.DisplayIndex = 0;
                     column.ReadOnly = false;
                     this.gridView.Columns.Add(column);
-                    foreach (ViewConfiguration configuration in (List<ViewConfiguration>) this.DgViewInitializedItems)
+                    foreach (ViewConfiguration configuration in this.DgViewInitializedItems)
                     {
                         this.gridView.Columns.Add(configuration.ColumnId, configuration.ColumnName);
                         this.gridView.Columns[configuration.ColumnId].Visible = true;
@@ -662,7 +661,7 @@ namespace AwardControl
                 // Parameters with an empty Query are renamed field0, field1, ... in order. This
                 // changes the caller's QueryParameters objects in place, since the same list is
                 // passed through.
-                foreach (QueryParameter parameter2 in (List<QueryParameter>) argument)
+                foreach (QueryParameter parameter2 in argument)
                 {
                     if (string.IsNullOrEmpty(parameter2.Query))
                     {
@@ -670,7 +669,7 @@ namespace AwardControl
                     }
                 }
                 this.fullLog = DatabaseManagement.CurrentDatabase.GetLog(argument, sortBy);
-                foreach (QSO qso in (List<QSO>) this.fullLog)
+                foreach (QSO qso in this.fullLog)
                 {
                     // A contact is listed if its band is at least worked, or if its mode on that
                     // band is confirmed (above Worked). Other contacts from the query never reach
@@ -704,7 +703,7 @@ namespace AwardControl
                 // worker only passes each QSO through ReportProgress.
                 int index = this.gridView.Rows.Add();
                 this.gridView.Rows[index].Tag = userState;
-                foreach (ViewConfiguration configuration in (List<ViewConfiguration>) this.DgViewInitializedItems)
+                foreach (ViewConfiguration configuration in this.DgViewInitializedItems)
                 {
                     // A ColumnId that is not a QSO property gives a null PropertyInfo. GetValue
                     // then throws, the catch logs a warning, and the rest of this row's columns
