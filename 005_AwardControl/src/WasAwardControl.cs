@@ -291,8 +291,8 @@ namespace AwardControl
                     }
                     QSO rowQSO = null;
                     ReceivedStatusEnum rowReceivedStatus = ReceivedStatusEnum.Unknown;
-                    bool rowSuclusive = false;
-                    bool rowIncomplete = false;
+                    bool rowComplete = false;
+                    bool rowSubmitted = false;
                     foreach (string band in bands)
                     {
                         Color color = Color.White;
@@ -320,10 +320,10 @@ namespace AwardControl
                             switch (cellValue)
                             {
                                 case "Complete":
-                                    rowSuclusive = true;
+                                    rowComplete = true;
                                     break;
                                 case "Submitted":
-                                    rowIncomplete = true;
+                                    rowSubmitted = true;
                                     break;
                                 default:
                                     // An empty cell or an unmatched text stays Unknown, so it
@@ -362,11 +362,11 @@ namespace AwardControl
                         if (worked)
                             this.workedDxcc++;
 
-                        if (rowSuclusive)
+                        if (rowComplete)
                         {
                             this.completeDxcc++;
                         }
-                        else if (rowIncomplete)
+                        else if (rowSubmitted)
                         {
                             this.submittedDxcc++;
                         }
@@ -551,8 +551,8 @@ namespace AwardControl
                     }
                     QSO rowQSO = null;
                     ReceivedStatusEnum rowReceivedStatus = ReceivedStatusEnum.Unknown;
-                    bool rowSuclusive = false;
-                    bool rowIncomplete = false;
+                    bool rowComplete = false;
+                    bool rowSubmitted = false;
                     foreach (string band in bands)
                     {
                         Color color = Color.White;
@@ -576,10 +576,10 @@ namespace AwardControl
                             switch (cellValue)
                             {
                                 case "Complete":
-                                    rowSuclusive = true;
+                                    rowComplete = true;
                                     break;
                                 case "Submitted":
-                                    rowIncomplete = true;
+                                    rowSubmitted = true;
                                     break;
                                 default:
                                     ReceivedStatusEnum subStatus = ReceivedStatusEnum.Unknown;
@@ -611,11 +611,11 @@ namespace AwardControl
                         if (worked)
                             this.workedDxcc++;
 
-                        if (rowSuclusive)
+                        if (rowComplete)
                         {
                             this.completeDxcc++;
                         }
-                        else if (rowIncomplete)
+                        else if (rowSubmitted)
                         {
                             this.submittedDxcc++;
 
@@ -794,8 +794,8 @@ namespace AwardControl
                     }
                     QSO rowQSO = null;
                     ReceivedStatusEnum rowReceivedStatus = ReceivedStatusEnum.Unknown;
-                    bool rowSuclusive = false;
-                    bool rowIncomplete = false;
+                    bool rowComplete = false;
+                    bool rowSubmitted = false;
                     foreach (string band in bands)
                     {
                         Color color = Color.White;
@@ -819,10 +819,10 @@ namespace AwardControl
                             switch (cellValue)
                             {
                                 case "Complete":
-                                    rowSuclusive = true;
+                                    rowComplete = true;
                                     break;
                                 case "Submitted":
-                                    rowIncomplete = true;
+                                    rowSubmitted = true;
                                     break;
                                 default:
                                     ReceivedStatusEnum subStatus = ReceivedStatusEnum.Unknown;
@@ -853,11 +853,11 @@ namespace AwardControl
                         if (worked)
                             this.workedDxcc++;
 
-                        if (rowSuclusive)
+                        if (rowComplete)
                         {
                             this.completeDxcc++;
                         }
-                        else if (rowIncomplete)
+                        else if (rowSubmitted)
                         {
                             this.submittedDxcc++;
                         }
@@ -1041,8 +1041,8 @@ namespace AwardControl
                     doNotConsiderSubmittedAsComplete.Add("CQWAS-Di");
                     QSO rowQSO = null;
                     ReceivedStatusEnum rowReceivedStatus = ReceivedStatusEnum.Unknown;
-                    bool rowSuclusive = false;
-                    bool rowIncomplete = false;
+                    bool rowComplete = false;
+                    bool rowSubmitted = false;
                     foreach (string band in bands)
                     {
                         Color color = Color.White;
@@ -1066,10 +1066,10 @@ namespace AwardControl
                             switch (cellValue)
                             {
                                 case "Complete":
-                                    rowSuclusive = true;
+                                    rowComplete = true;
                                     break;
                                 case "Submitted":
-                                    rowIncomplete = true;
+                                    rowSubmitted = true;
                                     break;
                                 default:
                                     ReceivedStatusEnum subStatus = ReceivedStatusEnum.Unknown;
@@ -1100,11 +1100,11 @@ namespace AwardControl
                         if (worked)
                             this.workedDxcc++;
 
-                        if (rowSuclusive)
+                        if (rowComplete)
                         {
                             this.completeDxcc++;
                         }
-                        else if (rowIncomplete)
+                        else if (rowSubmitted)
                         {
                             this.submittedDxcc++;
                         }
