@@ -251,20 +251,20 @@ namespace AwardControl {
                     // The file is created, and any existing file truncated, before the contacts
                     // are read. Rows are gathered in the builder and written once at the end.
                     using (StreamWriter sw = new StreamWriter(tempSaveDialog.FileName)) {
-                        foreach (QSO templog1 in templog) {
+                        foreach (QSO tempQso in templog) {
                             // Each QSO's award string becomes a program-to-code map split on ';'
                             // and '@'. A QSO with no entry for this program is skipped.
-                            Dictionary<string, string> tempActivationsComplete = Functions.StringToDict(templog1.QsoAwards, ';', '@');
+                            Dictionary<string, string> tempActivationsComplete = Functions.StringToDict(tempQso.QsoAwards, ';', '@');
                             string tempActivations = string.Empty;
                             if (tempActivationsComplete.TryGetValue(mThisActivationProgram.RealProgramCode, out tempActivations)) {
                                 // The reference is looked up with the contact's date and time
                                 // joined, so the definition valid at that moment is used. When no
                                 // reference matches, no row is written.
-                                QsoActivation tempActivation = mThisActivationProgram.GetByCode(tempActivations, Functions.ConvertDateTime(templog1.QsoDate + templog1.TimeOn));
+                                QsoActivation tempActivation = mThisActivationProgram.GetByCode(tempActivations, Functions.ConvertDateTime(tempQso.QsoDate + tempQso.TimeOn));
                                 if (tempActivation != null) {
                                     // Row layout: code, description, group, subgroup, then the
                                     // QSO's own CSV fields, then score and bonus score.
-                                    tempBuilder.AppendLine(tempActivation.ActivationCode + "," + tempActivation.ActivationCodeDescription + "," + tempActivation.ActivationCodeGroup + "," + tempActivation.ActivationCodeSubGroup + "," + templog1.ToCsv() + "," + tempActivation.ActivationScore + "," + tempActivation.ActivationBonusScore);
+                                    tempBuilder.AppendLine(tempActivation.ActivationCode + "," + tempActivation.ActivationCodeDescription + "," + tempActivation.ActivationCodeGroup + "," + tempActivation.ActivationCodeSubGroup + "," + tempQso.ToCsv() + "," + tempActivation.ActivationScore + "," + tempActivation.ActivationBonusScore);
                                 }
                             }
                         }
