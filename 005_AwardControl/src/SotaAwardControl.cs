@@ -227,17 +227,17 @@ namespace AwardControl
                             // The selected countries are added as an IN condition on the RSTSENT
                             // column.
                             parameters2.Add(new QueryParameter(Functions.ListToInQuery(stringList, "RSTSENT")));
-                            FormShowQsl lsl = new FormShowQsl(parameters2);
+                            FormShowQsl formShowQsl = new FormShowQsl(parameters2);
                             try
                             {
-                                lsl.ContextMenuClickEvent += new FormShowQsl.ContextMenuClickHandler(this.ContextMenuClick);
-                                lsl.ExportToAdifEvent += new FormShowQsl.ExportToAdifHandler(this.ExportToADIF);
-                                lsl.ExportToCSVEvent += new FormShowQsl.ExportToCSVHandler(this.ExportToCSV);
-                                lsl.ShowDialog();
+                                formShowQsl.ContextMenuClickEvent += new FormShowQsl.ContextMenuClickHandler(this.ContextMenuClick);
+                                formShowQsl.ExportToAdifEvent += new FormShowQsl.ExportToAdifHandler(this.ExportToADIF);
+                                formShowQsl.ExportToCSVEvent += new FormShowQsl.ExportToCSVHandler(this.ExportToCSV);
+                                formShowQsl.ShowDialog();
                             }
                             finally
                             {
-                                lsl.Dispose();
+                                formShowQsl.Dispose();
                             }
                         }
                         // Only band cells that hold a status carry a Band in their Tag, so
@@ -279,19 +279,19 @@ namespace AwardControl
                             };
                             queryParameters.Add(parameter4);
                             queryParameters.Add(new QueryParameter(Functions.ListToInQuery(stringList, "RSTSENT")));
-                            FormShowSOTAQsl lsl2 = new FormShowSOTAQsl(queryParameters);
+                            FormShowSOTAQsl formShowSotaQsl = new FormShowSOTAQsl(queryParameters);
                             try
                             {
-                                lsl2.ContextMenuClickEvent += new FormShowSOTAQsl.ContextMenuClickHandler(this.ContextMenuClick);
-                                lsl2.ExportToAdifEvent += new FormShowSOTAQsl.ExportToAdifHandler(this.ExportToADIF);
-                                lsl2.ExportToCSVEvent += new FormShowSOTAQsl.ExportToCSVHandler(this.ExportToCSV);
-                                lsl2.ExportToSotaActivatorEvent += new FormShowSOTAQsl.ExportToSotaActivatorHandler(this.ExportToSOTAActivator);
-                                lsl2.ExportToSotaChaserEvent += new FormShowSOTAQsl.ExportToSotaChaserHandler(this.ExportToSOTAChaser);
-                                lsl2.ShowDialog();
+                                formShowSotaQsl.ContextMenuClickEvent += new FormShowSOTAQsl.ContextMenuClickHandler(this.ContextMenuClick);
+                                formShowSotaQsl.ExportToAdifEvent += new FormShowSOTAQsl.ExportToAdifHandler(this.ExportToADIF);
+                                formShowSotaQsl.ExportToCSVEvent += new FormShowSOTAQsl.ExportToCSVHandler(this.ExportToCSV);
+                                formShowSotaQsl.ExportToSotaActivatorEvent += new FormShowSOTAQsl.ExportToSotaActivatorHandler(this.ExportToSOTAActivator);
+                                formShowSotaQsl.ExportToSotaChaserEvent += new FormShowSOTAQsl.ExportToSotaChaserHandler(this.ExportToSOTAChaser);
+                                formShowSotaQsl.ShowDialog();
                             }
                             finally
                             {
-                                lsl2.Dispose();
+                                formShowSotaQsl.Dispose();
                             }
                         }
                         if (((DataGridView) sender).Columns[e.ColumnIndex].Name == "Statistics")
@@ -1510,19 +1510,19 @@ namespace AwardControl
                     {
                         parameters.Add(new QueryParameter("QSODATE", "QSODATE", StringLookup.cc(-553680316), this.dateTimePickerTo.Value.ToString("yyyyMMdd")));
                     }
-                    FormShowSOTAQsl lsl = new FormShowSOTAQsl(parameters);
+                    FormShowSOTAQsl formShowSotaQsl = new FormShowSOTAQsl(parameters);
                     try
                     {
-                        lsl.ContextMenuClickEvent += new FormShowSOTAQsl.ContextMenuClickHandler(this.ContextMenuClick);
-                        lsl.ExportToAdifEvent += new FormShowSOTAQsl.ExportToAdifHandler(this.ExportToADIF);
-                        lsl.ExportToCSVEvent += new FormShowSOTAQsl.ExportToCSVHandler(this.ExportToCSV);
-                        lsl.ExportToSotaActivatorEvent += new FormShowSOTAQsl.ExportToSotaActivatorHandler(this.ExportToSOTAActivator);
-                        lsl.ExportToSotaChaserEvent += new FormShowSOTAQsl.ExportToSotaChaserHandler(this.ExportToSOTAChaser);
-                        lsl.ShowDialog();
+                        formShowSotaQsl.ContextMenuClickEvent += new FormShowSOTAQsl.ContextMenuClickHandler(this.ContextMenuClick);
+                        formShowSotaQsl.ExportToAdifEvent += new FormShowSOTAQsl.ExportToAdifHandler(this.ExportToADIF);
+                        formShowSotaQsl.ExportToCSVEvent += new FormShowSOTAQsl.ExportToCSVHandler(this.ExportToCSV);
+                        formShowSotaQsl.ExportToSotaActivatorEvent += new FormShowSOTAQsl.ExportToSotaActivatorHandler(this.ExportToSOTAActivator);
+                        formShowSotaQsl.ExportToSotaChaserEvent += new FormShowSOTAQsl.ExportToSotaChaserHandler(this.ExportToSOTAChaser);
+                        formShowSotaQsl.ShowDialog();
                     }
                     finally
                     {
-                        lsl.Dispose();
+                        formShowSotaQsl.Dispose();
                     }
                 }
             }
