@@ -1467,12 +1467,12 @@ namespace AwardControl
                     Log filteredLog = new Log();
                     try
                     {
-                        QueryParameters temptAward = selectedAward.AwardSearchParameters.Clone();
+                        QueryParameters tempAwardParameters = selectedAward.AwardSearchParameters.Clone();
 
-                        temptAward.Add(new QueryParameter("[Key] IS NOT NULL"));
-                        temptAward.ArrlSubmitted();
+                        tempAwardParameters.Add(new QueryParameter("[Key] IS NOT NULL"));
+                        tempAwardParameters.ArrlSubmitted();
 
-                        filteredLog = DatabaseManagement.CurrentDatabase.GetLog(temptAward);
+                        filteredLog = DatabaseManagement.CurrentDatabase.GetLog(tempAwardParameters);
                     }
                     catch (Exception ex)
                     {
@@ -1508,22 +1508,22 @@ namespace AwardControl
                             {
                                 Color backColorCell;
                                 Color foreColorCell;
-                                string slotwQlsCode;
+                                string qslSummary;
 
                                 Band area = key.TheBands.GetBand(band);
                                 if (area.Worked)
                                 {
                                     find = true;
 
-                                    loadStatus(area.WorkedStatus.Mixed.QslAndLotwRcvdStatus, searchLog, filteredLog, false, key.Key, band, listSubmode, countRow, out foreColorCell, out backColorCell, out slotwQlsCode, out qsoTemp);
+                                    loadStatus(area.WorkedStatus.Mixed.QslAndLotwRcvdStatus, searchLog, filteredLog, false, key.Key, band, listSubmode, countRow, out foreColorCell, out backColorCell, out qslSummary, out qsoTemp);
 
-                                    _DGVListSubmission.Rows[countRow].Cells[band].Value = slotwQlsCode;
+                                    _DGVListSubmission.Rows[countRow].Cells[band].Value = qslSummary;
                                     _DGVListSubmission.Rows[countRow].Cells[band].Style.BackColor = backColorCell;
                                     _DGVListSubmission.Rows[countRow].Cells[band].Style.ForeColor = foreColorCell;
                                     _DGVListSubmission.Rows[countRow].Cells[band].Tag = area;
-                                    adressAndUpload(countRow, qsoTemp, slotwQlsCode);
+                                    adressAndUpload(countRow, qsoTemp, qslSummary);
 
-                                    switch (slotwQlsCode)
+                                    switch (qslSummary)
                                     {
                                         case ("Granted"):
                                             granted = true;
@@ -1534,7 +1534,7 @@ namespace AwardControl
                                         default:
                                             {
                                                 ReceivedStatusEnum status = ReceivedStatusEnum.NotWorked;
-                                                switch (slotwQlsCode)
+                                                switch (qslSummary)
                                                 {
                                                     case ("Y"):
                                                         status = ReceivedStatusEnum.QslAndLotwReceived;
@@ -1740,13 +1740,13 @@ namespace AwardControl
                     Log filteredLog = new Log();
                     try
                     {
-                        QueryParameters temptAward = selectedAward.AwardSearchParameters.Clone();
+                        QueryParameters tempAwardParameters = selectedAward.AwardSearchParameters.Clone();
 
-                        temptAward.Add(new QueryParameter("[Key] IS NOT NULL"));
-                        temptAward.AddPhoneSearch();
-                        temptAward.ArrlSubmitted();
+                        tempAwardParameters.Add(new QueryParameter("[Key] IS NOT NULL"));
+                        tempAwardParameters.AddPhoneSearch();
+                        tempAwardParameters.ArrlSubmitted();
 
-                        filteredLog = DatabaseManagement.CurrentDatabase.GetLog(temptAward);
+                        filteredLog = DatabaseManagement.CurrentDatabase.GetLog(tempAwardParameters);
                     }
                     catch (Exception ex)
                     {
@@ -1782,22 +1782,22 @@ namespace AwardControl
                             {
                                 Color backColorCell;
                                 Color foreColorCell;
-                                string slotwQlsCode;
+                                string qslSummary;
 
                                 Band area = key.TheBands.GetBand(band);
                                 if (area.TheModes.WorkedPhone())
                                 {
                                     find = true;
 
-                                    loadStatus(area.WorkedStatus.Phone.QslAndLotwRcvdStatus, searchLog, filteredLog, false, key.Key, band, listSubmode, countRow, out foreColorCell, out backColorCell, out slotwQlsCode, out qsoTemp);
+                                    loadStatus(area.WorkedStatus.Phone.QslAndLotwRcvdStatus, searchLog, filteredLog, false, key.Key, band, listSubmode, countRow, out foreColorCell, out backColorCell, out qslSummary, out qsoTemp);
 
-                                    _DGVListSubmission.Rows[countRow].Cells[band].Value = slotwQlsCode;
+                                    _DGVListSubmission.Rows[countRow].Cells[band].Value = qslSummary;
                                     _DGVListSubmission.Rows[countRow].Cells[band].Style.BackColor = backColorCell;
                                     _DGVListSubmission.Rows[countRow].Cells[band].Style.ForeColor = foreColorCell;
                                     _DGVListSubmission.Rows[countRow].Cells[band].Tag = area;
-                                    adressAndUpload(countRow, qsoTemp, slotwQlsCode);
+                                    adressAndUpload(countRow, qsoTemp, qslSummary);
 
-                                    switch (slotwQlsCode)
+                                    switch (qslSummary)
                                     {
                                         case ("Granted"):
                                             granted = true;
@@ -1808,7 +1808,7 @@ namespace AwardControl
                                         default:
                                             {
                                                 ReceivedStatusEnum status = ReceivedStatusEnum.NotWorked;
-                                                switch (slotwQlsCode)
+                                                switch (qslSummary)
                                                 {
                                                     case ("Y"):
                                                         status = ReceivedStatusEnum.QslAndLotwReceived;
@@ -2014,13 +2014,13 @@ namespace AwardControl
                     Log filteredLog = new Log();
                     try
                     {
-                        QueryParameters temptAward = selectedAward.AwardSearchParameters.Clone();
+                        QueryParameters tempAwardParameters = selectedAward.AwardSearchParameters.Clone();
 
-                        temptAward.Add(new QueryParameter("[Key] IS NOT NULL"));
-                        temptAward.AddCWSearch();
-                        temptAward.ArrlSubmitted();
+                        tempAwardParameters.Add(new QueryParameter("[Key] IS NOT NULL"));
+                        tempAwardParameters.AddCWSearch();
+                        tempAwardParameters.ArrlSubmitted();
 
-                        filteredLog = DatabaseManagement.CurrentDatabase.GetLog(temptAward);
+                        filteredLog = DatabaseManagement.CurrentDatabase.GetLog(tempAwardParameters);
                     }
                     catch (Exception ex)
                     {
@@ -2056,22 +2056,22 @@ namespace AwardControl
                             {
                                 Color backColorCell;
                                 Color foreColorCell;
-                                string slotwQlsCode;
+                                string qslSummary;
 
                                 Band area = key.TheBands.GetBand(band);
                                 if (area.TheModes.WorkedCW())
                                 {
                                     find = true;
 
-                                    loadStatus(area.WorkedStatus.Cw.QslAndLotwRcvdStatus, searchLog, filteredLog, false, key.Key, band, listSubmode, countRow, out foreColorCell, out backColorCell, out slotwQlsCode, out qsoTemp);
+                                    loadStatus(area.WorkedStatus.Cw.QslAndLotwRcvdStatus, searchLog, filteredLog, false, key.Key, band, listSubmode, countRow, out foreColorCell, out backColorCell, out qslSummary, out qsoTemp);
 
-                                    _DGVListSubmission.Rows[countRow].Cells[band].Value = slotwQlsCode;
+                                    _DGVListSubmission.Rows[countRow].Cells[band].Value = qslSummary;
                                     _DGVListSubmission.Rows[countRow].Cells[band].Style.BackColor = backColorCell;
                                     _DGVListSubmission.Rows[countRow].Cells[band].Style.ForeColor = foreColorCell;
                                     _DGVListSubmission.Rows[countRow].Cells[band].Tag = area;
-                                    adressAndUpload(countRow, qsoTemp, slotwQlsCode);
+                                    adressAndUpload(countRow, qsoTemp, qslSummary);
 
-                                    switch (slotwQlsCode)
+                                    switch (qslSummary)
                                     {
                                         case ("Granted"):
                                             granted = true;
@@ -2082,7 +2082,7 @@ namespace AwardControl
                                         default:
                                             {
                                                 ReceivedStatusEnum status = ReceivedStatusEnum.NotWorked;
-                                                switch (slotwQlsCode)
+                                                switch (qslSummary)
                                                 {
                                                     case ("Y"):
                                                         status = ReceivedStatusEnum.QslAndLotwReceived;
@@ -2289,13 +2289,13 @@ namespace AwardControl
                     Log filteredLog = new Log();
                     try
                     {
-                        QueryParameters temptAward = selectedAward.AwardSearchParameters.Clone();
+                        QueryParameters tempAwardParameters = selectedAward.AwardSearchParameters.Clone();
 
-                        temptAward.AddDigitalSearch(Storage.TheModeList);
-                        temptAward.Add(new QueryParameter("[Key] IS NOT NULL"));
-                        temptAward.ArrlSubmitted();
+                        tempAwardParameters.AddDigitalSearch(Storage.TheModeList);
+                        tempAwardParameters.Add(new QueryParameter("[Key] IS NOT NULL"));
+                        tempAwardParameters.ArrlSubmitted();
 
-                        filteredLog = DatabaseManagement.CurrentDatabase.GetLog(temptAward);
+                        filteredLog = DatabaseManagement.CurrentDatabase.GetLog(tempAwardParameters);
                     }
                     catch (Exception ex)
                     {
@@ -2331,22 +2331,22 @@ namespace AwardControl
                             {
                                 Color backColorCell;
                                 Color foreColorCell;
-                                string slotwQlsCode;
+                                string qslSummary;
 
                                 Band area = key.TheBands.GetBand(band);
                                 if (area.TheModes.WorkedDigital())
                                 {
                                     find = true;
 
-                                    loadStatus(area.WorkedStatus.Digital.QslAndLotwRcvdStatus, searchLog, filteredLog, false, key.Key, band, listSubmode, countRow, out foreColorCell, out backColorCell, out slotwQlsCode, out qsoTemp);
+                                    loadStatus(area.WorkedStatus.Digital.QslAndLotwRcvdStatus, searchLog, filteredLog, false, key.Key, band, listSubmode, countRow, out foreColorCell, out backColorCell, out qslSummary, out qsoTemp);
 
-                                    _DGVListSubmission.Rows[countRow].Cells[band].Value = slotwQlsCode;
+                                    _DGVListSubmission.Rows[countRow].Cells[band].Value = qslSummary;
                                     _DGVListSubmission.Rows[countRow].Cells[band].Style.BackColor = backColorCell;
                                     _DGVListSubmission.Rows[countRow].Cells[band].Style.ForeColor = foreColorCell;
                                     _DGVListSubmission.Rows[countRow].Cells[band].Tag = area;
-                                    adressAndUpload(countRow, qsoTemp, slotwQlsCode);
+                                    adressAndUpload(countRow, qsoTemp, qslSummary);
 
-                                    switch (slotwQlsCode)
+                                    switch (qslSummary)
                                     {
                                         case ("Granted"):
                                             granted = true;
@@ -2357,7 +2357,7 @@ namespace AwardControl
                                         default:
                                             {
                                                 ReceivedStatusEnum status = ReceivedStatusEnum.NotWorked;
-                                                switch (slotwQlsCode)
+                                                switch (qslSummary)
                                                 {
                                                     case ("Y"):
                                                         status = ReceivedStatusEnum.QslAndLotwReceived;
@@ -2489,21 +2489,21 @@ namespace AwardControl
                     Log logTemp = new Log();
                     try
                     {
-                        QueryParameters temptAward = selectedAward.AwardSearchParameters.Clone();
+                        QueryParameters tempAwardParameters = selectedAward.AwardSearchParameters.Clone();
                         if (_cbSelectSubmode.Text == "Cw")
                         {
-                            temptAward.AddCWSearch();
+                            tempAwardParameters.AddCWSearch();
                         }
                         if (_cbSelectSubmode.Text == "Phone")
                         {
-                            temptAward.AddPhoneSearch();
+                            tempAwardParameters.AddPhoneSearch();
                         }
                         if (_cbSelectSubmode.Text == "Digital")
                         {
-                            temptAward.AddDigitalSearch(Storage.TheModeList);
+                            tempAwardParameters.AddDigitalSearch(Storage.TheModeList);
                         }
 
-                        logTemp = DatabaseManagement.CurrentDatabase.GetLog(temptAward);
+                        logTemp = DatabaseManagement.CurrentDatabase.GetLog(tempAwardParameters);
 
                         _listOfSubmission = new AwardStatistics(_listWac);
 
@@ -2521,12 +2521,12 @@ namespace AwardControl
                     Log filteredLog = new Log();
                     try
                     {
-                        QueryParameters temptAward = selectedAward.AwardSearchParameters.Clone();
+                        QueryParameters tempAwardParameters = selectedAward.AwardSearchParameters.Clone();
 
-                        temptAward.Add(new QueryParameter("[Key] IS NOT NULL"));
-                        temptAward.ArrlSubmitted();
+                        tempAwardParameters.Add(new QueryParameter("[Key] IS NOT NULL"));
+                        tempAwardParameters.ArrlSubmitted();
 
-                        filteredLog = DatabaseManagement.CurrentDatabase.GetLog(temptAward);
+                        filteredLog = DatabaseManagement.CurrentDatabase.GetLog(tempAwardParameters);
                     }
                     catch (Exception ex)
                     {
@@ -2534,9 +2534,9 @@ namespace AwardControl
                     }
 
                     List<string> listSubmode = new List<string> { StringLookup.cc(-553680451), StringLookup.cc(-553680819), StringLookup.cc(-553680803), StringLookup.cc(-553680792) };
-                    Color bgcb;
-                    Color fcb;
-                    string slotwQlsCode;
+                    Color backColorCell;
+                    Color foreColorCell;
+                    string qslSummary;
 
                     foreach (AwardStatistic key in _listOfSubmission)
                     {
@@ -2566,26 +2566,26 @@ namespace AwardControl
                                 if (key.Key != string.Empty)
                                     _worked++;
 
-                                loadStatus(area.WorkedStatus.Mixed.QslAndLotwRcvdStatus, logTemp, filteredLog, true, key.Key, selectedAward.Band, listSubmode, countRow, out fcb, out bgcb, out slotwQlsCode, out qsoTemp);
+                                loadStatus(area.WorkedStatus.Mixed.QslAndLotwRcvdStatus, logTemp, filteredLog, true, key.Key, selectedAward.Band, listSubmode, countRow, out foreColorCell, out backColorCell, out qslSummary, out qsoTemp);
 
-                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Value = slotwQlsCode;
-                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Style.BackColor = bgcb;
-                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Style.ForeColor = fcb;
+                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Value = qslSummary;
+                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Style.BackColor = backColorCell;
+                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Style.ForeColor = foreColorCell;
                                 _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Tag = area;
-                                adressAndUpload(countRow, qsoTemp, slotwQlsCode);
+                                adressAndUpload(countRow, qsoTemp, qslSummary);
                             }
                             if (_cbSelectSubmode.Text == "Cw" && area.WorkedStatus.Cw.Worked)
                             {
                                 if (key.Key != string.Empty)
                                     _worked++;
 
-                                loadStatus(area.WorkedStatus.Cw.QslAndLotwRcvdStatus, logTemp, filteredLog, true, key.Key, selectedAward.Band, listSubmode, countRow, out fcb, out bgcb, out slotwQlsCode, out qsoTemp);
+                                loadStatus(area.WorkedStatus.Cw.QslAndLotwRcvdStatus, logTemp, filteredLog, true, key.Key, selectedAward.Band, listSubmode, countRow, out foreColorCell, out backColorCell, out qslSummary, out qsoTemp);
 
-                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Value = slotwQlsCode;
-                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Style.BackColor = bgcb;
-                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Style.ForeColor = fcb;
+                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Value = qslSummary;
+                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Style.BackColor = backColorCell;
+                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Style.ForeColor = foreColorCell;
                                 _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Tag = area;
-                                adressAndUpload(countRow, qsoTemp, slotwQlsCode);
+                                adressAndUpload(countRow, qsoTemp, qslSummary);
                             }
 
                             if (_cbSelectSubmode.Text == "Phone" && area.WorkedStatus.Phone.Worked)
@@ -2593,13 +2593,13 @@ namespace AwardControl
                                 if (key.Key != string.Empty)
                                     _worked++;
 
-                                loadStatus(area.WorkedStatus.Phone.QslAndLotwRcvdStatus, logTemp, filteredLog, true, key.Key, selectedAward.Band, listSubmode, countRow, out fcb, out bgcb, out slotwQlsCode, out qsoTemp);
+                                loadStatus(area.WorkedStatus.Phone.QslAndLotwRcvdStatus, logTemp, filteredLog, true, key.Key, selectedAward.Band, listSubmode, countRow, out foreColorCell, out backColorCell, out qslSummary, out qsoTemp);
 
-                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Value = slotwQlsCode;
-                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Style.BackColor = bgcb;
-                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Style.ForeColor = fcb;
+                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Value = qslSummary;
+                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Style.BackColor = backColorCell;
+                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Style.ForeColor = foreColorCell;
                                 _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Tag = area;
-                                adressAndUpload(countRow, qsoTemp, slotwQlsCode);
+                                adressAndUpload(countRow, qsoTemp, qslSummary);
                             }
 
                             if (_cbSelectSubmode.Text == "Digital" && area.WorkedStatus.Digital.Worked)
@@ -2607,13 +2607,13 @@ namespace AwardControl
                                 if (key.Key != string.Empty)
                                     _worked++;
 
-                                loadStatus(area.WorkedStatus.Digital.QslAndLotwRcvdStatus, logTemp, filteredLog, true, key.Key, selectedAward.Band, listSubmode, countRow, out fcb, out bgcb, out slotwQlsCode, out qsoTemp);
+                                loadStatus(area.WorkedStatus.Digital.QslAndLotwRcvdStatus, logTemp, filteredLog, true, key.Key, selectedAward.Band, listSubmode, countRow, out foreColorCell, out backColorCell, out qslSummary, out qsoTemp);
 
-                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Value = slotwQlsCode;
-                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Style.BackColor = bgcb;
-                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Style.ForeColor = fcb;
+                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Value = qslSummary;
+                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Style.BackColor = backColorCell;
+                                _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Style.ForeColor = foreColorCell;
                                 _DGVListSubmission.Rows[countRow].Cells[selectedAward.Band].Tag = area;
-                                adressAndUpload(countRow, qsoTemp, slotwQlsCode);
+                                adressAndUpload(countRow, qsoTemp, qslSummary);
                             }
                         }
                     }
@@ -2765,12 +2765,12 @@ namespace AwardControl
                     Log filteredLog = new Log();
                     try
                     {
-                        QueryParameters temptAward = selectedAward.AwardSearchParameters.Clone();
+                        QueryParameters tempAwardParameters = selectedAward.AwardSearchParameters.Clone();
 
-                        temptAward.Add(new QueryParameter("[Key] IS NOT NULL"));
-                        temptAward.ArrlSubmitted();
+                        tempAwardParameters.Add(new QueryParameter("[Key] IS NOT NULL"));
+                        tempAwardParameters.ArrlSubmitted();
 
-                        filteredLog = DatabaseManagement.CurrentDatabase.GetLog(temptAward);
+                        filteredLog = DatabaseManagement.CurrentDatabase.GetLog(tempAwardParameters);
                     }
                     catch (Exception ex)
                     {
@@ -2804,22 +2804,22 @@ namespace AwardControl
 
                                 Color backColorCell;
                                 Color foreColorCell;
-                                string slotwQlsCode;
+                                string qslSummary;
 
                                 Band area = key.TheBands.GetBand(band);
                                 if (area.Worked)
                                 {
                                     _worked++;
 
-                                    loadStatus(area.WorkedStatus.Mixed.QslAndLotwRcvdStatus, searchLog, filteredLog, false, key.Key, band, listSubmode, countRow, out foreColorCell, out backColorCell, out slotwQlsCode, out qsoTemp);
+                                    loadStatus(area.WorkedStatus.Mixed.QslAndLotwRcvdStatus, searchLog, filteredLog, false, key.Key, band, listSubmode, countRow, out foreColorCell, out backColorCell, out qslSummary, out qsoTemp);
 
-                                    _DGVListSubmission.Rows[countRow].Cells[band].Value = slotwQlsCode;
+                                    _DGVListSubmission.Rows[countRow].Cells[band].Value = qslSummary;
                                     _DGVListSubmission.Rows[countRow].Cells[band].Style.BackColor = backColorCell;
                                     _DGVListSubmission.Rows[countRow].Cells[band].Style.ForeColor = foreColorCell;
                                     _DGVListSubmission.Rows[countRow].Cells[band].Tag = area;
-                                    adressAndUpload(countRow, qsoTemp, slotwQlsCode);
+                                    adressAndUpload(countRow, qsoTemp, qslSummary);
 
-                                    switch (slotwQlsCode)
+                                    switch (qslSummary)
                                     {
                                         case ("Granted"):
                                             _rowGranted++;
@@ -3002,7 +3002,7 @@ namespace AwardControl
             }
         }
 
-        private void adressAndUpload(int countRow, QSO qsoTemp, string slotwQlsCode)
+        private void adressAndUpload(int countRow, QSO qsoTemp, string qslSummary)
         {
             if (qsoTemp != null && _DGVListSubmission.Rows[countRow].Cells["Command"].Value == null)
             {
@@ -3015,13 +3015,13 @@ namespace AwardControl
                     _DGVListSubmission.Rows[countRow].Cells["Upload"].Value = true;
                 }
 
-                if (slotwQlsCode == "Granted")
+                if (qslSummary == "Granted")
                 {
                     _DGVListSubmission.Rows[countRow].Cells["QslReceived"].Value = StringLookup.cc(-553673533);
                     _DGVListSubmission.Rows[countRow].Cells["QslReceived"].Style.BackColor = Color.Cyan;
                     return;
                 }
-                if (slotwQlsCode == "Submitted")
+                if (qslSummary == "Submitted")
                 {
                     _DGVListSubmission.Rows[countRow].Cells["QslReceived"].Value = StringLookup.cc(-553673514);
                     _DGVListSubmission.Rows[countRow].Cells["QslReceived"].Style.BackColor = Color.DarkOrange;
