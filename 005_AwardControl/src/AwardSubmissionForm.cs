@@ -156,10 +156,10 @@ namespace AwardControl
                 {
                     try
                     {
-                        Log log2 = (Log) updates.Argument;
+                        Log tickedQsos = (Log) updates.Argument;
                         // Each QSO is saved separately. One failure is logged and skipped, and the
                         // others are still saved.
-                        foreach (QSO qso in log2)
+                        foreach (QSO qso in tickedQsos)
                         {
                             try
                             {
@@ -661,11 +661,11 @@ namespace AwardControl
                 // Parameters with an empty Query are renamed field0, field1, ... in order. This
                 // changes the caller's QueryParameters objects in place, since the same list is
                 // passed through.
-                foreach (QueryParameter parameter2 in argument)
+                foreach (QueryParameter parameter in argument)
                 {
-                    if (string.IsNullOrEmpty(parameter2.Query))
+                    if (string.IsNullOrEmpty(parameter.Query))
                     {
-                        parameter2.ParamName = "field" + num++;
+                        parameter.ParamName = "field" + num++;
                     }
                 }
                 this.fullLog = DatabaseManagement.CurrentDatabase.GetLog(argument, sortBy);
@@ -817,8 +817,20 @@ namespace AwardControl
                             break;
 
                         case ItemType.date:
+                            DateTime date;
+                            if (DateTime.TryParse(Functions.ConvertDate(property.GetValue(userState, null).ToString()), out date))
+                            {
+                                this.gridView.Rows[index].Cells[configuration.ColumnId].Value = date;
+                            }
+                            else
+                            {
+                                this.gridView.Rows[index].Cells[configuration.ColumnId].Value = null;
+                            }
+                            break;
+
+                        case ItemType.Time:
                             DateTime time;
-                            if (DateTime.TryParse(Functions.ConvertDate(property.GetValue(userState, null).ToString()), out time))
+                            if (DateTime.TryParse(Functions.ConvertTime(property.GetValue(userState, null).ToString()), out time))
                             {
                                 this.gridView.Rows[index].Cells[configuration.ColumnId].Value = time;
                             }
@@ -828,23 +840,11 @@ namespace AwardControl
                             }
                             break;
 
-                        case ItemType.Time:
-                            DateTime time2;
-                            if (DateTime.TryParse(Functions.ConvertTime(property.GetValue(userState, null).ToString()), out time2))
-                            {
-                                this.gridView.Rows[index].Cells[configuration.ColumnId].Value = time2;
-                            }
-                            else
-                            {
-                                this.gridView.Rows[index].Cells[configuration.ColumnId].Value = null;
-                            }
-                            break;
-
                         case ItemType.Numeric:
-                            int num5;
-                            if (int.TryParse(property.GetValue(userState, null).ToString(), out num5))
+                            int numeric;
+                            if (int.TryParse(property.GetValue(userState, null).ToString(), out numeric))
                             {
-                                this.gridView.Rows[index].Cells[configuration.ColumnId].Value = num5;
+                                this.gridView.Rows[index].Cells[configuration.ColumnId].Value = numeric;
                             }
                             else
                             {
@@ -853,13 +853,13 @@ namespace AwardControl
                             break;
 
                         case ItemType.Decimal:
-                            decimal num4;
+                            decimal decimalValue;
                             // A '.' is swapped for the current culture's decimal separator before
                             // parsing, so "1.5" still parses under a comma culture. A value that
                             // already uses the culture separator is left as it is.
-                            if (decimal.TryParse(property.GetValue(userState, null).ToString().Replace(".", CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator), out num4))
+                            if (decimal.TryParse(property.GetValue(userState, null).ToString().Replace(".", CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator), out decimalValue))
                             {
-                                this.gridView.Rows[index].Cells[configuration.ColumnId].Value = num4;
+                                this.gridView.Rows[index].Cells[configuration.ColumnId].Value = decimalValue;
                             }
                             else
                             {
