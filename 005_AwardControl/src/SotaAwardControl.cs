@@ -70,13 +70,13 @@ namespace AwardControl
             try
             {
                 this.cboAwards.Items.Clear();
-                foreach (string str in Storage.TheUserConfiguration.SelectedStatisticBand)
+                foreach (string bandName in Storage.TheUserConfiguration.SelectedStatisticBand)
                 {
                     Award item = new Award();
-                    item.AwardCode = @"SOTA_" + str.ToUpper();
-                    item.AwardName = @"SOTA_" + str.ToUpper();
+                    item.AwardCode = @"SOTA_" + bandName.ToUpper();
+                    item.AwardName = @"SOTA_" + bandName.ToUpper();
                     item.AwardSponsor = AwardSponsorEnum.SOTA;
-                    item.Band = str;
+                    item.Band = bandName;
                     item.AwardSearchParameters = new QueryParameters();
                     // The generated awards filter on WORKED = TRUE for their band; the click
                     // handlers clone these parameters before adding summit conditions.
@@ -85,11 +85,11 @@ namespace AwardControl
                 }
                 FileManagement management = new FileManagement();
                 Awards awards = management.LoadAwardList();
-                foreach (Award award2 in awards)
+                foreach (Award award in awards)
                 {
-                    if (award2.AwardSponsor == AwardSponsorEnum.SOTA)
+                    if (award.AwardSponsor == AwardSponsorEnum.SOTA)
                     {
-                        this.cboAwards.Items.Add(award2);
+                        this.cboAwards.Items.Add(award);
                     }
                 }
             }
@@ -197,37 +197,37 @@ namespace AwardControl
                         // using the current award's search parameters.
                         if (((DataGridView) sender).Columns[e.ColumnIndex].Name == "SummitCode")
                         {
-                            QueryParameters parameters2 = this.TheAward.AwardSearchParameters.Clone();
-                            QueryParameter item = new QueryParameter();
+                            QueryParameters queryParameters = this.TheAward.AwardSearchParameters.Clone();
+                            QueryParameter summitParameter = new QueryParameter();
                             // For QSO and SWL the summit is matched on the SOTA_OK column and for
                             // other types on SOTA_CODE; both searches use the parameter name
                             // TEMP_VALUE.
                             if ((this.cboWorkedType.Text == "QSO") || (this.cboWorkedType.Text == "SWL"))
                             {
-                                item = new QueryParameter
+                                summitParameter = new QueryParameter
                                 {
                                     ParamName = @"TEMP_VALUE",
                                     ParamOperator = StringLookup.cc(-553673936),
                                     ParamValue = cell.Value.ToString(),
                                     TableColumn = @"SOTA_OK"
                                 };
-                                parameters2.Add(item);
+                                queryParameters.Add(summitParameter);
                             }
                             else
                             {
-                                item = new QueryParameter
+                                summitParameter = new QueryParameter
                                 {
                                     ParamName = @"TEMP_VALUE",
                                     ParamOperator = StringLookup.cc(-553673936),
                                     ParamValue = cell.Value.ToString(),
                                     TableColumn = @"SOTA_CODE"
                                 };
-                                parameters2.Add(item);
+                                queryParameters.Add(summitParameter);
                             }
                             // The selected countries are added as an IN condition on the RSTSENT
                             // column.
-                            parameters2.Add(new QueryParameter(Functions.ListToInQuery(stringList, "RSTSENT")));
-                            FormShowQsl formShowQsl = new FormShowQsl(parameters2);
+                            queryParameters.Add(new QueryParameter(Functions.ListToInQuery(stringList, "RSTSENT")));
+                            FormShowQsl formShowQsl = new FormShowQsl(queryParameters);
                             try
                             {
                                 formShowQsl.ContextMenuClickEvent += new FormShowQsl.ContextMenuClickHandler(this.ContextMenuClick);
@@ -245,39 +245,39 @@ namespace AwardControl
                         if ((cell.Tag != null) && (cell.Tag.GetType() == typeof(Band)))
                         {
                             QueryParameters queryParameters = this.TheAward.AwardSearchParameters.Clone();
-                            QueryParameter parameter3 = new QueryParameter();
+                            QueryParameter summitParameter = new QueryParameter();
                             if ((this.cboWorkedType.Text == "QSO") || (this.cboWorkedType.Text == "SWL"))
                             {
-                                parameter3 = new QueryParameter
+                                summitParameter = new QueryParameter
                                 {
                                     ParamName = "TEMP_VALUE",
                                     ParamOperator = StringLookup.cc(-553673936),
                                     ParamValue = ((DataGridView) sender).Rows[e.RowIndex].Cells["SummitCode"].Value.ToString(),
                                     TableColumn = "SOTA_OK"
                                 };
-                                queryParameters.Add(parameter3);
+                                queryParameters.Add(summitParameter);
                             }
                             else
                             {
-                                parameter3 = new QueryParameter
+                                summitParameter = new QueryParameter
                                 {
                                     ParamName = "TEMP_VALUE",
                                     ParamOperator = StringLookup.cc(-553673936),
                                     ParamValue = ((DataGridView) sender).Rows[e.RowIndex].Cells["SummitCode"].Value.ToString(),
                                     TableColumn = "SOTA_CODE"
                                 };
-                                queryParameters.Add(parameter3);
+                                queryParameters.Add(summitParameter);
                             }
                             // The band cell adds a condition on BANDDX so the list shows only
                             // contacts on that band.
-                            QueryParameter parameter4 = new QueryParameter
+                            QueryParameter bandParameter = new QueryParameter
                             {
                                 ParamName = "BAND04",
                                 ParamOperator = StringLookup.cc(-553673936),
                                 ParamValue = ((Band) cell.Tag).BandName,
                                 TableColumn = "BANDDX"
                             };
-                            queryParameters.Add(parameter4);
+                            queryParameters.Add(bandParameter);
                             queryParameters.Add(new QueryParameter(Functions.ListToInQuery(stringList, "RSTSENT")));
                             FormShowSOTAQsl formShowSotaQsl = new FormShowSOTAQsl(queryParameters);
                             try
@@ -762,10 +762,10 @@ namespace AwardControl
                 this.MatrixConfirmed = 0;
                 this.MatrixWaitingQsl = 0;
                 this.MatrixTotalConfirmed = 0;
-                List<string> c = new List<string>();
-                foreach (string str in Storage.TheUserConfiguration.SelectedStatisticBand)
+                List<string> bands = new List<string>();
+                foreach (string bandName in Storage.TheUserConfiguration.SelectedStatisticBand)
                 {
-                    c.Add(str);
+                    bands.Add(bandName);
                 }
                 this.dataGridViewMatrix.SuspendLayout();
                 this.dataGridViewMatrix.Rows.Clear();
@@ -775,38 +775,38 @@ namespace AwardControl
                 this.dataGridViewMatrix.Columns.Add("Dxcc", "Dxcc");
                 this.dataGridViewMatrix.Columns.Add("SummitCode", "Summit Code");
                 this.dataGridViewMatrix.Columns.Add("Statistics", "Statistics");
-                foreach (string str2 in c)
+                foreach (string bandName in bands)
                 {
-                    this.dataGridViewMatrix.Columns.Add(str2, str2);
+                    this.dataGridViewMatrix.Columns.Add(bandName, bandName);
                     // 0x23 is 35 pixels, enough room for a narrow band column.
-                    this.dataGridViewMatrix.Columns[str2].Width = 0x23;
-                    this.dataGridViewMatrix.Columns[str2].DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter;
+                    this.dataGridViewMatrix.Columns[bandName].Width = 0x23;
+                    this.dataGridViewMatrix.Columns[bandName].DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter;
                 }
                 this.dataGridViewMatrix.AutoResizeRows();
-                List<string> values2 = new List<string>();
-                values2.Add("Sota_Winter_Award");
+                List<string> awardCodes = new List<string>();
+                awardCodes.Add("Sota_Winter_Award");
                 foreach (SotaStatistic statistic in this.statistics)
                 {
-                    bool flag = false;
-                    foreach (string str3 in values)
+                    bool dxccSelected = false;
+                    foreach (string dxcc in values)
                     {
                         // The country filter keeps a summit when any of its DXCC entities is among
                         // the selected countries; int.Parse throws on a non-numeric value and the
                         // catch below then abandons the rest of the table.
-                        if (statistic.Sota.Dxcc.Contains(int.Parse(str3)))
+                        if (statistic.Sota.Dxcc.Contains(int.Parse(dxcc)))
                         {
-                            flag = true;
+                            dxccSelected = true;
                             break;
                         }
                     }
-                    if (flag)
+                    if (dxccSelected)
                     {
                         this.MatrixCount++;
                         // MatrixCount is incremented before this filter, so hidden summits still
                         // count in the denominator of the progress label.
                         if (!this.toolStripButtonHideConfirmed.Checked || statistic.WorkedStatus.Worked)
                         {
-                            bool flag2 = false;
+                            bool anyBandWorked = false;
                             int index = this.dataGridViewMatrix.Rows.Add();
                             this.dataGridViewMatrix.Rows[index].Tag = statistic;
                             this.dataGridViewMatrix.Rows[index].Cells["Association"].Value = statistic.Sota.AssociationName;
@@ -819,57 +819,57 @@ namespace AwardControl
                             this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Tag = GetStatisticsURL(statistic.Sota.SummitCode);
                             this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Style.Font = new Font(FontFamily.GenericSansSerif, 8.25f, FontStyle.Underline);
                             QSO qso = null;
-                            ReceivedStatusEnum enum3 = ReceivedStatusEnum.None;
-                            foreach (string str4 in c)
+                            ReceivedStatusEnum bestStatus = ReceivedStatusEnum.None;
+                            foreach (string bandName in bands)
                             {
-                                Color color = Color.White;
-                                Color color2 = Color.Black;
-                                string str5 = string.Empty;
-                                Band band = statistic.TheBands.GetBand(str4);
+                                Color backColor = Color.White;
+                                Color foreColor = Color.Black;
+                                string statusText = string.Empty;
+                                Band band = statistic.TheBands.GetBand(bandName);
                                 if (band.Worked)
                                 {
-                                    flag2 = true;
+                                    anyBandWorked = true;
                                     // This view passes the summit name, while the Phone, CW and
                                     // Digital views pass the summit code; ComputeDetails does not
                                     // use this argument.
-                                    this.ComputeDetails(band.WorkedStatus.Mixed.QslAndLotwRcvdStatus, false, statistic.Sota.SummitName, str4, values2, index, out color2, out color, out str5, out qso);
-                                    this.dataGridViewMatrix.Rows[index].Cells[str4].Value = str5;
-                                    this.dataGridViewMatrix.Rows[index].Cells[str4].Style.BackColor = color;
-                                    this.dataGridViewMatrix.Rows[index].Cells[str4].Style.ForeColor = color2;
-                                    this.dataGridViewMatrix.Rows[index].Cells[str4].Tag = band;
-                                    if (str5 == "Confirmed")
+                                    this.ComputeDetails(band.WorkedStatus.Mixed.QslAndLotwRcvdStatus, false, statistic.Sota.SummitName, bandName, awardCodes, index, out foreColor, out backColor, out statusText, out qso);
+                                    this.dataGridViewMatrix.Rows[index].Cells[bandName].Value = statusText;
+                                    this.dataGridViewMatrix.Rows[index].Cells[bandName].Style.BackColor = backColor;
+                                    this.dataGridViewMatrix.Rows[index].Cells[bandName].Style.ForeColor = foreColor;
+                                    this.dataGridViewMatrix.Rows[index].Cells[bandName].Tag = band;
+                                    if (statusText == "Confirmed")
                                     {
                                         // ReceivedStatusEnum.None is the starting value, so this
                                         // keeps whichever status is lower in the enum's order; the
                                         // result depends on the numeric values of the enum
                                         // members, which the order of the band loop cannot change.
-                                        if (ReceivedStatusEnum.LotwRcvd < enum3)
+                                        if (ReceivedStatusEnum.LotwRcvd < bestStatus)
                                         {
-                                            enum3 = ReceivedStatusEnum.LotwRcvd;
+                                            bestStatus = ReceivedStatusEnum.LotwRcvd;
                                         }
                                     }
-                                    else if (str5 == "Waiting QSL")
+                                    else if (statusText == "Waiting QSL")
                                     {
-                                        if (ReceivedStatusEnum.Waiting < enum3)
+                                        if (ReceivedStatusEnum.Waiting < bestStatus)
                                         {
-                                            enum3 = ReceivedStatusEnum.Waiting;
+                                            bestStatus = ReceivedStatusEnum.Waiting;
                                         }
                                     }
                                 }
                             }
                             // A summit counts toward the progress total once if any selected band
                             // was worked, however many bands were worked.
-                            if (flag2)
+                            if (anyBandWorked)
                             {
                                 this.MatrixTotalConfirmed++;
                             }
                             // Each displayed summit adds to at most one of the confirmed or
                             // waiting tallies, chosen by the status kept in the band loop.
-                            if (enum3 == ReceivedStatusEnum.LotwRcvd)
+                            if (bestStatus == ReceivedStatusEnum.LotwRcvd)
                             {
                                 this.MatrixConfirmed++;
                             }
-                            else if (enum3 == ReceivedStatusEnum.Waiting)
+                            else if (bestStatus == ReceivedStatusEnum.Waiting)
                             {
                                 this.MatrixWaitingQsl++;
                             }
@@ -903,10 +903,10 @@ namespace AwardControl
                 this.MatrixConfirmed = 0;
                 this.MatrixWaitingQsl = 0;
                 this.MatrixTotalConfirmed = 0;
-                List<string> c = new List<string>();
-                foreach (string str in Storage.TheUserConfiguration.SelectedStatisticBand)
+                List<string> bands = new List<string>();
+                foreach (string bandName in Storage.TheUserConfiguration.SelectedStatisticBand)
                 {
-                    c.Add(str);
+                    bands.Add(bandName);
                 }
                 this.dataGridViewMatrix.SuspendLayout();
                 this.dataGridViewMatrix.Rows.Clear();
@@ -916,82 +916,82 @@ namespace AwardControl
                 this.dataGridViewMatrix.Columns.Add("Dxcc", "Dxcc");
                 this.dataGridViewMatrix.Columns.Add("SummitCode", "Summit Code");
                 this.dataGridViewMatrix.Columns.Add("Statistics", "Statistics");
-                foreach (string str2 in c)
+                foreach (string bandName in bands)
                 {
-                    this.dataGridViewMatrix.Columns.Add(str2, str2);
-                    this.dataGridViewMatrix.Columns[str2].Width = 0x23;
-                    this.dataGridViewMatrix.Columns[str2].DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter;
+                    this.dataGridViewMatrix.Columns.Add(bandName, bandName);
+                    this.dataGridViewMatrix.Columns[bandName].Width = 0x23;
+                    this.dataGridViewMatrix.Columns[bandName].DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter;
                 }
                 this.dataGridViewMatrix.AutoResizeRows();
-                List<string> values2 = new List<string>();
-                values2.Add("Sota_Mountain_Goat_Award");
-                foreach (SotaStatistic statistic2 in this.statistics)
+                List<string> awardCodes = new List<string>();
+                awardCodes.Add("Sota_Mountain_Goat_Award");
+                foreach (SotaStatistic statistic in this.statistics)
                 {
-                    bool flag3 = false;
-                    foreach (string str6 in values)
+                    bool dxccSelected = false;
+                    foreach (string dxcc in values)
                     {
-                        if (statistic2.Sota.Dxcc.Contains(int.Parse(str6)))
+                        if (statistic.Sota.Dxcc.Contains(int.Parse(dxcc)))
                         {
-                            flag3 = true;
+                            dxccSelected = true;
                             break;
                         }
                     }
-                    if (flag3)
+                    if (dxccSelected)
                     {
                         this.MatrixCount++;
-                        if (!this.toolStripButtonHideConfirmed.Checked || statistic2.WorkedStatus.Phone.Worked)
+                        if (!this.toolStripButtonHideConfirmed.Checked || statistic.WorkedStatus.Phone.Worked)
                         {
-                            bool flag4 = false;
+                            bool anyBandWorked = false;
                             int index = this.dataGridViewMatrix.Rows.Add();
-                            this.dataGridViewMatrix.Rows[index].Tag = statistic2;
-                            this.dataGridViewMatrix.Rows[index].Cells["Association"].Value = statistic2.Sota.AssociationName;
-                            this.dataGridViewMatrix.Rows[index].Cells["Region"].Value = statistic2.Sota.RegionName;
-                            this.dataGridViewMatrix.Rows[index].Cells["Dxcc"].Value = Functions.ListToString(statistic2.Sota.Dxcc, ';').ToString();
-                            this.dataGridViewMatrix.Rows[index].Cells["SummitCode"].Value = statistic2.Sota.SummitCode;
-                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Value = statistic2.Sota.SummitName;
-                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Tag = GetStatisticsURL(statistic2.Sota.SummitCode);
+                            this.dataGridViewMatrix.Rows[index].Tag = statistic;
+                            this.dataGridViewMatrix.Rows[index].Cells["Association"].Value = statistic.Sota.AssociationName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Region"].Value = statistic.Sota.RegionName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Dxcc"].Value = Functions.ListToString(statistic.Sota.Dxcc, ';').ToString();
+                            this.dataGridViewMatrix.Rows[index].Cells["SummitCode"].Value = statistic.Sota.SummitCode;
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Value = statistic.Sota.SummitName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Tag = GetStatisticsURL(statistic.Sota.SummitCode);
                             this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Style.Font = new Font(FontFamily.GenericSansSerif, 8.25f, FontStyle.Underline);
                             QSO qsoTmpLotw = null;
-                            ReceivedStatusEnum enum3 = ReceivedStatusEnum.None;
-                            foreach (string str7 in c)
+                            ReceivedStatusEnum bestStatus = ReceivedStatusEnum.None;
+                            foreach (string bandName in bands)
                             {
-                                Color color3 = Color.White;
-                                Color color4 = Color.Black;
-                                string str8 = string.Empty;
-                                Band band2 = statistic2.TheBands.GetBand(str7);
-                                if (band2.TheModes.WorkedPhone())
+                                Color backColor = Color.White;
+                                Color foreColor = Color.Black;
+                                string statusText = string.Empty;
+                                Band band = statistic.TheBands.GetBand(bandName);
+                                if (band.TheModes.WorkedPhone())
                                 {
-                                    flag4 = true;
-                                    this.ComputeDetails(band2.WorkedStatus.Phone.QslAndLotwRcvdStatus, false, statistic2.Sota.SummitCode, str7, values2, index, out color4, out color3, out str8, out qsoTmpLotw);
-                                    this.dataGridViewMatrix.Rows[index].Cells[str7].Value = str8;
-                                    this.dataGridViewMatrix.Rows[index].Cells[str7].Style.BackColor = color3;
-                                    this.dataGridViewMatrix.Rows[index].Cells[str7].Style.ForeColor = color4;
-                                    this.dataGridViewMatrix.Rows[index].Cells[str7].Tag = band2;
-                                    if (str8 == "Confirmed")
+                                    anyBandWorked = true;
+                                    this.ComputeDetails(band.WorkedStatus.Phone.QslAndLotwRcvdStatus, false, statistic.Sota.SummitCode, bandName, awardCodes, index, out foreColor, out backColor, out statusText, out qsoTmpLotw);
+                                    this.dataGridViewMatrix.Rows[index].Cells[bandName].Value = statusText;
+                                    this.dataGridViewMatrix.Rows[index].Cells[bandName].Style.BackColor = backColor;
+                                    this.dataGridViewMatrix.Rows[index].Cells[bandName].Style.ForeColor = foreColor;
+                                    this.dataGridViewMatrix.Rows[index].Cells[bandName].Tag = band;
+                                    if (statusText == "Confirmed")
                                     {
-                                        if (ReceivedStatusEnum.LotwRcvd < enum3)
+                                        if (ReceivedStatusEnum.LotwRcvd < bestStatus)
                                         {
-                                            enum3 = ReceivedStatusEnum.LotwRcvd;
+                                            bestStatus = ReceivedStatusEnum.LotwRcvd;
                                         }
                                     }
-                                    else if (str8 == "Waiting QSL")
+                                    else if (statusText == "Waiting QSL")
                                     {
-                                        if (ReceivedStatusEnum.Waiting < enum3)
+                                        if (ReceivedStatusEnum.Waiting < bestStatus)
                                         {
-                                            enum3 = ReceivedStatusEnum.Waiting;
+                                            bestStatus = ReceivedStatusEnum.Waiting;
                                         }
                                     }
                                 }
                             }
-                            if (flag4)
+                            if (anyBandWorked)
                             {
                                 this.MatrixTotalConfirmed++;
                             }
-                            if (enum3 == ReceivedStatusEnum.LotwRcvd)
+                            if (bestStatus == ReceivedStatusEnum.LotwRcvd)
                             {
                                 this.MatrixConfirmed++;
                             }
-                            else if (enum3 == ReceivedStatusEnum.Waiting)
+                            else if (bestStatus == ReceivedStatusEnum.Waiting)
                             {
                                 this.MatrixWaitingQsl++;
                             }
@@ -1025,10 +1025,10 @@ namespace AwardControl
                 this.MatrixConfirmed = 0;
                 this.MatrixWaitingQsl = 0;
                 this.MatrixTotalConfirmed = 0;
-                List<string> c = new List<string>();
-                foreach (string str in Storage.TheUserConfiguration.SelectedStatisticBand)
+                List<string> bands = new List<string>();
+                foreach (string bandName in Storage.TheUserConfiguration.SelectedStatisticBand)
                 {
-                    c.Add(str);
+                    bands.Add(bandName);
                 }
                 this.dataGridViewMatrix.SuspendLayout();
                 this.dataGridViewMatrix.Rows.Clear();
@@ -1038,69 +1038,69 @@ namespace AwardControl
                 this.dataGridViewMatrix.Columns.Add("Dxcc", "Dxcc");
                 this.dataGridViewMatrix.Columns.Add("SummitCode", "Summit Code");
                 this.dataGridViewMatrix.Columns.Add("Statistics", "Statistics");
-                foreach (string str2 in c)
+                foreach (string bandName in bands)
                 {
-                    this.dataGridViewMatrix.Columns.Add(str2, str2);
-                    this.dataGridViewMatrix.Columns[str2].Width = 0x23;
-                    this.dataGridViewMatrix.Columns[str2].DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter;
+                    this.dataGridViewMatrix.Columns.Add(bandName, bandName);
+                    this.dataGridViewMatrix.Columns[bandName].Width = 0x23;
+                    this.dataGridViewMatrix.Columns[bandName].DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter;
                 }
                 this.dataGridViewMatrix.AutoResizeRows();
-                List<string> values2 = new List<string>();
-                values2.Add("Sota_Hiking_Award");
-                foreach (SotaStatistic statistic3 in this.statistics)
+                List<string> awardCodes = new List<string>();
+                awardCodes.Add("Sota_Hiking_Award");
+                foreach (SotaStatistic statistic in this.statistics)
                 {
-                    bool flag5 = false;
-                    foreach (string str10 in values)
+                    bool dxccSelected = false;
+                    foreach (string dxcc in values)
                     {
-                        if (statistic3.Sota.Dxcc.Contains(int.Parse(str10)))
+                        if (statistic.Sota.Dxcc.Contains(int.Parse(dxcc)))
                         {
-                            flag5 = true;
+                            dxccSelected = true;
                             break;
                         }
                     }
-                    if (flag5)
+                    if (dxccSelected)
                     {
                         this.MatrixCount++;
-                        if (!this.toolStripButtonHideConfirmed.Checked || statistic3.WorkedStatus.Cw.Worked)
+                        if (!this.toolStripButtonHideConfirmed.Checked || statistic.WorkedStatus.Cw.Worked)
                         {
                             int index = this.dataGridViewMatrix.Rows.Add();
                             bool bolQsl = false;
-                            this.dataGridViewMatrix.Rows[index].Tag = statistic3;
-                            this.dataGridViewMatrix.Rows[index].Cells["Association"].Value = statistic3.Sota.AssociationName;
-                            this.dataGridViewMatrix.Rows[index].Cells["Region"].Value = statistic3.Sota.RegionName;
-                            this.dataGridViewMatrix.Rows[index].Cells["Dxcc"].Value = Functions.ListToString(statistic3.Sota.Dxcc, ';').ToString();
-                            this.dataGridViewMatrix.Rows[index].Cells["SummitCode"].Value = statistic3.Sota.SummitCode;
-                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Value = statistic3.Sota.SummitName;
-                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Tag = GetStatisticsURL(statistic3.Sota.SummitCode);
+                            this.dataGridViewMatrix.Rows[index].Tag = statistic;
+                            this.dataGridViewMatrix.Rows[index].Cells["Association"].Value = statistic.Sota.AssociationName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Region"].Value = statistic.Sota.RegionName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Dxcc"].Value = Functions.ListToString(statistic.Sota.Dxcc, ';').ToString();
+                            this.dataGridViewMatrix.Rows[index].Cells["SummitCode"].Value = statistic.Sota.SummitCode;
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Value = statistic.Sota.SummitName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Tag = GetStatisticsURL(statistic.Sota.SummitCode);
                             this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Style.Font = new Font(FontFamily.GenericSansSerif, 8.25f, FontStyle.Underline);
                             QSO qsoTmpLotw = null;
-                            ReceivedStatusEnum enum3 = ReceivedStatusEnum.None;
-                            foreach (string str11 in c)
+                            ReceivedStatusEnum bestStatus = ReceivedStatusEnum.None;
+                            foreach (string bandName in bands)
                             {
-                                Color color5 = Color.White;
-                                Color color6 = Color.Black;
-                                string str12 = string.Empty;
-                                Band band3 = statistic3.TheBands.GetBand(str11);
-                                if (band3.TheModes.WorkedCW())
+                                Color backColor = Color.White;
+                                Color foreColor = Color.Black;
+                                string statusText = string.Empty;
+                                Band band = statistic.TheBands.GetBand(bandName);
+                                if (band.TheModes.WorkedCW())
                                 {
                                     bolQsl = true;
-                                    this.ComputeDetails(band3.WorkedStatus.Cw.QslAndLotwRcvdStatus, false, statistic3.Sota.SummitCode, str11, values2, index, out color6, out color5, out str12, out qsoTmpLotw);
-                                    this.dataGridViewMatrix.Rows[index].Cells[str11].Value = str12;
-                                    this.dataGridViewMatrix.Rows[index].Cells[str11].Style.BackColor = color5;
-                                    this.dataGridViewMatrix.Rows[index].Cells[str11].Style.ForeColor = color6;
-                                    this.dataGridViewMatrix.Rows[index].Cells[str11].Tag = band3;
-                                    if (str12 == "Confirmed")
+                                    this.ComputeDetails(band.WorkedStatus.Cw.QslAndLotwRcvdStatus, false, statistic.Sota.SummitCode, bandName, awardCodes, index, out foreColor, out backColor, out statusText, out qsoTmpLotw);
+                                    this.dataGridViewMatrix.Rows[index].Cells[bandName].Value = statusText;
+                                    this.dataGridViewMatrix.Rows[index].Cells[bandName].Style.BackColor = backColor;
+                                    this.dataGridViewMatrix.Rows[index].Cells[bandName].Style.ForeColor = foreColor;
+                                    this.dataGridViewMatrix.Rows[index].Cells[bandName].Tag = band;
+                                    if (statusText == "Confirmed")
                                     {
-                                        if (ReceivedStatusEnum.LotwRcvd < enum3)
+                                        if (ReceivedStatusEnum.LotwRcvd < bestStatus)
                                         {
-                                            enum3 = ReceivedStatusEnum.LotwRcvd;
+                                            bestStatus = ReceivedStatusEnum.LotwRcvd;
                                         }
                                     }
-                                    else if (str12 == "Waiting QSL")
+                                    else if (statusText == "Waiting QSL")
                                     {
-                                        if (ReceivedStatusEnum.Waiting < enum3)
+                                        if (ReceivedStatusEnum.Waiting < bestStatus)
                                         {
-                                            enum3 = ReceivedStatusEnum.Waiting;
+                                            bestStatus = ReceivedStatusEnum.Waiting;
                                         }
                                     }
                                 }
@@ -1109,11 +1109,11 @@ namespace AwardControl
                             {
                                 this.MatrixTotalConfirmed++;
                             }
-                            if (enum3 == ReceivedStatusEnum.LotwRcvd)
+                            if (bestStatus == ReceivedStatusEnum.LotwRcvd)
                             {
                                 this.MatrixConfirmed++;
                             }
-                            else if (enum3 == ReceivedStatusEnum.Waiting)
+                            else if (bestStatus == ReceivedStatusEnum.Waiting)
                             {
                                 this.MatrixWaitingQsl++;
                             }
@@ -1147,10 +1147,10 @@ namespace AwardControl
                 this.MatrixConfirmed = 0;
                 this.MatrixWaitingQsl = 0;
                 this.MatrixTotalConfirmed = 0;
-                List<string> c = new List<string>();
-                foreach (string str in Storage.TheUserConfiguration.SelectedStatisticBand)
+                List<string> bands = new List<string>();
+                foreach (string bandName in Storage.TheUserConfiguration.SelectedStatisticBand)
                 {
-                    c.Add(str);
+                    bands.Add(bandName);
                 }
                 this.dataGridViewMatrix.SuspendLayout();
                 this.dataGridViewMatrix.Rows.Clear();
@@ -1160,84 +1160,84 @@ namespace AwardControl
                 this.dataGridViewMatrix.Columns.Add("Dxcc", "Dxcc");
                 this.dataGridViewMatrix.Columns.Add("SummitCode", "Summit Code");
                 this.dataGridViewMatrix.Columns.Add("Statistics", "Statistics");
-                foreach (string str2 in c)
+                foreach (string bandName in bands)
                 {
-                    this.dataGridViewMatrix.Columns.Add(str2, str2);
-                    this.dataGridViewMatrix.Columns[str2].Width = 0x23;
-                    this.dataGridViewMatrix.Columns[str2].DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter;
+                    this.dataGridViewMatrix.Columns.Add(bandName, bandName);
+                    this.dataGridViewMatrix.Columns[bandName].Width = 0x23;
+                    this.dataGridViewMatrix.Columns[bandName].DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter;
                 }
                 this.dataGridViewMatrix.AutoResizeRows();
                 // The Digital view builds its award list once per row, not once per grid as the
                 // other views do; the list holds the same single code in every row.
-                foreach (SotaStatistic statistic4 in this.statistics)
+                foreach (SotaStatistic statistic in this.statistics)
                 {
-                    bool flag6 = false;
-                    foreach (string str14 in values)
+                    bool dxccSelected = false;
+                    foreach (string dxcc in values)
                     {
-                        if (statistic4.Sota.Dxcc.Contains(int.Parse(str14)))
+                        if (statistic.Sota.Dxcc.Contains(int.Parse(dxcc)))
                         {
-                            flag6 = true;
+                            dxccSelected = true;
                             break;
                         }
                     }
-                    if (flag6)
+                    if (dxccSelected)
                     {
                         this.MatrixCount++;
-                        if (!this.toolStripButtonHideConfirmed.Checked || statistic4.WorkedStatus.Digital.Worked)
+                        if (!this.toolStripButtonHideConfirmed.Checked || statistic.WorkedStatus.Digital.Worked)
                         {
-                            bool flag7 = false;
+                            bool anyBandWorked = false;
                             int index = this.dataGridViewMatrix.Rows.Add();
-                            this.dataGridViewMatrix.Rows[index].Tag = statistic4;
-                            this.dataGridViewMatrix.Rows[index].Cells["Association"].Value = statistic4.Sota.AssociationName;
-                            this.dataGridViewMatrix.Rows[index].Cells["Region"].Value = statistic4.Sota.RegionName;
-                            this.dataGridViewMatrix.Rows[index].Cells["Dxcc"].Value = Functions.ListToString(statistic4.Sota.Dxcc, ';').ToString();
-                            this.dataGridViewMatrix.Rows[index].Cells["SummitCode"].Value = statistic4.Sota.SummitCode;
-                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Value = statistic4.Sota.SummitName;
-                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Tag = GetStatisticsURL(statistic4.Sota.SummitCode);
+                            this.dataGridViewMatrix.Rows[index].Tag = statistic;
+                            this.dataGridViewMatrix.Rows[index].Cells["Association"].Value = statistic.Sota.AssociationName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Region"].Value = statistic.Sota.RegionName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Dxcc"].Value = Functions.ListToString(statistic.Sota.Dxcc, ';').ToString();
+                            this.dataGridViewMatrix.Rows[index].Cells["SummitCode"].Value = statistic.Sota.SummitCode;
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Value = statistic.Sota.SummitName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Tag = GetStatisticsURL(statistic.Sota.SummitCode);
                             this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Style.Font = new Font(FontFamily.GenericSansSerif, 8.25f, FontStyle.Underline);
-                            List<string> l4 = new List<string>();
-                            l4.Add("Sota_Leader_Award");
+                            List<string> awardCodes = new List<string>();
+                            awardCodes.Add("Sota_Leader_Award");
                             QSO qsoTmpLotw = null;
-                            ReceivedStatusEnum enum3 = ReceivedStatusEnum.None;
-                            foreach (string str15 in c)
+                            ReceivedStatusEnum bestStatus = ReceivedStatusEnum.None;
+                            foreach (string bandName in bands)
                             {
-                                Color color7 = Color.White;
-                                Color color8 = Color.Black;
-                                string str16 = string.Empty;
-                                Band band4 = statistic4.TheBands.GetBand(str15);
-                                if (band4.TheModes.WorkedDigital())
+                                Color backColor = Color.White;
+                                Color foreColor = Color.Black;
+                                string statusText = string.Empty;
+                                Band band = statistic.TheBands.GetBand(bandName);
+                                if (band.TheModes.WorkedDigital())
                                 {
-                                    flag7 = true;
-                                    this.ComputeDetails(band4.WorkedStatus.Digital.QslAndLotwRcvdStatus, false, statistic4.Sota.SummitCode, str15, l4, index, out color8, out color7, out str16, out qsoTmpLotw);
-                                    this.dataGridViewMatrix.Rows[index].Cells[str15].Value = str16;
-                                    this.dataGridViewMatrix.Rows[index].Cells[str15].Style.BackColor = color7;
-                                    this.dataGridViewMatrix.Rows[index].Cells[str15].Style.ForeColor = color8;
-                                    this.dataGridViewMatrix.Rows[index].Cells[str15].Tag = band4;
-                                    if (str16 == "Confirmed")
+                                    anyBandWorked = true;
+                                    this.ComputeDetails(band.WorkedStatus.Digital.QslAndLotwRcvdStatus, false, statistic.Sota.SummitCode, bandName, awardCodes, index, out foreColor, out backColor, out statusText, out qsoTmpLotw);
+                                    this.dataGridViewMatrix.Rows[index].Cells[bandName].Value = statusText;
+                                    this.dataGridViewMatrix.Rows[index].Cells[bandName].Style.BackColor = backColor;
+                                    this.dataGridViewMatrix.Rows[index].Cells[bandName].Style.ForeColor = foreColor;
+                                    this.dataGridViewMatrix.Rows[index].Cells[bandName].Tag = band;
+                                    if (statusText == "Confirmed")
                                     {
-                                        if (ReceivedStatusEnum.LotwRcvd < enum3)
+                                        if (ReceivedStatusEnum.LotwRcvd < bestStatus)
                                         {
-                                            enum3 = ReceivedStatusEnum.LotwRcvd;
+                                            bestStatus = ReceivedStatusEnum.LotwRcvd;
                                         }
                                     }
-                                    else if (str16 == "Waiting QSL")
+                                    else if (statusText == "Waiting QSL")
                                     {
-                                        if (ReceivedStatusEnum.Waiting < enum3)
+                                        if (ReceivedStatusEnum.Waiting < bestStatus)
                                         {
-                                            enum3 = ReceivedStatusEnum.Waiting;
+                                            bestStatus = ReceivedStatusEnum.Waiting;
                                         }
                                     }
                                 }
                             }
-                            if (flag7)
+                            if (anyBandWorked)
                             {
                                 this.MatrixTotalConfirmed++;
                             }
-                            if (enum3 == ReceivedStatusEnum.LotwRcvd)
+                            if (bestStatus == ReceivedStatusEnum.LotwRcvd)
                             {
                                 this.MatrixConfirmed++;
                             }
-                            else if (enum3 == ReceivedStatusEnum.Waiting)
+                            else if (bestStatus == ReceivedStatusEnum.Waiting)
                             {
                                 this.MatrixWaitingQsl++;
                             }
@@ -1285,56 +1285,56 @@ namespace AwardControl
                 this.dataGridViewMatrix.Columns[this.TheAward.Band].Width = 0x23;
                 this.dataGridViewMatrix.Columns[this.TheAward.Band].DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter;
                 this.dataGridViewMatrix.AutoResizeRows();
-                List<string> c = new List<string>();
+                List<string> awardCodes = new List<string>();
                 // All four mode award codes are passed along, though ComputeDetails does not read
                 // this list.
-                c.Add("Sota_Winter_Award");
-                c.Add("Sota_Mountain_Goat_Award");
-                c.Add("Sota_Hiking_Award");
-                c.Add("Sota_Leader_Award");
-                foreach (SotaStatistic statistic5 in this.statistics)
+                awardCodes.Add("Sota_Winter_Award");
+                awardCodes.Add("Sota_Mountain_Goat_Award");
+                awardCodes.Add("Sota_Hiking_Award");
+                awardCodes.Add("Sota_Leader_Award");
+                foreach (SotaStatistic statistic in this.statistics)
                 {
-                    bool flag8 = false;
-                    foreach (string str18 in values)
+                    bool dxccSelected = false;
+                    foreach (string dxcc in values)
                     {
-                        if (statistic5.Sota.Dxcc.Contains(int.Parse(str18)))
+                        if (statistic.Sota.Dxcc.Contains(int.Parse(dxcc)))
                         {
-                            flag8 = true;
+                            dxccSelected = true;
                             break;
                         }
                     }
-                    if (flag8)
+                    if (dxccSelected)
                     {
                         // The band is looked up once per summit, and the same Band object feeds
                         // both the visibility filter and the cell, so the two cannot disagree.
-                        Band band5 = statistic5.TheBands.GetBand(this.TheAward.Band);
+                        Band band = statistic.TheBands.GetBand(this.TheAward.Band);
                         this.MatrixCount++;
-                        if (!this.toolStripButtonHideConfirmed.Checked || band5.Worked)
+                        if (!this.toolStripButtonHideConfirmed.Checked || band.Worked)
                         {
                             int index = this.dataGridViewMatrix.Rows.Add();
-                            this.dataGridViewMatrix.Rows[index].Tag = statistic5;
-                            this.dataGridViewMatrix.Rows[index].Cells["Association"].Value = statistic5.Sota.AssociationName;
-                            this.dataGridViewMatrix.Rows[index].Cells["Region"].Value = statistic5.Sota.RegionName;
-                            this.dataGridViewMatrix.Rows[index].Cells["Dxcc"].Value = Functions.ListToString(statistic5.Sota.Dxcc, ';').ToString();
-                            this.dataGridViewMatrix.Rows[index].Cells["SummitCode"].Value = statistic5.Sota.SummitCode;
-                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Value = statistic5.Sota.SummitName;
-                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Tag = GetStatisticsURL(statistic5.Sota.SummitCode);
+                            this.dataGridViewMatrix.Rows[index].Tag = statistic;
+                            this.dataGridViewMatrix.Rows[index].Cells["Association"].Value = statistic.Sota.AssociationName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Region"].Value = statistic.Sota.RegionName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Dxcc"].Value = Functions.ListToString(statistic.Sota.Dxcc, ';').ToString();
+                            this.dataGridViewMatrix.Rows[index].Cells["SummitCode"].Value = statistic.Sota.SummitCode;
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Value = statistic.Sota.SummitName;
+                            this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Tag = GetStatisticsURL(statistic.Sota.SummitCode);
                             this.dataGridViewMatrix.Rows[index].Cells["Statistics"].Style.Font = new Font(FontFamily.GenericSansSerif, 8.25f, FontStyle.Underline);
-                            Color color9 = Color.White;
-                            Color color10 = Color.Black;
-                            string str20 = string.Empty;
+                            Color backColor = Color.White;
+                            Color foreColor = Color.Black;
+                            string statusText = string.Empty;
                             QSO qso = null;
-                            if (band5.Worked)
+                            if (band.Worked)
                             {
                                 // In the single-band view the worked total is counted here, and
                                 // ComputeDetails updates the confirmed and waiting tallies because
                                 // true is passed.
                                 this.MatrixTotalConfirmed++;
-                                this.ComputeDetails(band5.WorkedStatus.Mixed.QslAndLotwRcvdStatus, true, statistic5.Sota.SummitCode, this.TheAward.Band, c, index, out color10, out color9, out str20, out qso);
-                                this.dataGridViewMatrix.Rows[index].Cells[this.TheAward.Band].Value = str20;
-                                this.dataGridViewMatrix.Rows[index].Cells[this.TheAward.Band].Style.BackColor = color9;
-                                this.dataGridViewMatrix.Rows[index].Cells[this.TheAward.Band].Style.ForeColor = color10;
-                                this.dataGridViewMatrix.Rows[index].Cells[this.TheAward.Band].Tag = band5;
+                                this.ComputeDetails(band.WorkedStatus.Mixed.QslAndLotwRcvdStatus, true, statistic.Sota.SummitCode, this.TheAward.Band, awardCodes, index, out foreColor, out backColor, out statusText, out qso);
+                                this.dataGridViewMatrix.Rows[index].Cells[this.TheAward.Band].Value = statusText;
+                                this.dataGridViewMatrix.Rows[index].Cells[this.TheAward.Band].Style.BackColor = backColor;
+                                this.dataGridViewMatrix.Rows[index].Cells[this.TheAward.Band].Style.ForeColor = foreColor;
+                                this.dataGridViewMatrix.Rows[index].Cells[this.TheAward.Band].Tag = band;
                             }
                         }
                     }
