@@ -295,8 +295,8 @@ namespace AwardControl
                     bool rowSubmitted = false;
                     foreach (string band in bands)
                     {
-                        Color color = Color.White;
-                        Color color2 = Color.Black;
+                        Color backColor = Color.White;
+                        Color foreColor = Color.Black;
                         string cellValue = string.Empty;
                         Band theBand = stats.TheBands.GetBand(band);
 
@@ -304,11 +304,11 @@ namespace AwardControl
                         {
                             worked = true;
 
-                            this.LoadBandGridViewCell(theBand.WorkedStatus.Mixed.QslAndLotwRcvdStatus, theQsoList, arrlQsoList, false, stats.Key, band, doNotConsiderSubmittedAsComplete, rowIndex, out color2, out color, out cellValue, out rowQSO);
+                            this.LoadBandGridViewCell(theBand.WorkedStatus.Mixed.QslAndLotwRcvdStatus, theQsoList, arrlQsoList, false, stats.Key, band, doNotConsiderSubmittedAsComplete, rowIndex, out foreColor, out backColor, out cellValue, out rowQSO);
 
                             this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Value = cellValue;
-                            this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Style.BackColor = color;
-                            this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Style.ForeColor = color2;
+                            this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Style.BackColor = backColor;
+                            this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Style.ForeColor = foreColor;
                             this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Tag = theBand;
 
                             this.LoadQsoDetail(rowIndex, rowQSO, cellValue);
@@ -555,8 +555,8 @@ namespace AwardControl
                     bool rowSubmitted = false;
                     foreach (string band in bands)
                     {
-                        Color color = Color.White;
-                        Color color2 = Color.Black;
+                        Color backColor = Color.White;
+                        Color foreColor = Color.Black;
                         string cellValue = string.Empty;
                         Band theBand = stats.TheBands.GetBand(band);
 
@@ -564,11 +564,11 @@ namespace AwardControl
                         {
                             worked = true;
 
-                            this.LoadBandGridViewCell(theBand.WorkedStatus.Phone.QslAndLotwRcvdStatus, theQsoList, arrlQsoList, false, stats.Key, band, doNotConsiderSubmittedAsComplete, rowIndex, out color2, out color, out cellValue, out rowQSO);
+                            this.LoadBandGridViewCell(theBand.WorkedStatus.Phone.QslAndLotwRcvdStatus, theQsoList, arrlQsoList, false, stats.Key, band, doNotConsiderSubmittedAsComplete, rowIndex, out foreColor, out backColor, out cellValue, out rowQSO);
 
                             this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Value = cellValue;
-                            this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Style.BackColor = color;
-                            this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Style.ForeColor = color2;
+                            this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Style.BackColor = backColor;
+                            this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Style.ForeColor = foreColor;
                             this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Tag = theBand;
 
                             this.LoadQsoDetail(rowIndex, rowQSO, cellValue);
@@ -798,8 +798,8 @@ namespace AwardControl
                     bool rowSubmitted = false;
                     foreach (string band in bands)
                     {
-                        Color color = Color.White;
-                        Color color2 = Color.Black;
+                        Color backColor = Color.White;
+                        Color foreColor = Color.Black;
                         string cellValue = string.Empty;
                         Band theBand = stats.TheBands.GetBand(band);
 
@@ -807,11 +807,11 @@ namespace AwardControl
                         {
                             worked = true;
 
-                            this.LoadBandGridViewCell(theBand.WorkedStatus.Cw.QslAndLotwRcvdStatus, theQsoList, arrlQsoList, false, stats.Key, band, doNotConsiderSubmittedAsComplete, rowIndex, out color2, out color, out cellValue, out rowQSO);
+                            this.LoadBandGridViewCell(theBand.WorkedStatus.Cw.QslAndLotwRcvdStatus, theQsoList, arrlQsoList, false, stats.Key, band, doNotConsiderSubmittedAsComplete, rowIndex, out foreColor, out backColor, out cellValue, out rowQSO);
 
                             this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Value = cellValue;
-                            this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Style.BackColor = color;
-                            this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Style.ForeColor = color2;
+                            this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Style.BackColor = backColor;
+                            this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Style.ForeColor = foreColor;
                             this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Tag = theBand;
 
                             this.LoadQsoDetail(rowIndex, rowQSO, cellValue);
@@ -1045,8 +1045,8 @@ namespace AwardControl
                     bool rowSubmitted = false;
                     foreach (string band in bands)
                     {
-                        Color color = Color.White;
-                        Color color2 = Color.Black;
+                        Color backColor = Color.White;
+                        Color foreColor = Color.Black;
                         string cellValue = string.Empty;
                         Band theBand = stats.TheBands.GetBand(band);
 
@@ -1054,11 +1054,11 @@ namespace AwardControl
                         {
                             worked = true;
 
-                            this.LoadBandGridViewCell(theBand.WorkedStatus.Digital.QslAndLotwRcvdStatus, theQsoList, arrlQsoList, false, stats.Key, band, doNotConsiderSubmittedAsComplete, rowIndex, out color2, out color, out cellValue, out rowQSO);
+                            this.LoadBandGridViewCell(theBand.WorkedStatus.Digital.QslAndLotwRcvdStatus, theQsoList, arrlQsoList, false, stats.Key, band, doNotConsiderSubmittedAsComplete, rowIndex, out foreColor, out backColor, out cellValue, out rowQSO);
 
                             this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Value = cellValue;
-                            this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Style.BackColor = color;
-                            this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Style.ForeColor = color2;
+                            this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Style.BackColor = backColor;
+                            this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Style.ForeColor = foreColor;
                             this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Tag = theBand;
 
                             this.LoadQsoDetail(rowIndex, rowQSO, cellValue);
@@ -1302,18 +1302,18 @@ namespace AwardControl
                             if (stats.Key != string.Empty)
                                 this.maxNumber++;
 
-                            Color color = Color.White;
-                            Color color2 = Color.Black;
+                            Color backColor = Color.White;
+                            Color foreColor = Color.Black;
                             string cellValue = string.Empty;
                             Band theState = stats.TheBands.GetBand(band);
 
                             if (theState.Worked)
                             {
                                 this.workedDxcc++;
-                                this.LoadBandGridViewCell(theState.WorkedStatus.Mixed.QslAndLotwRcvdStatus, theQsoList, arrlQsoList, false, stats.Key, band, doNotConsiderSubmittedAsComplete, rowIndex, out color2, out color, out cellValue, out rowQSO);
+                                this.LoadBandGridViewCell(theState.WorkedStatus.Mixed.QslAndLotwRcvdStatus, theQsoList, arrlQsoList, false, stats.Key, band, doNotConsiderSubmittedAsComplete, rowIndex, out foreColor, out backColor, out cellValue, out rowQSO);
                                 this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Value = cellValue;
-                                this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Style.BackColor = color;
-                                this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Style.ForeColor = color2;
+                                this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Style.BackColor = backColor;
+                                this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Style.ForeColor = foreColor;
                                 this.SubmissionDataGridView.Rows[rowIndex].Cells[band].Tag = theState;
 
                                 this.LoadQsoDetail(rowIndex, rowQSO, cellValue);
@@ -1513,8 +1513,8 @@ namespace AwardControl
                         this.SubmissionDataGridView.Rows[rowIndex].Cells["Description"].Style.ForeColor = Color.White;
                     }
 
-                    Color color = Color.White;
-                    Color color2 = Color.Black;
+                    Color backColor = Color.White;
+                    Color foreColor = Color.Black;
                     string cellValue = string.Empty;
                     QSO rowQSO = null;
                     // Here LoadBandGridViewCell counts the status itself, since the count flag is
@@ -1524,10 +1524,10 @@ namespace AwardControl
                         if (stats.Key != string.Empty)
                             this.workedDxcc++;
 
-                        this.LoadBandGridViewCell(theBand.WorkedStatus.Mixed.QslAndLotwRcvdStatus, theQsoList, arrlQsoList, true, stats.Key, this.currentAwardSearchParameters.Band, doNotConsiderSubmittedAsComplete, rowIndex, out color2, out color, out cellValue, out rowQSO);
+                        this.LoadBandGridViewCell(theBand.WorkedStatus.Mixed.QslAndLotwRcvdStatus, theQsoList, arrlQsoList, true, stats.Key, this.currentAwardSearchParameters.Band, doNotConsiderSubmittedAsComplete, rowIndex, out foreColor, out backColor, out cellValue, out rowQSO);
                         this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Value = cellValue;
-                        this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Style.BackColor = color;
-                        this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Style.ForeColor = color2;
+                        this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Style.BackColor = backColor;
+                        this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Style.ForeColor = foreColor;
                         this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Tag = theBand;
 
                         this.LoadQsoDetail(rowIndex, rowQSO, cellValue);
@@ -1537,10 +1537,10 @@ namespace AwardControl
                         if (stats.Key != string.Empty)
                             this.workedDxcc++;
 
-                        this.LoadBandGridViewCell(theBand.WorkedStatus.Cw.QslAndLotwRcvdStatus, theQsoList, arrlQsoList, true, stats.Key, this.currentAwardSearchParameters.Band, doNotConsiderSubmittedAsComplete, rowIndex, out color2, out color, out cellValue, out rowQSO);
+                        this.LoadBandGridViewCell(theBand.WorkedStatus.Cw.QslAndLotwRcvdStatus, theQsoList, arrlQsoList, true, stats.Key, this.currentAwardSearchParameters.Band, doNotConsiderSubmittedAsComplete, rowIndex, out foreColor, out backColor, out cellValue, out rowQSO);
                         this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Value = cellValue;
-                        this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Style.BackColor = color;
-                        this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Style.ForeColor = color2;
+                        this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Style.BackColor = backColor;
+                        this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Style.ForeColor = foreColor;
                         this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Tag = theBand;
 
                         this.LoadQsoDetail(rowIndex, rowQSO, cellValue);
@@ -1550,10 +1550,10 @@ namespace AwardControl
                         if (stats.Key != string.Empty)
                             this.workedDxcc++;
 
-                        this.LoadBandGridViewCell(theBand.WorkedStatus.Phone.QslAndLotwRcvdStatus, theQsoList, arrlQsoList, true, stats.Key, this.currentAwardSearchParameters.Band, doNotConsiderSubmittedAsComplete, rowIndex, out color2, out color, out cellValue, out rowQSO);
+                        this.LoadBandGridViewCell(theBand.WorkedStatus.Phone.QslAndLotwRcvdStatus, theQsoList, arrlQsoList, true, stats.Key, this.currentAwardSearchParameters.Band, doNotConsiderSubmittedAsComplete, rowIndex, out foreColor, out backColor, out cellValue, out rowQSO);
                         this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Value = cellValue;
-                        this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Style.BackColor = color;
-                        this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Style.ForeColor = color2;
+                        this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Style.BackColor = backColor;
+                        this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Style.ForeColor = foreColor;
                         this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Tag = theBand;
 
                         this.LoadQsoDetail(rowIndex, rowQSO, cellValue);
@@ -1563,10 +1563,10 @@ namespace AwardControl
                         if (stats.Key != string.Empty)
                             this.workedDxcc++;
 
-                        this.LoadBandGridViewCell(theBand.WorkedStatus.Digital.QslAndLotwRcvdStatus, theQsoList, arrlQsoList, true, stats.Key, this.currentAwardSearchParameters.Band, doNotConsiderSubmittedAsComplete, rowIndex, out color2, out color, out cellValue, out rowQSO);
+                        this.LoadBandGridViewCell(theBand.WorkedStatus.Digital.QslAndLotwRcvdStatus, theQsoList, arrlQsoList, true, stats.Key, this.currentAwardSearchParameters.Band, doNotConsiderSubmittedAsComplete, rowIndex, out foreColor, out backColor, out cellValue, out rowQSO);
                         this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Value = cellValue;
-                        this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Style.BackColor = color;
-                        this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Style.ForeColor = color2;
+                        this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Style.BackColor = backColor;
+                        this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Style.ForeColor = foreColor;
                         this.SubmissionDataGridView.Rows[rowIndex].Cells[this.currentAwardSearchParameters.Band].Tag = theBand;
 
                         this.LoadQsoDetail(rowIndex, rowQSO, cellValue);
@@ -1606,16 +1606,16 @@ namespace AwardControl
         /// Only then does the received status decide the cell. Changing this order changes which
         /// label wins when one QSO has both a grant and a submission.
         /// </summary>
-        private void LoadBandGridViewCell(ReceivedStatusEnum status, Log theQsoList, Log theArrlQsoList, bool count, string key, string band, List<string> doNotConsiderSubmittedAsComplete, int rowIndex, out Color color2, out Color color, out string cellValue, out QSO rowQSO)
+        private void LoadBandGridViewCell(ReceivedStatusEnum status, Log theQsoList, Log theArrlQsoList, bool count, string key, string band, List<string> doNotConsiderSubmittedAsComplete, int rowIndex, out Color foreColor, out Color backColor, out string cellValue, out QSO rowQSO)
         {
             rowQSO = null;
 
-            color2 = Color.Black;
-            color = Color.White;
+            foreColor = Color.Black;
+            backColor = Color.White;
             // Odd rows start from Gainsboro so that an empty cell keeps the grid's alternating row
             // shading.
             if (rowIndex % 2 != 0)
-                color = Color.Gainsboro;
+                backColor = Color.Gainsboro;
             cellValue = string.Empty;
 
             // The first QSO matching state, band and any credit code in the list ends the search.
@@ -1629,7 +1629,7 @@ namespace AwardControl
                     {
                         if (qso.GetCreditGranted(credit))
                         {
-                            color = Color.Cyan;
+                            backColor = Color.Cyan;
                             cellValue = "Complete";
                             // The count flag is true only for the single-band view. The per-band
                             // loaders do their own counting from the returned cell text, so
@@ -1653,7 +1653,7 @@ namespace AwardControl
                     {
                         if (qso.GetCreditSubmitted(credit))
                         {
-                            color = Color.DarkOrange;
+                            backColor = Color.DarkOrange;
                             cellValue = "Submitted";
                             if (count)
                                 this.submittedDxcc++;
@@ -1670,13 +1670,13 @@ namespace AwardControl
                 switch (status)
                 {
                     case ReceivedStatusEnum.Complete:
-                        color = Color.Lime;
+                        backColor = Color.Lime;
                         cellValue = "R";
                         if (count)
                             this.confirmedDxcc++;
                         break;
                     case ReceivedStatusEnum.Eqsl:
-                        color = Color.Gold;
+                        backColor = Color.Gold;
                         cellValue = "Eqsl";
                         if (count)
                             this.eqslDxcc++;
@@ -1692,8 +1692,8 @@ namespace AwardControl
 
                         break;
                     case ReceivedStatusEnum.Invalid:
-                        color = Color.Violet;
-                        color2 = Color.Black;
+                        backColor = Color.Violet;
+                        foreColor = Color.Black;
                         cellValue = "Rejected";
                         if (count)
                             this.rejectedDxcc++;
@@ -1701,8 +1701,8 @@ namespace AwardControl
                     // Reset is shown the same way as not sent, as grey "NS" with white text.
                     case ReceivedStatusEnum.Reset:
                     case ReceivedStatusEnum.NotSent:
-                        color = Color.Gray;
-                        color2 = Color.White;
+                        backColor = Color.Gray;
+                        foreColor = Color.White;
                         cellValue = "NS";
                         if (count)
                             this.notSentDxcc++;
