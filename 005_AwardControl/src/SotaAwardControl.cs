@@ -1457,12 +1457,12 @@ namespace AwardControl
                 {
                     // Group 1 is the literal "SM" text as it appears in the code, and the region is
                     // the part of group 4 before the dash.
-                    string str = match.Groups[1].ToString();
-                    string str2 = match.Groups[4].ToString().Split('-')[0];
+                    string prefix = match.Groups[1].ToString();
+                    string region = match.Groups[4].ToString().Split('-')[0];
                     // The result is the map base URL given to SotaMapsUrl, followed by
                     // "SE/browse/", the captured prefix, a slash, the region, "/summits/"
                     // and the full summit code. The base URL is empty until SotaMapsUrl is called.
-                    textArray1 = new string[] { this.m_sMapUrl, @"SE/browse/", str, @"/", str2, @"/summits/", strCode };
+                    textArray1 = new string[] { this.m_sMapUrl, @"SE/browse/", prefix, @"/", region, @"/summits/", strCode };
                     return string.Concat(textArray1);
                 }
                 return string.Empty;
