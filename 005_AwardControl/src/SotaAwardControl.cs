@@ -1445,7 +1445,6 @@ namespace AwardControl
 
         private string GetStatisticsURL(string strCode)
         {
-            string[] textArray1;
             try
             {
                 // The pattern needs "SM", then a slash, then at least one further character,
@@ -1462,8 +1461,7 @@ namespace AwardControl
                     // The result is the map base URL given to SotaMapsUrl, followed by
                     // "SE/browse/", the captured prefix, a slash, the region, "/summits/"
                     // and the full summit code. The base URL is empty until SotaMapsUrl is called.
-                    textArray1 = new string[] { this.m_sMapUrl, @"SE/browse/", prefix, @"/", region, @"/summits/", strCode };
-                    return string.Concat(textArray1);
+                    return string.Concat(new string[] { this.m_sMapUrl, @"SE/browse/", prefix, @"/", region, @"/summits/", strCode });
                 }
                 return string.Empty;
             }
