@@ -2885,7 +2885,7 @@ namespace AwardControl
             }
         }
 
-        private void loadStatus(ReceivedStatusEnum statusTocheck, Log log, Log log2, bool filteredLog, string refer, string band, List<string> listSubmodes, int countRow, out Color forecolor, out Color backcolor, out string qslSummary, out QSO qsoTemp)
+        private void loadStatus(ReceivedStatusEnum statusTocheck, Log log, Log filteredLog, bool count, string refer, string band, List<string> listSubmodes, int countRow, out Color forecolor, out Color backcolor, out string qslSummary, out QSO qsoTemp)
         {
             qsoTemp = null;
 
@@ -2905,7 +2905,7 @@ namespace AwardControl
                         {
                             backcolor = Color.Cyan;
                             qslSummary = "Granted";
-                            if (filteredLog)
+                            if (count)
                             {
                                 _zoneGranted++;
                             }
@@ -2926,7 +2926,7 @@ namespace AwardControl
                         {
                             backcolor = Color.DarkOrange;
                             qslSummary = "Submitted";
-                            if (filteredLog)
+                            if (count)
                             {
                                 _zoneTransmitted++;
                             }
@@ -2945,7 +2945,7 @@ namespace AwardControl
                         {
                             backcolor = Color.Lime;
                             qslSummary = "Y";
-                            if (filteredLog)
+                            if (count)
                             {
                                 _zoneQslLotw++;
                             }
@@ -2955,11 +2955,11 @@ namespace AwardControl
                         {
                             backcolor = Color.Gold;
                             qslSummary = "R";
-                            if (filteredLog)
+                            if (count)
                             {
                                 _zoneQsl++;
                             }
-                            foreach (QSO q in log2)
+                            foreach (QSO q in filteredLog)
                             {
                                 if (q.Cont.ToString() == refer.ToUpper().Trim() && q.Band == band)
                                 {
@@ -2973,7 +2973,7 @@ namespace AwardControl
                             backcolor = Color.Violet;
                             forecolor = Color.Black;
                             qslSummary = "L";
-                            if (filteredLog)
+                            if (count)
                             {
                                 _zoneLot++;
                             }
@@ -2985,7 +2985,7 @@ namespace AwardControl
                             backcolor = Color.Gray;
                             forecolor = Color.White;
                             qslSummary = "S";
-                            if (filteredLog)
+                            if (count)
                             {
                                 _zoneSent++;
                             }
