@@ -4,7 +4,6 @@ namespace AwardControl
     using LogOM.BL;
     using LogOM.Common;
     using System;
-    using System.Collections;
     using System.Collections.Generic;
     using System.ComponentModel;
     using System.Drawing;
@@ -60,7 +59,7 @@ namespace AwardControl
             this.currentStatistic = awardStatistic;
             this.AddFilter(parameters);
             // If several c.name parameters exist, the last one found is the one shown.
-            foreach (QueryParameter parameter in (List<QueryParameter>) parameters)
+            foreach (QueryParameter parameter in parameters)
             {
                 if (parameter.ParamName == "c.name")
                 {
@@ -110,7 +109,7 @@ namespace AwardControl
             try
             {
                 Log log = new Log();
-                foreach (DataGridViewRow row in (IEnumerable) this.gridView.Rows)
+                foreach (DataGridViewRow row in this.gridView.Rows)
                 {
                     // A row whose CheckSubmitted cell was never set holds null, which counts as
                     // not ticked.
@@ -157,10 +156,10 @@ namespace AwardControl
                 {
                     try
                     {
-                        Log log2 = (Log) updates.Argument;
+                        Log tickedQsos = (Log) updates.Argument;
                         // Each QSO is saved separately. One failure is logged and skipped, and the
                         // others are still saved.
-                        foreach (QSO qso in (List<QSO>) log2)
+                        foreach (QSO qso in tickedQsos)
                         {
                             try
                             {
@@ -230,7 +229,7 @@ namespace AwardControl
                     column.DisplayIndex = 0;
                     column.ReadOnly = false;
                     this.gridView.Columns.Add(column);
-                    foreach (ViewConfiguration configuration in (List<ViewConfiguration>) this.DgViewInitializedItems)
+                    foreach (ViewConfiguration configuration in this.DgViewInitializedItems)
                     {
                         this.gridView.Columns.Add(configuration.ColumnId, configuration.ColumnName);
                         this.gridView.Columns[configuration.ColumnId].Visible = true;
@@ -662,15 +661,15 @@ namespace AwardControl
                 // Parameters with an empty Query are renamed field0, field1, ... in order. This
                 // changes the caller's QueryParameters objects in place, since the same list is
                 // passed through.
-                foreach (QueryParameter parameter2 in (List<QueryParameter>) argument)
+                foreach (QueryParameter parameter in argument)
                 {
-                    if (string.IsNullOrEmpty(parameter2.Query))
+                    if (string.IsNullOrEmpty(parameter.Query))
                     {
-                        parameter2.ParamName = "field" + num++;
+                        parameter.ParamName = "field" + num++;
                     }
                 }
                 this.fullLog = DatabaseManagement.CurrentDatabase.GetLog(argument, sortBy);
-                foreach (QSO qso in (List<QSO>) this.fullLog)
+                foreach (QSO qso in this.fullLog)
                 {
                     // A contact is listed if its band is at least worked, or if its mode on that
                     // band is confirmed (above Worked). Other contacts from the query never reach
@@ -704,7 +703,7 @@ namespace AwardControl
                 // worker only passes each QSO through ReportProgress.
                 int index = this.gridView.Rows.Add();
                 this.gridView.Rows[index].Tag = userState;
-                foreach (ViewConfiguration configuration in (List<ViewConfiguration>) this.DgViewInitializedItems)
+                foreach (ViewConfiguration configuration in this.DgViewInitializedItems)
                 {
                     // A ColumnId that is not a QSO property gives a null PropertyInfo. GetValue
                     // then throws, the catch logs a warning, and the rest of this row's columns
@@ -818,8 +817,20 @@ namespace AwardControl
                             break;
 
                         case ItemType.date:
+                            DateTime date;
+                            if (DateTime.TryParse(Functions.ConvertDate(property.GetValue(userState, null).ToString()), out date))
+                            {
+                                this.gridView.Rows[index].Cells[configuration.ColumnId].Value = date;
+                            }
+                            else
+                            {
+                                this.gridView.Rows[index].Cells[configuration.ColumnId].Value = null;
+                            }
+                            break;
+
+                        case ItemType.Time:
                             DateTime time;
-                            if (DateTime.TryParse(Functions.ConvertDate(property.GetValue(userState, null).ToString()), out time))
+                            if (DateTime.TryParse(Functions.ConvertTime(property.GetValue(userState, null).ToString()), out time))
                             {
                                 this.gridView.Rows[index].Cells[configuration.ColumnId].Value = time;
                             }
@@ -829,23 +840,11 @@ namespace AwardControl
                             }
                             break;
 
-                        case ItemType.Time:
-                            DateTime time2;
-                            if (DateTime.TryParse(Functions.ConvertTime(property.GetValue(userState, null).ToString()), out time2))
-                            {
-                                this.gridView.Rows[index].Cells[configuration.ColumnId].Value = time2;
-                            }
-                            else
-                            {
-                                this.gridView.Rows[index].Cells[configuration.ColumnId].Value = null;
-                            }
-                            break;
-
                         case ItemType.Numeric:
-                            int num5;
-                            if (int.TryParse(property.GetValue(userState, null).ToString(), out num5))
+                            int numeric;
+                            if (int.TryParse(property.GetValue(userState, null).ToString(), out numeric))
                             {
-                                this.gridView.Rows[index].Cells[configuration.ColumnId].Value = num5;
+                                this.gridView.Rows[index].Cells[configuration.ColumnId].Value = numeric;
                             }
                             else
                             {
@@ -854,13 +853,13 @@ namespace AwardControl
                             break;
 
                         case ItemType.Decimal:
-                            decimal num4;
+                            decimal decimalValue;
                             // A '.' is swapped for the current culture's decimal separator before
                             // parsing, so "1.5" still parses under a comma culture. A value that
                             // already uses the culture separator is left as it is.
-                            if (decimal.TryParse(property.GetValue(userState, null).ToString().Replace(".", CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator), out num4))
+                            if (decimal.TryParse(property.GetValue(userState, null).ToString().Replace(".", CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator), out decimalValue))
                             {
-                                this.gridView.Rows[index].Cells[configuration.ColumnId].Value = num4;
+                                this.gridView.Rows[index].Cells[configuration.ColumnId].Value = decimalValue;
                             }
                             else
                             {
