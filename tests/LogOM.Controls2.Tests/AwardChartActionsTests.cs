@@ -8,8 +8,11 @@ using Xunit;
 
 namespace LogOM.Controls2.Tests
 {
-    public class AwardChartActionsTests
+    public class AwardChartActionsTests : System.IDisposable
     {
+        // Each test sets a log database of its own; the tests run after these find none.
+        public void Dispose() { LogOM.BL.DatabaseManagement.CurrentDatabase = null; }
+
         // A log database of the host's own: answers with all its QSOs, or those of the DXCC asked
         // for, and keeps what it is given to save.
         private class LogDatabase : LogOM.BL.SQLiteDatabaseManagement
