@@ -137,7 +137,7 @@ Partial Public Class ClassBBlogger
                 Dim SQLComm As String = ""
                 Dim AdifQso, AdifRec As QSOLOG
                 Dim adifDxccRec As ClassDXCC.DXCC
-                Dim AAAA As New List(Of ClassDXCC.DXCC)
+                Dim listaDxcc As New List(Of ClassDXCC.DXCC)
                 'tutti i record
                 SQLComm += "select station,starttime,remark,reportrecv,"
                 SQLComm += "reportsent,bandmhz,mode,locator,dxcc,"
@@ -162,7 +162,7 @@ Partial Public Class ClassBBlogger
                         Application.DoEvents()
 
                         ClearQSO(AdifRec, ParLog)
-                        AAAA.Clear()
+                        listaDxcc.Clear()
                         ' Reset for each row so a callsign with no match never keeps the previous
                         ' row's entity. Such a row is not written.
                         adifDxccRec = Nothing
@@ -177,11 +177,11 @@ Partial Public Class ClassBBlogger
 
                                 'qui leggi dxcc
 
-                                AAAA = ObjDxcc.GetDXCC_Info(AdifRec.CALLSIGN, AdifRec.DATAUTC_ON)
-                                If AAAA.Count > 0 Then
+                                listaDxcc = ObjDxcc.GetDXCC_Info(AdifRec.CALLSIGN, AdifRec.DATAUTC_ON)
+                                If listaDxcc.Count > 0 Then
                                     ' Only the first match is used when the lookup returns several
                                     ' entities.
-                                    adifDxccRec = AAAA.Item(0)
+                                    adifDxccRec = listaDxcc.Item(0)
                                 End If
 
 
@@ -303,7 +303,7 @@ Partial Public Class ClassBBlogger
                 Dim SQLComm As String = ""
                 Dim AdifQso, AdifRec As QSOLOG
                 Dim adifDxccRec As ClassDXCC.DXCC
-                Dim AAAA As New List(Of ClassDXCC.DXCC)
+                Dim listaDxcc As New List(Of ClassDXCC.DXCC)
                 'tutti i record
                 SQLComm = "select COL_BAND,COL_CALL,COL_CNTY,COL_COMMENT,COL_CONT,COL_DXCC,COL_EQSL_QSL_RCVD,COL_EQSL_QSL_SENT,"
                 SQLComm &= "COL_GRIDSQUARE,COL_IOTA,COL_LOTW_QSL_RCVD,COL_LOTW_QSL_SENT,COL_MODE,COL_PROP_MODE,COL_QSLRDATE,"
@@ -327,7 +327,7 @@ Partial Public Class ClassBBlogger
                         Application.DoEvents()
 
                         ClearQSO(AdifRec, ParLog)
-                        AAAA.Clear()
+                        listaDxcc.Clear()
                         adifDxccRec = Nothing
 
                         Try
@@ -340,9 +340,9 @@ Partial Public Class ClassBBlogger
 
                                 'qui leggi dxcc
 
-                                AAAA = ObjDxcc.GetDXCC_Info(AdifRec.CALLSIGN, AdifRec.DATAUTC_ON)
-                                If AAAA.Count > 0 Then
-                                    adifDxccRec = AAAA.Item(0)
+                                listaDxcc = ObjDxcc.GetDXCC_Info(AdifRec.CALLSIGN, AdifRec.DATAUTC_ON)
+                                If listaDxcc.Count > 0 Then
+                                    adifDxccRec = listaDxcc.Item(0)
                                 End If
 
 

@@ -220,7 +220,7 @@ Partial Public Class FormCluster
     Private Sub ElaborazioneSpot(ByVal arg As String)
         Try
             Dim StrSplitted() As String 'split
-            Dim succhia As String = arg 'copia arg = riga raw
+            Dim rigaRaw As String = arg 'copia arg = riga raw
             Dim StrItem() As String     'array spot
 
             Dim Utc As String = String.Empty
@@ -241,12 +241,12 @@ Partial Public Class FormCluster
             Dim z_status As Int16 = 0
             Dim band As String = String.Empty
 
-            succhia = succhia.Replace(vbCrLf, "").Trim
+            rigaRaw = rigaRaw.Replace(vbCrLf, "").Trim
 
             'le righe possono avere più spot quindi splitto su DX de
             Dim StrInfo() As String
-            succhia = succhia.Replace("DX de", "§")
-            StrInfo = succhia.Split(New String() {"§"}, StringSplitOptions.RemoveEmptyEntries)
+            rigaRaw = rigaRaw.Replace("DX de", "§")
+            StrInfo = rigaRaw.Split(New String() {"§"}, StringSplitOptions.RemoveEmptyEntries)
 
             'scandisco le righe ottenute
             For CountSpot = 0 To CInt(StrInfo.Length - 1)

@@ -217,9 +217,9 @@ Partial Public Class FormCluster
 
             ' LOTW membership is looked up only when its column is enabled.
             If CheckLotwCol.Checked = True Then
-                Dim zz As New ClassAward
-                isLotw = zz.IsUserLOTW(rowS(1).Trim)
-                zz = Nothing
+                Dim objAward As New ClassAward
+                isLotw = objAward.IsUserLOTW(rowS(1).Trim)
+                objAward = Nothing
             End If
 
             'add spot to grid spot

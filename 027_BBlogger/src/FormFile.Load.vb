@@ -251,20 +251,20 @@ Partial Public Class FormFile
     Private Sub LoadGridNotImport(ByVal parqso As ClassBBlogger.QSOLOG) Handles adifmessage.AdifNotImported
 
         Try
-            ' Positions in saa must match the grid column order. Any exception silently drops the
+            ' Positions in celle must match the grid column order. Any exception silently drops the
             ' QSO from the list.
-            Dim saa() As String = {"", "", "", "", "", "", "", "", ""}
-            saa(0) = parqso.CALLSIGN
-            saa(1) = parqso.DATAUTC_ON
-            saa(2) = parqso.BANDA
+            Dim celle() As String = {"", "", "", "", "", "", "", "", ""}
+            celle(0) = parqso.CALLSIGN
+            celle(1) = parqso.DATAUTC_ON
+            celle(2) = parqso.BANDA
             ' The FREQ column is computed from band and mode, not read from the QSO.
-            saa(3) = BBL.BandToFrequency(parqso.BANDA, parqso.MODO)
-            saa(4) = parqso.MODO
-            saa(5) = parqso.COMMENT
-            saa(6) = parqso.QSLr
-            saa(7) = parqso.QSLs
+            celle(3) = BBL.BandToFrequency(parqso.BANDA, parqso.MODO)
+            celle(4) = parqso.MODO
+            celle(5) = parqso.COMMENT
+            celle(6) = parqso.QSLr
+            celle(7) = parqso.QSLs
 
-            DgNotImported.Rows.Add(saa)
+            DgNotImported.Rows.Add(celle)
         Catch ex As Exception
 
         End Try

@@ -485,11 +485,11 @@ Partial Public Class FormQSO
     End Sub
     Private Sub CambioModo()
         Try
-            Dim pippo As String
-            pippo = LeggeFileIniBBLogger("MainConfiguration", "QsoDefaultPwrMode" & CmbModo.Text)
+            Dim potenza As String
+            potenza = LeggeFileIniBBLogger("MainConfiguration", "QsoDefaultPwrMode" & CmbModo.Text)
             ' The power preset is read from the key QsoDefaultPwrMode plus the mode text, and is
             ' applied to new QSOs only.
-            If pippo <> "" And IDqso = 0 Then POWER.Value = Val(pippo)
+            If potenza <> "" And IDqso = 0 Then POWER.Value = Val(potenza)
 
             ' An edited QSO with both reports filled keeps them and skips the duplicate check at
             ' 507.

@@ -465,10 +465,10 @@ Partial Public Class FormQSO
         TextCall.Font = New Font(BBL.MyFont.FontFamily, TextCall.Font.Size, TextCall.Font.Style)
         TextManager.Font = New Font(BBL.MyFont.FontFamily, TextManager.Font.Size, TextManager.Font.Style)
         TextCall.Select()
-        Dim aaa As String = "Alt + Enter = Qrz.com" & vbCrLf &
+        Dim testoTooltip As String = "Alt + Enter = Qrz.com" & vbCrLf &
           "Shift + Enter = HamQth.com" & vbCrLf &
           "Ctrl + Enter = MyCallbook"
-        ToolTip1.SetToolTip(TextCall, aaa)
+        ToolTip1.SetToolTip(TextCall, testoTooltip)
         '------------------------------------
         Try
             ' An empty key splits into one element, so a missing setting falls back to a centred

@@ -231,8 +231,8 @@ Partial Public Class FormQSO
                 TextFreq.Text = FreqFrmt
                 freqOk = True
                 For i As Int16 = 0 To CmbBanda.Items.Count - 1
-                    Dim alfa As String = CmbBanda.Items(i).ToString
-                    If alfa = Bnd Then
+                    Dim voceBanda As String = CmbBanda.Items(i).ToString
+                    If voceBanda = Bnd Then
                         CmbBanda.Text = Bnd
                         Exit For
                     End If

@@ -102,14 +102,14 @@ Partial Public Class FormQSOFast
             ' values, and zero or negative payloads, are ignored. The message is always passed on
             ' to the base handler.
             If m.Msg = WM_USER Then
-                Dim c As Integer = m.WParam.ToInt32 'tipo del modo di comunicazione
-                Select Case c
+                Dim parametro As Integer = m.WParam.ToInt32 'tipo del modo di comunicazione
+                Select Case parametro
                     Case 0
-                        Dim J As Integer = m.LParam.ToInt32 'frequenza
-                        If J > 0 Then TraslateFreqBKT(J)
+                        Dim frequenza As Integer = m.LParam.ToInt32 'frequenza
+                        If frequenza > 0 Then TraslateFreqBKT(frequenza)
                     Case 2
-                        Dim _i As Integer = m.LParam.ToInt32 'modo di comunicazione
-                        If _i > 0 Then TraslateModeBKT(_i)
+                        Dim codiceModo As Integer = m.LParam.ToInt32 'modo di comunicazione
+                        If codiceModo > 0 Then TraslateModeBKT(codiceModo)
                 End Select
 
             End If

@@ -30,27 +30,27 @@ Partial Public Class FormSwl
     ''' </summary>
     Private Sub TraslateModeBKT(ParModo As Integer)
         Try
-            Dim VV As String = ""
+            Dim nomeModo As String = ""
             Select Case ParModo
                 Case 1, 2
-                    VV = "SSB"
+                    nomeModo = "SSB"
                 Case 3
-                    VV = "AM"
+                    nomeModo = "AM"
                 Case 4
-                    VV = "CW"
+                    nomeModo = "CW"
                 Case 5
-                    VV = "RTTY"
+                    nomeModo = "RTTY"
                 Case 6
-                    VV = "FM"
+                    nomeModo = "FM"
                 Case Else
-                    VV = "SSB"
+                    nomeModo = "SSB"
             End Select
-            Dim RitFind As Integer = CmbModo.FindString(VV, 0)
+            Dim RitFind As Integer = CmbModo.FindString(nomeModo, 0)
             If RitFind = -1 Then
-                CmbModo.Items.Add(VV)
-                CmbModo.Text = VV
+                CmbModo.Items.Add(nomeModo)
+                CmbModo.Text = nomeModo
             Else
-                CmbModo.Text = VV
+                CmbModo.Text = nomeModo
             End If
         Catch ex As Exception
 

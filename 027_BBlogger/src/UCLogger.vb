@@ -227,14 +227,14 @@ Partial Public Class UCLogger
                     ' Saved widths are applied only in mode 1 (AutoSizeColumnsMode None), because
                     ' any other auto-size mode recalculates the widths itself.
                     If ModoColumn = 1 Then
-                        Dim aa() As String = LeggeFileIniBBLogger("MainConfiguration", "WidthColumns").ToString.Split(";"c)
-                        If aa.Length > 0 Then
+                        Dim larghezze() As String = LeggeFileIniBBLogger("MainConfiguration", "WidthColumns").ToString.Split(";"c)
+                        If larghezze.Length > 0 Then
 
                             ' The saved string always ends with ";", so Split returns one trailing
                             ' empty element, which this bound skips. For example, "80;120;60;"
                             ' splits into four items and widths go to columns 0 to 2.
-                            For y As Short = 0 To (aa.Length - 2)
-                                GridLog.Columns(y).Width = aa(y)
+                            For y As Short = 0 To (larghezze.Length - 2)
+                                GridLog.Columns(y).Width = larghezze(y)
                             Next
                         End If
                     End If

@@ -13,10 +13,10 @@ Public Class UClabelCustom
         If template = False Then
             Dim Contr As Control
             For Each Contr In Me.Controls
-                Dim ttt As Type = Contr.GetType
+                Dim tipo As Type = Contr.GetType
                 ' Matches the exact type name, so classes derived from Label or TextBox get no
                 ' move, click or menu handling.
-                If ttt.Name = "Label" Or ttt.Name = "TextBox" Then
+                If tipo.Name = "Label" Or tipo.Name = "TextBox" Then
                     Dim Ret As New ResizeableControl(Contr)
                     AddHandler Ret.ObjMouseDown, AddressOf Obj_MouseDown
                     AddHandler Ret.ObjMouseMove, AddressOf Obj_MouseMove

@@ -220,9 +220,9 @@ Public Class UCqslVerSwl
     Private Sub MenuTestoH_Click(sender As Object, e As EventArgs) Handles MenuTestoH.Click
         Try
             '"Header":
-            Dim qwe As String = InputBox(BBL.GetResource("String27"))
+            Dim intestazione As String = InputBox(BBL.GetResource("String27"))
             ' InputBox returns an empty string on Cancel, so Cancel clears the header text.
-            TableQso.Columns("colnote").HeaderText = qwe
+            TableQso.Columns("colnote").HeaderText = intestazione
         Catch ex As Exception
 
         End Try
