@@ -17,14 +17,14 @@ Partial Public Class FormQSO
                 Dim ParValue As Integer
                 Select Case nIDproc
 
-                    Case 0
+                    Case WM_GETFREQUENCY
                         param = m.LParam
                         ParValue = CInt(param.ToInt32)
                         If ParValue > 0 Then
                             TraslateFreqBKT(ParValue)
                         End If
 
-                    Case 2
+                    Case WM_GETMODE
                         param = m.LParam
                         Dim ParModo As Integer = CInt(param.ToInt32)
                         If ParModo > 0 Then

@@ -104,10 +104,10 @@ Partial Public Class FormQSOFast
             If m.Msg = WM_USER Then
                 Dim parametro As Integer = m.WParam.ToInt32 'tipo del modo di comunicazione
                 Select Case parametro
-                    Case 0
+                    Case WM_GETFREQUENCY
                         Dim frequenza As Integer = m.LParam.ToInt32 'frequenza
                         If frequenza > 0 Then TraslateFreqBKT(frequenza)
-                    Case 2
+                    Case WM_GETMODE
                         Dim codiceModo As Integer = m.LParam.ToInt32 'modo di comunicazione
                         If codiceModo > 0 Then TraslateModeBKT(codiceModo)
                 End Select

@@ -347,10 +347,10 @@ Partial Public Class FormSwl
                 Dim parametro As Integer = m.WParam.ToInt32()
 
                 Select Case parametro
-                    Case 0
+                    Case WM_GETFREQUENCY
                         Dim ricevi As Integer = m.LParam.ToInt32()
                         If ricevi > 0 Then TraslateFreqBKT(ricevi)
-                    Case 2
+                    Case WM_GETMODE
                         Dim ricevi As Integer = m.LParam.ToInt32()
                         If ricevi > 0 Then TraslateModeBKT(ricevi)
                 End Select
