@@ -33,7 +33,7 @@ Partial Public Class ClassAward
 
                 If Rec.Tables(0) IsNot Nothing Then
 
-                    ObjTable = CType(Rec.Tables(0), DataTable)
+                    ObjTable = Rec.Tables(0)
 
                     If ObjTable.Columns.Contains(FieldName) Then
                         CheckExistingField = True

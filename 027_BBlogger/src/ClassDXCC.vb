@@ -279,25 +279,25 @@ Public Class ClassDXCC
                 For Each thiXDataRow In foundDXCCx
                     DxCompilato = New DXCC
                     DxCompilato.WPX = ParWpx
-                    DxCompilato.PREFIX = CStr(thiXDataRow("PREFIX").ToString & "").Trim
-                    DxCompilato.COUNTRY = CStr(thiXDataRow("COUNTRY").ToString & "").Trim
-                    DxCompilato.CONT = CStr(thiXDataRow("CONT").ToString & "").Trim
+                    DxCompilato.PREFIX = (thiXDataRow("PREFIX").ToString & "").Trim
+                    DxCompilato.COUNTRY = (thiXDataRow("COUNTRY").ToString & "").Trim
+                    DxCompilato.CONT = (thiXDataRow("CONT").ToString & "").Trim
                     DxCompilato.CQ_ZONE = Val(thiXDataRow("CQ_ZONE"))
-                    DxCompilato.ID_PREF = CStr(thiXDataRow("ID_PREF").ToString & "").Trim
+                    DxCompilato.ID_PREF = (thiXDataRow("ID_PREF").ToString & "").Trim
                     DxCompilato.ITU_ZONE = Val(thiXDataRow("ITU_ZONE"))
-                    DxCompilato.LOCATOR = CStr(thiXDataRow("LOCATOR").ToString & "").Trim
+                    DxCompilato.LOCATOR = (thiXDataRow("LOCATOR").ToString & "").Trim
                     DxCompilato.CODEDXCC = Val(thiXDataRow("CODE"))
-                    DxCompilato.DELETED = CStr(thiXDataRow("DELETED").ToString & "").Trim
+                    DxCompilato.DELETED = (thiXDataRow("DELETED").ToString & "").Trim
                     DxCompilato.EURA = ""
                     DxCompilato.IOTA = ""
                     DxCompilato.EUCC = ""
                     DxCompilato.IOTA_DESCR = ""
                     DxCompilato.DELETED = ""
                     Try
-                        DxCompilato.EURA = CStr(thiXDataRow("EURA").ToString & "").Trim
-                        DxCompilato.EUCC = CStr(thiXDataRow("EUCC").ToString & "").Trim
-                        DxCompilato.IOTA = CStr(thiXDataRow("IOTA").ToString & "").Trim
-                        DxCompilato.IOTA_DESCR = CStr(thiXDataRow("IOTA_DESCR").ToString & "").Trim
+                        DxCompilato.EURA = (thiXDataRow("EURA").ToString & "").Trim
+                        DxCompilato.EUCC = (thiXDataRow("EUCC").ToString & "").Trim
+                        DxCompilato.IOTA = (thiXDataRow("IOTA").ToString & "").Trim
+                        DxCompilato.IOTA_DESCR = (thiXDataRow("IOTA_DESCR").ToString & "").Trim
                     Catch ex As Exception
 
                     End Try
@@ -363,24 +363,24 @@ Public Class ClassDXCC
                         DxCompilato.WPX = hisWpx
                     End If
 
-                    DxCompilato.PREFIX = CStr(thiXDataRow("PREFIX").ToString & "").Trim
-                    DxCompilato.COUNTRY = CStr(thiXDataRow("COUNTRY").ToString & "").Trim
-                    DxCompilato.CONT = CStr(thiXDataRow("CONT").ToString & "").Trim
+                    DxCompilato.PREFIX = (thiXDataRow("PREFIX").ToString & "").Trim
+                    DxCompilato.COUNTRY = (thiXDataRow("COUNTRY").ToString & "").Trim
+                    DxCompilato.CONT = (thiXDataRow("CONT").ToString & "").Trim
                     DxCompilato.CQ_ZONE = Val(thiXDataRow("CQ_ZONE"))
-                    DxCompilato.ID_PREF = CStr(thiXDataRow("ID_PREF").ToString & "").Trim
+                    DxCompilato.ID_PREF = (thiXDataRow("ID_PREF").ToString & "").Trim
                     DxCompilato.ITU_ZONE = Val(thiXDataRow("ITU_ZONE"))
-                    DxCompilato.LOCATOR = CStr(thiXDataRow("LOCATOR").ToString & "").Trim
+                    DxCompilato.LOCATOR = (thiXDataRow("LOCATOR").ToString & "").Trim
                     DxCompilato.CODEDXCC = Val(thiXDataRow("CODE"))
-                    DxCompilato.DELETED = CStr(thiXDataRow("DELETED").ToString & "").Trim
+                    DxCompilato.DELETED = (thiXDataRow("DELETED").ToString & "").Trim
                     DxCompilato.EURA = ""
                     DxCompilato.IOTA = ""
                     DxCompilato.IOTA_DESCR = ""
                     DxCompilato.EUCC = ""
                     Try
-                        DxCompilato.EURA = CStr(thiXDataRow("EURA").ToString & "").Trim
-                        DxCompilato.EUCC = CStr(thiXDataRow("EUCC").ToString & "").Trim
-                        DxCompilato.IOTA = CStr(thiXDataRow("IOTA").ToString & "").Trim
-                        DxCompilato.IOTA_DESCR = CStr(thiXDataRow("IOTA_DESCR").ToString & "").Trim
+                        DxCompilato.EURA = (thiXDataRow("EURA").ToString & "").Trim
+                        DxCompilato.EUCC = (thiXDataRow("EUCC").ToString & "").Trim
+                        DxCompilato.IOTA = (thiXDataRow("IOTA").ToString & "").Trim
+                        DxCompilato.IOTA_DESCR = (thiXDataRow("IOTA_DESCR").ToString & "").Trim
                     Catch ex As Exception
 
                     End Try
@@ -487,24 +487,24 @@ Public Class ClassDXCC
                         Else
                             DxCompilato.WPX = ParWpx
                         End If
-                        DxCompilato.PREFIX = CStr(thiXDataRow("PREFIX").ToString & "").Trim
-                        DxCompilato.COUNTRY = CStr(thiXDataRow("COUNTRY").ToString & "").Trim
-                        DxCompilato.CONT = CStr(thiXDataRow("CONT").ToString & "").Trim
+                        DxCompilato.PREFIX = (thiXDataRow("PREFIX").ToString & "").Trim
+                        DxCompilato.COUNTRY = (thiXDataRow("COUNTRY").ToString & "").Trim
+                        DxCompilato.CONT = (thiXDataRow("CONT").ToString & "").Trim
                         DxCompilato.CQ_ZONE = Val(thiXDataRow("CQ_ZONE"))
-                        DxCompilato.ID_PREF = CStr(thiXDataRow("ID_PREF").ToString & "").Trim
+                        DxCompilato.ID_PREF = (thiXDataRow("ID_PREF").ToString & "").Trim
                         DxCompilato.ITU_ZONE = Val(thiXDataRow("ITU_ZONE").ToString)
-                        DxCompilato.LOCATOR = CStr(thiXDataRow("LOCATOR").ToString & "").Trim
+                        DxCompilato.LOCATOR = (thiXDataRow("LOCATOR").ToString & "").Trim
                         DxCompilato.CODEDXCC = Val(thiXDataRow("CODE").ToString)
-                        DxCompilato.DELETED = CStr(thiXDataRow("DELETED").ToString & "").Trim
+                        DxCompilato.DELETED = (thiXDataRow("DELETED").ToString & "").Trim
                         DxCompilato.EURA = ""
                         DxCompilato.IOTA = ""
                         DxCompilato.IOTA_DESCR = ""
                         DxCompilato.EUCC = ""
                         Try
-                            DxCompilato.EUCC = CStr(thiXDataRow("EUCC").ToString & "").Trim
-                            DxCompilato.EURA = CStr(thiXDataRow("EURA").ToString & "").Trim
-                            DxCompilato.IOTA = CStr(thiXDataRow("IOTA").ToString & "").Trim
-                            DxCompilato.IOTA_DESCR = CStr(thiXDataRow("IOTA_DESCR").ToString & "").Trim
+                            DxCompilato.EUCC = (thiXDataRow("EUCC").ToString & "").Trim
+                            DxCompilato.EURA = (thiXDataRow("EURA").ToString & "").Trim
+                            DxCompilato.IOTA = (thiXDataRow("IOTA").ToString & "").Trim
+                            DxCompilato.IOTA_DESCR = (thiXDataRow("IOTA_DESCR").ToString & "").Trim
                         Catch ex As Exception
 
                         End Try

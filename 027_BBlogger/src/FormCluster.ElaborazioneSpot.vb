@@ -249,7 +249,7 @@ Partial Public Class FormCluster
             StrInfo = rigaRaw.Split(New String() {"§"}, StringSplitOptions.RemoveEmptyEntries)
 
             'scandisco le righe ottenute
-            For CountSpot = 0 To CInt(StrInfo.Length - 1)
+            For CountSpot = 0 To StrInfo.Length - 1
                 Dim Filtro As Boolean = False
                 String_Note = String.Empty
                 System.Windows.Forms.Application.DoEvents()
@@ -270,7 +270,7 @@ Partial Public Class FormCluster
                             If f_num > 0 Then
                                 String_Conv = Fix(f_num)
 
-                                For ng As Int16 = (i + 1) To CInt(StrSplitted.Length - 1)
+                                For ng As Int16 = (i + 1) To StrSplitted.Length - 1
                                     System.Windows.Forms.Application.DoEvents()
                                     If StrSplitted(ng).Trim <> "" Then   'prevedendo che possano esserci piu valori numerici tra la frequenza e il call cerco una stringa non vuota e la classifico come call
                                         Call_Replace = StrSplitted(ng).Trim
@@ -283,7 +283,7 @@ Partial Public Class FormCluster
                         End If
                     Next
                     If Val(String_Conv) > 0 Then 'formattazione della frequenza
-                        For c3 As Int16 = CInt(String_Conv.Length) To 0 Step -3
+                        For c3 As Int16 = String_Conv.Length To 0 Step -3
                             If c3 < String_Conv.Length And c3 > 0 Then
                                 String_Conv = String_Conv.Insert(c3, ".")
                             End If
@@ -292,7 +292,7 @@ Partial Public Class FormCluster
                         Frequency = BBL.FrequencyToString(String_Conv) 'FREQUENZA SPOT
                     End If
 
-                    For c4 As Int16 = z_status To CInt(StrSplitted.Length - 1)
+                    For c4 As Int16 = z_status To StrSplitted.Length - 1
                         System.Windows.Forms.Application.DoEvents()
                         If StrSplitted(c4).Trim.Length = 5 And StrSplitted(c4).Trim.ToUpper.EndsWith("Z") Then 'cerco la data cw
                             NR_DATE_STRING = StrSplitted(c4).Trim.ToUpper.Replace("Z", "")

@@ -171,7 +171,7 @@ Partial Public Class FormGestioneAward
         InsertAwardInfo(BBL.GetResource("Str_Confermati") & " : " & CStr(nBand.TotQslY), ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
         ' Unconfirmed is derived here as worked minus confirmed. The mode summary instead reports
         ' TotQslN accumulated during the fill passes, so the two can differ for the same log.
-        InsertAwardInfo(BBL.GetResource("Str_NonConfermati") & " : " & CStr(CShort(Collegati - nBand.TotQslY)), ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
+        InsertAwardInfo(BBL.GetResource("Str_NonConfermati") & " : " & CStr(Collegati - nBand.TotQslY), ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
         InsertAwardInfo(BBL.GetResource("Str_accreditate") & " : " & CStr(nBand.TotQslAcc), ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
         InsertAwardInfo(BBL.GetResource("Str_nonaccreditati") & " : " & CStr(TotQSL_NotAcc), ClassAward.TipoCalcoloAward.TotQslNotAcc, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
 
@@ -233,7 +233,7 @@ Partial Public Class FormGestioneAward
         InsertAwardInfo(BBL.GetResource("Str_Confermati") & " : " & CStr(nBand.TotQslY), ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
         ' Reports the TotQslN counter filled by the loops, not worked minus confirmed as the band
         ' summary does.
-        InsertAwardInfo(BBL.GetResource("Str_NonConfermati") & " : " & CStr(CShort(nBand.TotQslN)), ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
+        InsertAwardInfo(BBL.GetResource("Str_NonConfermati") & " : " & CStr(nBand.TotQslN), ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
         InsertAwardInfo(BBL.GetResource("Str_accreditate") & " : " & CStr(nBand.TotQslAcc), ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
         InsertAwardInfo(BBL.GetResource("Str_nonaccreditati") & " : " & CStr(TotQSL_NotAcc), ClassAward.TipoCalcoloAward.TotQslNotAcc, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
 

@@ -26,7 +26,7 @@ Partial Public Class FormGestioneAward
             ' Not worked is ParTotali minus the worked count above. With ParTotali = 340, Y2190 =
             ' 120 and N2190 = 30 the row shows 340 - 150 = 190. Nothing clamps the result, so if
             ' Y2190 + N2190 is larger than ParTotali the row shows a negative number.
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 2190 Mt : " + CInt(ParTotali - (nBand.Y2190 + nBand.N2190)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._2190M, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 2190 Mt : " + (ParTotali - (nBand.Y2190 + nBand.N2190)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._2190M, Nothing, "", "")
             ' Confirmed and unconfirmed are printed straight from the fields, without the CInt
             ' used on the two rows above. These two rows always add up to the worked row, because
             ' that row is built from the same two fields.
@@ -46,7 +46,7 @@ Partial Public Class FormGestioneAward
             ' 630
             gAW.GridAward.Columns("_630M").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 630 Mt : " + CInt(nBand.Y630 + nBand.N630).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._630M, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 630 Mt : " + CInt(ParTotali - (nBand.Y630 + nBand.N630)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._630M, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 630 Mt : " + (ParTotali - (nBand.Y630 + nBand.N630)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._630M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 630 Mt : " + nBand.Y630.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._630M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 630 Mt : " + nBand.N630.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._630M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 630 Mt : " + nBand.Acc630.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._630M, Nothing, "", "")
@@ -56,7 +56,7 @@ Partial Public Class FormGestioneAward
             ' 560
             gAW.GridAward.Columns("_560M").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 560 Mt : " + CInt(nBand.Y560 + nBand.N560).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._560M, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 560 Mt : " + CInt(ParTotali - (nBand.Y560 + nBand.N560)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._560M, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 560 Mt : " + (ParTotali - (nBand.Y560 + nBand.N560)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._560M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 560 Mt : " + nBand.Y560.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._560M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 560 Mt : " + nBand.N560.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._560M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 560 Mt : " + nBand.Acc560.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._560M, Nothing, "", "")
@@ -66,7 +66,7 @@ Partial Public Class FormGestioneAward
             ' 160
             gAW.GridAward.Columns("_160M").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 160 Mt : " + CInt(nBand.Y160 + nBand.N160).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._160M, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 160 Mt : " + CInt(ParTotali - (nBand.Y160 + nBand.N160)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._160M, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 160 Mt : " + (ParTotali - (nBand.Y160 + nBand.N160)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._160M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 160 Mt : " + nBand.Y160.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._160M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 160 Mt : " + nBand.N160.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._160M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 160 Mt : " + nBand.Acc160.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._160M, Nothing, "", "")
@@ -76,7 +76,7 @@ Partial Public Class FormGestioneAward
             ' 80
             gAW.GridAward.Columns("_80M").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 80 Mt : " + CInt(nBand.Y80 + nBand.N80).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._80M, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 80 Mt : " + CInt(ParTotali - (nBand.Y80 + nBand.N80)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._80M, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 80 Mt : " + (ParTotali - (nBand.Y80 + nBand.N80)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._80M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 80 Mt : " + nBand.Y80.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._80M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 80 Mt : " + nBand.N80.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._80M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 80 Mt : " + nBand.Acc80.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._80M, Nothing, "", "")
@@ -86,7 +86,7 @@ Partial Public Class FormGestioneAward
             ' 60
             gAW.GridAward.Columns("_60M").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 60 Mt : " + CInt(nBand.Y60 + nBand.N60).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._60M, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 60 Mt : " + CInt(ParTotali - (nBand.Y60 + nBand.N60)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._60M, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 60 Mt : " + (ParTotali - (nBand.Y60 + nBand.N60)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._60M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 60 Mt : " + nBand.Y60.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._60M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 60 Mt : " + nBand.N60.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._60M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 60 Mt : " + nBand.Acc60.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._60M, Nothing, "", "")
@@ -96,7 +96,7 @@ Partial Public Class FormGestioneAward
             ' 40
             gAW.GridAward.Columns("_40M").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 40 Mt : " + CInt(nBand.Y40 + nBand.N40).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._40M, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 40 Mt : " + CInt(ParTotali - (nBand.Y40 + nBand.N40)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._40M, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 40 Mt : " + (ParTotali - (nBand.Y40 + nBand.N40)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._40M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 40 Mt : " + nBand.Y40.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._40M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 40 Mt : " + nBand.N40.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._40M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 40 Mt : " + nBand.Acc40.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._40M, Nothing, "", "")
@@ -106,7 +106,7 @@ Partial Public Class FormGestioneAward
             ' 30
             gAW.GridAward.Columns("_30M").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 30 Mt : " + CInt(nBand.Y30 + nBand.N30).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._30M, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 30 Mt : " + CInt(ParTotali - (nBand.Y30 + nBand.N30)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._30M, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 30 Mt : " + (ParTotali - (nBand.Y30 + nBand.N30)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._30M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 30 Mt : " + nBand.Y30.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._30M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 30 Mt : " + nBand.N30.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._30M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 30 Mt : " + nBand.Acc30.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._30M, Nothing, "", "")
@@ -116,7 +116,7 @@ Partial Public Class FormGestioneAward
             ' 20
             gAW.GridAward.Columns("_20M").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 20 Mt : " + CInt(nBand.Y20 + nBand.N20).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._20M, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 20 Mt : " + CInt(ParTotali - (nBand.Y20 + nBand.N20)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._20M, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 20 Mt : " + (ParTotali - (nBand.Y20 + nBand.N20)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._20M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 20 Mt : " + nBand.Y20.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._20M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 20 Mt : " + nBand.N20.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._20M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 20 Mt : " + nBand.Acc20.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._20M, Nothing, "", "")
@@ -126,7 +126,7 @@ Partial Public Class FormGestioneAward
             ' 17
             gAW.GridAward.Columns("_17M").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 17 Mt : " + CInt(nBand.Y17 + nBand.N17).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._17M, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 17 Mt : " + CInt(ParTotali - (nBand.Y17 + nBand.N17)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._17M, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 17 Mt : " + (ParTotali - (nBand.Y17 + nBand.N17)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._17M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 17 Mt : " + nBand.Y17.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._17M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 17 Mt : " + nBand.N17.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._17M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 17 Mt : " + nBand.Acc17.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._17M, Nothing, "", "")
@@ -136,7 +136,7 @@ Partial Public Class FormGestioneAward
             ' 15
             gAW.GridAward.Columns("_15M").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 15 Mt : " + CInt(nBand.Y15 + nBand.N15).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._15M, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 15 Mt : " + CInt(ParTotali - (nBand.Y15 + nBand.N15)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._15M, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 15 Mt : " + (ParTotali - (nBand.Y15 + nBand.N15)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._15M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 15 Mt : " + nBand.Y15.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._15M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 15 Mt : " + nBand.N15.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._15M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 15 Mt : " + nBand.Acc15.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._15M, Nothing, "", "")
@@ -148,7 +148,7 @@ Partial Public Class FormGestioneAward
             '12
             gAW.GridAward.Columns("_12M").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 12 Mt : " + CInt(nBand.Y12 + nBand.N12).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._12M, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 12 Mt : " + CInt(ParTotali - (nBand.Y12 + nBand.N12)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._12M, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 12 Mt : " + (ParTotali - (nBand.Y12 + nBand.N12)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._12M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 12 Mt : " + nBand.Y12.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._12M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 12 Mt : " + nBand.N12.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._12M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 12 Mt : " + nBand.Acc12.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._12M, Nothing, "", "")
@@ -158,7 +158,7 @@ Partial Public Class FormGestioneAward
             '10
             gAW.GridAward.Columns("_10M").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 10 Mt : " + CInt(nBand.Y10 + nBand.N10).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._10M, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 10 Mt : " + CInt(ParTotali - (nBand.Y10 + nBand.N10)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._10M, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 10 Mt : " + (ParTotali - (nBand.Y10 + nBand.N10)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._10M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 10 Mt : " + nBand.Y10.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._10M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 10 Mt : " + nBand.N10.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._10M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 10 Mt : " + nBand.Acc10.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._10M, Nothing, "", "")
@@ -169,7 +169,7 @@ Partial Public Class FormGestioneAward
             ' 8
             gAW.GridAward.Columns("_8M").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 8 Mt : " + CInt(nBand.Y8 + nBand.N8).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._8M, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 8 Mt : " + CInt(ParTotali - (nBand.Y8 + nBand.N8)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._8M, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 8 Mt : " + (ParTotali - (nBand.Y8 + nBand.N8)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._8M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 8 Mt : " + nBand.Y8.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._8M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 8 Mt : " + nBand.N8.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._8M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 8 Mt : " + nBand.Acc8.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._8M, Nothing, "", "")
@@ -180,7 +180,7 @@ Partial Public Class FormGestioneAward
             ' 6
             gAW.GridAward.Columns("_6M").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 6 Mt : " + CInt(nBand.Y6 + nBand.N6).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._6M, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 6 Mt : " + CInt(ParTotali - (nBand.Y6 + nBand.N6)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._6M, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 6 Mt : " + (ParTotali - (nBand.Y6 + nBand.N6)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._6M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 6 Mt : " + nBand.Y6.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._6M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 6 Mt : " + nBand.N6.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._6M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 6 Mt : " + nBand.Acc6.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._6M, Nothing, "", "")
@@ -191,7 +191,7 @@ Partial Public Class FormGestioneAward
             ' 4
             gAW.GridAward.Columns("_4M").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 4 Mt : " + CInt(nBand.Y4 + nBand.N4).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._4M, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 4 Mt : " + CInt(ParTotali - (nBand.Y4 + nBand.N4)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._4M, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 4 Mt : " + (ParTotali - (nBand.Y4 + nBand.N4)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._4M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 4 Mt : " + nBand.Y4.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._4M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 4 Mt : " + nBand.N4.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._4M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 4 Mt : " + nBand.Acc4.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._4M, Nothing, "", "")
@@ -202,7 +202,7 @@ Partial Public Class FormGestioneAward
             ' 2
             gAW.GridAward.Columns("_2M").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 2 Mt : " + CInt(nBand.Y2 + nBand.N2).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._2M, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 2 Mt : " + CInt(ParTotali - (nBand.Y2 + nBand.N2)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._2M, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 2 Mt : " + (ParTotali - (nBand.Y2 + nBand.N2)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._2M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 2 Mt : " + nBand.Y2.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._2M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 2 Mt : " + nBand.N2.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._2M, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 2 Mt : " + nBand.Acc2.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._2M, Nothing, "", "")
@@ -215,7 +215,7 @@ Partial Public Class FormGestioneAward
             ' 1.25
             gAW.GridAward.Columns("_125CM").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 1.25 Mt : " + CInt(nBand.Y125 + nBand.N125).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._125CM, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 1.25 Mt : " + CInt(ParTotali - (nBand.Y125 + nBand.N125)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._125CM, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 1.25 Mt : " + (ParTotali - (nBand.Y125 + nBand.N125)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._125CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 1.25 Mt : " + nBand.Y125.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._125CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 1.25 Mt : " + nBand.N125.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._125CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 1.25 Mt : " + nBand.Acc125.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._125CM, Nothing, "", "")
@@ -230,7 +230,7 @@ Partial Public Class FormGestioneAward
             ' 70
             gAW.GridAward.Columns("_70CM").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 70 Cm : " + CInt(nBand.Y700 + nBand.N700).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._70CM, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 70 Cm : " + CInt(ParTotali - (nBand.Y700 + nBand.N700)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._70CM, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 70 Cm : " + (ParTotali - (nBand.Y700 + nBand.N700)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._70CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 70 Cm : " + nBand.Y700.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._70CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 70 Cm : " + nBand.N700.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._70CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 70 Cm : " + nBand.Acc700.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._70CM, Nothing, "", "")
@@ -241,7 +241,7 @@ Partial Public Class FormGestioneAward
             ' 33CM
             gAW.GridAward.Columns("_33CM").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 33 Cm : " + CInt(nBand.Y330 + nBand.N330).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._33CM, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 33 Cm : " + CInt(ParTotali - (nBand.Y330 + nBand.N330)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._33CM, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 33 Cm : " + (ParTotali - (nBand.Y330 + nBand.N330)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._33CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 33 Cm : " + nBand.Y330.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._33CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 33 Cm : " + nBand.N330.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._33CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 33 Cm : " + nBand.Acc330.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._33CM, Nothing, "", "")
@@ -252,7 +252,7 @@ Partial Public Class FormGestioneAward
             ' 23CM
             gAW.GridAward.Columns("_23CM").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 23 Cm : " + CInt(nBand.Y230 + nBand.N230).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._23CM, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 23 Cm : " + CInt(ParTotali - (nBand.Y230 + nBand.N230)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._23CM, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 23 Cm : " + (ParTotali - (nBand.Y230 + nBand.N230)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._23CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 23 Cm : " + nBand.Y230.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._23CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 23 Cm : " + nBand.N230.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._23CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 23 Cm : " + nBand.Acc230.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._23CM, Nothing, "", "")
@@ -263,7 +263,7 @@ Partial Public Class FormGestioneAward
             ' 13CM
             gAW.GridAward.Columns("_13CM").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 13 Cm : " + CInt(nBand.Y130 + nBand.N130).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._13CM, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 13 Cm : " + CInt(ParTotali - (nBand.Y130 + nBand.N130)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._13CM, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 13 Cm : " + (ParTotali - (nBand.Y130 + nBand.N130)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._13CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 13 Cm : " + nBand.Y130.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._13CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 13 Cm : " + nBand.N130.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._13CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 13 Cm : " + nBand.Acc130.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._13CM, Nothing, "", "")
@@ -274,7 +274,7 @@ Partial Public Class FormGestioneAward
             ' 9CM
             gAW.GridAward.Columns("_9CM").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 9 Cm : " + CInt(nBand.Y900 + nBand.N900).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._9CM, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 9 Cm : " + CInt(ParTotali - (nBand.Y900 + nBand.N900)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._9CM, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 9 Cm : " + (ParTotali - (nBand.Y900 + nBand.N900)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._9CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 9 Cm : " + nBand.Y900.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._9CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 9 Cm : " + nBand.N900.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._9CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 9 Cm : " + nBand.Acc900.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._9CM, Nothing, "", "")
@@ -285,7 +285,7 @@ Partial Public Class FormGestioneAward
             ' 6CM
             gAW.GridAward.Columns("_6CM").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 6 Cm : " + CInt(nBand.Y600 + nBand.N600).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._6CM, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 6 Cm : " + CInt(ParTotali - (nBand.Y600 + nBand.N600)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._6CM, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 6 Cm : " + (ParTotali - (nBand.Y600 + nBand.N600)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._6CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 6 Cm : " + nBand.Y600.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._6CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 6 Cm : " + nBand.N600.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._6CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 6 Cm : " + nBand.Acc600.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._6CM, Nothing, "", "")
@@ -296,7 +296,7 @@ Partial Public Class FormGestioneAward
             ' 3CM
             gAW.GridAward.Columns("_3CM").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 3 Cm : " + CInt(nBand.Y300 + nBand.N300).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._3CM, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 3 Cm : " + CInt(ParTotali - (nBand.Y300 + nBand.N300)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._3CM, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 3 Cm : " + (ParTotali - (nBand.Y300 + nBand.N300)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._3CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 3 Cm : " + nBand.Y300.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._3CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 3 Cm : " + nBand.N300.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._3CM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 3 Cm : " + nBand.Acc300.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._3CM, Nothing, "", "")
@@ -310,7 +310,7 @@ Partial Public Class FormGestioneAward
             ' 1.25CM
             gAW.GridAward.Columns("_12MM").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 1.25 Cm : " + CInt(nBand.Y1200 + nBand.N1200).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._12MM, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 1.25 Cm mm : " + CInt(ParTotali - (nBand.Y1200 + nBand.N1200)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._12MM, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 1.25 Cm mm : " + (ParTotali - (nBand.Y1200 + nBand.N1200)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._12MM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 1.25 Cm : " + nBand.Y1200.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._12MM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 1.25 Cm : " + nBand.N1200.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._12MM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 1.25 Cm : " + nBand.Acc1200.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._12MM, Nothing, "", "")
@@ -324,7 +324,7 @@ Partial Public Class FormGestioneAward
             ' 6mm
             gAW.GridAward.Columns("_6MM").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 6 mm : " + CInt(nBand.Y6000 + nBand.N6000).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._6MM, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 6 mm : " + CInt(ParTotali - (nBand.Y6000 + nBand.N6000)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._6MM, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 6 mm : " + (ParTotali - (nBand.Y6000 + nBand.N6000)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._6MM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 6 mm : " + nBand.Y6000.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._6MM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 6 mm : " + nBand.N6000.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._6MM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 6 mm : " + nBand.Acc6000.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._6MM, Nothing, "", "")
@@ -337,7 +337,7 @@ Partial Public Class FormGestioneAward
             ' 4mm
             gAW.GridAward.Columns("_4MM").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 4 mm : " + CInt(nBand.Y4000 + nBand.N4000).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._4MM, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 4 mm : " + CInt(ParTotali - (nBand.Y4000 + nBand.N4000)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._4MM, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 4 mm : " + (ParTotali - (nBand.Y4000 + nBand.N4000)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._4MM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 4 mm : " + nBand.Y4000.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._4MM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 4 mm : " + nBand.N4000.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._4MM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 4 mm : " + nBand.Acc4000.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._4MM, Nothing, "", "")
@@ -350,7 +350,7 @@ Partial Public Class FormGestioneAward
             ' 2mm
             gAW.GridAward.Columns("_2MM").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 2 mm : " + CInt(nBand.Y2000 + nBand.N2000).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._2MM, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 2 mm : " + CInt(ParTotali - (nBand.Y2000 + nBand.N2000)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._2MM, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 2 mm : " + (ParTotali - (nBand.Y2000 + nBand.N2000)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._2MM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 2 mm : " + nBand.Y2000.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._2MM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 2 mm : " + nBand.N2000.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._2MM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 2 mm : " + nBand.Acc2000.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._2MM, Nothing, "", "")
@@ -364,7 +364,7 @@ Partial Public Class FormGestioneAward
             ' 1MM
             gAW.GridAward.Columns("_1MM").Visible = True
             InsertAwardInfo(BBL.GetResource("Str_Collegati") + " in 1 mm : " + CInt(nBand.Y1000 + nBand.N1000).ToString, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne._1MM, Nothing, "", "")
-            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 1 mm : " + CInt(ParTotali - (nBand.Y1000 + nBand.N1000)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._1MM, Nothing, "", "")
+            InsertAwardInfo(BBL.GetResource("Str_noncollegati") + " in 1 mm : " + (ParTotali - (nBand.Y1000 + nBand.N1000)).ToString, ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne._1MM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_Confermati") + " in 1 mm : " + nBand.Y1000.ToString, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne._1MM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_NonConfermati") + " in 1 mm : " + nBand.N1000.ToString, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne._1MM, Nothing, "", "")
             InsertAwardInfo(BBL.GetResource("Str_accreditate") + " in 1 mm : " + nBand.Acc1000.ToString, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne._1MM, Nothing, "", "")

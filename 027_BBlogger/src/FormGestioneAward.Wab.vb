@@ -503,16 +503,16 @@ Partial Public Class FormGestioneAward
 
         ' Worked references are TotQslY + TotQslN. Credited references are counted separately in
         ' TotQslAcc.
-        InsertAwardInfo(BBL.GetResource("Str_RefCollegate") & " : " & CType(BO.TotQslY + BO.TotQslN, Short), ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
+        InsertAwardInfo(BBL.GetResource("Str_RefCollegate") & " : " & (BO.TotQslY + BO.TotQslN), ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
         ' Missing = TotRef minus worked. For example, on WAB_SQ with 100 confirmed and 50
         ' unconfirmed, this gives 2904 - 150 = 2754.
-        InsertAwardInfo(BBL.GetResource("Str_RefNonCollegate") & " : " & TotRef - CType(BO.TotQslY + BO.TotQslN, Short), ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
+        InsertAwardInfo(BBL.GetResource("Str_RefNonCollegate") & " : " & TotRef - (BO.TotQslY + BO.TotQslN), ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
 
-        InsertAwardInfo(BBL.GetResource("Str_RefConfermate") & " : " & CType(BO.TotQslY, Short), ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
-        InsertAwardInfo(BBL.GetResource("Str_RefNonConfermate") & " : " & CType(BO.TotQslN, Short), ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
-        InsertAwardInfo(BBL.GetResource("Str_accreditate") & " : " & CType(BO.TotQslAcc, Short), ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
+        InsertAwardInfo(BBL.GetResource("Str_RefConfermate") & " : " & BO.TotQslY, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
+        InsertAwardInfo(BBL.GetResource("Str_RefNonConfermate") & " : " & BO.TotQslN, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
+        InsertAwardInfo(BBL.GetResource("Str_accreditate") & " : " & BO.TotQslAcc, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
         ' Derived as TotQslY - TotQslAcc. For example, 40 confirmed and 10 credited shows 30.
-        InsertAwardInfo(BBL.GetResource("Str_nonaccreditate") & " : " & CType(BO.TotQslY - BO.TotQslAcc, Short), ClassAward.TipoCalcoloAward.TotQslNotAcc, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
+        InsertAwardInfo(BBL.GetResource("Str_nonaccreditate") & " : " & (BO.TotQslY - BO.TotQslAcc), ClassAward.TipoCalcoloAward.TotQslNotAcc, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
 
         ' Ends the busy state started by BeginProcess before the list tab is shown.
         EndProcess()

@@ -374,7 +374,7 @@ Partial Public Class FormGestioneAward
         ' This runs after EndProcess and outside the Try, so it reports even when loading stopped
         ' early. The total counts only second-pass rows; the Cyan rows of the first pass are in
         ' TotQslAcc instead.
-        InsertAwardInfo("Wab Islands : " & CShort(mybandaEte.TotQslN + mybandaEte.TotQslY), ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne.IDALL)
+        InsertAwardInfo("Wab Islands : " & (mybandaEte.TotQslN + mybandaEte.TotQslY), ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne.IDALL)
         ListDetails.Columns.Add("REFERENCE", 200)
         ListDetails.Columns.Add("CALLSIGN", 900)
         TabControl1.SelectedTab = TabLista

@@ -97,10 +97,10 @@ Partial Public Class FormGestioneAward
         TMPCount = AW.GetRecordCountAward(MyAward)
 
         ' The worked total goes through CShort, so it must stay within 32767.
-        Call InsertAwardInfo(ModuleGlobal.BBL.GetResource("Str_RefCollegate") & " : " & CShort(Awcount.TotQslY + Awcount.TotQslN), TipoCalcoloAward.TotColl, MyAward, NomiColonne.IDALL, Nothing, "", "")
+        Call InsertAwardInfo(ModuleGlobal.BBL.GetResource("Str_RefCollegate") & " : " & (Awcount.TotQslY + Awcount.TotQslN), TipoCalcoloAward.TotColl, MyAward, NomiColonne.IDALL, Nothing, "", "")
         ' Not worked is the award's record count minus the worked references. With 500 records, 80
         ' confirmed and 40 unconfirmed, this shows 120 worked and 380 not worked.
-        Call InsertAwardInfo(ModuleGlobal.BBL.GetResource("Str_RefNonCollegate") & " : " & (TMPCount - CShort(Awcount.TotQslY + Awcount.TotQslN)), TipoCalcoloAward.TotNonColl, MyAward, NomiColonne.IDALL, Nothing, "", "")
+        Call InsertAwardInfo(ModuleGlobal.BBL.GetResource("Str_RefNonCollegate") & " : " & (TMPCount - (Awcount.TotQslY + Awcount.TotQslN)), TipoCalcoloAward.TotNonColl, MyAward, NomiColonne.IDALL, Nothing, "", "")
         Call InsertAwardInfo(ModuleGlobal.BBL.GetResource("Str_RefConfermate") & " : " & Awcount.TotQslY, TipoCalcoloAward.TotQslY, MyAward, NomiColonne.IDALL, Nothing, "", "")
         Call InsertAwardInfo(ModuleGlobal.BBL.GetResource("Str_RefNonConfermate") & " : " & Awcount.TotQslN, TipoCalcoloAward.TotQslN, MyAward, NomiColonne.IDALL, Nothing, "", "")
         Call InsertAwardInfo(ModuleGlobal.BBL.GetResource("Str_accreditate") & " : " & Awcount.TotQslAcc, TipoCalcoloAward.TotQslAcc, MyAward, NomiColonne.IDALL, Nothing, "", "")
@@ -228,7 +228,7 @@ Partial Public Class FormGestioneAward
 
         ' The second phase can list references that Loop_GFF rejects, so the worked total can
         ' exceed the record count.
-        TMPCount = AW.GetRecordCountAward(MyAward) - CShort(Awcount.TotQslY + Awcount.TotQslN)
+        TMPCount = AW.GetRecordCountAward(MyAward) - (Awcount.TotQslY + Awcount.TotQslN)
 
         If MyAward = tipoAward.GFF Then
             ' Clamped for GFF so the not-worked figure never shows negative. For example, 200
@@ -237,7 +237,7 @@ Partial Public Class FormGestioneAward
         End If
 
 
-        Call InsertAwardInfo(ModuleGlobal.BBL.GetResource("Str_RefCollegate") & " : " & CShort(Awcount.TotQslY + Awcount.TotQslN), TipoCalcoloAward.TotColl, MyAward, NomiColonne.IDALL, Nothing, "", "")
+        Call InsertAwardInfo(ModuleGlobal.BBL.GetResource("Str_RefCollegate") & " : " & (Awcount.TotQslY + Awcount.TotQslN), TipoCalcoloAward.TotColl, MyAward, NomiColonne.IDALL, Nothing, "", "")
         Call InsertAwardInfo(ModuleGlobal.BBL.GetResource("Str_RefNonCollegate") & " : " & TMPCount, TipoCalcoloAward.TotNonColl, MyAward, NomiColonne.IDALL, Nothing, "", "")
         Call InsertAwardInfo(ModuleGlobal.BBL.GetResource("Str_RefConfermate") & " : " & Awcount.TotQslY, TipoCalcoloAward.TotQslY, MyAward, NomiColonne.IDALL, Nothing, "", "")
         Call InsertAwardInfo(ModuleGlobal.BBL.GetResource("Str_RefNonConfermate") & " : " & Awcount.TotQslN, TipoCalcoloAward.TotQslN, MyAward, NomiColonne.IDALL, Nothing, "", "")
@@ -323,8 +323,8 @@ Partial Public Class FormGestioneAward
 
         TMPCount = AW.GetRecordCountAward(MyAward)
 
-        Call InsertAwardInfo(ModuleGlobal.BBL.GetResource("Str_RefCollegate") & " : " & CShort(Awcount.TotQslY + Awcount.TotQslN), TipoCalcoloAward.TotColl, MyAward, NomiColonne.IDALL, Nothing, "", "")
-        Call InsertAwardInfo(ModuleGlobal.BBL.GetResource("Str_RefNonCollegate") & " : " & (TMPCount - CShort(Awcount.TotQslY + Awcount.TotQslN)), TipoCalcoloAward.TotNonColl, MyAward, NomiColonne.IDALL, Nothing, "", "")
+        Call InsertAwardInfo(ModuleGlobal.BBL.GetResource("Str_RefCollegate") & " : " & (Awcount.TotQslY + Awcount.TotQslN), TipoCalcoloAward.TotColl, MyAward, NomiColonne.IDALL, Nothing, "", "")
+        Call InsertAwardInfo(ModuleGlobal.BBL.GetResource("Str_RefNonCollegate") & " : " & (TMPCount - (Awcount.TotQslY + Awcount.TotQslN)), TipoCalcoloAward.TotNonColl, MyAward, NomiColonne.IDALL, Nothing, "", "")
         Call InsertAwardInfo(ModuleGlobal.BBL.GetResource("Str_RefConfermate") & " : " & Awcount.TotQslY, TipoCalcoloAward.TotQslY, MyAward, NomiColonne.IDALL, Nothing, "", "")
         Call InsertAwardInfo(ModuleGlobal.BBL.GetResource("Str_RefNonConfermate") & " : " & Awcount.TotQslN, TipoCalcoloAward.TotQslN, MyAward, NomiColonne.IDALL, Nothing, "", "")
         Call InsertAwardInfo(ModuleGlobal.BBL.GetResource("Str_accreditate") & " : " & Awcount.TotQslAcc, TipoCalcoloAward.TotQslAcc, MyAward, NomiColonne.IDALL, Nothing, "", "")

@@ -146,7 +146,7 @@ Partial Public Class FormGestioneMyAward
             ' Optimize Columns
             For j As Integer = 0 To gAW.GridAward.Columns.Count - 1
                 oCursor = oSheet.getColumns.getByIndex(j)
-                oCursor.paraAdjust = CInt(0)
+                oCursor.paraAdjust = 0
                 oCursor.OptimalWidth = True
             Next
 

@@ -110,13 +110,13 @@ Partial Public Class FormGestioneMyAward
 
         ' Every listed reference adds to exactly one of TotQslY or TotQslN, so their sum is the
         ' number of references worked.
-        InsertAwardInfo(BBL.GetResource("Str_RefCollegate") & " : " & CShort(Ord_.TotQslY + Ord_.TotQslN), TipoCalcoloAward.TotColl, tipoAward.CUSTOMIZE, NomiColonne.IDALL, Nothing, "", "")
+        InsertAwardInfo(BBL.GetResource("Str_RefCollegate") & " : " & (Ord_.TotQslY + Ord_.TotQslN), TipoCalcoloAward.TotColl, tipoAward.CUSTOMIZE, NomiColonne.IDALL, Nothing, "", "")
 
-        InsertAwardInfo(BBL.GetResource("Str_RefConfermate") & " : " & CShort(Ord_.TotQslY), TipoCalcoloAward.TotQslY, tipoAward.CUSTOMIZE, NomiColonne.IDALL, Nothing, "", "")
-        InsertAwardInfo(BBL.GetResource("Str_RefNonConfermate") & " : " & CShort(Ord_.TotQslN), TipoCalcoloAward.TotQslN, tipoAward.CUSTOMIZE, NomiColonne.IDALL, Nothing, "", "")
+        InsertAwardInfo(BBL.GetResource("Str_RefConfermate") & " : " & Ord_.TotQslY, TipoCalcoloAward.TotQslY, tipoAward.CUSTOMIZE, NomiColonne.IDALL, Nothing, "", "")
+        InsertAwardInfo(BBL.GetResource("Str_RefNonConfermate") & " : " & Ord_.TotQslN, TipoCalcoloAward.TotQslN, tipoAward.CUSTOMIZE, NomiColonne.IDALL, Nothing, "", "")
 
-        InsertAwardInfo(BBL.GetResource("Str_accreditate") & " : " & CShort(Ord_.TotQslAcc), TipoCalcoloAward.TotQslAcc, tipoAward.CUSTOMIZE, NomiColonne.IDALL, Nothing, "", "")
-        InsertAwardInfo(BBL.GetResource("Str_nonaccreditate") & " : " & CShort(Ord_.NAAcc), TipoCalcoloAward.TotQslNotAcc, tipoAward.CUSTOMIZE, NomiColonne.IDALL, Nothing, "", "")
+        InsertAwardInfo(BBL.GetResource("Str_accreditate") & " : " & Ord_.TotQslAcc, TipoCalcoloAward.TotQslAcc, tipoAward.CUSTOMIZE, NomiColonne.IDALL, Nothing, "", "")
+        InsertAwardInfo(BBL.GetResource("Str_nonaccreditate") & " : " & Ord_.NAAcc, TipoCalcoloAward.TotQslNotAcc, tipoAward.CUSTOMIZE, NomiColonne.IDALL, Nothing, "", "")
 
         EndProcess()
 

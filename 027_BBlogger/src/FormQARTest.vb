@@ -303,7 +303,7 @@ Public Class FormQARTest
             ' The owner form is hidden while receiving and shown again by Ferma or
             ' FermaCaricaTutto.
             If Owner IsNot Nothing AndAlso TypeOf Owner Is Form Then
-                DirectCast(Owner, Form).Hide()
+                Owner.Hide()
             End If
 
 
@@ -419,7 +419,7 @@ Public Class FormQARTest
         BBL.RicaricaLog()
         ScriviMsgThreadOut("")
         If Owner IsNot Nothing AndAlso TypeOf Owner Is Form Then
-            DirectCast(Owner, Form).Show()
+            Owner.Show()
         End If
     End Sub
     Public Sub ReadRowContent()
@@ -1297,7 +1297,7 @@ Public Class FormQARTest
             receiveThread.Start()
 
             If Owner IsNot Nothing AndAlso TypeOf Owner Is Form Then
-                DirectCast(Owner, Form).Hide()
+                Owner.Hide()
             End If
 
 
@@ -1317,7 +1317,7 @@ Public Class FormQARTest
             End If
 
             If Owner IsNot Nothing AndAlso TypeOf Owner Is Form Then
-                DirectCast(Owner, Form).Show()
+                Owner.Show()
             End If
 
         Catch ex As Exception

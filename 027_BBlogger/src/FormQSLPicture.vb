@@ -237,8 +237,8 @@ Public Class FormQslPicture
             newWidth = CInt(imageHeight * resizeMultiplier)
             newHeight = CInt(imageWidth * resizeMultiplier)
         Else
-            newWidth = CInt(imageHeight)
-            newHeight = CInt(imageWidth)
+            newWidth = imageHeight
+            newHeight = imageWidth
         End If
 
         e.Graphics.DrawImage(immagine, 0, 0, newWidth, newHeight)

@@ -19,14 +19,14 @@ Partial Public Class FormQSO
 
                     Case WM_GETFREQUENCY
                         param = m.LParam
-                        ParValue = CInt(param.ToInt32)
+                        ParValue = param.ToInt32
                         If ParValue > 0 Then
                             TraslateFreqBKT(ParValue)
                         End If
 
                     Case WM_GETMODE
                         param = m.LParam
-                        Dim ParModo As Integer = CInt(param.ToInt32)
+                        Dim ParModo As Integer = param.ToInt32
                         If ParModo > 0 Then
                             TraslateModeBKT(ParModo)
                         End If

@@ -1110,7 +1110,7 @@ Public Class FormRicerche
     ''' elimina qso selezionato nel log
     ''' </summary>
     Private Sub MenuEliminaQSO_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuEliminaQSO.Click
-        If MsgBox(BBL.GetResource("MsgDeleteQso"), CType(MsgBoxStyle.YesNo, MsgBoxStyle)) = MsgBoxResult.Yes Then
+        If MsgBox(BBL.GetResource("MsgDeleteQso"), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Try
                 Dim idqso As Integer
                 idqso = GridFound.Rows(GridFound.SelectedRows(0).Index).Cells(1).Value
@@ -1821,7 +1821,7 @@ Public Class FormRicerche
     End Sub
 
     Private Sub MenuQthSelection_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuQthSelection.Click
-        If MsgBox(BBL.GetResource("String137") & "?", CType(MsgBoxStyle.YesNo, MsgBoxStyle)) = MsgBoxResult.Yes Then
+        If MsgBox(BBL.GetResource("String137") & "?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Dim FWait As New FormWaiting
             Try
                 Me.Cursor = Cursors.WaitCursor
@@ -1882,7 +1882,7 @@ Public Class FormRicerche
     End Sub
 
     Private Sub MenuDelSelection_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuDelSelection.Click
-        If MsgBox(BBL.GetResource("MsgDeleteQsos"), CType(MsgBoxStyle.YesNo, MsgBoxStyle)) = MsgBoxResult.Yes Then
+        If MsgBox(BBL.GetResource("MsgDeleteQsos"), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
 
 
             Try
@@ -1906,7 +1906,7 @@ Public Class FormRicerche
     End Sub
 
     Private Sub BtnAdif_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAdif.Click
-        If MsgBox("Export Qso in adif?", CType(MsgBoxStyle.YesNo, MsgBoxStyle)) = MsgBoxResult.Yes Then
+        If MsgBox("Export Qso in adif?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Dim ListOfId As New ArrayList
             GetMySelectedID(ListOfId)
             If ListOfId.Count > 0 Then

@@ -471,7 +471,7 @@ Partial Public Class UCbbterm
                         fb = CType(s, ClassBBlogger.OMBand)
                         ' Underscores are removed so that, for example, "_2190m" shows as "2190m".
                         ' A saved Band entry must match this form to be selected.
-                        CmbBand.Items.Add(CType(fb, ClassBBlogger.OMBand).ToString.Replace("_", ""))
+                        CmbBand.Items.Add(fb.ToString.Replace("_", ""))
                     End If
                 Next
             Else

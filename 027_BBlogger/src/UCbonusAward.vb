@@ -73,9 +73,9 @@ Public Class UCbonusAward
         ' CShort throws OverflowException outside -32768..32767. These lines are outside any Try,
         ' so the exception reaches the caller. The totals add Y and N counts, so they include
         ' unconfirmed contacts.
-        AllContactHF = CShort(ParBand.Y_HF + ParBand.N_HF)
-        AllContactVHF = CShort(ParBand.Y_VHF + ParBand.N_VHF)
-        AllContact = CShort(ParBand.TotQslY + ParBand.TotQslN)
+        AllContactHF = ParBand.Y_HF + ParBand.N_HF
+        AllContactVHF = ParBand.Y_VHF + ParBand.N_VHF
+        AllContact = ParBand.TotQslY + ParBand.TotQslN
 
         ' An award type not listed leaves the panel with its designer texts and no image.
         Select Case ParAward
@@ -345,37 +345,37 @@ Public Class UCbonusAward
             If varParBand.Acc10 >= 100 Then
                 ' A count above 32767 makes CShort throw. The Catch then leaves this label and
                 ' every later series label unchanged.
-                LblBasic.Text = "FIRST Series Ok " & CShort(varParBand.Acc10)
+                LblBasic.Text = "FIRST Series Ok " & varParBand.Acc10
                 LblBasic.BackColor = Color.Cyan
             Else
                 LblBasic.Text = "FIRST Series : " & BBL.GetResource("String143")
             End If
             If varParBand.Acc2 >= 100 Then
-                LblBronze.Text = "SECOND Series Ok " & CShort(varParBand.Acc2)
+                LblBronze.Text = "SECOND Series Ok " & varParBand.Acc2
                 LblBronze.BackColor = Color.Lime
             Else
                 LblBronze.Text = "SECOND Series : " & BBL.GetResource("String143")
             End If
             If varParBand.Acc30 >= 100 Then
-                LblSilver.Text = "THIRD Series Ok " & CShort(varParBand.Acc30)
+                LblSilver.Text = "THIRD Series Ok " & varParBand.Acc30
                 LblSilver.BackColor = Color.Silver
             Else
                 LblSilver.Text = "THIRD Series : " & BBL.GetResource("String143")
             End If
             If varParBand.Acc4 >= 100 Then
-                LblGold.Text = "FOURTH Series Ok " & CShort(varParBand.Acc4)
+                LblGold.Text = "FOURTH Series Ok " & varParBand.Acc4
                 LblGold.BackColor = Color.Gold
             Else
                 LblGold.Text = "FOURTH Series : " & BBL.GetResource("String143")
             End If
             If varParBand.Acc15 >= 100 Then
-                LblhonourRollPlatinum.Text = "FIFTH Series Ok " & CShort(varParBand.Acc15)
+                LblhonourRollPlatinum.Text = "FIFTH Series Ok " & varParBand.Acc15
                 LblhonourRollPlatinum.BackColor = Color.Orange
             Else
                 LblhonourRollPlatinum.Text = "FIFTH Series : " & BBL.GetResource("String143")
             End If
             If varParBand.Acc6 >= 100 Then
-                LblSapphire.Text = "SIXTH Series Ok " & CShort(varParBand.Acc6)
+                LblSapphire.Text = "SIXTH Series Ok " & varParBand.Acc6
                 LblSapphire.BackColor = Color.OrangeRed
             Else
                 LblSapphire.Text = "SIXTH Series : " & BBL.GetResource("String143")
@@ -439,50 +439,50 @@ Public Class UCbonusAward
             ' HF modes go in the left column and VHF modes in the right. Each mode needs 10 and is
             ' checked separately. Honour-roll and sapphire labels are hidden in both columns.
             If varParBand.TotQsl_HF_Phone >= 10 Then
-                LblBasic.Text = "WAB DX HF PHONE Ok : " & CShort(varParBand.TotQsl_HF_Phone)
+                LblBasic.Text = "WAB DX HF PHONE Ok : " & varParBand.TotQsl_HF_Phone
                 LblBasic.BackColor = Color.Cyan
             Else
                 LblBasic.Text = "WAB DX HF PHONE : " & BBL.GetResource("String143")
             End If
             If varParBand.TotQsl_HF_Rtty >= 10 Then
-                LblBronze.Text = "WAB DX HF RTTY Ok : " & CShort(varParBand.TotQsl_HF_Rtty)
+                LblBronze.Text = "WAB DX HF RTTY Ok : " & varParBand.TotQsl_HF_Rtty
                 LblBronze.BackColor = Color.Lime
             Else
                 LblBronze.Text = "WAB DX HF RTTY : " & BBL.GetResource("String143")
             End If
             If varParBand.TotQsl_HF_Cw >= 10 Then
-                LblSilver.Text = "WAB DX HF CW Ok : " & CShort(varParBand.TotQsl_HF_Cw)
+                LblSilver.Text = "WAB DX HF CW Ok : " & varParBand.TotQsl_HF_Cw
                 LblSilver.BackColor = Color.Silver
             Else
                 LblSilver.Text = "WAB DX HF CW : " & BBL.GetResource("String143")
             End If
             If varParBand.TotQsl_HF_Image >= 10 Then
-                LblGold.Text = "WAB DX HF IMAGE Ok : " & CShort(varParBand.TotQsl_HF_Image)
+                LblGold.Text = "WAB DX HF IMAGE Ok : " & varParBand.TotQsl_HF_Image
                 LblGold.BackColor = Color.Gold
             Else
                 LblGold.Text = "WAB DX HF IMAGE : " & BBL.GetResource("String143")
             End If
 
             If varParBand.TotQsl_VHF_Phone >= 10 Then
-                LblBasic2.Text = "WAB DX VHF PHONE Ok : " & CShort(varParBand.TotQsl_VHF_Phone)
+                LblBasic2.Text = "WAB DX VHF PHONE Ok : " & varParBand.TotQsl_VHF_Phone
                 LblBasic2.BackColor = Color.Cyan
             Else
                 LblBasic2.Text = "WAB DX VHF PHONE : " & BBL.GetResource("String143")
             End If
             If varParBand.TotQsl_VHF_Rtty >= 10 Then
-                LblBronze2.Text = "WAB DX VHF RTTY Ok : " & CShort(varParBand.TotQsl_VHF_Rtty)
+                LblBronze2.Text = "WAB DX VHF RTTY Ok : " & varParBand.TotQsl_VHF_Rtty
                 LblBronze2.BackColor = Color.Lime
             Else
                 LblBronze2.Text = "WAB DX VHF RTTY : " & BBL.GetResource("String143")
             End If
             If varParBand.TotQsl_VHF_Cw >= 10 Then
-                LblSilver2.Text = "WAB DX VHF CW Ok : " & CShort(varParBand.TotQsl_VHF_Cw)
+                LblSilver2.Text = "WAB DX VHF CW Ok : " & varParBand.TotQsl_VHF_Cw
                 LblSilver2.BackColor = Color.Silver
             Else
                 LblSilver2.Text = "WAB DX VHF CW : " & BBL.GetResource("String143")
             End If
             If varParBand.TotQsl_VHF_Image >= 10 Then
-                LblGold2.Text = "WAB DX VHF IMAGE Ok : " & CShort(varParBand.TotQsl_VHF_Image)
+                LblGold2.Text = "WAB DX VHF IMAGE Ok : " & varParBand.TotQsl_VHF_Image
                 LblGold2.BackColor = Color.Gold
             Else
                 LblGold2.Text = "WAB DX VHF IMAGE : " & BBL.GetResource("String143")
@@ -561,20 +561,20 @@ Public Class UCbonusAward
             ' LblBronze, GOLD on LblSilver. Highlight colours follow the label, so GOLD shows as
             ' Silver. Thresholds are 10/15/21 confirmed.
             If varParBand.TotQslY >= 10 Then
-                LblBasic.Text = "BRONZE Level Ok : " & CShort(varParBand.TotQslY) & " Counties"
+                LblBasic.Text = "BRONZE Level Ok : " & varParBand.TotQslY & " Counties"
                 LblBasic.BackColor = Color.Cyan
             Else
                 LblBasic.Text = "BRONZE : " & BBL.GetResource("String143")
             End If
             If varParBand.TotQslY >= 15 Then
-                LblBronze.Text = "SILVER Level Ok : " & CShort(varParBand.TotQslY) & " Counties"
+                LblBronze.Text = "SILVER Level Ok : " & varParBand.TotQslY & " Counties"
                 LblBronze.BackColor = Color.Lime
             Else
                 LblBronze.Text = "SILVER : " & BBL.GetResource("String143")
             End If
             If varParBand.TotQslY >= 21 Then
 
-                LblSilver.Text = "GOLD Level Ok : " & CShort(varParBand.TotQslY) & " Counties"
+                LblSilver.Text = "GOLD Level Ok : " & varParBand.TotQslY & " Counties"
                 LblSilver.BackColor = Color.Silver
             Else
                 LblSilver.Text = "GOLD : " & BBL.GetResource("String143")
@@ -613,20 +613,20 @@ Public Class UCbonusAward
             ' Thresholds are 40/60/95 confirmed. Labels are laid out as in LoadCCA, so CLASS 1
             ' shows in Silver.
             If varParBand.TotQslY >= 40 Then
-                LblBasic.Text = "CLASS 3 Level Ok : " & CShort(varParBand.TotQslY) & " Countries"
+                LblBasic.Text = "CLASS 3 Level Ok : " & varParBand.TotQslY & " Countries"
                 LblBasic.BackColor = Color.Cyan
             Else
                 LblBasic.Text = "CLASS 3 : " & BBL.GetResource("String143")
             End If
             If varParBand.TotQslY >= 60 Then
-                LblBronze.Text = "CLASS 2 Level Ok : " & CShort(varParBand.TotQslY) & " Countries"
+                LblBronze.Text = "CLASS 2 Level Ok : " & varParBand.TotQslY & " Countries"
                 LblBronze.BackColor = Color.Lime
             Else
                 LblBronze.Text = "CLASS 2 : " & BBL.GetResource("String143")
             End If
             If varParBand.TotQslY >= 95 Then
 
-                LblSilver.Text = "CLASS 1 Level Ok : " & CShort(varParBand.TotQslY) & " Countries"
+                LblSilver.Text = "CLASS 1 Level Ok : " & varParBand.TotQslY & " Countries"
                 LblSilver.BackColor = Color.Silver
             Else
                 LblSilver.Text = "CLASS 1 : " & BBL.GetResource("String143")

@@ -577,7 +577,7 @@ Partial Public Class UCcluster
 
                 ' The entry is kept as "time < CALL > text" in UTC. ListTalkRcv_DoubleClick finds
                 ' the call again between "<" and ">", so both formats must change together.
-                szMessageTalks = CDate(Now.ToUniversalTime).ToString("dd-MM-yyyy HH:mm") & " < " & ICallTalk & " > " & szDirLine.Substring(endTALKcall + 1)
+                szMessageTalks = Now.ToUniversalTime.ToString("dd-MM-yyyy HH:mm") & " < " & ICallTalk & " > " & szDirLine.Substring(endTALKcall + 1)
 
                 szMessageTalks = szMessageTalks.Trim
                 ' Inserted at the top, so the newest talk is first.

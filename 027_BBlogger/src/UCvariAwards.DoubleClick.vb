@@ -49,7 +49,7 @@ Partial Public Class UCvariAwards
                         Case ClassAward.CUSTOMERaward.IIA, ClassAward.CUSTOMERaward.IIA_NEW
                             ' A cell 1 value of Nothing makes ToString throw here. Rows marked
                             ' "[DELETED]" are refused with a message and nothing is written.
-                            If (CType(DataGridAwd.SelectedRows(0).Cells(1).Value.ToString(), String).StartsWith("[DELETED]")) Then
+                            If (DataGridAwd.SelectedRows(0).Cells(1).Value.ToString().StartsWith("[DELETED]")) Then
                                 MsgBox(BBL.GetResource("String19"), MsgBoxStyle.OkOnly)
                             Else
                                 uc.TxtRefAW.Text = DataGridAwd.SelectedRows(0).Cells(0).Value
