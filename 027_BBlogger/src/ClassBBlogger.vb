@@ -197,7 +197,7 @@ Partial Public Class ClassBBlogger
 
                                     ' Joins qth and address, then trims, so a row with both empty
                                     ' gives "" rather than " ".
-                                    AdifRec.QTH = CStr(NTV(dr.Item("qth"), "") & " " & NTV(dr.Item("address"), "")).ToString.Trim
+                                    AdifRec.QTH = CStr(NTV(dr.Item("qth"), "") & " " & NTV(dr.Item("address"), "")).Trim
 
                                     AdifRec.NAMEOM = NTV(dr.Item("name"), "")
                                     AdifRec.QSLs = NTV(dr.Item("qslsent"), "N")

@@ -631,7 +631,7 @@ Public Class ClassDXCC
                 Do While SelReadDbDxcc.Read
                     Try
                         Application.DoEvents()
-                        If Not CStr(SelReadDbDxcc("deleted") & "").ToString.Contains("*") Then ' Country Not deleted
+                        If Not CStr(SelReadDbDxcc("deleted") & "").Contains("*") Then ' Country Not deleted
                             ' **************************************************************************
                             ' Serbia modifique dissolution potrebbe non funzionare
                             If SelReadDbDxcc("code") = 296 Then 'Serbia and Montenegro to dissolve not work
@@ -1135,7 +1135,7 @@ NextRecord:
                     Try
                         Application.DoEvents()
                         If Not WithDelete Then
-                            If Not CStr(SelReadDbDxcc("deleted") & "").ToString.Contains("*") Then ' Country Not deleted
+                            If Not CStr(SelReadDbDxcc("deleted") & "").Contains("*") Then ' Country Not deleted
                                 ' **************************************************************************
                                 ' Serbia modifique dissolution potrebbe non funzionare
                                 If SelReadDbDxcc("code") = 296 Then 'Serbia and Montenegro to dissolve not work

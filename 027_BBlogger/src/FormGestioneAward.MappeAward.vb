@@ -116,7 +116,7 @@ Partial Public Class FormGestioneAward
                         Dim _clrbackFinale23 As Color = _itemDataRow.Value
                         ' Takes the one character after the first "[", so "AB[C]" gives "C". With
                         ' no "[", IndexOf returns -1 and the first character is used instead.
-                        _value = _itemDataRow.Key.ToString.Substring(_itemDataRow.Key.ToString.ToString.IndexOf("[") + 1, 1)
+                        _value = _itemDataRow.Key.ToString.Substring(_itemDataRow.Key.ToString.IndexOf("[") + 1, 1)
 
                         If _clrbackFinale23 = Color.LightGreen Then
                             esito = "sp_" & _value & "verde"
