@@ -425,8 +425,7 @@ Partial Public Class ClassAward
     'GET EURA FROM PREFIX SPAIN
     Function GetEURAfromPrefix(ParPrefix As String, ParTable As String) As String
         Dim sql As String = "SELECT eura FROM " & ParTable & " where prefix=" & CTsql(ParPrefix)
-        Dim EURA As String = GetResultFromEURA(sql, "EUROPE")
-        Return EURA
+        Return GetResultFromEURA(sql, "EUROPE")
     End Function
     ''' <summary>
     ''' Opens the award database named by ParDB and runs ParQuery. ParQuery must return a column

@@ -137,7 +137,7 @@ Partial Public Class FormGestioneMyAward
     End Sub
 
     Private Function FieldDigi() As String
-        Dim frase, modi As String
+        Dim frase As String
         Dim i As Short
         frase = ""
         For i = 0 To CheckedDigiMode.Items.Count - 1
@@ -151,8 +151,7 @@ Partial Public Class FormGestioneMyAward
         Else
             frase = "'RTTY'"
         End If
-        modi = " modo IN (" & frase & ")"
-        Return modi
+        Return " modo IN (" & frase & ")"
 
     End Function
     Private Sub AddToListSummary(ByVal arg As Hashtable, t As String, MenuExport As Boolean, MenuResetCredit As Boolean)

@@ -7,11 +7,9 @@ Public Class FormInviaQSLPerEmail
     Dim vLog As ClassBBlogger.VISTALOG
 
     Public Function TornaPercorsoImmagine(vLog As ClassBBlogger.VISTALOG) As String
-        Dim nome As String
         ' There is one card background per own callsign, made safe for the file system by
         ' NormalizeFileName.
-        nome = Application.StartupPath + "\QslEmail\QSL_" + BBL.NormalizeFileName(vLog.MYCALL.Trim) + ".png"
-        Return nome
+        Return Application.StartupPath + "\QslEmail\QSL_" + BBL.NormalizeFileName(vLog.MYCALL.Trim) + ".png"
     End Function
 
     ''' <summary>
@@ -502,9 +500,7 @@ Public Class FormInviaQSLPerEmail
 
     ' crea l'oggetto della mail
     Private Function CostruisciOggetto() As String
-        Dim oggetto As String
-        oggetto = "Digital QSL card from " & vLog.MYCALL & " to " & datiQSO.CALLSIGN
-        Return oggetto
+        Return "Digital QSL card from " & vLog.MYCALL & " to " & datiQSO.CALLSIGN
     End Function
 
     ' crea il body della mail

@@ -1021,9 +1021,7 @@ Module ModuleGlobal
         ' Everything from FROM onward is kept and GROUP BY is appended at the very end, so the
         ' input should end with its FROM or WHERE clause. SELECT DISTINCT CALL, BAND FROM QSO
         ' becomes SELECT CALL, BAND FROM QSO GROUP BY CALL, BAND.
-        Dim newQuery As String = "SELECT " & selectFields & " " & query.Substring(fromIndex) & " GROUP BY " & selectFields
-
-        Return newQuery
+        Return "SELECT " & selectFields & " " & query.Substring(fromIndex) & " GROUP BY " & selectFields
     End Function
 
 End Module
