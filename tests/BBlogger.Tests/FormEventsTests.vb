@@ -5,7 +5,7 @@ Imports Xunit
 Imports BBlogger
 Imports BBlogger.Tests.Copia
 
-''' <summary>Events of issue 9 raised through their forms, as a user's click raises them, and their handlers' effects.</summary>
+''' <summary>Events raised through their forms, as a user's click raises them, and their handlers' effects.</summary>
 Public Class FormEventsTests
 
     <Fact>
