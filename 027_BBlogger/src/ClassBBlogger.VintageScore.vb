@@ -60,7 +60,7 @@ Partial Public Class ClassBBlogger
                         If VistaLogOM.EQSLPSW <> "" And VistaLogOM.EQSLUSER <> "" And VistaLogOM.UsaEQSLLOG = "Y" Then
                             ' The contact is marked as sent to eQSL, both in memory and in the
                             ' log, only when the upload returns 0.
-                            If ClassWeb.InvioDatiEQSL(DigitalQso, "", False) = 0 Then
+                            If ClassWeb.InvioDatiEQSL(DigitalQso, "", False) = invioRet.INVIATO Then
                                 DigitalQso.eQsls = "Y"
                                 Aggiornamento_EQSL_LOTW(True, True, DigitalQso.ID, "Y", "N", "N", "N", False, "N", #1/1/1900#, #1/1/1900#, True)
                             End If

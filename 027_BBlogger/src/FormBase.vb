@@ -457,7 +457,7 @@ Public Class FormBase
 
             Case Keys.F8
                 ' Only for TIPOLOG 0; other log types let F8 pass unhandled.
-                If VistaLogOM.TIPOLOG = 0 Then
+                If VistaLogOM.TIPOLOG = TipoLOG.HUNTER Then
                     Dim logw As New ClassBBlogger.QSOLOG
                     Dim f7 As New FormQSOFast
                     BBL.CercaFormAperto("FormQSO", Nothing, True)

@@ -490,7 +490,7 @@ Public Class FormExpedition
                         If Not VistaLogOM.EQSLPSW = "" And Not VistaLogOM.EQSLUSER = "" And VistaLogOM.UsaEQSLLOG = "Y" Then
                             ' A 0 return means the eQSL upload succeeded. Only then is the sent
                             ' flag set to "Y" and stored in the database.
-                            If ClassWeb.InvioDatiEQSL(myQso, TextComment.Text, False) = 0 Then
+                            If ClassWeb.InvioDatiEQSL(myQso, TextComment.Text, False) = invioRet.INVIATO Then
                                 myQso.eQsls = "Y"
                                 BBL.Aggiornamento_EQSL_LOTW(True, True, myQso.ID, "Y", "N", "", "", False, "N", #1/1/1900#, #1/1/1900#, True)
                             End If

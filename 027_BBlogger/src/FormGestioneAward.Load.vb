@@ -47,7 +47,7 @@ Partial Public Class FormGestioneAward
                 CmbAward.Items.Add("DXCC_SAT")
                 CmbAward.Items.Add("DXCC_STATUS")
                 ' The Diamond Challenge entry is only offered when TIPOLOG is 0.
-                If VistaLogOM.TIPOLOG = 0 Then
+                If VistaLogOM.TIPOLOG = TipoLOG.HUNTER Then
                     CmbAward.Items.Add("DXCC_DIAMOND_CHALLENGE")
 
                 End If

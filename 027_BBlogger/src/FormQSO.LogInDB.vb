@@ -169,7 +169,7 @@ Partial Public Class FormQSO
                             If VistaLogOM.UsaEQSLLOG = "Y" Then
                                 ' Only a successful eQSL upload marks eQsls "Y" and updates the
                                 ' stored record.
-                                If ClassWeb.InvioDatiEQSL(newqso, TextMsgEqsl.Text, False) = 0 Then
+                                If ClassWeb.InvioDatiEQSL(newqso, TextMsgEqsl.Text, False) = invioRet.INVIATO Then
                                     newqso.eQsls = "Y"
                                     newqso.ClubLogQslr = IIf(CnfClubLog.Checked, "Y", "N")
                                     BBL.Aggiornamento_EQSL_LOTW(True, True, newqso.ID, "Y", CmbEQslr.Text, "", "", False, newqso.ClubLogQslr, #1/1/1900#, #1/1/1900#, True)

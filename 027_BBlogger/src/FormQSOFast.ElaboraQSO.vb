@@ -474,7 +474,7 @@ Partial Public Class FormQSOFast
                     End If
                     If VistaLogOM.EQSLPSW <> "" And VistaLogOM.EQSLUSER <> "" And VistaLogOM.UsaEQSLLOG = "Y" Then
                         AwardResult = LeggeFileIniBBlogger("MainConfiguration", "EqslMessage")
-                        If ClassWeb.InvioDatiEQSL(q, CStr(AwardResult), False) = 0 Then
+                        If ClassWeb.InvioDatiEQSL(q, CStr(AwardResult), False) = invioRet.INVIATO Then
                             q.eQsls = "Y"
                             q.ClubLogQslr = "N"
                             BBL.Aggiornamento_EQSL_LOTW(True, True, q.ID, "Y", "N", "", "", False, q.ClubLogQslr, #1/1/1900#, #1/1/1900#, True)

@@ -28,7 +28,7 @@ Public Class FormStatusDxcc
 
       ' Only the standard log (0) and expedition logs open an editor. Other log types do nothing.
       Select Case VistaLogOM.TIPOLOG
-        Case 0
+        Case ClassBBlogger.TipoLOG.HUNTER
           FormEdQSO = New FormQSO
           ' The current cell's Tag is the QSO id stored by SetCell. With no current cell the
           ' exception is swallowed and nothing opens.

@@ -14,7 +14,7 @@ Partial Public Class FormSwl
                 LoadQsoLocal(objQso)
 
                 ' A return of 0 is taken as sent; any other value leaves the sent flag unchanged.
-                If (ClassWeb.InvioDatiEQSL(objQso, "", True) = 0) Then
+                If (ClassWeb.InvioDatiEQSL(objQso, "", True) = invioRet.INVIATO) Then
                     CmbEQslS.Text = "Y"
                     ' A contact not yet in the log has no record to update; the "Y" is saved
                     ' through CmbEQslS when the contact is logged.

@@ -43,7 +43,7 @@ Partial Public Class UCLogger
 
         BtnFastQSO.Visible = False
         ' The fast QSO button is shown only for log type 0.
-        If VistaLogOM.TIPOLOG = 0 Then BtnFastQSO.Visible = True
+        If VistaLogOM.TIPOLOG = ClassBBlogger.TipoLOG.HUNTER Then BtnFastQSO.Visible = True
 
     End Sub
 

@@ -81,7 +81,7 @@ Partial Public Class UCcluster
                     Reception_WWV(Stringa)
                 Case vistaDIR
                     If Stringa.ToLower.Contains("no messages found") Then
-                        MsgBox(Stringa, 48)
+                        MsgBox(Stringa, MsgBoxStyle.Exclamation)
                     Else
                         Reception_DIR(Stringa)
                     End If
@@ -91,7 +91,7 @@ Partial Public Class UCcluster
 
                 Case vistaSENDMSG
                     If Stringa.ToLower.Contains("saved") Then
-                        MsgBox(Stringa, 48)
+                        MsgBox(Stringa, MsgBoxStyle.Exclamation)
                     Else
                         Reception_SENDMSG(Stringa)
                     End If
@@ -105,7 +105,7 @@ Partial Public Class UCcluster
                         Reception_TALKs(Stringa)
                     End If
                     If (Stringa.Contains(TextCallTalk.Text) And Stringa.ToLower.Contains("not visible on the cluster")) Then
-                        MsgBox(Stringa, 48)
+                        MsgBox(Stringa, MsgBoxStyle.Exclamation)
                     End If
             End Select
 
