@@ -133,7 +133,7 @@ Partial Public Class ClassAward
     Public Sub GetDataTableIARU(ByRef objDt As System.Data.DataTable)
         Dim Dt As New DataSet
         Try
-            If OpenConnToDBAward("ccc") = 0 Then
+            If OpenConnToDBAward("ccc") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = ""
                 sql = "select DISTINCT code,country,prefix from iaru_r1"
 
@@ -159,7 +159,7 @@ Partial Public Class ClassAward
 
         Try
 
-            If OpenConnToDBAward("CCC") = 0 Then
+            If OpenConnToDBAward("CCC") = ClassBBlogger.SqlState.ExecSqlOK Then
 
                 Dim sql As String = "SELECT DISTINCT country"
                 sql &= " FROM iaru_r1 ORDER BY country asc"
@@ -185,11 +185,11 @@ Partial Public Class ClassAward
     Public Function GetListOfCodeIARU() As String
         Dim il As String = ""
         Try
-            If OpenConnToDBAward("ccc") = 0 Then
+            If OpenConnToDBAward("ccc") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = ""
                 Dim rs As OleDbDataReader = Nothing
                 sql = "select DISTINCT code from iaru_r1"
-                If OpenReaderOnDBAward(sql, rs) = 0 Then
+                If OpenReaderOnDBAward(sql, rs) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If rs.HasRows Then
                         While rs.Read
                             ' Only codes with a positive value are kept. They are joined as
@@ -340,7 +340,7 @@ Partial Public Class ClassAward
                 IsGERMANY = True
             End If
 
-            If OpenConnToDBAward(DesSelDxcc) = 0 Then
+            If OpenConnToDBAward(DesSelDxcc) = ClassBBlogger.SqlState.ExecSqlOK Then
                 '
                 ' eseguo il test sui trattamenti speciali per i prefissi
                 '
@@ -466,7 +466,7 @@ Partial Public Class ClassAward
                             subcall = "SELECT * FROM " & SelDxcc & " where prefix=" & CTsql(P5Pre) & ""
                     End Select
 
-                    If OpenReaderOnDBAward(subcall, rs) = 0 Then
+                    If OpenReaderOnDBAward(subcall, rs) = ClassBBlogger.SqlState.ExecSqlOK Then
                         If rs.HasRows Then
                             While rs.Read
                                 ' Each column is read in its own Try. A table without that column
@@ -597,7 +597,7 @@ Partial Public Class ClassAward
                 Parawd = "DXCC"
             End If
 
-            If OpenConnToDBAward("AWDDIRECTIONS") = 0 Then
+            If OpenConnToDBAward("AWDDIRECTIONS") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = "SELECT * FROM awddir where award=" & CTsql(Parawd) & ""
                 FillNewDatSet(sql, mydtaw)
                 ObjConDBAward.Close()
@@ -612,11 +612,11 @@ Partial Public Class ClassAward
         ' Starts as True, so an award missing from awddir, or a failed lookup, counts as valid.
         Dim valido As Boolean = True
         Try
-            If OpenConnToDBAward("AWDDIRECTIONS") = 0 Then
+            If OpenConnToDBAward("AWDDIRECTIONS") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = "SELECT active_dxcc,qso_valid_from FROM awddir where award=" & CTsql(ParAwd) & ""
                 Dim rs As OleDbDataReader = Nothing
                 Dim lsc As New ArrayList
-                If OpenReaderOnDBAward(sql, rs) = 0 Then
+                If OpenReaderOnDBAward(sql, rs) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If rs.HasRows Then
                         While rs.Read
                             Dim s2 As String = NTV(rs.Item("active_dxcc"), "").ToString
@@ -658,10 +658,10 @@ Partial Public Class ClassAward
         ' one wins.
         Dim valido As DateTime = New DateTime(1948, 1, 1)
         Try
-            If OpenConnToDBAward("AWDDIRECTIONS") = 0 Then
+            If OpenConnToDBAward("AWDDIRECTIONS") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = "SELECT QSO_VALID_FROM FROM awddir where award=" & CTsql(ParAwd) & ""
                 Dim rs As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(sql, rs) = 0 Then
+                If OpenReaderOnDBAward(sql, rs) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If rs.HasRows Then
                         While rs.Read
                             valido = CDate(rs.Item("QSO_VALID_FROM"))
@@ -687,10 +687,10 @@ Partial Public Class ClassAward
         ' gives False.
         Dim valido As Boolean = True
         Try
-            If OpenConnToDBAward("LoTW") = 0 Then
+            If OpenConnToDBAward("LoTW") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = "SELECT ID FROM LoTW where CALLSIGN=" & CTsql(ParCall) & ""
                 Dim rs As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(sql, rs) = 0 Then
+                If OpenReaderOnDBAward(sql, rs) = ClassBBlogger.SqlState.ExecSqlOK Then
                     valido = rs.HasRows
                 End If
                 ObjConDBAward.Close()
@@ -704,10 +704,10 @@ Partial Public Class ClassAward
         ' Gives False when there is no row or the lookup fails.
         Dim valido As Boolean = False
         Try
-            If OpenConnToDBAward("LoTW") = 0 Then
+            If OpenConnToDBAward("LoTW") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = "SELECT epc_nr FROM epc where CALLSIGN=" & CTsql(ParCall) & ""
                 Dim rs As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(sql, rs) = 0 Then
+                If OpenReaderOnDBAward(sql, rs) = ClassBBlogger.SqlState.ExecSqlOK Then
                     valido = rs.HasRows
                 End If
                 ObjConDBAward.Close()
@@ -721,10 +721,10 @@ Partial Public Class ClassAward
         ' Gives False when there is no row or the lookup fails.
         Dim valido As Boolean = False
         Try
-            If OpenConnToDBAward("LoTW") = 0 Then
+            If OpenConnToDBAward("LoTW") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = "SELECT id FROM eqslag where CALLSIGN=" & CTsql(ParCall) & ""
                 Dim rs As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(sql, rs) = 0 Then
+                If OpenReaderOnDBAward(sql, rs) = ClassBBlogger.SqlState.ExecSqlOK Then
                     valido = rs.HasRows
                 End If
                 ObjConDBAward.Close()
@@ -740,10 +740,10 @@ Partial Public Class ClassAward
         Dim arrcall As New ArrayList
         Try
 
-            If OpenConnToDBAward("LoTW") = 0 Then
+            If OpenConnToDBAward("LoTW") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = "SELECT distinct callsign FROM eqslag order by callsign asc"
                 Dim rs As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(sql, rs) = 0 Then
+                If OpenReaderOnDBAward(sql, rs) = ClassBBlogger.SqlState.ExecSqlOK Then
                     While rs.Read()
                         arrcall.Add(rs.Item("callsign"))
                     End While

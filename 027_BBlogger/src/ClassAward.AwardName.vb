@@ -338,8 +338,8 @@ Partial Public Class ClassAward
             End Select
             ' A return value of 0 means success, both here and for the reader. If Ref has no case
             ' above, DBtoConnect and TbSQL are still empty strings when they are passed on.
-            If OpenConnToDBAward(DBtoConnect) = 0 Then
-                If OpenReaderOnDBAward(TbSQL, rs) = 0 Then
+            If OpenConnToDBAward(DBtoConnect) = ClassBBlogger.SqlState.ExecSqlOK Then
+                If OpenReaderOnDBAward(TbSQL, rs) = ClassBBlogger.SqlState.ExecSqlOK Then
                     ' Every row overwrites the result, so when a query matches several rows the
                     ' last row read wins. This matters for WALA or WANCA without a zip, and for
                     ' USA_CA and PGA.

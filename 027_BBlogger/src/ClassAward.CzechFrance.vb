@@ -7,7 +7,7 @@ Partial Public Class ClassAward
         Try
             ' The query runs only when OpenConnToDBAward returns 0. Otherwise, or on any error,
             ' the caller gets an empty table.
-            If OpenConnToDBAward("CCC") = 0 Then
+            If OpenConnToDBAward("CCC") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = ""
                 sql = "SELECT DISTINCT REF,qth as LOCATION,WCA,regname as [REGION],OKCODE,EURA,LOCATOR as WWL"
                 sql &= " FROM CCA_OK ORDER BY REF asc"
@@ -25,7 +25,7 @@ Partial Public Class ClassAward
     Function GetDataTableEURA_Czech() As DataTable
         Dim DTQSO As New DataTable
         Try
-            If OpenConnToDBAward("europe") = 0 Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = ""
                 sql = "SELECT DISTINCT EURA,COUNTY,regname as [REGION]"
                 sql &= " FROM czech ORDER BY COUNTY asc"
@@ -41,7 +41,7 @@ Partial Public Class ClassAward
     Function GetDataTable_Czech_Counties() As DataTable
         Dim DTQSO As New DataTable
         Try
-            If OpenConnToDBAward("europe") = 0 Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = ""
                 sql = "SELECT DISTINCT okcode as REF,COUNTY,regname as [REGION],EURA"
                 sql &= " FROM czech ORDER BY COUNTY asc"
@@ -57,7 +57,7 @@ Partial Public Class ClassAward
     Function GetCzechCountyfromZipCode(ParCap As String) As ArrayList
         Dim Liste As New ArrayList
         Try
-            If OpenConnToDBAward("europe") = 0 Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = "SELECT * FROM czech"
                 Dim ZipFrom As Integer = 0
                 Dim ZipTo As Integer = 0
@@ -66,7 +66,7 @@ Partial Public Class ClassAward
                 ' 0. It can then match only a range that includes 0.
                 Dim _CAP As Integer = Val(ParCap)
                 Dim MyReader As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(sql, MyReader) = 0 Then
+                If OpenReaderOnDBAward(sql, MyReader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If MyReader.HasRows Then
                         While MyReader.Read()
                             If MyReader("from_zip").ToString.IndexOf("-") > 0 Then
@@ -110,12 +110,12 @@ Partial Public Class ClassAward
     Function GetCzechCountyfromEUCC(ParEUCC As String) As ArrayList
         Dim Liste As New ArrayList
         Try
-            If OpenConnToDBAward("europe") = 0 Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 ' Quotes are doubled so the value stays inside the SQL string literal.
                 Dim sql As String = "SELECT distinct okcode,eura FROM czech where eucc ='" & Replace(ParEUCC, "'", "''") & "'"
 
                 Dim MyReader As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(sql, MyReader) = 0 Then
+                If OpenReaderOnDBAward(sql, MyReader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If MyReader.HasRows Then
                         ' Only the first matching row is used. The list holds okcode then EURA, or
                         ' stays empty.
@@ -138,7 +138,7 @@ Partial Public Class ClassAward
     Function GetDataTableDIA() As DataTable
         Dim DTQSO As New DataTable
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = "SELECT DISTINCT reference as [DIA Reference],Name as Island,IOTA"
                 sql &= " FROM dia ORDER BY reference asc"
                 FillNewDatSet(sql, DTQSO)
@@ -153,14 +153,14 @@ Partial Public Class ClassAward
     Function GetDenMarkEUCCfromZipCode(ParCap As String) As ArrayList
         Dim Liste As New ArrayList
         Try
-            If OpenConnToDBAward("europe") = 0 Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = "SELECT * FROM denmark"
                 Dim ZipFrom As Integer = 0
                 Dim ZipTo As Integer = 0
                 Dim ZipCodeNumber As Integer = 0
                 Dim _CAP As Integer = Val(ParCap)
                 Dim MyReader As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(sql, MyReader) = 0 Then
+                If OpenReaderOnDBAward(sql, MyReader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If MyReader.HasRows Then
                         While MyReader.Read()
                             If MyReader("from_zip").ToString.IndexOf("-") > 0 Then
@@ -195,7 +195,7 @@ Partial Public Class ClassAward
     Function GetDataTableEURA_Denmark(ByVal IsEUCC As Boolean) As DataTable
         Dim DTAward As New DataTable
         Try
-            If OpenConnToDBAward("europe") = 0 Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = ""
                 If IsEUCC Then
                     sql = "SELECT DISTINCT EUCC,EURA,eucc_name as Description,regname as [REGION]"
@@ -217,14 +217,14 @@ Partial Public Class ClassAward
     Function GetEstoniaEUCCfromZipCode(ParCap As String) As ArrayList
         Dim Liste As New ArrayList
         Try
-            If OpenConnToDBAward("mia") = 0 Then
+            If OpenConnToDBAward("mia") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = "SELECT * FROM estonia"
                 Dim ZipFrom As Integer = 0
                 Dim ZipTo As Integer = 0
                 Dim ZipCodeNumber As Integer = 0
                 Dim _CAP As Integer = Val(ParCap)
                 Dim MyReader As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(sql, MyReader) = 0 Then
+                If OpenReaderOnDBAward(sql, MyReader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If MyReader.HasRows Then
                         While MyReader.Read()
                             If MyReader("from_zip").ToString.IndexOf("-") > 0 Then
@@ -260,7 +260,7 @@ Partial Public Class ClassAward
     Function GetDataTableEURA_Estonia(ByVal IsEUCC As Boolean) As DataTable
         Dim DTAward As New DataTable
         Try
-            If OpenConnToDBAward("mia") = 0 Then
+            If OpenConnToDBAward("mia") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = ""
                 If IsEUCC Then
                     sql = "SELECT DISTINCT EUCC,EURA,eucc_name as Description,regname as [REGION]"
@@ -282,7 +282,7 @@ Partial Public Class ClassAward
     Function GetDataTableEUCC(ParCodedxcc As Short) As DataTable
         Dim DTAward As New DataTable
         Try
-            If OpenConnToDBAward("MIA") = 0 Then
+            If OpenConnToDBAward("MIA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = "SELECT DISTINCT REFERENCE,DESCRIPTION,PFX"
                 ' ParCodedxcc is a Short, so it goes into the SQL as a bare number.
                 sql &= " FROM EUCC where code=" & ParCodedxcc & " ORDER BY REFERENCE asc"
@@ -299,7 +299,7 @@ Partial Public Class ClassAward
     Function GetDataTableEURA(ParCodedxcc As Short, ParWpx As String) As DataTable
         Dim DTAward As New DataTable
         Try
-            If OpenConnToDBAward("europe") = 0 Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = "SELECT DISTINCT EURA,regname as [REGION]"
                 If ParCodedxcc > 0 Then
                     ' IG9 and IH9 prefixes always get EURA-021, whatever the DXCC code.
@@ -330,12 +330,12 @@ Partial Public Class ClassAward
     Function IsValidEURA(ParEura As String, ParDateQso As Date, Parmsg As Boolean) As Boolean
         Dim isvalid As Boolean = True
         Try
-            If OpenConnToDBAward("europe") = 0 Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = "SELECT valid_from from EURA"
                 ' Quotes are doubled so the value stays inside the SQL string literal.
                 sql &= " where eura='" & Replace(ParEura, "'", "''") & "'"
                 Dim MyReader As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(sql, MyReader) = 0 Then
+                If OpenReaderOnDBAward(sql, MyReader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     While MyReader.Read()
                         If Not IsDBNull(MyReader("VALID_FROM")) Then
                             ' A contact dated exactly on VALID_FROM counts as valid. If more than
@@ -377,14 +377,14 @@ Partial Public Class ClassAward
     Function GetEURAfromZipCode(ParCap As String, ParTable As String) As String
         Dim EURA As String = ""
         Try
-            If OpenConnToDBAward("europe") = 0 Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = "SELECT * FROM " & ParTable
                 Dim ZipFrom As Integer = 0
                 Dim ZipTo As Integer = 0
                 Dim ZipCodeNumber As Integer = 0
                 Dim _CAP As Integer = Val(ParCap)
                 Dim MyReader As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(sql, MyReader) = 0 Then
+                If OpenReaderOnDBAward(sql, MyReader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If MyReader.HasRows Then
                         While MyReader.Read()
                             ' A NULL bound is skipped, so ZipFrom or ZipTo keeps the value from
@@ -435,9 +435,9 @@ Partial Public Class ClassAward
     Public Function GetResultFromEURA(ParQuery As String, ParDB As String) As String
         Dim Euranumber As String = ""
         Try
-            If OpenConnToDBAward(ParDB) = 0 Then
+            If OpenConnToDBAward(ParDB) = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim MyReader As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(ParQuery, MyReader) = 0 Then
+                If OpenReaderOnDBAward(ParQuery, MyReader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     While MyReader.Read()
                         Euranumber = MyReader("eura") & ""
                     End While
@@ -518,14 +518,14 @@ Partial Public Class ClassAward
     Function GetFinlandEUCCfromZipCode(ParCap As String) As ArrayList
         Dim Liste As New ArrayList
         Try
-            If OpenConnToDBAward("europe") = 0 Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = "SELECT * FROM finland"
                 Dim ZipFrom As Integer = 0
                 Dim ZipTo As Integer = 0
                 Dim ZipCodeNumber As Integer = 0
                 Dim _CAP As Integer = Val(ParCap)
                 Dim MyReader As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(sql, MyReader) = 0 Then
+                If OpenReaderOnDBAward(sql, MyReader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If MyReader.HasRows Then
                         While MyReader.Read()
                             If MyReader("from_zip").ToString.IndexOf("-") > 0 Then
@@ -560,7 +560,7 @@ Partial Public Class ClassAward
     Function GetDataTableEURA_Finland(ByVal IsEUCC As Boolean) As DataTable
         Dim DTAward As New DataTable
         Try
-            If OpenConnToDBAward("europe") = 0 Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = ""
                 If IsEUCC Then
                     sql = "SELECT DISTINCT EUCC,EURA,eucc_name as Description,regname as [REGION]"
@@ -597,7 +597,7 @@ Partial Public Class ClassAward
     Function GetDataTableDDFM(ParDxccCode As Short) As DataTable
         Dim DTDDFM As New DataTable
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim sql As String = ""
                 sql = "SELECT distinct depnr,department,region FROM francia"
                 If ParDxccCode > 0 Then

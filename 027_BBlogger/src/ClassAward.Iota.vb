@@ -13,7 +13,7 @@ Partial Public Class ClassAward
 	Public Function GetGreciaEUCCfromZipCode(ParCap As String) As ArrayList
 		Dim mylist As New ArrayList
 		Try
-			If OpenConnToDBAward("mia") = 0 Then
+			If OpenConnToDBAward("mia") = ClassBBlogger.SqlState.ExecSqlOK Then
 				Dim SQLString As String = "SELECT * FROM greece2"
 				Dim myZipCode As Integer = 0
 				Dim myFromZip As Integer = 0
@@ -22,7 +22,7 @@ Partial Public Class ClassAward
 				' range that includes 0.
 				Dim ToSearchZipCode As Integer = Val(ParCap)
 				Dim DrGreece As OleDbDataReader = Nothing
-				If OpenReaderOnDBAward(SQLString, DrGreece) = 0 Then
+				If OpenReaderOnDBAward(SQLString, DrGreece) = ClassBBlogger.SqlState.ExecSqlOK Then
 					If DrGreece.HasRows Then
 						Do While DrGreece.Read
 							' A dash is assumed to sit at index 2 and is cut out, so "12-345"
@@ -63,11 +63,11 @@ Partial Public Class ClassAward
 	Public Function GetGreciafromEUCC(ParEUCC As String) As ArrayList
 		Dim mylist As New ArrayList
 		Try
-			If OpenConnToDBAward("mia") = 0 Then
+			If OpenConnToDBAward("mia") = ClassBBlogger.SqlState.ExecSqlOK Then
 				' Single quotes are doubled so the value stays inside the SQL string literal.
 				Dim SQLString As String = "SELECT * FROM greece2 where eucc='" & Replace(ParEUCC, "'", "''") & "'"
 				Dim DrGreece As OleDbDataReader = Nothing
-				If OpenReaderOnDBAward(SQLString, DrGreece) = 0 Then
+				If OpenReaderOnDBAward(SQLString, DrGreece) = ClassBBlogger.SqlState.ExecSqlOK Then
 					If DrGreece.HasRows Then
 						While DrGreece.Read
 							mylist.Add(DrGreece.Item("EURA") & "").ToString().Trim()
@@ -88,7 +88,7 @@ Partial Public Class ClassAward
 		'GetDataTableEURA_Hungary
 		Dim dt As New DataTable
 		Try
-			If OpenConnToDBAward("europe") = 0 Then
+			If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
 				Dim SqlStr As String = ""
 				SqlStr = "SELECT DISTINCT EURA,EUCC,regname as [REGION]"
 				SqlStr &= " FROM hungary ORDER BY eura asc"
@@ -104,7 +104,7 @@ Partial Public Class ClassAward
 		'GetDataTableWAHUC
 		Dim dt As New DataTable
 		Try
-			If OpenConnToDBAward("EUROPE") = 0 Then
+			If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
 				Dim SqlStr As String = "SELECT DISTINCT ha_county as [COUNTIES],REGNAME as [REGIONS],EURA"
 				SqlStr &= " FROM HUNGARY ORDER BY HA_COUNTY asc"
 				FillNewDatSet(SqlStr, dt)
@@ -122,13 +122,13 @@ Partial Public Class ClassAward
 	Public Sub GetUngheria_Aw(ByVal ParCap As String, ByRef ParList As ArrayList)
 		'GetUngheria_Aw
 		Try
-			If OpenConnToDBAward("europe") = 0 Then
+			If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
 				Dim SQLString As String = "SELECT * FROM hungary"
 				Dim myZipCode As Integer = 0
 				Dim myFromZip As Integer = 0
 				Dim ToSearchZipCode As Integer = Val(ParCap)
 				Dim DrHungary As OleDbDataReader = Nothing
-				If OpenReaderOnDBAward(SQLString, DrHungary) = 0 Then
+				If OpenReaderOnDBAward(SQLString, DrHungary) = ClassBBlogger.SqlState.ExecSqlOK Then
 					If DrHungary.HasRows Then
 						Do While DrHungary.Read
 							' Unlike the Greek table, these zip columns are read with Val
@@ -154,7 +154,7 @@ Partial Public Class ClassAward
 	Public Function GetCounties_WAHUC() As DataTable
 		Dim dt As New DataTable
 		Try
-			If OpenConnToDBAward("EUROPE") = 0 Then
+			If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
 				Dim SqlStr As String = "SELECT DISTINCT ha_county"
 				SqlStr &= " FROM hungary ORDER BY ha_county asc"
 				FillNewDatSet(SqlStr, dt)
@@ -174,8 +174,8 @@ Partial Public Class ClassAward
 			' empty value leaves "where" with nothing after it, the query fails, and 0 is
 			' returned.
 			SqlStr = "SELECT DISTINCT iota_ref AS N FROM IOTA where " & ParContinent
-			If OpenConnToDBAward("IOTA") = 0 Then
-				If OpenReaderOnDBAward(SqlStr, mydrIota) = 0 Then
+			If OpenConnToDBAward("IOTA") = ClassBBlogger.SqlState.ExecSqlOK Then
+				If OpenReaderOnDBAward(SqlStr, mydrIota) = ClassBBlogger.SqlState.ExecSqlOK Then
 					If mydrIota.HasRows Then
 						' DISTINCT rows are counted one by one, so the result is the number of
 						' different iota_ref values.
@@ -197,7 +197,7 @@ Partial Public Class ClassAward
 	Public Function GetDataTableIota(code As Int16, Optional ParContinent As String = "") As DataTable
 		Dim dt As New DataTable
 		Try
-			If OpenConnToDBAward("IOTA") = 0 Then
+			If OpenConnToDBAward("IOTA") = ClassBBlogger.SqlState.ExecSqlOK Then
 				Dim SqlStr As String = String.Empty
 				' A positive code adds a code filter, and ParContinent is then joined with AND.
 				' With code 0 or less, ParContinent alone becomes the WHERE clause.
@@ -226,11 +226,11 @@ Partial Public Class ClassAward
 	Public Function GetIotaIslandGroup(Parref As String) As String
 		Dim myResult As String = ""
 		Try
-			If OpenConnToDBAward("IOTA") = 0 Then
+			If OpenConnToDBAward("IOTA") = ClassBBlogger.SqlState.ExecSqlOK Then
 				Dim sqlStr As String = "select distinct island_name from iota where iota_ref=" & CTsql(Parref) & ""
 
 				Dim drRig As OleDbDataReader = Nothing
-				If OpenReaderOnDBAward(sqlStr, drRig) = 0 Then
+				If OpenReaderOnDBAward(sqlStr, drRig) = ClassBBlogger.SqlState.ExecSqlOK Then
 					If drRig.HasRows Then
 						' If several rows match, the value from the last row read is returned.
 						While drRig.Read
@@ -248,11 +248,11 @@ Partial Public Class ClassAward
 	Public Function GetIotaPageRsgb(Parref As String) As String
 		Dim myResult As String = ""
 		Try
-			If OpenConnToDBAward("IOTA") = 0 Then
+			If OpenConnToDBAward("IOTA") = ClassBBlogger.SqlState.ExecSqlOK Then
 				Dim sqlStr As String = "select distinct page from topage where iota_ref=" & CTsql(Parref) & ""
 
 				Dim drRig As OleDbDataReader = Nothing
-				If OpenReaderOnDBAward(sqlStr, drRig) = 0 Then
+				If OpenReaderOnDBAward(sqlStr, drRig) = ClassBBlogger.SqlState.ExecSqlOK Then
 					If drRig.HasRows Then
 						While drRig.Read
 							myResult = drRig.Item("page").ToString.Trim
@@ -269,11 +269,11 @@ Partial Public Class ClassAward
 	Public Function GetIotaIslandNameFromID(ParId As String) As String
 		Dim myResult As String = ""
 		Try
-			If OpenConnToDBAward("IOTA") = 0 Then
+			If OpenConnToDBAward("IOTA") = ClassBBlogger.SqlState.ExecSqlOK Then
 				Dim sqlStr As String = "select distinct name_island from iota where island_id=" & CTsql(ParId) & ""
 
 				Dim drRig As OleDbDataReader = Nothing
-				If OpenReaderOnDBAward(sqlStr, drRig) = 0 Then
+				If OpenReaderOnDBAward(sqlStr, drRig) = ClassBBlogger.SqlState.ExecSqlOK Then
 					If drRig.HasRows Then
 						While drRig.Read
 							myResult = NTV(drRig.Item("name_island"), "").ToString.Trim
@@ -290,11 +290,11 @@ Partial Public Class ClassAward
 	Public Function GetIotaIdFromIslandName(ParIsland As String) As String
 		Dim myResult As String = ""
 		Try
-			If OpenConnToDBAward("IOTA") = 0 Then
+			If OpenConnToDBAward("IOTA") = ClassBBlogger.SqlState.ExecSqlOK Then
 				Dim sqlStr As String = "select distinct island_id from iota where name_island=" & CTsql(ParIsland) & ""
 
 				Dim drRig As OleDbDataReader = Nothing
-				If OpenReaderOnDBAward(sqlStr, drRig) = 0 Then
+				If OpenReaderOnDBAward(sqlStr, drRig) = ClassBBlogger.SqlState.ExecSqlOK Then
 					If drRig.HasRows Then
 						While drRig.Read
 							myResult = NTV(drRig.Item("island_id"), "").ToString.Trim
@@ -310,11 +310,11 @@ Partial Public Class ClassAward
 
 	Public Sub GetArrayIotaIslandsName(ParIotaRef As String, ParArrayIota As ArrayList)
 		Try
-			If OpenConnToDBAward("IOTA") = 0 Then
+			If OpenConnToDBAward("IOTA") = ClassBBlogger.SqlState.ExecSqlOK Then
 				Dim sqlStr As String = "select distinct name_island from iota where iota_ref=" & CTsql(ParIotaRef) & ""
 
 				Dim drRig As OleDbDataReader = Nothing
-				If OpenReaderOnDBAward(sqlStr, drRig) = 0 Then
+				If OpenReaderOnDBAward(sqlStr, drRig) = ClassBBlogger.SqlState.ExecSqlOK Then
 					If drRig.HasRows Then
 						While drRig.Read
 							' Null island names are skipped. Names are appended to the caller's
@@ -393,9 +393,9 @@ Partial Public Class ClassAward
 
 
 			End Select
-			If OpenConnToDBAward(SQLdb) = 0 Then
+			If OpenConnToDBAward(SQLdb) = ClassBBlogger.SqlState.ExecSqlOK Then
 				Dim drRig As OleDbDataReader = Nothing
-				If OpenReaderOnDBAward(SQLstring, drRig) = 0 Then
+				If OpenReaderOnDBAward(SQLstring, drRig) = ClassBBlogger.SqlState.ExecSqlOK Then
 					If drRig.HasRows Then
 						While drRig.Read
 							myResult = (drRig.Item("iota") & "").ToString.Trim
@@ -416,7 +416,7 @@ Partial Public Class ClassAward
 	Public Function GetIrelandEURA(ParQth As String) As String
 		Dim myResult As String = ""
 		Try
-			If OpenConnToDBAward("europe") = 0 Then
+			If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
 				' The county is taken from the first comma-separated part that contains "[", as
 				' the text before the bracket. For example, "Cork [x], Ireland" gives "Cork". No
 				' bracket means no lookup.
@@ -431,7 +431,7 @@ Partial Public Class ClassAward
 				Next
 				If myEicounty <> "" Then
 					Dim sqlStr As String = "SELECT eura,eicounty FROM ireland"
-					If OpenReaderOnDBAward(sqlStr, drIreland) = 0 Then
+					If OpenReaderOnDBAward(sqlStr, drIreland) = ClassBBlogger.SqlState.ExecSqlOK Then
 						If drIreland.HasRows Then
 							While drIreland.Read
 								' A row matches when its eicounty appears anywhere in the county
@@ -478,8 +478,8 @@ Partial Public Class ClassAward
 			Dim drData As OleDbDataReader = Nothing
 			Dim SQLstring As String = String.Empty
 			SQLstring = "SELECT refer FROM DCIN where wca='" & Replace(WCAref, "'", "''") & "'"
-			If OpenConnToDBAward("EUROPE") = 0 Then
-				If OpenReaderOnDBAward(SQLstring, drData) = 0 Then
+			If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
+				If OpenReaderOnDBAward(SQLstring, drData) = ClassBBlogger.SqlState.ExecSqlOK Then
 					While drData.Read
 						' If several rows share the wca, the last one read wins.
 						myResult = CStr(NTV(drData.Item("refer"), ""))
@@ -500,8 +500,8 @@ Partial Public Class ClassAward
 			Dim drData As OleDbDataReader = Nothing
 			Dim SQLstring As String = String.Empty
 			SQLstring = "SELECT ref FROM dci where wca='" & Replace(WCAref, "'", "''") & "'"
-			If OpenConnToDBAward("DCI") = 0 Then
-				If OpenReaderOnDBAward(SQLstring, drData) = 0 Then
+			If OpenConnToDBAward("DCI") = ClassBBlogger.SqlState.ExecSqlOK Then
+				If OpenReaderOnDBAward(SQLstring, drData) = ClassBBlogger.SqlState.ExecSqlOK Then
 					While drData.Read
 						myResult = CStr(drData.Item("ref") & "")
 					End While
@@ -520,7 +520,7 @@ Partial Public Class ClassAward
 		'GetDataTableASC
 		Dim dt As New DataTable
 		Try
-			If OpenConnToDBAward("ITALY") = 0 Then
+			If OpenConnToDBAward("ITALY") = ClassBBlogger.SqlState.ExecSqlOK Then
 				Dim SqlStr As String = ""
 				SqlStr = "SELECT distinct ref_asc AS REF,name as Location"
 				SqlStr &= " FROM asc_award ORDER BY  ref_asc asc"
@@ -537,7 +537,7 @@ Partial Public Class ClassAward
 	Public Function Get_SASC_FromCall(ParQso As ClassBBlogger.QSOLOG) As String
 		Dim myResult As String = ""
 		Try
-			If OpenConnToDBAward("ITALY") = 0 Then
+			If OpenConnToDBAward("ITALY") = ClassBBlogger.SqlState.ExecSqlOK Then
 				Dim SqlStr As String = ""
 				Dim drASC As OleDbDataReader = Nothing
 				Dim myCallsign As String = BBL.GetOwnCallforCallbook(ParQso.CALLSIGN)
@@ -550,7 +550,7 @@ Partial Public Class ClassAward
 				' The table is searched with the callsign as returned by
 				' BBL.GetOwnCallforCallbook, not the raw QSO callsign.
 				SqlStr = "SELECT * FROM asc_award where callsign=" & CTsql(myCallsign) & ""
-				If OpenReaderOnDBAward(SqlStr, drASC) = 0 Then
+				If OpenReaderOnDBAward(SqlStr, drASC) = ClassBBlogger.SqlState.ExecSqlOK Then
 					If drASC.HasRows Then
 						While drASC.Read
 							' The last non-SASC reference seen is kept as a fallback for when no
@@ -591,7 +591,7 @@ Partial Public Class ClassAward
 		'GetDataTableWaip
 		Dim dt As New DataTable
 		Try
-			If OpenConnToDBAward("ITALY") = 0 Then
+			If OpenConnToDBAward("ITALY") = ClassBBlogger.SqlState.ExecSqlOK Then
 				Dim SqlStr As String = ""
 				SqlStr = "SELECT distinct code AS PREFIX,Province,EURA"
 				' A code of 0 or less returns every province with no ccode filter.
@@ -612,7 +612,7 @@ Partial Public Class ClassAward
 		'GetDataTableDAV
 		Dim dt As New DataTable
 		Try
-			If OpenConnToDBAward("ITALY") = 0 Then
+			If OpenConnToDBAward("ITALY") = ClassBBlogger.SqlState.ExecSqlOK Then
 				Dim SqlStr As String = ""
 				SqlStr = "SELECT distinct REF_DAV AS DAV,DESCRIZIONE AS [LOCATION],PROV"
 				If PardxccCode > 0 Then
@@ -632,7 +632,7 @@ Partial Public Class ClassAward
 		'GetDataTableDMI
 		Dim dt As New DataTable
 		Try
-			If OpenConnToDBAward("ITALY") = 0 Then
+			If OpenConnToDBAward("ITALY") = ClassBBlogger.SqlState.ExecSqlOK Then
 				Dim SqlStr As String = ""
 				SqlStr = "SELECT distinct ref_dmi AS [DMI Reference],comune as [LOCATION],PROV,locator as WWL"
 				' Unlike the WAIP and DAV tables, this filter is applied even when the code is 0

@@ -9,7 +9,7 @@ Partial Public Class ClassAward
     Public Function GetItalianProvince(ByVal ParCap As String, ByVal DataQso As Date, ByVal PardxccCode As Short, ByVal ParQth As String) As ArrayList
         Dim RetList As New ArrayList
         Try
-            If OpenConnToDBAward("ITALY") = 0 Then
+            If OpenConnToDBAward("ITALY") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim ObjReaderDBAward As System.Data.OleDb.OleDbDataReader = Nothing
                 Dim SelectSQL As String = String.Empty
 
@@ -17,7 +17,7 @@ Partial Public Class ClassAward
                 Dim TextInsert As String = ""
                 ' Rows come newest VALID_FROM first, and matches are added in that order.
                 SelectSQL = "SELECT * FROM italycap where ccode=" & PardxccCode & " order by VALID_FROM desc"
-                If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = 0 Then
+                If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If ObjReaderDBAward.HasRows Then
                         While ObjReaderDBAward.Read
                             Dim Par_zip_da As Integer = Val(ObjReaderDBAward.Item("zip_da"))
@@ -68,7 +68,7 @@ Partial Public Class ClassAward
                 ' not checked and duplicates are not removed in this pass. A null ParQth throws
                 ' here, so the empty list is returned.
                 If RetList.Count = 0 Then
-                    If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = 0 Then
+                    If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = ClassBBlogger.SqlState.ExecSqlOK Then
                         If ObjReaderDBAward.HasRows Then
                             While ObjReaderDBAward.Read
                                 Dim Par_zip_da As Integer = Val(ObjReaderDBAward.Item("zip_da"))
@@ -99,7 +99,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableDCI(ByVal PardxccCode As Short) As DataTable
         Dim DtRet As New DataTable
         Try
-            If OpenConnToDBAward("DCI") = 0 Then
+            If OpenConnToDBAward("DCI") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim SelectSQL As String = ""
 
                 SelectSQL = "SELECT ref as [DCI Reference],castello as Description,IOTA,WCA"
@@ -119,7 +119,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableIDCA(ByVal PardxccCode As Short) As DataTable
         Dim DtRet As New DataTable
         Try
-            If OpenConnToDBAward("DCI") = 0 Then
+            If OpenConnToDBAward("DCI") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim SelectSQL As String = ""
 
                 SelectSQL = "SELECT distinct IDCA,DESCRIZIONE as Description"
@@ -141,7 +141,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableDDI(ByVal PardxccCode As Short) As DataTable
         Dim DtRet As New DataTable
         Try
-            If OpenConnToDBAward("abbeys") = 0 Then
+            If OpenConnToDBAward("abbeys") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim SelectSQL As String = ""
 
                 SelectSQL = "SELECT ref_ddi as DDI,DESCRIZIONE as Description"
@@ -162,7 +162,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableDAI(ByVal PardxccCode As Short) As DataTable
         Dim DtRet As New DataTable
         Try
-            If OpenConnToDBAward("abbeys") = 0 Then
+            If OpenConnToDBAward("abbeys") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim SelectSQL As String = ""
 
                 SelectSQL = "SELECT id_dai as [DAI Reference],nome as Description,"
@@ -187,7 +187,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableDai_Vfoa() As DataTable
         Dim DtRet As New DataTable
         Try
-            If OpenConnToDBAward("abbeys") = 0 Then
+            If OpenConnToDBAward("abbeys") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim SelectSQL As String = "select DISTINCT vfoa from tabellaabbazie"
                 ' Rows with an empty vfoa are left out. Under SQL comparison rules, a null vfoa
                 ' fails "<> ''" and is left out too.
@@ -203,7 +203,7 @@ Partial Public Class ClassAward
     Public Sub SetDataTable_VFOA(ByRef objDt As DataTable)
         Dim DTSET As New DataSet
         Try
-            If OpenConnToDBAward("abbeys") = 0 Then
+            If OpenConnToDBAward("abbeys") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim SelectSQL As String = ""
                 SelectSQL = "select DISTINCT ID_DAI AS REF,VFOA as REF2,NOME from tabellaabbazie"
                 Dim MyData As New OleDbDataAdapter(SelectSQL, ObjConDBAward)
@@ -223,7 +223,7 @@ Partial Public Class ClassAward
 
     Public Sub SetDataTable_DDI(ByRef objDt As DataTable)
         Try
-            If OpenConnToDBAward("abbeys") = 0 Then
+            If OpenConnToDBAward("abbeys") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim SelectSQL As String = ""
                 ' The LEFT JOIN keeps abbeys whose REF_DDI has no diocese row. Their NOME is null.
                 SelectSQL = "select DISTINCT TA.ID_DAI AS REF,TA.REF_DDI as REF2,DI.DESCRIZIONE AS NOME from tabellaabbazie AS TA"
@@ -240,7 +240,7 @@ Partial Public Class ClassAward
 
     Public Sub SetDataTable_IDCA(ByRef objDt As DataTable)
         Try
-            If OpenConnToDBAward("DCI") = 0 Then
+            If OpenConnToDBAward("DCI") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim SelectSQL As String = ""
                 SelectSQL = "select DISTINCT D.REF,I.IDCA as REF2,I.DESCRIZIONE AS NOME from DCI AS D"
                 ' The LEFT JOIN keeps castles with no IDCA row. Their REF2 and NOME are null.
@@ -258,7 +258,7 @@ Partial Public Class ClassAward
         Dim DtRet As New DataTable
 
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim SelectSQL As String = ""
 
                 ' DISTINCT removes identical rows only, so one reference can still appear twice if
@@ -305,7 +305,7 @@ Partial Public Class ClassAward
                     SQL &= CTsql(Name) & ")"
                     ' The EUROPE connection is left open here. The shown callers close
                     ' ObjConDBAward after this returns.
-                    If OpenConnToDBAward("EUROPE") = 0 Then
+                    If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                         Using ObjCmdDBAward = New OleDbCommand(SQL, ObjConDBAward)
                             ObjCmdDBAward.ExecuteNonQuery()
                         End Using
@@ -314,10 +314,10 @@ Partial Public Class ClassAward
                 Case tipoAward.DAIN
                     ' The DAIN province is read from the abbeys table using the reference without
                     ' its "DAIN-" prefix. With several rows, the last one read wins.
-                    If OpenConnToDBAward("ABBEYS") = 0 Then
+                    If OpenConnToDBAward("ABBEYS") = ClassBBlogger.SqlState.ExecSqlOK Then
                         SQL = "SELECT distinct provincia FROM tabellaabbazie where id_dai=" & CTsql(Parref.Replace("DAIN-", "")) & ""
 
-                        If OpenReaderOnDBAward(SQL, ObjReaderDBAward) = 0 Then
+                        If OpenReaderOnDBAward(SQL, ObjReaderDBAward) = ClassBBlogger.SqlState.ExecSqlOK Then
                             If ObjReaderDBAward.HasRows Then
                                 While ObjReaderDBAward.Read
                                     ParProvincia = NTV(ObjReaderDBAward.Item("provincia"), "").ToString.Trim
@@ -338,7 +338,7 @@ Partial Public Class ClassAward
                         SQL += "'248',"
                         SQL &= CTsql(ParProvincia) & ","
                         SQL &= CTsql(Name) & ")"
-                        If OpenConnToDBAward("EUROPE") = 0 Then
+                        If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                             Using ObjCmdDBAward = New OleDbCommand(SQL, ObjConDBAward)
                                 ObjCmdDBAward.ExecuteNonQuery()
                             End Using
@@ -365,10 +365,10 @@ Partial Public Class ClassAward
             Dim ParProvincia As String = ""
             Select Case Tiporef
                 Case tipoAward.DAI
-                    If OpenConnToDBAward("ABBEYS") = 0 Then
+                    If OpenConnToDBAward("ABBEYS") = ClassBBlogger.SqlState.ExecSqlOK Then
                         SelectSQL = "SELECT distinct provincia FROM tabellaabbazie where id_dai=" & CTsql(Parref) & ""
 
-                        If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = 0 Then
+                        If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = ClassBBlogger.SqlState.ExecSqlOK Then
                             If ObjReaderDBAward.HasRows Then
                                 ' With several rows, the last one read wins.
                                 While ObjReaderDBAward.Read
@@ -386,9 +386,9 @@ Partial Public Class ClassAward
                         ' ParProvincia. It only adds a DCIN row when none exists.
                         ParProvincia = Parref.Substring(4, 2)
 
-                        If OpenConnToDBAward("EUROPE") = 0 Then
+                        If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                             SelectSQL = "SELECT distinct prov FROM DCIN where REFER=" & CTsql(Parref.Replace("DCI-", "DCIN-")) & ""
-                            If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = 0 Then
+                            If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = ClassBBlogger.SqlState.ExecSqlOK Then
                                 If Not ObjReaderDBAward.HasRows Then
                                     ' non esiste nella tabella dei Refer Castles Europei quindi faccio inserimento per verifica del particolare..
                                     ' in automatico.
@@ -402,9 +402,9 @@ Partial Public Class ClassAward
                 Case tipoAward.IIA
                     ParProvincia = Parref.Substring(0, 2)
                 Case tipoAward.IIA_NEW
-                    If OpenConnToDBAward("ITALY") = 0 Then
+                    If OpenConnToDBAward("ITALY") = ClassBBlogger.SqlState.ExecSqlOK Then
                         SelectSQL = "SELECT distinct ex_iia FROM iia_new where codice_iia='" & Replace(Parref, "'", "''") & "'"
-                        If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = 0 Then
+                        If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = ClassBBlogger.SqlState.ExecSqlOK Then
                             While ObjReaderDBAward.Read
                                 ' A null or one-character ex_iia makes Substring throw. The
                                 ' exception is caught and the function returns "".
@@ -415,10 +415,10 @@ Partial Public Class ClassAward
                         ObjConDBAward.Close()
                     End If
                 Case tipoAward.DMI
-                    If OpenConnToDBAward("ITALY") = 0 Then
+                    If OpenConnToDBAward("ITALY") = ClassBBlogger.SqlState.ExecSqlOK Then
                         SelectSQL = "SELECT distinct prov FROM DMI where REF_DMI=" & CTsql(Parref) & ""
 
-                        If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = 0 Then
+                        If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = ClassBBlogger.SqlState.ExecSqlOK Then
                             If ObjReaderDBAward.HasRows Then
                                 While ObjReaderDBAward.Read
                                     ParProvincia = ObjReaderDBAward.Item("prov").ToString.Trim
@@ -429,10 +429,10 @@ Partial Public Class ClassAward
                         ObjConDBAward.Close()
                     End If
                 Case tipoAward.DLI
-                    If OpenConnToDBAward("ITALY") = 0 Then
+                    If OpenConnToDBAward("ITALY") = ClassBBlogger.SqlState.ExecSqlOK Then
                         SelectSQL = "SELECT distinct prov FROM DLI where referenza=" & CTsql(Parref) & ""
 
-                        If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = 0 Then
+                        If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = ClassBBlogger.SqlState.ExecSqlOK Then
                             If ObjReaderDBAward.HasRows Then
                                 While ObjReaderDBAward.Read
                                     ParProvincia = ObjReaderDBAward.Item("prov").ToString.Trim
@@ -443,10 +443,10 @@ Partial Public Class ClassAward
                         ObjConDBAward.Close()
                     End If
                 Case tipoAward.DAV
-                    If OpenConnToDBAward("ITALY") = 0 Then
+                    If OpenConnToDBAward("ITALY") = ClassBBlogger.SqlState.ExecSqlOK Then
                         SelectSQL = "SELECT distinct prov FROM DAV where REF_DAV=" & CTsql(Parref) & ""
 
-                        If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = 0 Then
+                        If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = ClassBBlogger.SqlState.ExecSqlOK Then
                             If ObjReaderDBAward.HasRows Then
                                 While ObjReaderDBAward.Read
                                     ParProvincia = ObjReaderDBAward.Item("prov").ToString.Trim
@@ -458,10 +458,10 @@ Partial Public Class ClassAward
                     End If
 
                 Case tipoAward.DAIN
-                    If OpenConnToDBAward("EUROPE") = 0 Then
+                    If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                         SelectSQL = "SELECT distinct prov FROM DAIN where REF_DAIN=" & CTsql(Parref) & ""
 
-                        If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = 0 Then
+                        If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = ClassBBlogger.SqlState.ExecSqlOK Then
                             If ObjReaderDBAward.HasRows Then
                                 While ObjReaderDBAward.Read
                                     ParProvincia = ObjReaderDBAward.Item("prov").ToString.Trim
@@ -477,10 +477,10 @@ Partial Public Class ClassAward
                         ObjConDBAward.Close()
                     End If
                 Case tipoAward.DIA_IT
-                    If OpenConnToDBAward("ITALY") = 0 Then
+                    If OpenConnToDBAward("ITALY") = ClassBBlogger.SqlState.ExecSqlOK Then
                         SelectSQL = "SELECT distinct prov FROM DIA where REF_DIA=" & CTsql(Parref) & ""
 
-                        If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = 0 Then
+                        If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = ClassBBlogger.SqlState.ExecSqlOK Then
                             If ObjReaderDBAward.HasRows Then
                                 While ObjReaderDBAward.Read
                                     ParProvincia = ObjReaderDBAward.Item("prov").ToString.Trim
@@ -491,10 +491,10 @@ Partial Public Class ClassAward
                         ObjConDBAward.Close()
                     End If
                 Case tipoAward.DVR
-                    If OpenConnToDBAward("ITALY") = 0 Then
+                    If OpenConnToDBAward("ITALY") = ClassBBlogger.SqlState.ExecSqlOK Then
                         SelectSQL = "SELECT distinct prov FROM DVR where REF_DVR=" & CTsql(Parref) & ""
 
-                        If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = 0 Then
+                        If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = ClassBBlogger.SqlState.ExecSqlOK Then
                             If ObjReaderDBAward.HasRows Then
                                 While ObjReaderDBAward.Read
                                     ParProvincia = ObjReaderDBAward.Item("prov").ToString.Trim
@@ -510,10 +510,10 @@ Partial Public Class ClassAward
             ' Unhandled award types and unknown references end here with "".
             If ParProvincia = "" Then Return ""
 
-            If OpenConnToDBAward("ITALY") = 0 Then
+            If OpenConnToDBAward("ITALY") = ClassBBlogger.SqlState.ExecSqlOK Then
                 ' d'altra parte potrei farmi gestire CAP anche diverso e riportare anche la prov selezionata..
                 SelectSQL = "SELECT distinct province,code FROM italycap where code=" & CTsql(ParProvincia) & ""
-                If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = 0 Then
+                If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If ObjReaderDBAward.HasRows Then
                         While ObjReaderDBAward.Read
                             RetList = "[" & ObjReaderDBAward.Item("code") & "] " & ObjReaderDBAward.Item("province").ToString.Trim
@@ -538,10 +538,10 @@ Partial Public Class ClassAward
             Dim ObjReaderDBAward As System.Data.OleDb.OleDbDataReader = Nothing
             Dim SelectSQL As String = String.Empty
 
-            If OpenConnToDBAward("ITALY") = 0 Then
+            If OpenConnToDBAward("ITALY") = ClassBBlogger.SqlState.ExecSqlOK Then
                 ' d'altra parte potrei farmi gestire CAP anche diverso e riportare anche la prov selezionata..
                 SelectSQL = "SELECT distinct province,code FROM italycap where code=" & CTsql(ParProv) & ""
-                If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = 0 Then
+                If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If ObjReaderDBAward.HasRows Then
                         While ObjReaderDBAward.Read
                             RetList = "[" & ObjReaderDBAward.Item("code") & "] " & ObjReaderDBAward.Item("province").ToString.Trim
@@ -559,7 +559,7 @@ Partial Public Class ClassAward
     Public Function GetDataTable_SIA() As DataTable
         Dim DtRet As New DataTable
         Try
-            If OpenConnToDBAward("ITALY") = 0 Then
+            If OpenConnToDBAward("ITALY") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim SelectSQL As String = String.Empty
 
                 ' Lists new IIA codes whose old code starts with one of the listed two-letter
@@ -583,7 +583,7 @@ Partial Public Class ClassAward
 
     Public Sub SetDataTable_SIA(ByRef objDt As DataTable, ByVal IsIIAnew As Boolean)
         Try
-            If OpenConnToDBAward("ITALY") = 0 Then
+            If OpenConnToDBAward("ITALY") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim SelectSQL As String = ""
                 ' With IsIIAnew, codes are selected by the first letter of the new code. Otherwise
                 ' the old code is matched against the same prefixes as GetDataTable_SIA. Both
@@ -619,7 +619,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableIIA(ByVal code As Short, ByVal parData As Date) As DataTable
         Dim DtRet As New DataTable
         Try
-            If OpenConnToDBAward("ITALY") = 0 Then
+            If OpenConnToDBAward("ITALY") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim DtRow As System.Data.DataRow
                 Dim SelectSQL As String = String.Empty
                 Dim ObjReaderDBAward As System.Data.OleDb.OleDbDataReader = Nothing
@@ -633,7 +633,7 @@ Partial Public Class ClassAward
                 objColCollection.Add("iota", System.Type.GetType("System.String")).ReadOnly = True
 
                 SelectSQL = "SELECT * FROM iia where code=" & code & ""
-                If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = 0 Then
+                If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = ClassBBlogger.SqlState.ExecSqlOK Then
                     While ObjReaderDBAward.Read
                         ' The row is filled before the date check but added only when valid.
                         DtRow = DtRet.NewRow
@@ -679,7 +679,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableIIA_NEW(ByVal code As Short) As DataTable
         Dim DtRet As New DataTable
         Try
-            If OpenConnToDBAward("ITALY") = 0 Then
+            If OpenConnToDBAward("ITALY") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim SelectSQL As String = String.Empty
 
                 SelectSQL = "SELECT codice_iia as [IIA Reference],descrizione as [Island Name],"
@@ -696,12 +696,12 @@ Partial Public Class ClassAward
     Public Function GetIIAgroup(ByVal ParIIA As String) As String
         Dim RetGroup As String = ""
         Try
-            If OpenConnToDBAward("ITALY") = 0 Then
+            If OpenConnToDBAward("ITALY") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim SelectSQL As String = String.Empty
                 Dim ObjReaderDBAward As System.Data.OleDb.OleDbDataReader = Nothing
 
                 SelectSQL = "SELECT distinct gruppo FROM iia where codice='" & Replace(ParIIA, "'", "''") & "'"
-                If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = 0 Then
+                If OpenReaderOnDBAward(SelectSQL, ObjReaderDBAward) = ClassBBlogger.SqlState.ExecSqlOK Then
                     While ObjReaderDBAward.Read
                         ' With several rows, the last group read is returned. The result is ""
                         ' when no row matches or on an error.

@@ -22,8 +22,8 @@ Partial Public Class ClassAward
                         " where left(WANCA_REF,1)=" & CTsql(arg) & ""
             ' The query runs only when OpenConnToDBAward returns 0. Any other result skips the
             ' lookup and leaves the empty default.
-            If OpenConnToDBAward("EUROPE") = 0 Then
-                If OpenReaderOnDBAward(fromwhere, ObjReadRowsAward) = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
+                If OpenReaderOnDBAward(fromwhere, ObjReadRowsAward) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If ObjReadRowsAward.HasRows Then
                         ' TOP 1 allows at most one row, so this loop assigns at most once.
                         While ObjReadRowsAward.Read()
@@ -801,8 +801,8 @@ Partial Public Class ClassAward
             End Select
             ' The database is chosen by ParAwardName, so the name has to match the database that
             ' holds the table named in fromwhere.
-            If OpenConnToDBAward(ParAwardName) = 0 Then
-                If OpenReaderOnDBAward(fromwhere, ObjReadRowsAward) = 0 Then
+            If OpenConnToDBAward(ParAwardName) = ClassBBlogger.SqlState.ExecSqlOK Then
+                If OpenReaderOnDBAward(fromwhere, ObjReadRowsAward) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If ObjReadRowsAward.HasRows Then
                         While ObjReadRowsAward.Read()
                             ' Empty or null references are skipped, so the result can be lower
@@ -855,7 +855,7 @@ Partial Public Class ClassAward
         ' returned value is Nothing instead.
         Dim ObjDataTableAward As New DataTable()
         Try
-            If OpenConnToDBAward("SUDAMERICA") = 0 Then
+            If OpenConnToDBAward("SUDAMERICA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 ' DISTINCT applies to the subdivision and locator pair. A subdivision stored with
                 ' several locators appears once per locator.
                 Dim fromwhere = "SELECT distinct subdivision as PROVINCIES,"
@@ -881,12 +881,12 @@ Partial Public Class ClassAward
     Public Function GetAUSTRIA_EUCC(ByVal ParCap As Integer) As ArrayList
         Dim ArrayList As New ArrayList
         Try
-            If OpenConnToDBAward("MIA") = 0 Then
+            If OpenConnToDBAward("MIA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 ' ParCap is an Integer, so its text form is spliced straight into the SQL as a
                 ' numeric literal.
                 Dim fromwhere = "SELECT * FROM AUSTRIA WHERE ZIP=" & ParCap
                 Dim ObjReadRowsAward As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(fromwhere, ObjReadRowsAward) = 0 Then
+                If OpenReaderOnDBAward(fromwhere, ObjReadRowsAward) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If ObjReadRowsAward.HasRows Then
                         While ObjReadRowsAward.Read()
                             ' Callers split on "|". A pipe inside any of the three values would
@@ -909,7 +909,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableEURA_Austria(ByVal IsEUCC As Boolean) As DataTable
         Dim ObjDataTableAward As New DataTable()
         Try
-            If OpenConnToDBAward("mia") = 0 Then
+            If OpenConnToDBAward("mia") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim fromwhere = ""
                 If IsEUCC Then
                     ' DISTINCT covers all three columns, so a code with more than one partner code
@@ -960,8 +960,8 @@ Partial Public Class ClassAward
             ' Single quotes in WCAref are doubled so that the value stays inside the quoted SQL
             ' literal.
             fromwhere = "SELECT refbca as ref FROM bca where wca='" & Replace(WCAref, "'", "''") & "'"
-            If OpenConnToDBAward("EUROPE") = 0 Then
-                If OpenReaderOnDBAward(fromwhere, ObjReadRowsAward) = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
+                If OpenReaderOnDBAward(fromwhere, ObjReadRowsAward) = ClassBBlogger.SqlState.ExecSqlOK Then
                     ' If several rows share the same WCA, the last row read wins.
                     While ObjReadRowsAward.Read()
                         ' Appending "" turns a DBNull value into an empty string before CStr
@@ -986,7 +986,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableBCA() As DataTable
         Dim ObjDataTableAward As New DataTable()
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 ' DISTINCT spans all four columns, so one BCA reference with differing name, QTH
                 ' or WCA values yields several rows.
                 Dim fromwhere = "SELECT DISTINCT refbca as [BCA Reference],name as Description,QTH,WCA"

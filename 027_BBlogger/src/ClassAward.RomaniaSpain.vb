@@ -9,7 +9,7 @@ Partial Public Class ClassAward
     Function GetDataTableROMANIA(ByVal ParWpx As String) As DataTable
         Dim table1 As New DataTable
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
 
                 Dim stringawards As String = ""
                 Dim StrMora As String = ""
@@ -49,7 +49,7 @@ Partial Public Class ClassAward
     Function GetCountyRomania_Eucc(ByVal ParEUCC As String) As String
         Dim CountName As String = String.Empty
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim readerawd As OleDbDataReader = Nothing
                 Dim StringAwd As String = String.Empty
                 Dim Myref As String = ParEUCC.Replace("EUCC-", "")
@@ -58,7 +58,7 @@ Partial Public Class ClassAward
                 ' the whole string stays.
                 Myref = Myref.Substring(Myref.IndexOf("-") + 1)
                 StringAwd = "SELECT * FROM RO_AWD where REF_COUNTY ='" & Replace(Myref, "'", "''") & "'"
-                If OpenReaderOnDBAward(StringAwd, readerawd) = 0 AndAlso readerawd.HasRows Then
+                If OpenReaderOnDBAward(StringAwd, readerawd) = ClassBBlogger.SqlState.ExecSqlOK AndAlso readerawd.HasRows Then
                     ' If several rows match, the last one read wins.
                     While readerawd.Read
                         CountName = readerawd.Item("REF_COUNTY").ToString.Trim & " - " & readerawd.Item("NAME").ToString.Trim
@@ -77,7 +77,7 @@ Partial Public Class ClassAward
     Function GetCountyRomania_FromZip(ByVal ParCap As String) As String
         Dim CountyName As String = String.Empty
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim ReaderRom As OleDbDataReader = Nothing
                 Dim StringRomina As String = String.Empty
                 StringRomina = "SELECT * FROM RO_AWD"
@@ -86,7 +86,7 @@ Partial Public Class ClassAward
                 ' Val gives 0 for text that does not start with a number. The result is rounded
                 ' into an Integer.
                 Dim Cap As Integer = Val(ParCap)
-                If OpenReaderOnDBAward(StringRomina, ReaderRom) = 0 AndAlso ReaderRom.HasRows Then
+                If OpenReaderOnDBAward(StringRomina, ReaderRom) = ClassBBlogger.SqlState.ExecSqlOK AndAlso ReaderRom.HasRows Then
                     While ReaderRom.Read
                         Fz = Val(ReaderRom.Item("from_zip"))
                         Tz = Val(ReaderRom.Item("to_zip"))
@@ -119,8 +119,8 @@ Partial Public Class ClassAward
             Dim ReaderCOTA As OleDbDataReader = Nothing
             Dim StringCOTAWCA As String = String.Empty
             StringCOTAWCA = "SELECT ref FROM COTA_RUSSIA where wca='" & Replace(WCAref, "'", "''") & "'"
-            If OpenConnToDBAward("RUSSIA") = 0 Then
-                If OpenReaderOnDBAward(StringCOTAWCA, ReaderCOTA) = 0 Then
+            If OpenConnToDBAward("RUSSIA") = ClassBBlogger.SqlState.ExecSqlOK Then
+                If OpenReaderOnDBAward(StringCOTAWCA, ReaderCOTA) = ClassBBlogger.SqlState.ExecSqlOK Then
                     While ReaderCOTA.Read
                         StringRef = NTV(ReaderCOTA.Item("ref"), "")
                     End While
@@ -136,7 +136,7 @@ Partial Public Class ClassAward
     Function GetDataTableOBLAST(ByVal ParcodeDxcc As Integer) As DataTable
         Dim table1 As New DataTable
         Try
-            If OpenConnToDBAward("RUSSIA") = 0 Then
+            If OpenConnToDBAward("RUSSIA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim stringawards As String = "SELECT distinct obl_code AS [OBLAST Reference],oblast AS Description FROM rda"
                 ' A code of 0 or less drops the DXCC filter and lists every oblast.
                 If ParcodeDxcc > 0 Then
@@ -161,7 +161,7 @@ Partial Public Class ClassAward
     Function GetDataTableRDA(ByVal OblCode As String, ByVal ParQso As ClassBBlogger.QSOLOG) As DataTable
         Dim tablerda As New DataTable
         Try
-            If OpenConnToDBAward("RUSSIA") = 0 Then
+            If OpenConnToDBAward("RUSSIA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim dataAWR As String = ""
                 dataAWR = "SELECT rda_code as RDA,descrizione as Description,obl_code as Oblast"
                 dataAWR += " from rda"
@@ -214,7 +214,7 @@ Partial Public Class ClassAward
     Function GetDataTableCORA(ByVal OblCode As String) As DataTable
         Dim tableCora As New DataTable
         Try
-            If OpenConnToDBAward("RUSSIA") = 0 Then
+            If OpenConnToDBAward("RUSSIA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim dataAWC As String = ""
                 dataAWC = "SELECT cora_code as CORA,City,obl_code as Oblast from cora"
                 If OblCode <> "" Then
@@ -237,11 +237,11 @@ Partial Public Class ClassAward
     Function GetRDAonCall(ByVal ParCall As String) As ArrayList
         Dim ArrayRDA As New ArrayList
         Try
-            If OpenConnToDBAward("RUSSIA") = 0 Then
+            If OpenConnToDBAward("RUSSIA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim strrda As String = String.Empty
                 Dim rdareader As OleDbDataReader = Nothing
                 strrda = "SELECT distinct rda FROM russians where call='" & Replace(ParCall, "'", "''") & "'"
-                If OpenReaderOnDBAward(strrda, rdareader) = 0 Then
+                If OpenReaderOnDBAward(strrda, rdareader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     While rdareader.Read
                         ' Concatenating with "" turns a database null into an empty string before
                         ' Trim.
@@ -262,11 +262,11 @@ Partial Public Class ClassAward
     Function GetOblastonRDA(ByVal ParRda As String) As String
         Dim stringOblast As String = ""
         Try
-            If OpenConnToDBAward("RUSSIA") = 0 Then
+            If OpenConnToDBAward("RUSSIA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim strObla As String = String.Empty
                 Dim Obreader As OleDbDataReader = Nothing
                 strObla = "SELECT obl_code FROM rda where rda_code='" & Replace(ParRda, "'", "''") & "'"
-                If OpenReaderOnDBAward(strObla, Obreader) = 0 Then
+                If OpenReaderOnDBAward(strObla, Obreader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     While Obreader.Read
                         stringOblast = (Obreader.Item("obl_code") & "").ToString.Trim
                     End While
@@ -281,7 +281,7 @@ Partial Public Class ClassAward
     Function GetDataTableCOTA_RUSSIA(ByVal Parcode As Int16) As DataTable
         Dim tablecota As New DataTable
         Try
-            If OpenConnToDBAward("RUSSIA") = 0 Then
+            If OpenConnToDBAward("RUSSIA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim dataAWT As String = "SELECT distinct REF as [COTA Reference],name as Description,"
                 dataAWT += "OBL_CODE as Oblast,WCA FROM COTA_RUSSIA"
                 ' A code of 0 or less lists all COTA references.
@@ -302,7 +302,7 @@ Partial Public Class ClassAward
     Function GetDataTableRRA(ByVal Parcode As Int16) As DataTable
         Dim tableRRA As New DataTable
         Try
-            If OpenConnToDBAward("RUSSIA") = 0 Then
+            If OpenConnToDBAward("RUSSIA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim dataAWT As String = ""
                 dataAWT = "SELECT distinct REF_RRA as RRA,DESCRIZIONE AS DESCRIPTION,"
                 dataAWT += "IOTA,OBL_CODE AS OBLAST FROM RRA"
@@ -324,7 +324,7 @@ Partial Public Class ClassAward
     Function GetDataTableIOSA() As DataTable
         Dim table As New DataTable
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim strsql As String = ""
                 strsql = "SELECT DISTINCT iosa_code as IOSA,ISLAND,IOTA,GRID as WWL,scotia"
                 ' Rows without an IOSA code are left out. The same IOSA table serves the SCOTIA
@@ -342,7 +342,7 @@ Partial Public Class ClassAward
     Function GetDataTableSCOTIA() As DataTable
         Dim table As New DataTable
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim strsql As String = ""
                 strsql = "SELECT DISTINCT SCOTIA,ISLAND,IOTA,EURA,GRID as WWL,iosa_code FROM IOSA"
                 ' Only islands that carry a SCOTIA reference are listed.
@@ -359,7 +359,7 @@ Partial Public Class ClassAward
     Function GetDataTableCASHOTA(ByVal Parcode As Int16) As DataTable
         Dim tableCashota As New DataTable
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim dataAWT As String = "SELECT distinct REF as [CASHOTA Reference],name as DESCRIPTION,"
                 dataAWT += "QTH AS LOCATION,WCA FROM CASHOTA"
                 ' A code of 0 or less lists every castle.
@@ -384,8 +384,8 @@ Partial Public Class ClassAward
             Dim ReaderCASHOTA As OleDbDataReader = Nothing
             Dim StringCASHOTASA As String = String.Empty
             StringCASHOTASA = "SELECT ref FROM CASHOTA where wca='" & Replace(WCAref, "'", "''") & "'"
-            If OpenConnToDBAward("EUROPE") = 0 Then
-                If OpenReaderOnDBAward(StringCASHOTASA, ReaderCASHOTA) = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
+                If OpenReaderOnDBAward(StringCASHOTASA, ReaderCASHOTA) = ClassBBlogger.SqlState.ExecSqlOK Then
                     While ReaderCASHOTA.Read
                         StringRef = NTV(ReaderCASHOTA.Item("ref"), "")
                     End While
@@ -400,7 +400,7 @@ Partial Public Class ClassAward
     Function GetDataTableSCA_OM() As DataTable
         Dim table As New DataTable
         Try
-            If OpenConnToDBAward("CCC") = 0 Then
+            If OpenConnToDBAward("CCC") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim strsql As String = ""
                 strsql = "SELECT DISTINCT REF,NAME AS CASTLE,EURA,WCA,DISTRICT,OMCODE"
                 strsql += " FROM SCA_OM ORDER BY REF asc"
@@ -414,7 +414,7 @@ Partial Public Class ClassAward
     Function GetDataTableEURA_SLOVAKIA() As DataTable
         Dim table As New DataTable
         Try
-            If OpenConnToDBAward("europe") = 0 Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim strsql As String = ""
                 strsql = "SELECT DISTINCT EURA,DISTRICT,regname as [REGION]"
                 strsql += " FROM SLOVAKIA ORDER BY DISTRICT asc"
@@ -428,7 +428,7 @@ Partial Public Class ClassAward
     Function GetDataTable_SLOVAKIA_DISTRICT() As DataTable
         Dim TableSlovakia As New DataTable
         Try
-            If OpenConnToDBAward("europe") = 0 Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim slovak As String = ""
                 slovak = "SELECT DISTINCT OMCODE as REF,DISTRICT,regname as [REGION],EURA"
                 slovak += " FROM SLOVAKIA ORDER BY DISTRICT asc"
@@ -446,14 +446,14 @@ Partial Public Class ClassAward
     Function GetSLOVAKIA_FromZipCode(ByVal ParCap As String) As ArrayList
         Dim ArrayDetailSlovak As New ArrayList
         Try
-            If OpenConnToDBAward("europe") = 0 Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim stringDxcc As String = "SELECT * FROM SLOVAKIA"
                 Dim Fz As Integer = 0
                 Dim Tz As Integer = 0
                 Dim Cap As Integer = Val(ParCap)
                 Dim yi As Integer = 0
                 Dim DxccReader As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(stringDxcc, DxccReader) = 0 Then
+                If OpenReaderOnDBAward(stringDxcc, DxccReader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If DxccReader.HasRows Then
                         While DxccReader.Read
                             ' A hyphenated code is joined by dropping its third character. For
@@ -492,10 +492,10 @@ Partial Public Class ClassAward
     Function GetSLOVAKIA_FromEUCC(ByVal ParEUCC As String) As ArrayList
         Dim ArrayDetailSlovak As New ArrayList
         Try
-            If OpenConnToDBAward("europe") = 0 Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim StrSlovakis As String = "SELECT * FROM SLOVAKIA where eucc='" & Replace(ParEUCC, "'", "''") & "'"
                 Dim ReaderSk As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(StrSlovakis, ReaderSk) = 0 Then
+                If OpenReaderOnDBAward(StrSlovakis, ReaderSk) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If ReaderSk.HasRows Then
                         While ReaderSk.Read
                             ArrayDetailSlovak.Add((ReaderSk.Item("OMCODE") & "")).ToString.Trim
@@ -512,7 +512,7 @@ Partial Public Class ClassAward
     Function GetDataTableS5_WCA() As DataTable
         Dim table As New DataTable
         Try
-            If OpenConnToDBAward("CCC") = 0 Then
+            If OpenConnToDBAward("CCC") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim strsql As String = ""
                 strsql = "SELECT DISTINCT REF,NAME AS CASTLE,WCA,EURA"
                 strsql += " FROM S5_WCA ORDER BY REF asc"
@@ -529,14 +529,14 @@ Partial Public Class ClassAward
     Function GetSloveniaEUCCfromZipCode(ByVal ParCap As String) As ArrayList
         Dim ArrayDetailSlovenia As New ArrayList
         Try
-            If OpenConnToDBAward("europe") = 0 Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim stringDxcc As String = "SELECT * FROM slovenia"
                 Dim Fz As Integer = 0
                 Dim Tz As Integer = 0
                 Dim Cap As Integer = Val(ParCap)
                 Dim yi As Integer = 0
                 Dim DxccReader As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(stringDxcc, DxccReader) = 0 Then
+                If OpenReaderOnDBAward(stringDxcc, DxccReader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If DxccReader.HasRows Then
                         While DxccReader.Read
                             If DxccReader.Item("from_zip").ToString.IndexOf("-") > 0 Then
@@ -567,7 +567,7 @@ Partial Public Class ClassAward
     Function GetDataTableEURA_Slovenia(ByVal IsEUCC As Boolean) As DataTable
         Dim TableSlovenia As New DataTable
         Try
-            If OpenConnToDBAward("europe") = 0 Then
+            If OpenConnToDBAward("europe") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim strSlovenia As String = ""
                 ' The flag picks which reference comes first and which one the rows are sorted by.
                 If IsEUCC Then
@@ -592,7 +592,7 @@ Partial Public Class ClassAward
     Function GetDataTableSOTA(ByVal DxccCode As Short) As DataTable
         Dim tableSota As New DataTable
         Try
-            If OpenConnToDBAward("CCC") = 0 Then
+            If OpenConnToDBAward("CCC") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim strsql As String = ""
                 strsql = "SELECT distinct REF_SOTA,DESCRIZIONE AS DESCRIPTION,POINTS FROM SOTA where"
                 strsql += " code=" & DxccCode & " ORDER BY REF_SOTA ASC"
@@ -630,8 +630,8 @@ Partial Public Class ClassAward
             Dim ReaderDCE As OleDbDataReader = Nothing
             Dim StringDCEWCA As String = String.Empty
             StringDCEWCA = "SELECT refdce as ref FROM dce where wca='" & Replace(WCAref, "'", "''") & "'"
-            If OpenConnToDBAward("EUROPE") = 0 Then
-                If OpenReaderOnDBAward(StringDCEWCA, ReaderDCE) = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
+                If OpenReaderOnDBAward(StringDCEWCA, ReaderDCE) = ClassBBlogger.SqlState.ExecSqlOK Then
                     While ReaderDCE.Read
                         StringRef = ReaderDCE.Item("ref") & ""
                     End While
@@ -646,7 +646,7 @@ Partial Public Class ClassAward
     Function GetDataTableTPEA(ByVal PardxccCode As Short) As DataTable
         Dim table As New DataTable
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim strsql As String = ""
                 strsql = "SELECT distinct provcod as [CODE PR],provincia AS PROVINCES FROM spain"
                 ' A code of 0 or less lists every Spanish province.

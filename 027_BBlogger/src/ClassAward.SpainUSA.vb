@@ -13,12 +13,12 @@ Partial Public Class ClassAward
         ' code, or when an exception is raised.
         GetTPEA = String.Empty
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = "SELECT * FROM SPAIN"
                 ' Val turns a non-numeric code into 0 and drops leading zeros, so "08001" is
                 ' compared as 8001. The range columns also go through Val, so both sides agree.
                 iWCA = Val(ParCap)
-                If OpenReaderOnDBAward(sSql, objreader) = 0 Then
+                If OpenReaderOnDBAward(sSql, objreader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If objreader.HasRows Then
                         While objreader.Read
                             FromZip = Val(objreader.Item("from_zip"))
@@ -51,7 +51,7 @@ Partial Public Class ClassAward
         ' functions follow the same pattern.
         GetDataTableDCE = myDT
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = ""
                 sSql = "SELECT distinct refdce as [DCE Reference],CASTLE,pueblodme as PUEBLO,WCA FROM dce"
                 sSql &= " where code=" & PardxccCode & " ORDER BY refdce ASC"
@@ -67,9 +67,9 @@ Partial Public Class ClassAward
         Dim sSql As String = String.Empty
         CheckExactDCE = String.Empty
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = "SELECT refdce FROM dce where oldref=" & CTsql(ParRef) & ""
-                If OpenReaderOnDBAward(sSql, objreader) = 0 Then
+                If OpenReaderOnDBAward(sSql, objreader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If objreader.HasRows Then
                         While objreader.Read
                             ' If several rows share oldref, the last one read wins; a null refdce
@@ -89,7 +89,7 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetDataTableDIE = myDT
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = ""
                 sSql = "SELECT distinct refdie as [DIE Reference],name as ISLAND,PROV FROM die"
                 sSql &= " where code=" & PardxccCode & " ORDER BY refdie ASC"
@@ -105,7 +105,7 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetDataTableDIEI = myDT
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = ""
                 sSql = "SELECT distinct refdiei as [DIEI Reference],name as ISLAND FROM diei"
                 sSql &= " where code=" & PardxccCode & " ORDER BY refdiei ASC"
@@ -121,7 +121,7 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetDataTableDME = myDT
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = ""
                 sSql = "SELECT distinct refdme as [DME Reference],name as Municipios FROM dme"
                 sSql &= " where code=" & PardxccCode & " ORDER BY refdme ASC"
@@ -137,7 +137,7 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetDataTableDVGE = myDT
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = ""
                 sSql = "SELECT distinct ref_vg as [DVGE Reference],name as Description,EURA,IOTA,refdme,provcod"
                 sSql &= " FROM dvge"
@@ -163,7 +163,7 @@ Partial Public Class ClassAward
         Dim objreader As OleDbDataReader = Nothing
         GetSpanishProvFromRef = MyArray
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = String.Empty
                 ' DIE takes the province name from the spain table; DCE also returns refdme.
                 Select Case Tiporef
@@ -186,7 +186,7 @@ Partial Public Class ClassAward
                     Case tipoAward.DFCF
                     Case tipoAward.DIFM
                 End Select
-                If OpenReaderOnDBAward(sSql, objreader) = 0 Then
+                If OpenReaderOnDBAward(sSql, objreader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If objreader.HasRows Then
                         While objreader.Read
                             ' Result layout: index 0 is the province code, index 1 its name, and
@@ -214,7 +214,7 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetDataTableDEE = myDT
         Try
-            If OpenConnToDBAward("ASIA") = 0 Then
+            If OpenConnToDBAward("ASIA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = ""
                 sSql = "select DISTINCT REFDEE as REF,ermita AS DESCRIPTION,REFDME,EURA from DEE"
                 ' A code of zero or less lists every DEE row; the sort applies in both cases.
@@ -250,7 +250,7 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetDataTableWASA = myDT
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = "SELECT DISTINCT WASA_REF as [WASA Reference]"
                 sSql &= " FROM SWEDEN ORDER BY WASA_REF asc"
                 FillNewDatSet(sSql, myDT)
@@ -265,7 +265,7 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetDataTableSCA = myDT
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = "SELECT DISTINCT SCA_REF as [SCA Reference],KOMMUNE"
                 sSql &= " FROM SWEDEN ORDER BY SCA_REF asc"
                 FillNewDatSet(sSql, myDT)
@@ -283,10 +283,10 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetReferenceOfSweden = ""
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = "SELECT * FROM SWEDEN"
                 Dim objreader As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(sSql, objreader) = 0 Then
+                If OpenReaderOnDBAward(sSql, objreader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If objreader.HasRows Then
                         While objreader.Read
                             Dim FromZip As Integer = Val(objreader.Item("FROM_ZIP"))
@@ -327,8 +327,8 @@ Partial Public Class ClassAward
             ' Single quotes in the WCA reference are doubled so the value stays inside the SQL
             ' string literal.
             sSql = "SELECT refer FROM DCS where wca='" & Replace(WCAref, "'", "''") & "'"
-            If OpenConnToDBAward("EUROPE") = 0 Then
-                If OpenReaderOnDBAward(sSql, objreader) = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
+                If OpenReaderOnDBAward(sSql, objreader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     While objreader.Read
                         ' No HasRows check is needed because Read returns False on an empty
                         ' result. When several rows match, the last one wins.
@@ -348,12 +348,12 @@ Partial Public Class ClassAward
         Dim objreader As OleDbDataReader = Nothing
         GetSwisseCantoni = MyArray
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = String.Empty
                 ' One postal code can map to several cantons, so every distinct suffix is
                 ' returned, each as "H-" plus sufx. Val turns a non-numeric code into 0.
                 sSql = "SELECT distinct sufx FROM svizzera where code=" & Val(ParCap) & ""
-                If OpenReaderOnDBAward(sSql, objreader) = 0 Then
+                If OpenReaderOnDBAward(sSql, objreader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If objreader.HasRows Then
                         While objreader.Read
                             MyArray.Add("H-" & objreader.Item("sufx"))
@@ -371,7 +371,7 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetDataTableDCS = myDT
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = ""
                 sSql = "SELECT distinct refer as [DCS Reference],NAME as [CASTLE NAME],TOWN,WCA FROM DCS"
                 sSql &= " where code=" & PardxccCode & " ORDER BY refer ASC"
@@ -387,7 +387,7 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetDataTableDAS = myDT
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = ""
                 sSql = "SELECT distinct REF_DAS as [DAS Reference],"
                 sSql &= "NAME as [ABBEY NAME],TOWN FROM DAS"
@@ -409,7 +409,7 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetDataTableDAIN = myDT
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = ""
                 sSql = "SELECT distinct REF_DAIN as [DAIN Reference],"
                 sSql &= "NAME as [ABBEY NAME],TOWN FROM DAIN"
@@ -429,7 +429,7 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetDataTableWASL = myDT
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = ""
                 sSql = "SELECT distinct refer as [WASL Reference],LAKE,details as NOTES FROM WASL"
                 If PardxccCode > 0 Then
@@ -448,7 +448,7 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetDataTableH26 = myDT
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = "SELECT codice as [H26 Reference],descriz AS Description FROM h26 ORDER BY codice asc"
                 FillNewDatSet(sSql, myDT)
                 ObjConDBAward.Close()
@@ -466,7 +466,7 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetDataTableATDA = myDT
         Try
-            If OpenConnToDBAward("ASIA") = 0 Then
+            If OpenConnToDBAward("ASIA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = ""
                 sSql = "SELECT distinct DISTRICT FROM ATDA"
                 ' An empty prefix returns every district with no ORDER BY; a given prefix adds
@@ -486,10 +486,10 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetTURCHIA_DISTRICT = String.Empty
         Try
-            If OpenConnToDBAward("ASIA") = 0 Then
+            If OpenConnToDBAward("ASIA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = String.Empty
                 sSql = "SELECT district FROM atda where prefix='" & Replace(ParWpx, "'", "''") & "'"
-                If OpenReaderOnDBAward(sSql, objreader) = 0 Then
+                If OpenReaderOnDBAward(sSql, objreader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If objreader.HasRows Then
                         While objreader.Read
                             ' If several rows share the prefix, the last district read is kept.
@@ -511,7 +511,7 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetDataTableWAU = myDT
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = "SELECT distinct OBL_CODE AS OBLAST,SUBDIVISION AS REGIONS"
                 sSql &= " FROM UKRAINE ORDER BY OBL_CODE ASC"
                 FillNewDatSet(sSql, myDT)
@@ -530,7 +530,7 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetDataTableURDA = myDT
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = "SELECT distinct urda_code,area,oblast FROM urda"
                 ' Keeps rows still valid on the QSO date: valid_until on or after it, or no end
                 ' date at all.
@@ -568,9 +568,9 @@ Partial Public Class ClassAward
         Dim MyArray As New ArrayList
         GetZipInfoUkraine = MyArray
         Try
-            If OpenConnToDBAward("EUROPE") = 0 Then
+            If OpenConnToDBAward("EUROPE") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = "SELECT urda_code,obl_code,from_zip,to_zip FROM urda"
-                If OpenReaderOnDBAward(sSql, objreader) = 0 Then
+                If OpenReaderOnDBAward(sSql, objreader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If objreader.HasRows Then
                         While objreader.Read
                             FromZip = Val(NTV(objreader.Item("from_zip"), 0))
@@ -603,7 +603,7 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetDataTableURUGUAY = myDT
         Try
-            If OpenConnToDBAward("SUDAMERICA") = 0 Then
+            If OpenConnToDBAward("SUDAMERICA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = "SELECT distinct subdivision AS DEPARTMENTS"
                 sSql &= " FROM URUGUAY ORDER BY subdivision asc"
                 FillNewDatSet(sSql, myDT)
@@ -622,7 +622,7 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetDataTableUSA = myDT
         Try
-            If OpenConnToDBAward("NORDAMERICA") = 0 Then
+            If OpenConnToDBAward("NORDAMERICA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = ""
                 If ParWAS <> "" Then
                     sSql = "SELECT distinct zip as [ZIP Code],County,Place,WAS,State FROM usa"
@@ -645,7 +645,7 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetTableUSAcontee = myDT
         Try
-            If OpenConnToDBAward("NORDAMERICA") = 0 Then
+            If OpenConnToDBAward("NORDAMERICA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = ""
                 ' code <> '' excludes rows with an empty or null code.
                 sSql = "SELECT distinct county,code,state FROM usa where code <>''"
@@ -661,7 +661,7 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetDataTableWAS = myDT
         Try
-            If OpenConnToDBAward("NORDAMERICA") = 0 Then
+            If OpenConnToDBAward("NORDAMERICA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 ' Runs on every call before the select. It rewrites the misspelt state name in the
                 ' table so DISTINCT does not list the same state twice under two spellings.
                 sSql = "update usa set state='MASSACHUSETTS' WHERE STATE='MASSACHUSSETS'"
@@ -684,7 +684,7 @@ Partial Public Class ClassAward
         Dim sSql As String
         GetDataTableUSISL = myDT
         Try
-            If OpenConnToDBAward("NORDAMERICA") = 0 Then
+            If OpenConnToDBAward("NORDAMERICA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 sSql = "SELECT distinct isl_ref as [USISL Reference],island_name as Island,"
                 sSql &= "Location,iota_ref as IOTA FROM usisl where"
                 sSql &= " (valid_until >= " & DTsql(Pardate) & " or valid_until IS NULL) ORDER BY isl_ref asc"

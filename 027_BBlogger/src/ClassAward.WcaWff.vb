@@ -9,13 +9,13 @@ Partial Public Class ClassAward
     Public Function GetWas_CountyUsisl(ByVal ParUsils As String) As ArrayList
         Dim myArray As New ArrayList
         Try
-            If OpenConnToDBAward("NORDAMERICA") = 0 Then
+            If OpenConnToDBAward("NORDAMERICA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim StrCodeUS As String = ""
                 Dim StrState As String = ""
                 Dim StrSQLstring As String = "SELECT distinct us_county"
                 StrSQLstring &= " FROM usisl where isl_ref=" & CTsql(ParUsils)
                 Dim objReadMaster As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(StrSQLstring, objReadMaster) = 0 Then
+                If OpenReaderOnDBAward(StrSQLstring, objReadMaster) = ClassBBlogger.SqlState.ExecSqlOK Then
                     While objReadMaster.Read()
                         ' Only the last row read is kept. With several distinct counties for one
                         ' island, the later row wins.
@@ -25,7 +25,7 @@ Partial Public Class ClassAward
                 ' An empty county code skips the second query, so the returned list stays empty.
                 If StrCodeUS <> "" Then
                     StrSQLstring = "SELECT top 1 county,was,state FROM USA where code=" & CTsql(StrCodeUS) & ""
-                    If OpenReaderOnDBAward(StrSQLstring, objReadMaster) = 0 Then
+                    If OpenReaderOnDBAward(StrSQLstring, objReadMaster) = ClassBBlogger.SqlState.ExecSqlOK Then
                         While objReadMaster.Read()
                             myArray.Add(objReadMaster("county") & "")
                             ' For example, a "was" value of " ny " and a state of "New York " give
@@ -46,13 +46,13 @@ Partial Public Class ClassAward
     Public Function GetInfoDxccFromWas(ByVal ParWas As String) As ArrayList
         Dim myArray As New ArrayList
         Try
-            If OpenConnToDBAward("NORDAMERICA") = 0 Then
+            If OpenConnToDBAward("NORDAMERICA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim StrSQLstring As String = "SELECT top 1 itu_zone,cq_zone"
                 ' Takes the two characters after the first one, so "[NY] New York" yields "NY".
                 ' Input shorter than three characters throws, and the catch returns an empty list.
                 StrSQLstring &= " FROM USA where was=" & CTsql(ParWas.Substring(1, 2))
                 Dim objReadMaster As OleDbDataReader = Nothing
-                If OpenReaderOnDBAward(StrSQLstring, objReadMaster) = 0 Then
+                If OpenReaderOnDBAward(StrSQLstring, objReadMaster) = ClassBBlogger.SqlState.ExecSqlOK Then
                     While objReadMaster.Read()
                         ' The order is fixed: index 0 is the ITU zone and index 1 is the CQ zone.
                         myArray.Add(objReadMaster("itu_zone") & "")
@@ -70,7 +70,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableWCA(ByVal PardxccCode As Int16) As DataTable
         Dim objTable As New DataTable
         Try
-            If OpenConnToDBAward("CCC") = 0 Then
+            If OpenConnToDBAward("CCC") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim StrSQLstring As String = ""
                 StrSQLstring = "SELECT distinct WCA,name as Castle,qth as Location FROM WCA"
                 ' A code of zero or less drops the filter and lists castles for every country.
@@ -147,8 +147,8 @@ Partial Public Class ClassAward
                     StrCustomers = "CCC"
                     StrsqlStringWCA = "SELECT TOP 1 WCA FROM COTA_YL where ref='" & StrValue & "'"
             End Select
-            If OpenConnToDBAward(StrCustomers) = 0 Then
-                If OpenReaderOnDBAward(StrsqlStringWCA, objreader) = 0 Then
+            If OpenConnToDBAward(StrCustomers) = ClassBBlogger.SqlState.ExecSqlOK Then
+                If OpenReaderOnDBAward(StrsqlStringWCA, objreader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     While objreader.Read
                         ' A null WCA field makes CStr throw. The catch then leaves the result as
                         ' the empty string.
@@ -165,7 +165,7 @@ Partial Public Class ClassAward
     Public Function GetDataTable_WFF_Total(ByVal Parcode As Int16) As DataTable
         Dim myArea As New DataTable
         Try
-            If OpenConnToDBAward("CCC") = 0 Then
+            If OpenConnToDBAward("CCC") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim StrSQLstring As String = "SELECT DISTINCT ref_wff as [WWFF Reference],name as Description,IOTA"
                 ' Unlike the other lookups, this one always filters by code, so there is no
                 ' all-countries form.
@@ -184,8 +184,8 @@ Partial Public Class ClassAward
             ' Rows with LOC set to "*" are excluded. A null LOC is tested explicitly because
             ' comparing null with "*" is never true in SQL.
             Dim StrSelectWFF As String = "SELECT DISTINCT ref_wff FROM wff where (LOC <> '*' or LOC is null)"
-            If OpenConnToDBAward("CCC") = 0 Then
-                If OpenReaderOnDBAward(StrSelectWFF, objRecord) = 0 Then
+            If OpenConnToDBAward("CCC") = ClassBBlogger.SqlState.ExecSqlOK Then
+                If OpenReaderOnDBAward(StrSelectWFF, objRecord) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If objRecord.HasRows Then
                         While objRecord.Read
                             ' Appends to the caller's list without clearing it first, so calling
@@ -204,7 +204,7 @@ Partial Public Class ClassAward
     Public Function GetDataTableWVA(ByVal PardxccCode As Int16) As DataTable
         Dim objTable As New DataTable
         Try
-            If OpenConnToDBAward("CCC") = 0 Then
+            If OpenConnToDBAward("CCC") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim StrSQLstring As String = ""
                 StrSQLstring = "SELECT distinct REF_WVA AS WVA,NAME AS DESCRIPTION,WFF,IOTA,EURA"
                 ' This table is filtered on its code column, not on dxcc. Zero or less returns
@@ -227,7 +227,7 @@ Partial Public Class ClassAward
         Try
             ' World heritage sites come from the ASIA database, not the CCC database used by the
             ' other list lookups.
-            If OpenConnToDBAward("ASIA") = 0 Then
+            If OpenConnToDBAward("ASIA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim StrSQLstring As String = ""
                 StrSQLstring = "SELECT distinct REF_WHSA AS [WHSA Reference],DESCRIPTION,IOTA,EURA,WWL FROM WHSA"
                 If PardxccCode > 0 Then
@@ -245,14 +245,14 @@ Partial Public Class ClassAward
     Public Sub GetListOfWHSA(ByVal PardxccCode As Int16, ByVal ParList As ArrayList)
         Dim objtable As New DataTable
         Try
-            If OpenConnToDBAward("ASIA") = 0 Then
+            If OpenConnToDBAward("ASIA") = ClassBBlogger.SqlState.ExecSqlOK Then
                 Dim StrSQLstring As String = ""
                 Dim objReadMaster As OleDbDataReader = Nothing
                 ' The dxcc filter is always applied here, unlike GetDataTableWHSA, which treats
                 ' zero as all countries.
                 StrSQLstring = "SELECT distinct REF_WHSA FROM WHSA where dxcc=" & PardxccCode
                 StrSQLstring &= " ORDER BY REF_WHSA ASC"
-                If OpenReaderOnDBAward(StrSQLstring, objReadMaster) = 0 Then
+                If OpenReaderOnDBAward(StrSQLstring, objReadMaster) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If objReadMaster.HasRows() Then
                         While objReadMaster.Read()
                             ' Entries are appended to ParList and are not cleared first. Any error

@@ -102,7 +102,7 @@ Partial Public Class ClassBBlogger
                             SqlCommand &= "  WHERE ID=" & QsoRec.ID
                             ' Only a return of 0 from ExecSqlOnDBLog is counted as an updated
                             ' contact.
-                            If ExecSqlOnDBLog(SqlCommand) = 0 Then
+                            If ExecSqlOnDBLog(SqlCommand) = SqlState.ExecSqlOK Then
                                 SetAutoReferenceFromComment += 1
                             End If
                         End If
@@ -131,7 +131,7 @@ Partial Public Class ClassBBlogger
                                 SqlCommand &= "QTH=" & CTsql(QsoRec.QTH)
                                 SqlCommand &= "  WHERE ID=" & QsoRec.ID
 
-                                If ExecSqlOnDBLog(SqlCommand) = 0 Then
+                                If ExecSqlOnDBLog(SqlCommand) = SqlState.ExecSqlOK Then
                                     SetAutoReferenceFromComment += 1
                                 End If
 
@@ -164,7 +164,7 @@ Partial Public Class ClassBBlogger
                                 If QsoRec.REF_AWD.IFFA <> "" Then SqlCommand &= ",IFFA = " & CTsql(QsoRec.REF_AWD.IFFA & "")
                                 SqlCommand &= "  WHERE ID=" & QsoRec.ID
 
-                                If ExecSqlOnDBLog(SqlCommand) = 0 Then
+                                If ExecSqlOnDBLog(SqlCommand) = SqlState.ExecSqlOK Then
                                     SetAutoReferenceFromComment += 1
                                 End If
                             End If
@@ -222,7 +222,7 @@ Partial Public Class ClassBBlogger
 
                     SqlCommand &= "  WHERE ID=" & QsoRec.ID
 
-                    If ExecSqlOnDBLog(SqlCommand) = 0 Then
+                    If ExecSqlOnDBLog(SqlCommand) = SqlState.ExecSqlOK Then
                         SetAutoReferenceDCIFromQTH += 1
                     End If
 
@@ -353,7 +353,7 @@ Partial Public Class ClassBBlogger
                     SqlCommand &= "UPDATE MYLOG SET WCA=" & CTsql(TmpRef) & " "
                     SqlCommand &= " WHERE ID=" & QsoRec.ID
 
-                    If ExecSqlOnDBLog(SqlCommand) = 0 Then
+                    If ExecSqlOnDBLog(SqlCommand) = SqlState.ExecSqlOK Then
                         SetAutoReference_CASTLE_WCA += 1
                     End If
 

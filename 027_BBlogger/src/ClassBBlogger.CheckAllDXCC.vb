@@ -50,7 +50,7 @@ Partial Public Class ClassBBlogger
 
             Dim Lista As New List(Of ClassDXCC.DXCC)
 
-            If OpenReaderOnDataBase(C, RCK) = 0 Then
+            If OpenReaderOnDataBase(C, RCK) = SqlState.ExecSqlOK Then
 
                 M = New ClassAward
 

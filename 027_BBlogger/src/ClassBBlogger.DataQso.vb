@@ -25,7 +25,7 @@ Partial Public Class ClassBBlogger
             sql += " left join eqsl on eqsl.eid=mylog.id"
             sql += " WHERE mylog.ID=" & Parid
             Dim dr As OleDbDataReader = Nothing
-            If OpenReaderOnDataBase(sql, dr) = 0 Then
+            If OpenReaderOnDataBase(sql, dr) = SqlState.ExecSqlOK Then
                 If dr.HasRows Then
                     ' The left join can return several rows when eqsl holds more than one entry
                     ' for this id. Each row overwrites the same object, so the last row read wins.

@@ -257,7 +257,7 @@ Partial Public Class ClassBBlogger
             Dim MyData As OleDbDataReader = Nothing
 
             ' If the reader does not open, the result stays ExecSqlOK.
-            If Me.OpenReaderOnDataBase(sql, MyData) = 0 Then
+            If Me.OpenReaderOnDataBase(sql, MyData) = SqlState.ExecSqlOK Then
 
                 Do While MyData.Read()
 
@@ -312,7 +312,7 @@ Partial Public Class ClassBBlogger
 
             Dim MyData As OleDbDataReader = Nothing
 
-            If Me.OpenReaderOnDataBase(sql, MyData) = 0 Then
+            If Me.OpenReaderOnDataBase(sql, MyData) = SqlState.ExecSqlOK Then
 
                 If MyData.HasRows Then
 
@@ -350,7 +350,7 @@ Partial Public Class ClassBBlogger
 
         Try
 
-            If OpenConnToDBLog() = 0 Then
+            If OpenConnToDBLog() = SqlState.ExecSqlOK Then
 
                 Using ObjCmd As New OleDbCommand(ParQuery, ObjConDBLog)
                     Dim ObjData As New OleDbDataAdapter(ObjCmd)
@@ -383,7 +383,7 @@ Partial Public Class ClassBBlogger
                 strSql = "SELECT MIN([DATAUTC]),MAX([DATAUTC]) FROM mylog WHERE logname=" & CTsql(strLogName) & ""
             End If
 
-            If OpenConnToDBLog() = 0 Then
+            If OpenConnToDBLog() = SqlState.ExecSqlOK Then
                 Using ObjCmd As New OleDbCommand(strSql, ObjConDBLog)
                     Dim ObjData As New OleDbDataAdapter(ObjCmd)
                     ObjData.Fill(dtMyLogDate, "mylog")

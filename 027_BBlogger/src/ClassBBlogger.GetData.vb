@@ -103,7 +103,7 @@ Partial Public Class ClassBBlogger
             Dim objR As OleDbDataReader = Nothing
             Dim sql As String = ""
             sql = "select distinct nameom,qth,locator from mylog where callsign=" & CTsql(ParOm.CALLSIGN) & ""
-            If OpenReaderOnDataBase(sql, objR) = 0 Then
+            If OpenReaderOnDataBase(sql, objR) = SqlState.ExecSqlOK Then
                 If objR.HasRows Then
                     ' With several distinct rows the last one read wins. With none, ParOm keeps
                     ' its previous values. Appending "" turns DBNull into an empty string.
@@ -126,7 +126,7 @@ Partial Public Class ClassBBlogger
         Try
             Dim myQuery As String = "SELECT max(ID) as n FROM mylog"
             Dim objR As OleDbDataReader = Nothing
-            If OpenReaderOnDataBase(myQuery, objR) = 0 Then
+            If OpenReaderOnDataBase(myQuery, objR) = SqlState.ExecSqlOK Then
                 If objR.HasRows Then
                     Do While objR.Read
                         ' On an empty log max(ID) is DBNull and the conversion throws, so the
@@ -159,7 +159,7 @@ Partial Public Class ClassBBlogger
             mysql &= " logname=" & CTsql(VistaLogOM.LOGNAME)
             mysql &= " ORDER BY CALLSIGN asc"
             '
-            If OpenConnToDBLog() = 0 Then
+            If OpenConnToDBLog() = SqlState.ExecSqlOK Then
                 Using objs As New OleDbCommand(mysql, ObjConDBLog)
                     Dim Dad As New OleDbDataAdapter(objs)
                     Dim Ds As New DataSet
@@ -197,7 +197,7 @@ Partial Public Class ClassBBlogger
             ' so it must name an existing column. Only ParValue has its quotes doubled.
             MySelect &= String.Format(" WHERE {0} = '{1}'", ParRef, Replace(ParValue, "'", "''"))
             Try
-                If OpenReaderOnDataBase(MySelect, objR) = 0 Then
+                If OpenReaderOnDataBase(MySelect, objR) = SqlState.ExecSqlOK Then
                     Do While objR.Read
                         ' The call and log filter is applied while reading rather than in SQL,
                         ' ignoring case and surrounding spaces.
@@ -244,7 +244,7 @@ Partial Public Class ClassBBlogger
         Dim mReturn As DataTable = Nothing
         Try
             '
-            If OpenConnToDBLog() = 0 Then
+            If OpenConnToDBLog() = SqlState.ExecSqlOK Then
                 Dim Ds As New DataSet
                 Dim Dad As New OleDbDataAdapter(ParQuery, ObjConDBLog)
                 Dad.Fill(Ds, "mylog")
@@ -263,7 +263,7 @@ Partial Public Class ClassBBlogger
         Dim mReturn As New DataTable
         Try
             '
-            If OpenConnToDBLog() = 0 Then
+            If OpenConnToDBLog() = SqlState.ExecSqlOK Then
                 Using objs As New OleDbCommand(sqlQuery, ObjConDBLog)
                     Dim Dad As New OleDbDataAdapter(objs)
                     Dim Ds As New DataSet
@@ -353,7 +353,7 @@ Partial Public Class ClassBBlogger
             sql.Append("ORDER BY DATAUTC DESC")
             '
             Dim objR As OleDbDataReader = Nothing
-            If OpenReaderOnDataBase(sql.ToString(), objR) = 0 Then
+            If OpenReaderOnDataBase(sql.ToString(), objR) = SqlState.ExecSqlOK Then
                 mreturn.Load(objR)
             End If
             CloseDBLog()
@@ -462,7 +462,7 @@ sali:
             sql &= " ORDER BY DATAUTC DESC"
             '
             Dim objR As OleDbDataReader = Nothing
-            If OpenReaderOnDataBase(sql, objR) = 0 Then
+            If OpenReaderOnDataBase(sql, objR) = SqlState.ExecSqlOK Then
                 mreturn.Load(objR)
             End If
             CloseDBLog()

@@ -343,7 +343,7 @@ Partial Public Class ClassBBlogger
             Dim arrID As New ArrayList
             Dim arrCode As New ArrayList
             Dim arrData As New ArrayList
-            If OpenReaderOnDataBase(strSQL, MioReader) = 0 Then
+            If OpenReaderOnDataBase(strSQL, MioReader) = SqlState.ExecSqlOK Then
                 ' No rows means the entry is not in the log. That is reported to the caller as
                 ' ExecSqlError.
                 If MioReader.HasRows Then
@@ -389,7 +389,7 @@ Partial Public Class ClassBBlogger
             strSQL = "SELECT datautc,banda,id FROM mylog WHERE"
             strSQL &= " CALLSIGN=" & CTsql(ParQso.CALLSIGN) & " AND"
             strSQL &= " BANDA=" & CTsql(ParQso.BANDA)
-            If OpenReaderOnDataBase(strSQL, MioReader) = 0 Then
+            If OpenReaderOnDataBase(strSQL, MioReader) = SqlState.ExecSqlOK Then
                 If MioReader.HasRows Then
                     While MioReader.Read()
                         ' ID is overwritten by every row read, so when no day matches it holds the

@@ -40,7 +40,7 @@ Partial Public Class ClassBBlogger
                         End If
                         ' Every accepted DCI form normalises to "DCI-" plus five characters. A
                         ' GetTypeAward result of 0 is the only path that stores it.
-                        If REFERENCE.Length = 9 AndAlso award.GetTypeAward(REFERENCE, ClassAward.CUSTOMERaward.DCI) = 0 Then
+                        If REFERENCE.Length = 9 AndAlso award.GetTypeAward(REFERENCE, ClassAward.CUSTOMERaward.DCI) = SqlState.ExecSqlOK Then
                             q.REF_AWD.DCI = REFERENCE
                             q.REF_AWD.WAIP = award.GetItalianProvFromRef(ClassAward.tipoAward.DCI, q.REF_AWD.DCI)
                         End If
@@ -54,7 +54,7 @@ Partial Public Class ClassBBlogger
                         ElseIf splitted(xx).Trim.IndexOf("-") = -1 And splitted(xx).Trim.Length = 9 Then
                             REFERENCE = splitted(xx).Trim.Replace("DAI", "")
                         End If
-                        If REFERENCE.Length = 6 AndAlso award.GetTypeAward(REFERENCE, ClassAward.CUSTOMERaward.DAI) = 0 Then
+                        If REFERENCE.Length = 6 AndAlso award.GetTypeAward(REFERENCE, ClassAward.CUSTOMERaward.DAI) = SqlState.ExecSqlOK Then
                             q.REF_AWD.DAI = REFERENCE
                             q.REF_AWD.WAIP = award.GetItalianProvFromRef(ClassAward.tipoAward.DAI, q.REF_AWD.DAI)
                         End If
@@ -66,7 +66,7 @@ Partial Public Class ClassBBlogger
                             ' fails the length check.
                             REFERENCE = "DMI-" & splitted(xx).Substring(3)
                         End If
-                        If REFERENCE.Length = 8 AndAlso award.GetTypeAward(REFERENCE, ClassAward.CUSTOMERaward.DMI) = 0 Then
+                        If REFERENCE.Length = 8 AndAlso award.GetTypeAward(REFERENCE, ClassAward.CUSTOMERaward.DMI) = SqlState.ExecSqlOK Then
                             q.REF_AWD.DMI = REFERENCE
                             q.REF_AWD.WAIP = award.GetItalianProvFromRef(ClassAward.tipoAward.DMI, q.REF_AWD.DMI)
                         End If
@@ -91,7 +91,7 @@ Partial Public Class ClassBBlogger
                                 ' "AB123" becomes "AB-123", the six-character old form.
                                 REFERENCE = REFERENCE.Substring(0, 2) & "-" & REFERENCE.Substring(2)
                             End If
-                            If REFERENCE.Length = 6 AndAlso award.GetTypeAward(REFERENCE, ClassAward.CUSTOMERaward.IIA) = 0 Then
+                            If REFERENCE.Length = 6 AndAlso award.GetTypeAward(REFERENCE, ClassAward.CUSTOMERaward.IIA) = SqlState.ExecSqlOK Then
                                 q.REF_AWD.IIA = REFERENCE
                                 q.REF_AWD.WAIP = award.GetItalianProvFromRef(ClassAward.tipoAward.IIA, q.REF_AWD.IIA)
                                 ' Island references also set the IOTA reference on the contact,
@@ -105,7 +105,7 @@ Partial Public Class ClassBBlogger
                                         ' Val reads the leading digits after the letter, so an
                                         ' all-zero number or a tail that starts with a non-digit
                                         ' gives 0 and is rejected before the award lookup.
-                                        If Val(REFERENCE.Substring(1)) > 0 AndAlso award.GetTypeAward(REFERENCE, ClassAward.CUSTOMERaward.IIA_NEW) = 0 Then
+                                        If Val(REFERENCE.Substring(1)) > 0 AndAlso award.GetTypeAward(REFERENCE, ClassAward.CUSTOMERaward.IIA_NEW) = SqlState.ExecSqlOK Then
                                             q.REF_AWD.IIA_NEW = REFERENCE
                                             q.REF_AWD.WAIP = award.GetItalianProvFromRef(ClassAward.tipoAward.IIA_NEW, q.REF_AWD.IIA_NEW)
                                             q.IOTA_REF = award.GetIOTAbasedOnReference(ClassAward.CUSTOMERaward.IIA_NEW, q.REF_AWD.IIA_NEW)
@@ -130,7 +130,7 @@ Partial Public Class ClassBBlogger
                                 REFERENCE = REFERENCE.Substring(0, 3) & "-" & REFERENCE.Substring(3)
                             End If
                         End If
-                        If REFERENCE.Length >= 6 AndAlso award.GetTypeAward(REFERENCE, ClassAward.CUSTOMERaward.DLI) = 0 Then
+                        If REFERENCE.Length >= 6 AndAlso award.GetTypeAward(REFERENCE, ClassAward.CUSTOMERaward.DLI) = SqlState.ExecSqlOK Then
                             q.REF_AWD.DLI = REFERENCE
                             q.REF_AWD.WAIP = award.GetItalianProvFromRef(ClassAward.tipoAward.DLI, q.REF_AWD.DLI)
                         End If
@@ -170,7 +170,7 @@ Partial Public Class ClassBBlogger
                             REFERENCE = splitted(xx).Substring(0, 1)
                             Select Case REFERENCE
                                 Case "A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O", "P", "Q", "R", "S", "T", "U", "V", "W", "X", "Y"
-                                    If Val(splitted(xx).Substring(1)) > 0 AndAlso award.GetTypeAward(splitted(xx), ClassAward.CUSTOMERaward.IIA_NEW) = 0 Then
+                                    If Val(splitted(xx).Substring(1)) > 0 AndAlso award.GetTypeAward(splitted(xx), ClassAward.CUSTOMERaward.IIA_NEW) = SqlState.ExecSqlOK Then
                                         q.REF_AWD.IIA_NEW = splitted(xx)
                                         q.REF_AWD.WAIP = award.GetItalianProvFromRef(ClassAward.tipoAward.IIA_NEW, q.REF_AWD.IIA_NEW)
                                         q.IOTA_REF = award.GetIOTAbasedOnReference(ClassAward.CUSTOMERaward.IIA_NEW, q.REF_AWD.IIA_NEW)
@@ -206,7 +206,7 @@ Partial Public Class ClassBBlogger
                         ElseIf splitted(xx).Trim = "DCI" And splitted(xx + 1).Trim.Length = 5 Then
                             REFERENCE = "DCI-" & splitted(xx + 1).Trim
                         End If
-                        If REFERENCE.Length = 9 AndAlso award.GetTypeAward(REFERENCE, ClassAward.CUSTOMERaward.DCI) = 0 Then
+                        If REFERENCE.Length = 9 AndAlso award.GetTypeAward(REFERENCE, ClassAward.CUSTOMERaward.DCI) = SqlState.ExecSqlOK Then
                             q.REF_AWD.DCI = REFERENCE
                             q.REF_AWD.WAIP = award.GetItalianProvFromRef(ClassAward.tipoAward.DCI, q.REF_AWD.DCI)
                         End If

@@ -20,7 +20,7 @@ Partial Public Class ClassBBlogger
             Dim sqlstr As String
             sqlstr = "SELECT * FROM viste where logname=" & CTsql(ParNameLog) & ""
             Dim oSqlReader As System.Data.OleDb.OleDbDataReader = Nothing
-            If OpenReaderOnDataBase(sqlstr, oSqlReader) = 0 Then
+            If OpenReaderOnDataBase(sqlstr, oSqlReader) = SqlState.ExecSqlOK Then
                 If oSqlReader.HasRows Then
                     Dim ListaScore() As String = Nothing
                     ' If several rows share the log name, each row overwrites the previous one and
@@ -132,7 +132,7 @@ Partial Public Class ClassBBlogger
             ' MYCALL is cleared after the query text is built, so it stays empty when no row
             ' matches and signals that no operator was found.
             ParOM.MYCALL = ""
-            If OpenReaderOnDataBase(sqlstr, oSqlReader) = 0 Then
+            If OpenReaderOnDataBase(sqlstr, oSqlReader) = SqlState.ExecSqlOK Then
                 If oSqlReader.HasRows Then
                     Dim max As String
                     While oSqlReader.Read
@@ -196,7 +196,7 @@ Partial Public Class ClassBBlogger
                         Dim SqlComm As String = ""
                         SqlComm = "select distinct callsign from PREFERRED order by callsign asc"
                         Dim TbSql As System.Data.OleDb.OleDbDataReader = Nothing
-                        If OpenReaderOnDataBase(SqlComm, TbSql) = 0 Then
+                        If OpenReaderOnDataBase(SqlComm, TbSql) = SqlState.ExecSqlOK Then
                             If TbSql.HasRows Then
                                 While TbSql.Read
                                     ParOM.ListOfMyFriends.AddRange(New String() {CStr(TbSql("callsign"))})
@@ -224,7 +224,7 @@ Partial Public Class ClassBBlogger
             Dim sqlstr As String
             Dim oSqlReader As OleDbDataReader = Nothing
             sqlstr = "SELECT mycall FROM tabellauser"
-            If OpenReaderOnDataBase(sqlstr, oSqlReader) = 0 Then
+            If OpenReaderOnDataBase(sqlstr, oSqlReader) = SqlState.ExecSqlOK Then
                 'almeno un record presente
                 CheckOM = oSqlReader.HasRows
             End If
@@ -242,7 +242,7 @@ Partial Public Class ClassBBlogger
             Dim oSqlReader As OleDbDataReader = Nothing
             Dim sqlstr As String = String.Empty
             sqlstr = "SELECT id,logname FROM viste order by logname ASC"
-            If OpenReaderOnDataBase(sqlstr, oSqlReader) = 0 Then
+            If OpenReaderOnDataBase(sqlstr, oSqlReader) = SqlState.ExecSqlOK Then
                 If oSqlReader.HasRows Then
                     While oSqlReader.Read
                         If Not GetAllLogName.ContainsKey(oSqlReader.Item("ID")) Then

@@ -33,7 +33,7 @@ Partial Public Class ClassBBlogger
                 End If
                 ' Only a result of 0 lets the contact through. Any other value skips the reference
                 ' lookup, the insert and every upload.
-                If CheckDuplicateQso(DigitalQso) = 0 Then
+                If CheckDuplicateQso(DigitalQso) = SqlState.ExecSqlOK Then
                     ObjAward.GetAllReferenceOfThisCall(DigitalQso, False, Nothing, False, False, UsaQRZ, False)
                     ' QTH and name are filled from ObjOriginal only when the reference lookup left
                     ' them empty.
@@ -41,7 +41,7 @@ Partial Public Class ClassBBlogger
                     If DigitalQso.NAMEOM = "" Then DigitalQso.NAMEOM = ObjOriginal.NAMEOM
                     ' Every upload below runs only after the insert returns 0, so a service never
                     ' receives a contact that is missing from the local log.
-                    If WriteNewQso(DigitalQso, False, False, False) = 0 Then
+                    If WriteNewQso(DigitalQso, False, False, False) = SqlState.ExecSqlOK Then
                         MyLogger.RefreshLogAfterInsert(DigitalQso)
                         ' Each service needs its credentials plus its flag set to exactly "Y"; the
                         ' comparison is case-sensitive.
@@ -130,7 +130,7 @@ Partial Public Class ClassBBlogger
             ' At most one vintage entry per contact: an existing row is updated, otherwise a new
             ' one is inserted.
             strSql = "select * from dxcc_vintage where idqso=" & (ParQso.ID)
-            If OpenReaderOnDataBase(strSql, rs) = 0 Then
+            If OpenReaderOnDataBase(strSql, rs) = SqlState.ExecSqlOK Then
                 If rs.HasRows Then
                     Call UpdateVintage(ParQso, CountryVintage)
                 Else
@@ -226,7 +226,7 @@ Partial Public Class ClassBBlogger
 
             strSql = "select country from dxcc_vintage where idqso=" & (ParID)
             strSql = strSql & " and datautc=" & DTsql(ParData)
-            If OpenReaderOnDataBase(strSql, rs) = 0 Then
+            If OpenReaderOnDataBase(strSql, rs) = SqlState.ExecSqlOK Then
                 While rs.Read
                     result = CStr(rs("country"))
                 End While
@@ -250,7 +250,7 @@ Partial Public Class ClassBBlogger
             Dim strSql As String = String.Empty
             Dim rs As OleDb.OleDbDataReader = Nothing
             strSql = "select modo,wac,codedxcc from mylog where id=" & ParQso.ID
-            If OpenReaderOnDataBase(strSql, rs) = 0 Then
+            If OpenReaderOnDataBase(strSql, rs) = SqlState.ExecSqlOK Then
                 If rs.HasRows Then
                     While rs.Read
                         ParQso.WAC = CStr(rs("wac"))
@@ -278,7 +278,7 @@ Partial Public Class ClassBBlogger
 
             total = ParCalls & ";" & ParPoints
             strSql = "UPDATE viste SET columns= " & CTsql(total) & " WHERE ID=" & VistaLogOM.ID
-            If ExecSqlOnDBLog(strSql) = 0 Then
+            If ExecSqlOnDBLog(strSql) = SqlState.ExecSqlOK Then
                 Return True
             End If
         Catch ex As Exception
@@ -292,7 +292,7 @@ Partial Public Class ClassBBlogger
     ''' </summary>
     Public Sub CountUniqueCallsingInLog(ByRef ParExpScore As ExpScore)
         Try
-            If OpenConnToDBLog() = 0 Then
+            If OpenConnToDBLog() = SqlState.ExecSqlOK Then
                 Dim strSql As String = ""
                 Dim dt As DataTable
                 ' With OnlyTotalCalls only TotalQSOs is set, counting each callsign once across

@@ -252,7 +252,7 @@ Partial Public Class ClassBBlogger
                                     ' Applied only when ClearQSO left the operator empty.
                                     If String.IsNullOrWhiteSpace(AdifRec.Operatore) Then AdifRec.Operatore = ParLog.MYCALL
 
-                                    If WriteNewQsoFromAdif(AdifRec, False, False, False) = 0 Then
+                                    If WriteNewQsoFromAdif(AdifRec, False, False, False) = SqlState.ExecSqlOK Then
                                         ReadFromDM780_OLD += 1
                                     End If
                                 End If
@@ -400,7 +400,7 @@ Partial Public Class ClassBBlogger
                                     End If
                                     If String.IsNullOrWhiteSpace(AdifRec.Operatore) Then AdifRec.Operatore = ParLog.MYCALL
 
-                                    If WriteNewQsoFromAdif(AdifRec, False, False, False) = 0 Then
+                                    If WriteNewQsoFromAdif(AdifRec, False, False, False) = SqlState.ExecSqlOK Then
                                         ReadFromDM780_NEW += 1
                                     End If
                                 End If

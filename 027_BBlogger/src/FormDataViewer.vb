@@ -170,7 +170,7 @@ Public Class FormDataViewer
 
       ' Only a result of 0 loads anything. Any other result leaves the grid hidden and the find
       ' button disabled.
-      If newdb.OpenConnToDBAward(x) = 0 Then
+      If newdb.OpenConnToDBAward(x) = ClassBBlogger.SqlState.ExecSqlOK Then
         Dim ds As DataSet = New DataSet
         MyBindingSource = New BindingSource
         ' QueryDatabase also sets which find items are visible, so calling it here keeps the menu

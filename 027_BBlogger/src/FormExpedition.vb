@@ -470,7 +470,7 @@ Public Class FormExpedition
                 ' back.
                 ScriviFileIniBBlogger("MainConfiguration", "QsoDefaultBand", CmbBanda.Text)
                 ScriviFileIniBBlogger("MainConfiguration", "QsoDefaultMode", CmbModo.Text)
-                If BBL.WriteNewQso(myQso, False, False, False) = 0 Then
+                If BBL.WriteNewQso(myQso, False, False, False) = SqlState.ExecSqlOK Then
                     ' Uploads and the grid update run only when WriteNewQso has set an ID. The
                     ' score is updated and the form cleared on any 0 return.
                     If myQso.ID > 0 Then

@@ -250,7 +250,7 @@ Public Class FormFilter
       If MsgBox(BBL.GetResource("String12") & Space(1) & CmbLogSource.Text & Space(1) & " in " & Space(1) & CmbLogDest.Text, MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
          ' Only a result of 0 counts as success, and ReloadLog is raised only then. The form
          ' closes in every case, including on No.
-         If BBL.ImportaLogLog(CmbLogSource.Text, CmbLogDest.Text, CheckDelOldLog.Checked, CheckComment.Checked) = 0 Then
+         If BBL.ImportaLogLog(CmbLogSource.Text, CmbLogDest.Text, CheckDelOldLog.Checked, CheckComment.Checked) = ClassBBlogger.SqlState.ExecSqlOK Then
             MsgBox(BBL.GetResource("StringSuccesso"), MsgBoxStyle.Information)
             RaiseEvent ReloadLog()
          End If

@@ -398,7 +398,7 @@ Partial Public Class FormGestioneAward
 
                 ' Only a return of 0 is taken as success. Only then is the button hidden and the
                 ' table recomputed; otherwise the screen stays as it was.
-                If BBL.ExecSqlOnDBLog(sqlString) = 0 Then
+                If BBL.ExecSqlOnDBLog(sqlString) = ClassBBlogger.SqlState.ExecSqlOK Then
                     BtnResetCredit.Visible = False
                     CalcolaAward()
                 End If

@@ -98,7 +98,7 @@ Public Class FormNodeCluster
         sql &= "'" & SqlText(NODO.typeN) & "')"
 
         ' A non-zero result keeps the dialog open with the entered values.
-        If BBL.ExecSqlOnDBLog(sql) <> 0 Then
+        If BBL.ExecSqlOnDBLog(sql) <> ClassBBlogger.SqlState.ExecSqlOK Then
             MsgBox(BBL.GetResource("String23"), vbExclamation)
         Else
             Me.Close()

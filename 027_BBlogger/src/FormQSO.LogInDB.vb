@@ -141,7 +141,7 @@ Partial Public Class FormQSO
                 ScriviFileIniBBlogger("MainConfiguration", "QsoDefaultBand", CmbBanda.Text)
                 ScriviFileIniBBlogger("MainConfiguration", "QsoDefaultMode", CmbModo.Text)
                 ' save qso
-                If BBL.WriteNewQso(newqso, False, False, False) = 0 Then
+                If BBL.WriteNewQso(newqso, False, False, False) = SqlState.ExecSqlOK Then
                     ' Uploads only run once the new record has an ID.
                     If newqso.ID > 0 Then
                         ' ==================================== INVIO DATI A HRDLOG

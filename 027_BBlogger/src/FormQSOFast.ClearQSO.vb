@@ -235,7 +235,7 @@ Partial Public Class FormQSOFast
             stringa_query &= String.Format(" Year(DATAUTC) = {0} AND Month(DATAUTC) = {1} AND Day(DATAUTC) = {2} AND Hour(DATAUTC) = {3} AND Minute(DATAUTC) = {4};",
                                            dataora.Year, dataora.Month, dataora.Day, dataora.Hour, dataora.Minute)
 
-            If BBL.OpenReaderOnDataBase(stringa_query, reader) = 0 Then
+            If BBL.OpenReaderOnDataBase(stringa_query, reader) = ClassBBlogger.SqlState.ExecSqlOK Then
                 If reader.HasRows Then
                     'Duplicazione QSO
 

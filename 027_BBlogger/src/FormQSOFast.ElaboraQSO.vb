@@ -135,7 +135,7 @@ Partial Public Class FormQSOFast
             sqlinsert = sqlinsert & CStr(q.LogOnline) & ")"
             ' A non-zero result is treated as failure and retried once after half a second. The
             ' second result is not checked.
-            If ExecSqlOnDBLog(sqlinsert) <> 0 Then
+            If ExecSqlOnDBLog(sqlinsert) <> ClassBBlogger.SqlState.ExecSqlOK Then
                 Thread.Sleep(500)
                 ExecSqlOnDBLog(sqlinsert)
             End If

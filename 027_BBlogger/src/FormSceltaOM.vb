@@ -16,7 +16,7 @@ Public Class FormSceltaOM
             Me.Text = BBL.GetResource("String204")              'Scegliere il Call User
             Dim tbs As OleDbDataReader = Nothing
             Dim sqlr As String = "SELECT distinct mycall FROM tabellauser order by mycall asc"
-            If BBL.OpenReaderOnDataBase(sqlr, tbs) = 0 Then
+            If BBL.OpenReaderOnDataBase(sqlr, tbs) = ClassBBlogger.SqlState.ExecSqlOK Then
                 If tbs.HasRows Then
                     While tbs.Read
                         ' Appending "" turns a DBNull callsign into an empty string, so null and

@@ -522,7 +522,7 @@ Partial Public Class FormSwl
                 Select Case BBL.CheckDuplicateHrd(objQso)
                     ' 0 means no duplicate; any other result leaves the form as it is and returns
                     ' False.
-                    Case 0
+                    Case ClassBBlogger.SqlState.ExecSqlOK
                         BBL.WriteNewQso(objQso, False, False, False)
 
                     Case Else

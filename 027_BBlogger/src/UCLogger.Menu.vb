@@ -114,7 +114,7 @@ Partial Public Class UCLogger
                         ' The grid cells are patched only when ExecSqlOnDBLog returns 0. Each cell
                         ' has its own Try, so a hidden or missing column does not block the
                         ' others.
-                        If BBL.ExecSqlOnDBLog(ist) = 0 Then
+                        If BBL.ExecSqlOnDBLog(ist) = ClassBBlogger.SqlState.ExecSqlOK Then
                             Try
                                 riga.Cells("nameom").Value = RetOM.NAMEOM
                             Catch ex As Exception

@@ -52,7 +52,7 @@ Public Class UCapplied
             sSql &= " eqsl.lotwqslr='Y'"
 
             Dim oReader As OleDb.OleDbDataReader = Nothing
-            If BBL.OpenReaderOnDataBase(sSql, oReader) = 0 Then
+            If BBL.OpenReaderOnDataBase(sSql, oReader) = ClassBBlogger.SqlState.ExecSqlOK Then
                 If oReader.HasRows Then
                     sCall = CheckStringLength("CALLSIGN", 15)
                     sOutput = "QSO DATE" & vbTab & vbTab & sCall & vbTab

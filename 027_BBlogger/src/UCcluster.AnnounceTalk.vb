@@ -755,7 +755,7 @@ Partial Public Class UCcluster
             WhereClause &= " MYCALL=" & CTsql(VistaLogOM.MYCALL) & " AND"
             WhereClause &= " LOGNAME = " & CTsql(VistaLogOM.LOGNAME)
             ' The result is filled only when OpenReaderDBcluster returns 0.
-            If OpenReaderDBcluster(WhereClause, reader) = 0 Then
+            If OpenReaderDBcluster(WhereClause, reader) = SqlState.ExecSqlOK Then
                 If reader.HasRows Then
                     While reader.Read
                         If reader("BANDA") = szBand Then

@@ -181,7 +181,7 @@ Partial Public Class UCcluster
             ' year ends up as the year of the most recent contact on this band.
             sSql &= " order by datautc asc"
 
-            If OpenReaderDBcluster(sSql, oReaderdxccnotconfirmedcluster) = 0 Then
+            If OpenReaderDBcluster(sSql, oReaderdxccnotconfirmedcluster) = ClassBBlogger.SqlState.ExecSqlOK Then
                 ' No rows means the country was never worked on this band, so no message is set
                 ' and the case is left to CheckForNewOneDXCC.
                 If oReaderdxccnotconfirmedcluster.HasRows Then

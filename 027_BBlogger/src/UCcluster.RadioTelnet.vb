@@ -26,7 +26,7 @@ Partial Public Class UCcluster
                 Dim selSQL As String = ""
                 Dim dbRead As OleDbDataReader = Nothing
                 selSQL = "SELECT * FROM packetcluster where pname=" & CTsql(ParName) & ""
-                If OpenReaderDBcluster(selSQL, dbRead) = 0 Then
+                If OpenReaderDBcluster(selSQL, dbRead) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If dbRead.HasRows Then
                         While dbRead.Read
                             With CurrentNodePacket
@@ -62,7 +62,7 @@ Partial Public Class UCcluster
             Dim dbRead As OleDbDataReader = Nothing
             Dim selSQL As String = ""
             selSQL = "SELECT * FROM packetcluster order by pname asc"
-            If OpenReaderDBcluster(selSQL, dbRead) = 0 Then
+            If OpenReaderDBcluster(selSQL, dbRead) = ClassBBlogger.SqlState.ExecSqlOK Then
                 If dbRead.HasRows Then
                     While dbRead.Read
                         ' Types "T" and "C" go to the telnet list. Every other type, including
