@@ -470,7 +470,7 @@ Public Class FormExpedition
                 ' back.
                 ScriviFileIniBBlogger("MainConfiguration", "QsoDefaultBand", CmbBanda.Text)
                 ScriviFileIniBBlogger("MainConfiguration", "QsoDefaultMode", CmbModo.Text)
-                If BBL.WriteNewQso(myQso, False, False, False) = 0 Then
+                If BBL.WriteNewQso(myQso, False, False, False) = SqlState.ExecSqlOK Then
                     ' Uploads and the grid update run only when WriteNewQso has set an ID. The
                     ' score is updated and the form cleared on any 0 return.
                     If myQso.ID > 0 Then
@@ -490,7 +490,7 @@ Public Class FormExpedition
                         If Not VistaLogOM.EQSLPSW = "" And Not VistaLogOM.EQSLUSER = "" And VistaLogOM.UsaEQSLLOG = "Y" Then
                             ' A 0 return means the eQSL upload succeeded. Only then is the sent
                             ' flag set to "Y" and stored in the database.
-                            If ClassWeb.InvioDatiEQSL(myQso, TextComment.Text, False) = 0 Then
+                            If ClassWeb.InvioDatiEQSL(myQso, TextComment.Text, False) = invioRet.INVIATO Then
                                 myQso.eQsls = "Y"
                                 BBL.Aggiornamento_EQSL_LOTW(True, True, myQso.ID, "Y", "N", "", "", False, "N", #1/1/1900#, #1/1/1900#, True)
                             End If

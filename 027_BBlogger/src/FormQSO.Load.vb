@@ -17,16 +17,16 @@ Partial Public Class FormQSO
                 Dim ParValue As Integer
                 Select Case nIDproc
 
-                    Case 0
+                    Case WM_GETFREQUENCY
                         param = m.LParam
-                        ParValue = CInt(param.ToInt32)
+                        ParValue = param.ToInt32
                         If ParValue > 0 Then
                             TraslateFreqBKT(ParValue)
                         End If
 
-                    Case 2
+                    Case WM_GETMODE
                         param = m.LParam
-                        Dim ParModo As Integer = CInt(param.ToInt32)
+                        Dim ParModo As Integer = param.ToInt32
                         If ParModo > 0 Then
                             TraslateModeBKT(ParModo)
                         End If
@@ -465,10 +465,10 @@ Partial Public Class FormQSO
         TextCall.Font = New Font(BBL.MyFont.FontFamily, TextCall.Font.Size, TextCall.Font.Style)
         TextManager.Font = New Font(BBL.MyFont.FontFamily, TextManager.Font.Size, TextManager.Font.Style)
         TextCall.Select()
-        Dim aaa As String = "Alt + Enter = Qrz.com" & vbCrLf &
+        Dim testoTooltip As String = "Alt + Enter = Qrz.com" & vbCrLf &
           "Shift + Enter = HamQth.com" & vbCrLf &
           "Ctrl + Enter = MyCallbook"
-        ToolTip1.SetToolTip(TextCall, aaa)
+        ToolTip1.SetToolTip(TextCall, testoTooltip)
         '------------------------------------
         Try
             ' An empty key splits into one element, so a missing setting falls back to a centred
