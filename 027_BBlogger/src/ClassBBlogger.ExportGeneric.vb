@@ -253,13 +253,13 @@ Partial Public Class ClassBBlogger
                         ' When OPERATOR is empty, the log's own call is used instead.
                         ' STATION_CALLSIGN below is always the log's call, whoever the operator
                         ' was.
-                        If String.IsNullOrWhiteSpace(dr("OPERATOR")) Then ' fix jira issues 28
+                        If String.IsNullOrWhiteSpace(dr("OPERATOR")) Then
                             sb.AppendLine("<OPERATOR:" & ParLog.MYCALL.ToString.Length & ">" & ParLog.MYCALL)
                         Else
                             sb.AppendLine("<OPERATOR:" & dr("OPERATOR").Length & ">" & dr("OPERATOR"))
                         End If
 
-                        sb.AppendLine("<STATION_CALLSIGN:" & ParLog.MYCALL.ToString.Length & ">" & ParLog.MYCALL) ' Not mycall of operator! jira issues 28
+                        sb.AppendLine("<STATION_CALLSIGN:" & ParLog.MYCALL.ToString.Length & ">" & ParLog.MYCALL) ' Not mycall of operator!
                         ' A locator stored on the contact takes precedence over the log's locator.
                         If dr("MyLocator") & "" <> "" Then
                             sb.AppendLine("<MY_GRIDSQUARE:" & dr("MyLocator").Length & ">" & dr("MyLocator"))
