@@ -125,6 +125,12 @@ namespace LogOM.Controls.Tests
                 grid.RefreshCompletedEvent += () => done = true;
                 form.Controls.Add(grid);
                 form.Show();
+                // Handle the window events already waiting for this thread (this form's, and those that
+                // earlier tests' windows left unhandled) before the load starts. Mono reads them all at
+                // once into the queue that also takes the loader's row reports and its completion, and
+                // when that queue has to grow it can put the waiting messages out of order: a later row
+                // then comes first, and RefreshCompletedEvent before the last row.
+                for (int i = 0; i < 10; i++) { Application.DoEvents(); System.Threading.Thread.Sleep(10); }
                 grid.Update(log);
                 for (int i = 0; i < 500 && !done; i++) { Application.DoEvents(); System.Threading.Thread.Sleep(10); }
                 var rows = ((DataGridView)grid.Controls.Find("dataGridViewMain", true)[0]).Rows;
