@@ -31,18 +31,15 @@ public class BackupTests
         return bb;
     }
 
-    [Fact]
-    public void Backup_ZipsDatabaseSettingsAndFolders_AndSavesChoicesInIni()
+    // Runs the backup window as BBlogger starts it (Backup "<db dir>" "<dest zip>" "<BBlogger dir>" "0") and presses
+    // Start; ends when the window has closed.
+    static void RunBackup(string bb, string zipPath)
     {
-        string bb = MakeProgramFolder();
-        string dest = bb + "_BKP";
-        string zipPath = Path.Combine(dest, "Log_1.zip");
         Exception error = null;
         var ui = new Thread(() =>
         {
             try
             {
-                // As BBlogger starts it: Backup "<db dir>" "<dest zip>" "<BBlogger dir>" "0"
                 var form = new BackupRestore.Backup("Backup", Path.Combine(bb, "FilesDataBase"), zipPath, bb, "0");
                 form.Shown += (s, e) => typeof(BackupRestore.Backup).GetMethod("btnStart_Click", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(form, new object[] { null, EventArgs.Empty });
                 // Application.Exit on the backup's worker thread posts its quit to the process's first UI thread, here maybe
@@ -53,11 +50,20 @@ public class BackupTests
                 Application.Run(form);
             }
             catch (Exception ex) { error = ex; }
-        });
+        }) { IsBackground = true };
         ui.SetApartmentState(ApartmentState.STA);
         ui.Start();
         Assert.True(ui.Join(TimeSpan.FromSeconds(60)), "backup did not finish");
         Assert.Null(error);
+    }
+
+    [Fact]
+    public void Backup_ZipsDatabaseSettingsAndFolders_AndSavesChoicesInIni()
+    {
+        string bb = MakeProgramFolder();
+        string dest = bb + "_BKP";
+        string zipPath = Path.Combine(dest, "Log_1.zip");
+        RunBackup(bb, zipPath);
 
         using (var zip = ZipFile.Read(zipPath))
         {
@@ -87,24 +93,7 @@ public class BackupTests
         File.Delete(Path.Combine(bb, "Satlist.txt"));
         string dest = bb + "_BKP";
         string zipPath = Path.Combine(dest, "Log_1.zip");
-        Exception error = null;
-        var ui = new Thread(() =>
-        {
-            try
-            {
-                var form = new BackupRestore.Backup("Backup", Path.Combine(bb, "FilesDataBase"), zipPath, bb, "0");
-                form.Shown += (s, e) => typeof(BackupRestore.Backup).GetMethod("btnStart_Click", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(form, new object[] { null, EventArgs.Empty });
-                var wake = new Control();
-                wake.CreateControl();
-                form.Disposed += (s, e) => wake.BeginInvoke(new Action(Application.ExitThread));
-                Application.Run(form);
-            }
-            catch (Exception ex) { error = ex; }
-        }) { IsBackground = true };
-        ui.SetApartmentState(ApartmentState.STA);
-        ui.Start();
-        Assert.True(ui.Join(TimeSpan.FromSeconds(60)), "backup did not finish");
-        Assert.Null(error);
+        RunBackup(bb, zipPath);
 
         using (var zip = ZipFile.Read(zipPath))
         {

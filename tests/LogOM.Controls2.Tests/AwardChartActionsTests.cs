@@ -13,20 +13,10 @@ namespace LogOM.Controls2.Tests
         // Each test sets a log database of its own; the tests run after these find none.
         public void Dispose() { LogOM.BL.DatabaseManagement.CurrentDatabase = null; }
 
-        // A log database of the host's own: answers with all its QSOs, or those of the DXCC asked
-        // for, and keeps what it is given to save.
-        private class LogDatabase : LogOM.BL.SQLiteDatabaseManagement
+        // The award tests' log database, which also keeps what it is given to save.
+        private class LogDatabase : AwardGridAndContactsTests.LogDatabase
         {
-            public Log Qsos = new Log();
             public readonly List<QSO> Saved = new List<QSO>();
-            public override Log GetLog(QueryParameters parameters)
-            {
-                var log = new Log();
-                foreach (QSO q in Qsos)
-                    if (parameters.Cast<QueryParameter>().All(p => p.TableColumn != "dxcc" || p.ParamValue == q.Dxcc)) log.Add(q);
-                return log;
-            }
-            public override Log GetLog(QueryParameters parameters, int items) { return GetLog(parameters); }
             public override void SaveQso(QSO qso) { Saved.Add(qso); }
             public override int SaveLog(Log log) { Saved.AddRange(log.Cast<QSO>().Where(q => q.Dirty)); return log.Count; }
         }

@@ -10,7 +10,7 @@ namespace LogOM.Controls2.Tests
     public class AwardGridAndContactsTests
     {
         // A log database of the host's own: answers with its QSOs of the DXCC asked for.
-        private class LogDatabase : LogOM.BL.SQLiteDatabaseManagement
+        internal class LogDatabase : LogOM.BL.SQLiteDatabaseManagement
         {
             public Log Qsos = new Log();
             public override Log GetLog(QueryParameters parameters)

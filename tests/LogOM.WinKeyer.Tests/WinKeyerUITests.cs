@@ -22,24 +22,8 @@ namespace LogOM.WinKeyer.Tests
         [Fact]
         public void ConnectSetSpeedAndSendText()
         {
-            string dir = Path.Combine(Path.GetTempPath(), "wk" + Guid.NewGuid().ToString("N"));
-            Directory.CreateDirectory(dir);
-            string port = Path.Combine(dir, "ttyWK0"), recv = Path.Combine(dir, "recv.bin");
-            string sim = Path.Combine(Path.GetDirectoryName(typeof(WinKeyerUITests).Assembly.Location), "WinKeyerSim.exe");
-            var socat = Process.Start(new ProcessStartInfo("socat", "PTY,link=" + port + ",rawer EXEC:\"mono " + sim + " " + recv + "\"") { UseShellExecute = false });
-            mono_dllmap_insert(IntPtr.Zero, "MonoPosixHelper", "set_signal", Path.Combine(Path.GetDirectoryName(sim), "libptysignals.so"), "set_signal");
-            var ui = new WinKeyerUI();
-            try
+            Connected((ui, recv) =>
             {
-                Wait(() => File.Exists(port) && File.Exists(recv));
-                ui.Show();
-                var portList = (ComboBox)ui.Controls.Find("cbCommPort", true)[0];
-                portList.Items.Add(port);
-                portList.SelectedItem = port;
-                WaitForEarlierKeyerWorkers();
-                ((Button)ui.Controls.Find("btnConnect", true)[0]).PerformClick();
-                Assert.True(LogOM.Storage.Storage.WinKeyerOpen);
-
                 ((NumericUpDown)ui.Controls.Find("Wpm", true)[0]).Value = 27;
                 ui.Controls.Find("button", true)[0].Text = "cq test";
                 ((Button)ui.Controls.Find("btnSend", true)[0]).PerformClick();
@@ -50,21 +34,31 @@ namespace LogOM.WinKeyer.Tests
                 Assert.Contains("00-04-55", got);   // echo test before the version request
                 Assert.Contains("02-1B", got);      // speed command, 27 wpm
                 WaitForEchoInHistory(ui, history);
-                ((Button)ui.Controls.Find("btnClose", true)[0]).PerformClick();
-                Assert.False(LogOM.Storage.Storage.WinKeyerOpen);
-            }
-            finally
-            {
-                ui.Dispose();
-                if (!socat.HasExited) socat.Kill();
-                Directory.Delete(dir, true);
-            }
+            });
+            Assert.False(LogOM.Storage.Storage.WinKeyerOpen);
         }
 
         // The <SNT> macro token sends the report given to the station (RST_SENT), not the one
         // received from it.
         [Fact]
         public void SentReportTokenSendsTheSentReport()
+        {
+            Connected((ui, recv) =>
+            {
+                ((RSTUserControl.RSTUserControl)ui.Controls.Find("RST_SENT", true)[0]).SetValue("579");
+                ((RSTUserControl.RSTUserControl)ui.Controls.Find("RST_RCVD", true)[0]).SetValue("559");
+                ui.Controls.Find("button", true)[0].Text = "ur <snt>";
+                ((Button)ui.Controls.Find("btnSend", true)[0]).PerformClick();
+                int history = History(ui).Items.Count;
+
+                Wait(() => Encoding.ASCII.GetString(Read(recv)).Contains("UR 579"));
+                WaitForEchoInHistory(ui, history);
+            });
+        }
+
+        // Shows the keyer window connected to a new stand-in keyer, runs the test's part with the
+        // window and the file of the bytes the stand-in received, then closes the keyer.
+        private static void Connected(Action<WinKeyerUI, string> test)
         {
             string dir = Path.Combine(Path.GetTempPath(), "wk" + Guid.NewGuid().ToString("N"));
             Directory.CreateDirectory(dir);
@@ -84,14 +78,7 @@ namespace LogOM.WinKeyer.Tests
                 ((Button)ui.Controls.Find("btnConnect", true)[0]).PerformClick();
                 Assert.True(LogOM.Storage.Storage.WinKeyerOpen);
 
-                ((RSTUserControl.RSTUserControl)ui.Controls.Find("RST_SENT", true)[0]).SetValue("579");
-                ((RSTUserControl.RSTUserControl)ui.Controls.Find("RST_RCVD", true)[0]).SetValue("559");
-                ui.Controls.Find("button", true)[0].Text = "ur <snt>";
-                ((Button)ui.Controls.Find("btnSend", true)[0]).PerformClick();
-                int history = History(ui).Items.Count;
-
-                Wait(() => Encoding.ASCII.GetString(Read(recv)).Contains("UR 579"));
-                WaitForEchoInHistory(ui, history);
+                test(ui, recv);
                 ((Button)ui.Controls.Find("btnClose", true)[0]).PerformClick();
             }
             finally
