@@ -190,6 +190,8 @@ Public Class ClassBBloggerUpd
                 Using CmdInsert As New OleDb.OleDbCommand(ParSql, ObjConDBLog)
                     CmdInsert.ExecuteNonQuery()
                 End Using
+            Else
+                ExecSqlOnDBLog = SqlState.ExecSqlError
             End If
         Catch ex As Exception
             ExecSqlOnDBLog = SqlState.ExecSqlError
@@ -376,6 +378,7 @@ Public Class ClassBBloggerUpd
                     End While
                 End If
             End If
+            If myReader IsNot Nothing Then myReader.Close()
             myReader = Nothing
         Catch ex As Exception
 
@@ -450,6 +453,7 @@ Public Class ClassBBloggerUpd
                     ExecSqlOnDBLog(Sql)
                 End If
             End If
+            If myReader IsNot Nothing Then myReader.Close()
             myReader = Nothing
         Catch ex As Exception
 
@@ -463,18 +467,23 @@ Public Class ClassBBloggerUpd
         UploadInfo = ""
         Try
             If ReteDisponibile() Then
-                Dim contenuto As System.IO.Stream
-                Dim lettore As System.IO.StreamReader
+                Dim contenuto As System.IO.Stream = Nothing
+                Dim lettore As System.IO.StreamReader = Nothing
                 Dim risultato As String
                 Dim urlaggiorna As String = My.Settings.UpdateListUrl
                 Dim client As New System.Net.WebClient()
-                contenuto = client.OpenRead(urlaggiorna)
-                lettore = New System.IO.StreamReader(contenuto)
-                risultato = lettore.ReadToEnd()
-                contenuto.Close()
-                lettore.Close()
-                UploadInfo = risultato
-                client.Dispose()
+                Try
+                    contenuto = client.OpenRead(urlaggiorna)
+                    lettore = New System.IO.StreamReader(contenuto)
+                    risultato = lettore.ReadToEnd()
+                    contenuto.Close()
+                    lettore.Close()
+                    UploadInfo = risultato
+                Finally
+                    If lettore IsNot Nothing Then lettore.Close()
+                    If contenuto IsNot Nothing Then contenuto.Close()
+                    client.Dispose()
+                End Try
             End If
         Catch ex As Exception
         End Try
