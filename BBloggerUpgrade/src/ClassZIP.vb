@@ -48,6 +48,7 @@ Public Class ClassZIP
                 End Using
             End Using
             RaiseEvent unzipComplete()
+            Return True
         Catch ex As Exception
         End Try
     End Function
@@ -59,30 +60,32 @@ Public Class ClassZIP
             ' FileZipped = "C:\temp\Documento.zip"
 
             Dim Crc32 As New ICSharpCode.SharpZipLib.Checksum.Crc32()
-            Dim fs As FileStream = File.OpenRead(FileToZip)
-            Using s As New ZipOutputStream(File.Create(FileZipped))
-                ' The whole file is read into a single array. For an empty file the upper bound is
-                ' -1, which gives a zero-length array and an empty entry.
-                Dim buffer(fs.Length - 1) As Byte
-                fs.Read(buffer, 0, buffer.Length)
-                ' The entry keeps only the file name, so no folder structure goes into the
-                ' archive.
-                Dim entry As ZipEntry = New ZipEntry(Path.GetFileName(FileToZip))
-                entry.DateTime = DateTime.Now
-                entry.Size = fs.Length
-                fs.Close()
-                ' Size and Crc must be set before PutNextEntry, because the entry header is
-                ' written from them.
-                Crc32.Reset()
-                Crc32.Update(buffer)
-                entry.Crc = Crc32.Value
-                s.PutNextEntry(entry)
-                s.Write(buffer, 0, buffer.Length)
-                s.Finish()
-                s.Close()
-                ' zipComplete is raised only after Finish, so the archive is complete when
-                ' listeners run. Any failure skips the event silently.
-                RaiseEvent zipComplete()
+            Using fs As FileStream = File.OpenRead(FileToZip)
+                Using s As New ZipOutputStream(File.Create(FileZipped))
+                    ' The whole file is read into a single array. For an empty file the upper bound is
+                    ' -1, which gives a zero-length array and an empty entry.
+                    Dim buffer(fs.Length - 1) As Byte
+                    fs.Read(buffer, 0, buffer.Length)
+                    ' The entry keeps only the file name, so no folder structure goes into the
+                    ' archive.
+                    Dim entry As ZipEntry = New ZipEntry(Path.GetFileName(FileToZip))
+                    entry.DateTime = DateTime.Now
+                    entry.Size = fs.Length
+                    fs.Close()
+                    ' Size and Crc must be set before PutNextEntry, because the entry header is
+                    ' written from them.
+                    Crc32.Reset()
+                    Crc32.Update(buffer)
+                    entry.Crc = Crc32.Value
+                    s.PutNextEntry(entry)
+                    s.Write(buffer, 0, buffer.Length)
+                    s.Finish()
+                    s.Close()
+                    ' zipComplete is raised only after Finish, so the archive is complete when
+                    ' listeners run. Any failure skips the event silently.
+                    RaiseEvent zipComplete()
+                    Return True
+                End Using
             End Using
         Catch ex As Exception
         End Try
