@@ -12,6 +12,7 @@ Public Class FormAutoDownload
     Private BBLupgrade As ClassBBloggerUpd
     Private FileAggiornati As Boolean
     Private inProgress As Boolean
+    Private ChiudiAlTermine As Boolean
 
     Public Structure DBfile
         Dim fileName As String
@@ -37,6 +38,11 @@ Public Class FormAutoDownload
                 End While
             End If
         Next
+        If ChiudiAlTermine Then
+            'BBlogger è stato sostituito: mostro gli aggiornamenti fatti e chiudo.
+            MsgBox(String.Join(vbCrLf, Me.ListBox1.Items.Cast(Of Object)()), MsgBoxStyle.Information)
+            End
+        End If
         Me.Timer1.Start()
 
         BtnOk.Enabled = True
@@ -76,15 +82,15 @@ Public Class FormAutoDownload
                             strAssemblyNameParts = Astmp.FullName.Split(",")
                             NVers = strAssemblyNameParts(1).Replace("Version=", "").Trim
 
-                            Dim iAB As Int16
-                            Dim iDB As Int16
+                            Dim iAB As Long
+                            Dim iDB As Long
 
                             iAB = Val(NVers.Replace(".", ""))
                             iDB = Val(dataFileDB)
 
                             If iDB > iAB Then
                                 df.IsUpgrade = True
-                                df.fileName = "File BBLogger <" & CInt(iDB) & "> " & BBLupgrade.GetResource("StringFileavl") & " : " & nomeFile
+                                df.fileName = "File BBLogger <" & CLng(iDB) & "> " & BBLupgrade.GetResource("StringFileavl") & " : " & nomeFile
                             End If
                         Else
                             df.IsUpgrade = True
@@ -374,7 +380,7 @@ Public Class FormAutoDownload
                 File.Delete(ris)
             Next
             If nomeDB = "BBLOGGER" Then
-                End
+                ChiudiAlTermine = True
             End If
             'Aggiornamento del programma bblogger è terminato lo chiudo.
 

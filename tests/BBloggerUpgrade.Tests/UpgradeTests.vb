@@ -43,6 +43,18 @@ Public Class UpgradeTests
     End Sub
 
     <Fact>
+    Public Sub NewerBBloggerInTheUpdateListIsOffered()
+        Using programma As New CartellaProgramma()
+            Dim f As New FormAutoDownload()
+            GetType(FormAutoDownload).GetField("BBLupgrade", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(f, New ClassBBloggerUpd())
+            ' the update list's line for the program itself (the built BBlogger.exe is version 0.0.0.0)
+            Dim df = CType(GetType(FormAutoDownload).GetMethod("LoadDBfile", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, New Object() {"<BBLOGGER>20991231<"}), FormAutoDownload.DBfile)
+            Assert.True(df.IsUpgrade)
+            Assert.EndsWith(" : BBLOGGER", df.fileName)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DownloadedPackageUnzipsAndAwardCountIsRead()
         Using programma As New CartellaProgramma()
             Sql(Path.Combine(programma.Cartella, "FilesAward", "IOTA.mdb"), "INSERT INTO IOTA (IOTA_REF) VALUES ('EU-001')")
