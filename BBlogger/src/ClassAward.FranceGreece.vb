@@ -333,13 +333,13 @@ Partial Public Class ClassAward
                 strsql = "SELECT * FROM dok where call=" & CTsql(Parcall) & ""
                 If OpenReaderOnDBAward(strsql, objDR) = SqlState.ExecSqlOK Then
                     If objDR.HasRows Then
-                        ' The first row whose validity window contains parData wins. Both bounds
-                        ' are exclusive: a contact dated exactly on from_date or to_date does not
-                        ' match that row. A null bound leaves that side open.
+                        ' The first row whose validity window contains parData wins. from_date is
+                        ' inclusive and to_date is exclusive: a contact dated exactly on to_date
+                        ' does not match that row. A null bound leaves that side open.
                         While objDR.Read()
                             Foundit = True
                             If Not IsDBNull(objDR.Item("from_date")) Then
-                                If parData <= objDR.Item("from_date") Then
+                                If parData < objDR.Item("from_date") Then
                                     Foundit = False
                                 End If
                             End If
@@ -519,6 +519,7 @@ Partial Public Class ClassAward
                         End While
                     End If
                 End If
+                ObjConDBAward.Close()
             End If
         Catch ex As Exception
 
