@@ -116,7 +116,8 @@ Partial Public Class FormCluster
 
             End If
         Catch ex As Exception
-
+            TextClusterRX.Text = ex.Message
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
         ' Both node names are saved whether or not the connection attempt succeeded.
         ScriviFileIniBBlogger("ClusterConfiguration", "LastNodeRadioUsed", CmbListNodiRadio.Text)
@@ -465,7 +466,14 @@ Partial Public Class FormCluster
                 For Each item As Button In FlowBands.Controls
                     RemoveHandler item.Click, AddressOf ButtonBandsClick
                 Next
+                Dim vecchi(FlowBands.Controls.Count - 1) As Control
+                FlowBands.Controls.CopyTo(vecchi, 0)
                 FlowBands.Controls.Clear()
+                For Each vecchio As Control In vecchi
+                    Dim carattere As Font = vecchio.Font
+                    vecchio.Dispose()
+                    carattere.Dispose()
+                Next
             End If
             ' Only checked bands get a button, in list order.
             For i As Int16 = 0 To CheckBandFilter.Items.Count - 1

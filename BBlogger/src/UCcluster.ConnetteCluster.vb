@@ -344,6 +344,8 @@ Partial Class UCcluster
                 End If
             End If
         Catch ex As Exception
+            TextClusterRX.Text = ex.Message
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
         ' These lines are outside the Try, so the last nodes chosen are saved even when the
         ' connect fails.

@@ -132,12 +132,20 @@ Partial Public Class UCcluster
         Try
 
             ' Handlers come off before Clear, which only detaches the buttons, so a discarded
-            ' button keeps no link to ButtonBandsClick.
+            ' button keeps no link to ButtonBandsClick; the old buttons and their fonts are then
+            ' disposed.
             If FlowBands.Controls.Count > 0 Then
                 For Each aButton As Button In FlowBands.Controls
                     RemoveHandler aButton.Click, AddressOf ButtonBandsClick
                 Next
+                Dim OldButtons(FlowBands.Controls.Count - 1) As Control
+                FlowBands.Controls.CopyTo(OldButtons, 0)
                 FlowBands.Controls.Clear()
+                For Each OldButton As Control In OldButtons
+                    Dim OldFont As Font = OldButton.Font
+                    OldButton.Dispose()
+                    OldFont.Dispose()
+                Next
             End If
             ' There is one button per checked band, labelled with the band's item text.
             For I As Int16 = 0 To CheckBandFilter.Items.Count - 1
