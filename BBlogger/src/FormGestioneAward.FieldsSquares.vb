@@ -527,7 +527,7 @@ Partial Public Class FormGestioneAward
                     Application.DoEvents()
                     ' Only "Y" and "D" count as confirmed. Rows with any other value take no part
                     ' in this pass.
-                    If Riga("qslr") = "Y" Or Riga("qslr") = "D" Then
+                    If Riga("qslr") & "" = "Y" Or Riga("qslr") & "" = "D" Then
 
                         StrField = Riga("locator").ToString.Substring(0, 2)
                         StrSquare = Riga("locator").ToString.Substring(0, 4)
@@ -561,7 +561,7 @@ Partial Public Class FormGestioneAward
 
                     ' Only "N" counts as unconfirmed. The Add still throws on a repeat key, so the
                     ' first unconfirmed row wins.
-                    If Riga("qslr") = "N" Then
+                    If Riga("qslr") & "" = "N" Then
 
                         Try
 

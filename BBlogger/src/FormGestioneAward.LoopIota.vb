@@ -232,7 +232,7 @@ Partial Public Class FormGestioneAward
       If ParTable Is Nothing Then Exit Sub
 
       For Each myrow As DataRow In ParTable.Rows
-        If myrow("qslr") = "N" Or myrow("qslr") = "I" Then
+        If myrow("qslr") & "" = "N" Or myrow("qslr") & "" = "I" Then
           Application.DoEvents()
           btrovato = False
           StrRec = "R=" & CTsql(myrow("IOTA_REF").ToString) & ""
@@ -551,6 +551,8 @@ Partial Public Class FormGestioneAward
   Private Sub GetTotalDXCCtable()
     BeginProcess()
     Dim Strsql As String = GetQueryDXCC()
+    ' An empty query means a band, mode or continent criterion was empty, and its
+    ' GetBandCritery, GetModeCritery or GetContinentCriteryLog has already called EndProcess.
     If Strsql <> "" Then
       Dim Band As New ClassAward.BandeOM
 

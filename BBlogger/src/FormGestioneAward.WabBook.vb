@@ -195,7 +195,7 @@ Partial Public Class FormGestioneAward
                                             gAW.GridAward.Rows.Add(colum)
                                             ' Any value other than "N" is shown as confirmed, in
                                             ' light green.
-                                            If row("qslr") = "N" Then
+                                            If row("qslr") & "" = "N" Then
                                                 gAW.GridAward.Rows(gAW.GridAward.Rows.Count - 1).Cells(2).Style.BackColor = Color.OrangeRed
                                             Else
                                                 gAW.GridAward.Rows(gAW.GridAward.Rows.Count - 1).Cells(2).Style.BackColor = Color.LightGreen
@@ -345,7 +345,7 @@ Partial Public Class FormGestioneAward
                                     If AW.AwardIsValid(MyAward.ToString(), CDate(row("datautc")), False, 0) Then
                                         gAW.GridAward.Rows.Add(colum)
                                         ' Any value other than "N" is counted as confirmed.
-                                        If row("qslr") = "N" Then
+                                        If row("qslr") & "" = "N" Then
                                             VarBandOM.TotQslN += 1
                                             gAW.GridAward.Rows(gAW.GridAward.Rows.Count - 1).Cells(3).Style.BackColor = Color.OrangeRed
                                         Else

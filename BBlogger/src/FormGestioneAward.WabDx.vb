@@ -344,7 +344,7 @@ Partial Public Class FormGestioneAward
                                 If AW.AwardIsValid(MyAward.ToString, dx("datautc")) Then
                                     gAW.GridAward.Rows.Add(mydati)
                                     'vedo se qsl_v è stata accodata oppure è dx chaser
-                                    If dx("qslr") = "N" Then
+                                    If dx("qslr") & "" = "N" Then
                                         mybandaEte.TotQslN += 1
                                         gAW.GridAward.Rows(gAW.GridAward.Rows.Count - 1).Cells(4).Style.BackColor = Color.OrangeRed
                                     Else

@@ -124,6 +124,17 @@ Public Class AwardsTests
     End Sub
 
     <Fact>
+    Public Sub IslandAwardsListTheUnconfirmedReferencesAfterAQsoWithNoQslState()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Dim dblog As String = Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb")
+                Riga(dblog, "mylog", Qso, "I1TEST", "MAINLOG", "JA2BB", New DateTime(2024, 3, 5, 9, 0, 0), "20m", "CW", 339, "JAPAN", "N", DBNull.Value, 25, 45, "AS", "JA2", 0, "AS-007", "")
+                Riga(dblog, "mylog", Qso, "I1TEST", "MAINLOG", "IT9AA", New DateTime(2024, 3, 6, 9, 0, 0), "20m", "SSB", 248, "ITALY", "Y", "N", 15, 28, "EU", "IT9", 0, "EU-025", "")
+                Assert.Contains(bbl.GetResource("Str_RefCollegate") & " : 3", Calcola(3, "IOTA"))
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DxccListShowsTheCountriesAndFiltersOne()
         ConIlLog(
             Sub(bbl, cartella)
