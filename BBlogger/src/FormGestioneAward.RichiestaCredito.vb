@@ -211,6 +211,7 @@ Partial Public Class FormGestioneAward
                 End If
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
