@@ -16,9 +16,8 @@ Partial Public Class FormGestioneAward
         Try
             y = 0
             x = 0
-            ' Compares the two values and converts the result to an integer, so this is -1 when
-            ' "data1" is at index 0 and 0 otherwise.
-            indStartZero = CInt(indStartZero = gAW.GridAward.Columns("data1").Index)
+            ' Index of the "data1" column; the export starts from this column.
+            indStartZero = gAW.GridAward.Columns("data1").Index
 
             ' Holds grid row indices in grid order, each only once, because a row with several
             ' cyan cells is met once per cell.
@@ -179,9 +178,8 @@ Partial Public Class FormGestioneAward
                         Case 249
                             y += 1
                             oSheet.getCellByPosition(0, y).SetString("Level X")
-                        ' This range matches every index from 263 on, so a marker row follows each
-                        ' contact from the 264th onward.
-                        Case Is >= 263
+                        ' The Honor Roll marker comes after the 264th contact.
+                        Case 263
                             y += 1
                             oSheet.getCellByPosition(0, y).SetString("Honor Roll reached")
                     End Select
@@ -213,7 +211,7 @@ Partial Public Class FormGestioneAward
 
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
