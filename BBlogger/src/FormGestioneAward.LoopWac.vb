@@ -15,7 +15,7 @@ Partial Public Class FormGestioneAward
 
         ' Only rows whose QslRef column equals QslValue1 or QslValue2 are used. Each such row sets
         ' its continent flag in ParBand. For every band column that is not empty, it fills the
-        ' matching grid cell if that cell is still empty. Any exception ends the loop without a
+        ' matching grid cell if that cell is still empty. Any exception ends the loop and shows its
         ' message, leaving the grid and ParBand as they were after the last row completed.
         Try
 
@@ -68,6 +68,9 @@ Partial Public Class FormGestioneAward
                                 ParBand.SAy = 1
 
                                 Km = 5      ' SA
+
+                            Case Else
+                                Continue For
 
                         End Select
 
@@ -1006,7 +1009,7 @@ Partial Public Class FormGestioneAward
             End With
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
