@@ -6,11 +6,11 @@ Partial Public Class FormGestioneMyAward
     Private Sub StampaExcel(ByVal OnlyConfirmed As Boolean, ByVal ParBlankRows As Boolean)
         Dim QsoRange As Integer
         Dim colRange As Integer
+        Dim xlApp As Object = Nothing
         Try
 
             QsoRange = 0
             colRange = 0
-            Dim xlApp As Object
             ' Excel is driven late-bound, and its calls can fail when the thread culture differs
             ' from en-US, so the culture is switched here and restored after the Try.
             Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.CreateSpecificCulture("en-US")
@@ -132,9 +132,16 @@ Partial Public Class FormGestioneMyAward
             xlApp.Visible = True
             releaseObject(xlApp)
         Catch ex As Exception
-
+            If xlApp IsNot Nothing Then
+                Try
+                    xlApp.Quit()
+                Catch
+                End Try
+                releaseObject(xlApp)
+            End If
+            System.Windows.Forms.MessageBox.Show(ex.Message)
         End Try
-        ' This line runs even after a failed export, because the Catch swallows every exception.
+        ' This line runs even after a failed export, because the Catch handles every exception.
         Threading.Thread.CurrentThread.CurrentCulture = BBL.MyCulture
     End Sub
 
