@@ -166,6 +166,7 @@ Partial Public Class FormGestioneMyAward
 
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Sub
@@ -196,7 +197,7 @@ Partial Public Class FormGestioneMyAward
                     ListIdLog.Add(drg.Cells("id").Value)
                 Next
                 AdifStr = BBL.ExportAwardLogAdif(ListIdLog, ClassAward.tipoAward.CUSTOMIZE, False, CmbAward.Text)
-                If AdifStr = "" Then Exit Sub
+                If AdifStr = "" Then SbloccaForm() : Exit Sub
                 File.WriteAllText(savefile.FileName, AdifStr)
 
                 MsgBox(ListIdLog.Count & " Qso " & BBL.GetResource("MsgExportSuccess") & vbCrLf & savefile.FileName, MsgBoxStyle.Information)
@@ -204,7 +205,7 @@ Partial Public Class FormGestioneMyAward
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
         SbloccaForm()
