@@ -45,6 +45,7 @@ Partial Public Class FormGestioneMyAward
                 End If
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
         ' This is outside the Try, so the cursor is restored even after an exception.
         Cursor = Cursors.Default
@@ -199,6 +200,7 @@ Partial Public Class FormGestioneMyAward
                 Me.Close()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
