@@ -51,11 +51,12 @@ Public Class FormListDxcc
 
         Me.Cursor = Cursors.Default
         '----------------------------------------------
-        CmbFilterDxcc.Items.Add("--FilterNone--")
         For Each entry As DictionaryEntry In BBL.ObjDxcc.ListCountriesDel
             CmbFilterDxcc.Items.Add(entry.Value)
 
         Next
+        CmbFilterDxcc.Sorted = False
+        CmbFilterDxcc.Items.Insert(0, "--FilterNone--")
         ' Selecting index 0 raises SelectedIndexChanged, which clears any RowFilter left on the
         ' view.
         CmbFilterDxcc.SelectedIndex = 0
@@ -99,8 +100,8 @@ Public Class FormListDxcc
 
     Private Sub CmbFilterDxcc_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CmbFilterDxcc.SelectedIndexChanged
         Try
-            ' Index 0 is taken as the no-filter entry. The combo is sorted, so this holds only
-            ' while that text sorts ahead of every country.
+            ' Index 0 is taken as the no-filter entry. It is inserted there after the countries
+            ' have been sorted.
             If CmbFilterDxcc.SelectedIndex = 0 Then
                 BBL.ObjDxcc.vistaDxcc.RowFilter = Nothing
             Else

@@ -155,6 +155,27 @@ Public Class AwardsTests
     End Sub
 
     <Fact>
+    Public Sub DxccListNoFilterEntryShowsAllCountriesAgain()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Using f As New FormListDxcc()
+                    f.Show()
+                    Dim fine As DateTime = DateTime.Now.AddSeconds(5)
+                    While Not f.Text.StartsWith("DXCC : ") AndAlso DateTime.Now < fine
+                        Application.DoEvents()
+                    End While
+                    Dim griglia As DataGridView = Parte(Of DataGridView)(f, "DataGridDxcc")
+                    Dim tutte As Integer = griglia.RowCount
+                    Dim filtro As ToolStripComboBox = Parte(Of ToolStripComboBox)(f, "CmbFilterDxcc")
+                    Assert.Equal("--FilterNone--", filtro.Text)
+                    filtro.SelectedItem = "JAPAN"
+                    filtro.SelectedItem = "--FilterNone--"
+                    Assert.Equal(tutte, griglia.RowCount)
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DxccStatusShowsTheQsosOfTheCountryByBandAndMode()
         ConIlLog(
             Sub(bbl, cartella)
