@@ -107,7 +107,7 @@ Partial Public Class FormLogger
             GridLog.MultiSelect = True
             GridLog.Rows(0).Selected = True
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
@@ -408,7 +408,7 @@ Partial Public Class FormLogger
                 Next
             Next
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
         ' Turning MultiSelect off and on again clears the selection left from the bulk edit.
         Me.GridLog.MultiSelect = False
