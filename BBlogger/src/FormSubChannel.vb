@@ -53,6 +53,8 @@ Public Class FormSubChannel
         Else
           Rxwindow.ContextMenuStrip = ContextMenuStrip1
         End If
+      Else
+        Rxwindow.ContextMenuStrip = Nothing
       End If
 
     Catch ex As Exception

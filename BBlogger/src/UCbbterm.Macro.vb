@@ -500,7 +500,7 @@ Partial Public Class UCbbterm
     End Sub
     ''' <summary>
     ''' The context menu is attached only on a right click over a selection. A left click removes
-    ''' it, and with no selection it stays as it was, so the menu actions act on selected RX text.
+    ''' it, and so does a click with no selection, so the menu actions act on selected RX text.
     ''' </summary>
     Private Sub RxWindow_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Rxwindow.MouseDown
         Try
@@ -511,6 +511,8 @@ Partial Public Class UCbbterm
                 Else
                     Rxwindow.ContextMenuStrip = ContextMenuStrip1
                 End If
+            Else
+                Rxwindow.ContextMenuStrip = Nothing
             End If
         Catch ex As Exception
 
