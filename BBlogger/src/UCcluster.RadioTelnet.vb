@@ -49,6 +49,7 @@ Partial Public Class UCcluster
                         End While
                     End If
                 End If
+                If dbRead IsNot Nothing Then dbRead.Close()
                 dbRead = Nothing
             End With
 
@@ -67,7 +68,7 @@ Partial Public Class UCcluster
                     While dbRead.Read
                         ' Types "T" and "C" go to the telnet list. Every other type, including
                         ' empty, goes to the radio list.
-                        If dbRead.Item("ptype") = "T" Or dbRead.Item("ptype") = "C" Then
+                        If NTV(dbRead.Item("ptype"), "") = "T" Or NTV(dbRead.Item("ptype"), "") = "C" Then
                             CmbListNodiTelnet.Items.Add(dbRead.Item("pname"))
                         Else
                             CmbListNodiRadio.Items.Add(dbRead.Item("pname"))
@@ -106,7 +107,7 @@ Partial Public Class UCcluster
         Dim SzCmd As String = ""
         ' Non-empty lines are saved joined by ";" under the key of the selected TNC. For example
         ' "A", "", "B" becomes "A;B;".
-        Dim szTmp() As String = TxtListCmd.Text.Split(ControlChars.Lf)
+        Dim szTmp() As String = TxtListCmd.Text.Replace(ControlChars.Cr, "").Split(ControlChars.Lf)
         For i As Integer = 0 To szTmp.Length - 1
             If szTmp(i) <> "" Then SzCmd &= szTmp(i) & ";"
         Next
@@ -210,7 +211,7 @@ Partial Public Class UCcluster
             If Connesso = False Then
                 TxtMonitor.Invoke(New Rx(AddressOf Rxmonitor), New Object() {inData})
             Else
-                TxtMonitor.Visible = False
+                TxtMonitor.Invoke(New MethodInvoker(Sub() TxtMonitor.Visible = False))
             End If
         Catch ex As Exception
         End Try
@@ -294,6 +295,7 @@ Partial Public Class UCcluster
             ' Only the bytesRead bytes of this completion are decoded. The receive is re-armed
             ' after the UI handler returns, because Invoke blocks until then.
             bytesRead = client.workSocket.EndReceive(ar)
+            If bytesRead = 0 Then Exit Sub
             client.data.Append(System.Text.Encoding.GetEncoding(1252).GetString(client.buffer, 0, bytesRead))
             client.data = Nothing
             client.data = New StringBuilder()
@@ -404,7 +406,7 @@ Partial Public Class UCcluster
             Dim DIni As Boolean = False
             Dim cc As String = ""
             If IO.File.Exists(sFileP) Then
-                Dim sr As StreamReader = My.Computer.FileSystem.OpenTextFileReader(sFileP)
+                Using sr As StreamReader = My.Computer.FileSystem.OpenTextFileReader(sFileP)
                 Do
                     linea = sr.ReadLine()
                     ' In VB, a string compared "= Nothing" is compared as "", so empty lines are
@@ -452,7 +454,7 @@ Partial Public Class UCcluster
                         End If
                     End If
                 Loop Until linea Is Nothing
-                sr.Close()
+                End Using
                 IO.File.Delete(sFileP)
             End If
         Catch ex As Exception
