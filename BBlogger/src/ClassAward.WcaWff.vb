@@ -150,9 +150,8 @@ Partial Public Class ClassAward
             If OpenConnToDBAward(StrCustomers) = ClassBBlogger.SqlState.ExecSqlOK Then
                 If OpenReaderOnDBAward(StrsqlStringWCA, objreader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     While objreader.Read
-                        ' A null WCA field makes CStr throw. The catch then leaves the result as
-                        ' the empty string.
-                        GetReference_WCA = CStr(objreader("wca"))
+                        ' A null WCA field gives the empty string.
+                        GetReference_WCA = objreader("wca") & ""
                     End While
                 End If
                 ObjConDBAward.Close()
@@ -261,6 +260,8 @@ Partial Public Class ClassAward
                         End While
                     End If
                 End If
+                objReadMaster = Nothing
+                ObjConDBAward.Close()
             End If
         Catch ex As Exception
         End Try
