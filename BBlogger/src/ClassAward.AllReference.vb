@@ -277,10 +277,14 @@ Partial Public Class ClassAward
                             If Notify Then
                                 Result.LoadResult(ReturnEvnt, "URDA")
                                 Result.ShowDialog()
-                                URDA = Result.result.ToString.Substring(0, ListDistrict(0).ToString.IndexOf("|"))
-                                WAU = Result.result.ToString.Substring(ListDistrict(0).ToString.IndexOf("|") + 1)
+                                Dim Chosen As String = Result.result & ""
+                                If Chosen.Contains("|") Then
+                                    URDA = Chosen.Substring(0, Chosen.IndexOf("|"))
+                                    WAU = Chosen.Substring(Chosen.IndexOf("|") + 1)
+                                End If
                                 Result.Dispose()
                             Else
+                                Result.Dispose()
                                 Dim FirstDistrict As String = ListDistrict(0).ToString
                                 ' The first row is split at its first "|", so "AB-01|XY" gives
                                 ' URDA "AB-01" and WAU "XY".
@@ -583,7 +587,7 @@ Partial Public Class ClassAward
                         Case 206, 275
                             ' The prefix rule is skipped when the entity-level EURA already has
                             ' the "EURA" form.
-                            If ObjQso.EURA <> "" And ObjQso.EURA.StartsWith("EURA") = False Then ObjQso.REF_AWD.EURA = GetEURAfromPrefix(ObjQso.WPX, ObjQso.EURA)
+                            If ObjQso.EURA <> "" AndAlso ObjQso.EURA.StartsWith("EURA") = False Then ObjQso.REF_AWD.EURA = GetEURAfromPrefix(ObjQso.WPX, ObjQso.EURA)
                         Case 40, 45, 236
                             ObjQso.REF_AWD.EURA = GetGreeceEURA(ObjQso)
                             ObjQso.REF_AWD.RAAG = GetRAAGfromWPX(ObjQso.WPX)
@@ -709,7 +713,7 @@ Partial Public Class ClassAward
                                     ObjQso.REF_AWD.EUCC = ListEvent(1)
                                 End If
                             Case Else
-                                If ObjQso.EURA <> "" And ObjQso.EURA.StartsWith("EURA") = False Then ObjQso.REF_AWD.EURA = GetEURAfromZipCode(ObjCallsign.CAP, ObjQso.EURA)
+                                If ObjQso.EURA <> "" AndAlso ObjQso.EURA.StartsWith("EURA") = False Then ObjQso.REF_AWD.EURA = GetEURAfromZipCode(ObjCallsign.CAP, ObjQso.EURA)
 
                         End Select
 
@@ -741,7 +745,7 @@ Partial Public Class ClassAward
                     If ObjCallsign.CAP <> "" Then
                         ListEvent.Clear()
                         GetCROAZIA_AW(ObjCallsign.CAP, ListEvent)
-                        If ListEvent.Count > 1 Then
+                        If ListEvent.Count > 2 Then
                             ObjQso.REF_AWD.CCA = ListEvent(0)
                             ObjQso.REF_AWD.EURA = ListEvent(1)
                             ObjQso.REF_AWD.EUCC = ListEvent(2)
@@ -751,7 +755,7 @@ Partial Public Class ClassAward
                     If ObjCallsign.CAP <> "" Then
                         ListEvent.Clear()
                         GetUngheria_Aw(ObjCallsign.CAP, ListEvent)
-                        If ListEvent.Count > 1 Then
+                        If ListEvent.Count > 2 Then
                             ObjQso.REF_AWD.WAHUC = ListEvent(0)
                             ObjQso.REF_AWD.EURA = ListEvent(1)
                             ObjQso.REF_AWD.EUCC = ListEvent(2)
