@@ -27,7 +27,7 @@ Partial Public Class ClassAward
                     If ObjReadRowsAward.HasRows Then
                         ' TOP 1 allows at most one row, so this loop assigns at most once.
                         While ObjReadRowsAward.Read()
-                            Retvalue = CType(ObjReadRowsAward("WALA_REF"), String)
+                            Retvalue = CStr(ObjReadRowsAward("WALA_REF") & "")
                         End While
                     End If
                 End If
@@ -895,6 +895,8 @@ Partial Public Class ClassAward
                         End While
                     End If
                 End If
+                ObjReadRowsAward = Nothing
+                ObjConDBAward.Close()
             End If
         Catch ex As Exception
 
