@@ -269,8 +269,8 @@ Partial Public Class ClassAward
             If K = 0 Then
                 If DR.HasRows = True Then
                     While DR.Read() = True
-                        List.Add(DR.Item("EURA") & "").ToString.Trim()
-                        List.Add(DR.Item("eucc") & "").ToString.Trim()
+                        List.Add((DR.Item("EURA") & "").ToString.Trim())
+                        List.Add((DR.Item("eucc") & "").ToString.Trim())
                         Exit While
                     End While
                 End If
@@ -583,6 +583,8 @@ Partial Public Class ClassAward
                 If DR.HasRows = True Then
                     'Legge i prefissi e carica i codici calarea associato
                     While DR.Read() = True
+                        AdifDate = False
+                        AdifPfx = False
                         'C'è il prefisso oppure non c'è 
                         If IsDBNull(DR.Item("prefix")) = False Then
                             If DR.Item("prefix").ToString.Trim = ParPrefix Then
@@ -720,8 +722,8 @@ Partial Public Class ClassAward
                         For I = fromzip To tozip
                             If I = VC Then
                                 'aggiunge alla lista i due codici
-                                arrEquivEuccEura.Add(DR.Item("EURA") & "").ToString.Trim()
-                                arrEquivEuccEura.Add(DR.Item("eucc") & "").ToString.Trim()
+                                arrEquivEuccEura.Add((DR.Item("EURA") & "").ToString.Trim())
+                                arrEquivEuccEura.Add((DR.Item("eucc") & "").ToString.Trim())
                                 Exit While
                             End If
                         Next
