@@ -89,15 +89,17 @@ Partial Public Class ClassAward
                                 If ZipCodeNumber = _CAP Then
                                     ' Callers get the values by position: okcode, EURA, eucc. The
                                     ' list stays empty when nothing matches or the lookup fails.
-                                    Liste.Add(MyReader("okcode") & "").ToString.Trim
-                                    Liste.Add(MyReader("EURA") & "").ToString.Trim
-                                    Liste.Add(MyReader("eucc") & "").ToString.Trim
+                                    Liste.Add((MyReader("okcode") & "").Trim)
+                                    Liste.Add((MyReader("EURA") & "").Trim)
+                                    Liste.Add((MyReader("eucc") & "").Trim)
                                     Exit While
                                 End If
                             Next
                         End While
                     End If
                 End If
+                If MyReader IsNot Nothing Then MyReader.Close()
+                ObjConDBAward.Close()
 
             End If
 
@@ -120,12 +122,14 @@ Partial Public Class ClassAward
                         ' Only the first matching row is used. The list holds okcode then EURA, or
                         ' stays empty.
                         While MyReader.Read()
-                            Liste.Add(MyReader("okcode") & "").ToString.Trim
-                            Liste.Add(MyReader("EURA") & "").ToString.Trim
+                            Liste.Add((MyReader("okcode") & "").Trim)
+                            Liste.Add((MyReader("EURA") & "").Trim)
                             Exit While
                         End While
                     End If
                 End If
+                If MyReader IsNot Nothing Then MyReader.Close()
+                ObjConDBAward.Close()
 
             End If
 
@@ -175,14 +179,16 @@ Partial Public Class ClassAward
                             End If
                             For ZipCodeNumber = ZipFrom To ZipTo
                                 If ZipCodeNumber = _CAP Then
-                                    Liste.Add(MyReader("EURA") & "").ToString.Trim
-                                    Liste.Add(MyReader("eucc") & "").ToString.Trim
+                                    Liste.Add((MyReader("EURA") & "").Trim)
+                                    Liste.Add((MyReader("eucc") & "").Trim)
                                     Exit While
                                 End If
                             Next
                         End While
                     End If
                 End If
+                If MyReader IsNot Nothing Then MyReader.Close()
+                ObjConDBAward.Close()
 
             End If
 
@@ -240,14 +246,16 @@ Partial Public Class ClassAward
                             For ZipCodeNumber = ZipFrom To ZipTo
                                 If ZipCodeNumber = _CAP Then
 
-                                    Liste.Add(MyReader("EURA") & "").ToString.Trim
-                                    Liste.Add(MyReader("eucc") & "").ToString.Trim
+                                    Liste.Add((MyReader("EURA") & "").Trim)
+                                    Liste.Add((MyReader("eucc") & "").Trim)
                                     Exit While
                                 End If
                             Next
                         End While
                     End If
                 End If
+                If MyReader IsNot Nothing Then MyReader.Close()
+                ObjConDBAward.Close()
 
             End If
 
@@ -413,6 +421,8 @@ Partial Public Class ClassAward
                         End While
                     End If
                 End If
+                If MyReader IsNot Nothing Then MyReader.Close()
+                ObjConDBAward.Close()
 
             End If
 
@@ -540,14 +550,16 @@ Partial Public Class ClassAward
                             End If
                             For ZipCodeNumber = ZipFrom To ZipTo
                                 If ZipCodeNumber = _CAP Then
-                                    Liste.Add(MyReader("EURA") & "").ToString.Trim
-                                    Liste.Add(MyReader("eucc") & "").ToString.Trim
+                                    Liste.Add((MyReader("EURA") & "").Trim)
+                                    Liste.Add((MyReader("eucc") & "").Trim)
                                     Exit While
                                 End If
                             Next
                         End While
                     End If
                 End If
+                If MyReader IsNot Nothing Then MyReader.Close()
+                ObjConDBAward.Close()
 
             End If
 

@@ -191,11 +191,11 @@ Partial Public Class ClassAward
                         While objreader.Read
                             ' Result layout: index 0 is the province code, index 1 its name, and
                             ' index 2 the refdme, for DCE only. Only the first row is read, and
-                            ' null columns are added as DBNull.Value.
-                            MyArray.Add(objreader.Item("prov")).ToString.Trim()
-                            MyArray.Add(objreader.Item("provname")).ToString.Trim()
+                            ' null columns are added as empty strings.
+                            MyArray.Add(objreader.Item("prov").ToString.Trim())
+                            MyArray.Add(objreader.Item("provname").ToString.Trim())
                             If Tiporef = tipoAward.DCE Then
-                                MyArray.Add(objreader.Item("refdme")).ToString.Trim()
+                                MyArray.Add(objreader.Item("refdme").ToString.Trim())
                             End If
                             Exit While
                         End While
