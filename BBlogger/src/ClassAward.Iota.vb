@@ -45,15 +45,17 @@ Partial Public Class ClassAward
 								If myZipCode = ToSearchZipCode Then
 									' Callers read this list by position, so the three Add calls
 									' must stay in this order.
-									mylist.Add(DrGreece.Item("EURA") & "").ToString().Trim()
-									mylist.Add(DrGreece.Item("eucc") & "").ToString().Trim()
-									mylist.Add(DrGreece.Item("raagaward") & "").ToString().Trim()
+									mylist.Add((DrGreece.Item("EURA") & "").ToString().Trim())
+									mylist.Add((DrGreece.Item("eucc") & "").ToString().Trim())
+									mylist.Add((DrGreece.Item("raagaward") & "").ToString().Trim())
 									Exit Do
 								End If
 							Next
 						Loop
 					End If
+					DrGreece.Close()
 				End If
+				ObjConDBAward.Close()
 			End If
 		Catch ex As Exception
 		End Try
@@ -70,14 +72,16 @@ Partial Public Class ClassAward
 				If OpenReaderOnDBAward(SQLString, DrGreece) = ClassBBlogger.SqlState.ExecSqlOK Then
 					If DrGreece.HasRows Then
 						While DrGreece.Read
-							mylist.Add(DrGreece.Item("EURA") & "").ToString().Trim()
-							mylist.Add(DrGreece.Item("eucc") & "").ToString().Trim()
-							mylist.Add(DrGreece.Item("raagaward") & "").ToString().Trim()
+							mylist.Add((DrGreece.Item("EURA") & "").ToString().Trim())
+							mylist.Add((DrGreece.Item("eucc") & "").ToString().Trim())
+							mylist.Add((DrGreece.Item("raagaward") & "").ToString().Trim())
 							' Only the first matching row is used, even if several share the eucc.
 							Exit While
 						End While
 					End If
+					DrGreece.Close()
 				End If
+				ObjConDBAward.Close()
 			End If
 		Catch ex As Exception
 		End Try
@@ -145,7 +149,9 @@ Partial Public Class ClassAward
 							Next myZipCode
 						Loop
 					End If
+					DrHungary.Close()
 				End If
+				ObjConDBAward.Close()
 			End If
 		Catch ex As Exception
 		End Try
@@ -456,15 +462,14 @@ Partial Public Class ClassAward
 		Dim myResult As String = ""
 		Try
 			Dim SqlStr As String = String.Empty
-			' The two characters at index 1 and 2 form the lookup code, so "IAB" gives "AB". A
-			' value shorter than 3 characters throws, and the result stays "".
-			Dim myCAP As String = ParWaip.Substring(1, 2)
-			SqlStr = "SELECT distinct eura FROM italycap where code=" & CTsql(myCAP) & ""
-
 			' These two prefixes return a fixed EURA and never query italycap.
 			If ParWpx.StartsWith("IG9") Or ParWpx.StartsWith("IH9") Then
 				myResult = "EURA-021"
 			Else
+				' The two characters at index 1 and 2 form the lookup code, so "IAB" gives "AB". A
+				' value shorter than 3 characters throws, and the result stays "".
+				Dim myCAP As String = ParWaip.Substring(1, 2)
+				SqlStr = "SELECT distinct eura FROM italycap where code=" & CTsql(myCAP) & ""
 				myResult = GetResultFromEURA(SqlStr, "ITALY")
 			End If
 		Catch ex As Exception
