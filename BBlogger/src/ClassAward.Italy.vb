@@ -34,14 +34,14 @@ Partial Public Class ClassAward
                                             ValidData = True
                                         End If
                                     End If
-                                    ' When VALID_UNTIL is set it alone decides the result and
-                                    ' overrides the VALID_FROM check above. VALID_FROM only counts
-                                    ' when VALID_UNTIL is null.
+                                    ' When VALID_UNTIL is set, a later QSO date is rejected. Both
+                                    ' bounds must hold when both are set, and VALID_UNTIL alone
+                                    ' decides when VALID_FROM is null.
                                     If Not IsDBNull(ObjReaderDBAward.Item("VALID_UNTIL")) Then
                                         If DataQso > ObjReaderDBAward.Item("VALID_UNTIL") Then
                                             ValidData = False
                                         End If
-                                        If DataQso <= ObjReaderDBAward.Item("VALID_UNTIL") Then
+                                        If DataQso <= ObjReaderDBAward.Item("VALID_UNTIL") AndAlso IsDBNull(ObjReaderDBAward.Item("VALID_FROM")) Then
                                             ValidData = True
                                         End If
                                     End If

@@ -245,6 +245,19 @@ Public Class AwardsTests
     End Sub
 
     <Fact>
+    Public Sub ItalianProvinceOfAZipIsTheOneValidOnTheQsoDate()
+        ConIlLog(
+            Sub(bbl, cartella)
+                ' the zip's province up to 2009, and the one that took it over in 2010
+                Dim italy As String = Path.Combine(cartella, "FilesAward", "ITALY.mdb")
+                Riga(italy, "ITALYCAP", "CCODE,CODE,PROVINCE,ZIP_DA,ZIP_A,VALID_UNTIL", "248", 72, "BARI", "70051", "70051", New DateTime(2009, 12, 31))
+                Riga(italy, "ITALYCAP", "CCODE,CODE,PROVINCE,ZIP_DA,ZIP_A,VALID_FROM,VALID_UNTIL", "248", 110, "BARLETTA", "70051", "70051", New DateTime(2010, 1, 1), New DateTime(2099, 12, 31))
+                Assert.Equal(New Object() {"[72] BARI"}, New ClassAward().GetItalianProvince("70051", New DateTime(2005, 6, 1), 248, "").ToArray())
+                Assert.Equal(New Object() {"[110] BARLETTA"}, New ClassAward().GetItalianProvince("70051", New DateTime(2024, 3, 4), 248, "").ToArray())
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub QsoCustomAwardReferenceIsShownAndSaved()
         ConIlLog(
             Sub(bbl, cartella)
