@@ -24,6 +24,8 @@ Partial Public Class ClassAward
                 ObjConDBAward.Close()
             End If
         Catch ex As Exception
+        Finally
+            If ObjConDBAward IsNot Nothing Then ObjConDBAward.Close()
         End Try
         Return SRet
     End Function
@@ -267,8 +269,8 @@ Partial Public Class ClassAward
                                 If CounterInt = intCAP Then
                                     ' A null field concatenated with "" gives "", so a null column
                                     ' adds an empty item instead of throwing.
-                                    ArLat.Add(MyReader("EURA") & "").ToString.Trim()
-                                    ArLat.Add(MyReader("eucc") & "").ToString.Trim()
+                                    ArLat.Add((MyReader("EURA") & "").ToString.Trim())
+                                    ArLat.Add((MyReader("eucc") & "").ToString.Trim())
                                     ' Exit Try stops at the first matching row in reader order.
                                     ' Later overlapping ranges are never checked.
                                     Exit Try
@@ -279,6 +281,8 @@ Partial Public Class ClassAward
                 End If
             End If
         Catch ex As Exception
+        Finally
+            If ObjConDBAward IsNot Nothing Then ObjConDBAward.Close()
         End Try
         Return ArLat
     End Function
@@ -477,8 +481,8 @@ Partial Public Class ClassAward
                                 ' and the result is EURA followed by EUCC.
                                 For CounterInt = fromzip To tozip
                                     If CounterInt = intCAP Then
-                                        ArLat.Add(MyReader("EURA") & "").ToString.Trim()
-                                        ArLat.Add(MyReader("eucc") & "").ToString.Trim()
+                                        ArLat.Add((MyReader("EURA") & "").ToString.Trim())
+                                        ArLat.Add((MyReader("eucc") & "").ToString.Trim())
                                         Exit Try
                                     End If
                                 Next
@@ -487,6 +491,8 @@ Partial Public Class ClassAward
                     End If
             End If
         Catch ex As Exception
+        Finally
+            If ObjConDBAward IsNot Nothing Then ObjConDBAward.Close()
         End Try
         Return ArLat
     End Function
@@ -543,8 +549,8 @@ Partial Public Class ClassAward
                                 End If
                                 For CounterInt = fromzip To tozip
                                     If CounterInt = intCAP Then
-                                        ArLat.Add(MyReader("EURA") & "").ToString.Trim()
-                                        ArLat.Add(MyReader("eucc") & "").ToString.Trim()
+                                        ArLat.Add((MyReader("EURA") & "").ToString.Trim())
+                                        ArLat.Add((MyReader("eucc") & "").ToString.Trim())
                                         Exit Try
                                     End If
                                 Next
@@ -553,6 +559,8 @@ Partial Public Class ClassAward
                     End If
             End If
         Catch ex As Exception
+        Finally
+            If ObjConDBAward IsNot Nothing Then ObjConDBAward.Close()
         End Try
         Return ArLat
     End Function
