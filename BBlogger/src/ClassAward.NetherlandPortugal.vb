@@ -28,14 +28,15 @@ Partial Public Class ClassAward
                             End If
                             For ParC = valFromInt To valToInt
                                 If ParC = ParCapInt Then
-                                    ListNetherland.Add(CurrentCoccDataReader("EURA") & "").ToString.Trim()
-                                    ListNetherland.Add(CurrentCoccDataReader("eucc") & "").ToString.Trim()
+                                    ListNetherland.Add((CurrentCoccDataReader("EURA") & "").ToString.Trim())
+                                    ListNetherland.Add((CurrentCoccDataReader("eucc") & "").ToString.Trim())
                                     Exit While
                                 End If
                             Next
                         End While
                     End If
                 End If
+                ObjConDBAward.Close()
             End If
         Catch ex2 As Exception
         End Try
@@ -110,7 +111,7 @@ Partial Public Class ClassAward
                 If OpenReaderOnDBAward(sql, MyDatareader) = ClassBBlogger.SqlState.ExecSqlOK Then
                     If MyDatareader.HasRows = True Then
                         While MyDatareader.Read
-                            If MyDatareader("zip") = ZipCode Then
+                            If NTV(MyDatareader("zip"), "") = ZipCode Then
                                 IsValid = True
                                 If Not IsDBNull(MyDatareader("VALID_FROM")) Then
                                     If Pardate < MyDatareader("VALID_FROM") Then IsValid = False
@@ -120,7 +121,7 @@ Partial Public Class ClassAward
                                 End If
                                 If IsValid = True Then
                                     If ParType = tipoAward.WALA Then
-                                        result = MyDatareader("WALA_REF")
+                                        result = NTV(MyDatareader("WALA_REF"), "")
                                     Else
                                         result = "[" & MyDatareader("WANCA_REF") & "] " & MyDatareader("commune")
                                     End If
@@ -328,7 +329,7 @@ Partial Public Class ClassAward
                     If ISDIP Then
                         Sql = "SELECT distinct DIP FROM PIPDIP where DIP <>''"
                     Else
-                        Sql = "SELECT distinct PIP FROM PIPDIP where DIP <>''"
+                        Sql = "SELECT distinct PIP FROM PIPDIP where PIP <>''"
                     End If
                 Else
                     If ISDIP Then
@@ -414,6 +415,7 @@ Partial Public Class ClassAward
                         End While
                     End If
                 End If
+                ObjConDBAward.Close()
             End If
         Catch ex As Exception
         End Try
