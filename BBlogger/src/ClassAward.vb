@@ -46,6 +46,7 @@ Partial Public Class ClassAward
             End If
         Catch ex As Exception
         End Try
+        ObjConDBAward.Close()
 
     End Function
 
@@ -114,7 +115,7 @@ Partial Public Class ClassAward
 
     Public Function GetTypeAward(ByVal ParRef As String,
                                  ByVal DbRef As CUSTOMERaward) As SqlState
-        GetTypeAward = SqlState.ExecSqlOK
+        GetTypeAward = SqlState.ExecSqlError
         Try
             Dim LocReaderAward As OleDbDataReader = Nothing
             Dim strsql As String = String.Empty
@@ -150,13 +151,17 @@ Partial Public Class ClassAward
                 Case CUSTOMERaward.IIA_NEW
                     DbName = "ITALY"
                     strsql = "SELECT codice_iia FROM iia_new where codice_iia='" & SafeRef & "'"
+                Case Else
+                    ' No list is read for the other awards (DMI, DLI, IFFA): the callers' format
+                    ' check alone decides, so the reference is taken as found.
+                    Return SqlState.ExecSqlOK
             End Select
             If OpenConnToDBAward(DbName) = SqlState.ExecSqlOK Then
 
                 If OpenReaderOnDBAward(strsql, LocReaderAward) = SqlState.ExecSqlOK Then
                     ' A reference counts as found when the query returns at least one row.
-                    If LocReaderAward.HasRows = False Then
-                        GetTypeAward = SqlState.ExecSqlError
+                    If LocReaderAward.HasRows Then
+                        GetTypeAward = SqlState.ExecSqlOK
                     End If
                 End If
 
