@@ -42,6 +42,7 @@ Partial Public Class ClassBBlogger
             ' The whole file is upper-cased once, so every tag test below is case-insensitive.
             ' Every stored value comes out upper-case as well.
             ContenutoAdif = wSR.ReadToEnd.ToUpper()
+            wSR.Close()
             NomeAdiflog = NomeAdif(ContenutoAdif)
             If NomeAdiflog.Contains("LOTW") Then
                 MsgBox(GetResource("Msgfilecontiene") & " QSOs ARRL LoTW", vbExclamation)

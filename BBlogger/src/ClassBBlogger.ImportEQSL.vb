@@ -28,6 +28,7 @@ Partial Public Class ClassBBlogger
             ' whatever case the file uses. Field values come back upper-case too, which is why
             ' BAND is lowered again below.
             Dim s As String = tr.ReadToEnd.ToUpper
+            tr.Close()
             Dim nomefile As String = NomeAdif(s)
             Dim sp As String() = Nothing
             ' Only files whose NomeAdif result contains "EQSL" are treated as an eQSL export. Any
@@ -64,6 +65,8 @@ Partial Public Class ClassBBlogger
                             Wf.PB1.PerformStep()
                             MsgBuffer = String.Empty
                             Sub_Mode = ""
+                            DataQso = String.Empty
+                            OraQso8 = String.Empty
                             sp = Nothing
                             'scorro i record per il conteggio dei soli Qso completi con relativo parametro id
                             ClearQSO(q1, VistaLogOM)
@@ -136,14 +139,17 @@ Partial Public Class ClassBBlogger
 
                                     ' DataQso is YYYYMMDD and OraQso8 is HHMM, e.g. "20130203" and
                                     ' "1230" give 03/02/2013 12:30:00. Non-digit text makes CInt
-                                    ' throw, and the outer Catch then ends the whole import.
-                                    q1.DATAUTC_ON = New DateTime(CInt(DataQso.Substring(0, 4)),
-                                   CInt(DataQso.Substring(4, 2)), CInt(DataQso.Substring(6, 2)),
-                                  CInt(OraQso8.Substring(0, 2)),
-                                  CInt(OraQso8.Substring(2, 2)), 0)
-                                    ' The end time is set one minute after the start, because eQSL
-                                    ' supplies only the start time.
-                                    q1.DATAUTC_OFF = q1.DATAUTC_ON.AddMinutes(1)
+                                    ' throw, and the record then keeps no timestamps while the import goes on.
+                                    Try
+                                        q1.DATAUTC_ON = New DateTime(CInt(DataQso.Substring(0, 4)),
+                                       CInt(DataQso.Substring(4, 2)), CInt(DataQso.Substring(6, 2)),
+                                      CInt(OraQso8.Substring(0, 2)),
+                                      CInt(OraQso8.Substring(2, 2)), 0)
+                                        ' The end time is set one minute after the start, because eQSL
+                                        ' supplies only the start time.
+                                        q1.DATAUTC_OFF = q1.DATAUTC_ON.AddMinutes(1)
+                                    Catch exDate As Exception
+                                    End Try
                                 End If
 
                                 'scrive il dettaglio del record nel file di testo
@@ -252,6 +258,7 @@ Partial Public Class ClassBBlogger
             Dim Modo_Image As String = ""
             Tr = My.Computer.FileSystem.OpenTextFileReader(FileAdif)
             Dim s As String = Tr.ReadToEnd.ToUpper
+            Tr.Close()
             Dim nomefile As String = NomeAdif(s)
             If nomefile.Contains("EQSL") Then
                 nomefile = String.Empty
@@ -278,6 +285,8 @@ Partial Public Class ClassBBlogger
                             mtemp = String.Empty
                             Modo_Image = ""
                             Sub_Mode = ""
+                            DataQso = String.Empty
+                            OraQso8 = String.Empty
                             sp = Nothing
                             ClearQSO(q1, VistaLogOM)
                             Application.DoEvents()
@@ -333,12 +342,15 @@ Partial Public Class ClassBBlogger
                                 Next
                                 If DataQso.Length = 8 And
                                             OraQso8.Length = 4 Then
-                                    q1.DATAUTC_ON = New DateTime(CInt(DataQso.Substring(0, 4)),
-                                      CInt(DataQso.Substring(4, 2)),
-                                      CInt(DataQso.Substring(6, 2)),
-                                      CInt(OraQso8.Substring(0, 2)),
-                                      CInt(OraQso8.Substring(2, 2)), 0)
-                                    q1.DATAUTC_OFF = q1.DATAUTC_ON.AddMinutes(1)
+                                    Try
+                                        q1.DATAUTC_ON = New DateTime(CInt(DataQso.Substring(0, 4)),
+                                          CInt(DataQso.Substring(4, 2)),
+                                          CInt(DataQso.Substring(6, 2)),
+                                          CInt(OraQso8.Substring(0, 2)),
+                                          CInt(OraQso8.Substring(2, 2)), 0)
+                                        q1.DATAUTC_OFF = q1.DATAUTC_ON.AddMinutes(1)
+                                    Catch exDate As Exception
+                                    End Try
                                 End If
                                 If q1.CALLSIGN <> "" And q1.MODO <> "" And q1.BANDA <> "" Then
                                     If Modo_Image <> "" Then
@@ -379,10 +391,10 @@ Partial Public Class ClassBBlogger
                                                     q1.MODO = Sub_Mode
                                                     mtemp = ClassWeb.GetFileImageFromEqsl(q1)
                                                     If IsGraphicFile(mtemp) Then
-                                                        ' The extension is taken from the last four
-                                                        ' characters of the returned path, e.g. ".jpg", and
+                                                        ' The extension is taken from the returned
+                                                        ' path, e.g. ".jpg" or ".jpeg", and
                                                         ' the local file is named after the log id.
-                                                        Dim ext As String = mtemp.Substring(mtemp.Length - 4)
+                                                        Dim ext As String = IO.Path.GetExtension(mtemp)
                                                         IdQso = IO.Path.Combine(qslImagePath, n_iDList.ToString & "_F" & ext)
 
                                                         ' A zero result counts as a downloaded card. The
@@ -436,7 +448,7 @@ Partial Public Class ClassBBlogger
                         " eQSL", MsgBoxStyle.Exclamation)
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
         If Wf IsNot Nothing Then Wf.Dispose()
     End Sub
@@ -458,7 +470,7 @@ Partial Public Class ClassBBlogger
         Return False
     End Function
     Private Function GetImagesEqsl(ParFileEqsl As String, ParFileLocal As String) As SqlState
-        Dim dw As System.Net.WebClient
+        Dim dw As System.Net.WebClient = Nothing
         Dim result As SqlState = SqlState.ExecSqlOK
         Try
 
@@ -473,6 +485,7 @@ Partial Public Class ClassBBlogger
 
         Catch ex As Exception
             result = SqlState.ExecSqlError
+            If dw IsNot Nothing Then dw.Dispose()
         End Try
         Return result
     End Function

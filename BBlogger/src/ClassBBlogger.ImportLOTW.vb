@@ -30,6 +30,7 @@ Partial Public Class ClassBBlogger
             ' The file is uppercased so tag names match regardless of case. Values are uppercased
             ' too, which is why BAND is lowered again.
             Dim ContenutoAdif As String = Sr.ReadToEnd().ToUpper()
+            Sr.Close()
             Dim Stato As SqlState
             Dim NumEntry As Integer = 0
             Dim NumNewEntry As Integer = 0
@@ -209,6 +210,7 @@ Partial Public Class ClassBBlogger
         Try
             Dim Sr As StreamReader = My.Computer.FileSystem.OpenTextFileReader(FileAdif) 'apre stream lettura da file
             Dim ContenutoAdif As String = Sr.ReadToEnd().ToUpper()
+            Sr.Close()
             Dim Stato As SqlState
             Dim NumEntry As Int16 = 0
             Dim NumNewEntry As Int16 = 0
