@@ -55,7 +55,9 @@ Partial Public Class ClassBBlogger
                     strSql = "insert into awdtable (aidqso," & strCampoTabAwd & ")"
                     strSql &= " values (" & ParIdqso & "," & CTsql(ParValue) & ")"
                 End If
+                objRec.Close()
             End If
+            CloseDBLog()
             If strSql <> "" Then ExecSqlOnDBLog(strSql)
 
             If ParRef <> "" Then
