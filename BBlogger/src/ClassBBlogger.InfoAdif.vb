@@ -229,10 +229,11 @@ Partial Public Class ClassBBlogger
                         res = ParTag.Substring(dpp2 + 1, dm).ToLower & "cm"
                     Else
                         If ParTag.Substring(dpp2 + 1, dm).ToLower.Contains("mhz") Then
-                            ' A frequency is turned into a wavelength: "150mhz" gives 300/150 = 2,
-                            ' so "2m". Any value not matched by a case above returns an empty
+                            ' A frequency is matched to the band that contains it: "144mhz" gives
+                            ' "2m". Any value not matched by a case above returns an empty
                             ' string.
-                            res = CStr(300 / Val(ParTag.Substring(dpp2 + 1, dm).ToLower)) & "m"
+                            res = FreqToBand(Val(ParTag.Substring(dpp2 + 1, dm).ToLower))
+                            If res = "?" Then res = String.Empty
                         End If
 
                     End If
