@@ -167,7 +167,7 @@ Partial Public Class ClassBBlogger
                             SqlQuery = "UPDATE eqsl SET enzolog=" + CTsql(EnzoLogState) + " where eid=" & r.Item("id")
                         End If
                         ' The sent state is saved after each record is written. Any exception ends
-                        ' the export with only the wait form closed and no message shown.
+                        ' the export with the wait form closed and the error shown.
                         ExecSqlOnDBLog(SqlQuery)
                     Next
                 End Using
@@ -180,6 +180,7 @@ Partial Public Class ClassBBlogger
             DTadif.Dispose()
         Catch ex As Exception
             If FormWaiting IsNot Nothing Then FormWaiting.Dispose()
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
