@@ -202,9 +202,10 @@ Partial Public Class ClassBBlogger
                 If ParQso(ind).Contains("QSO_DATE:") Then AppoggioStringa &= "<" & ParQso(ind).Trim
                 If ParQso(ind).Contains("TIME_ON:") Then AppoggioStringa &= "<" & ParQso(ind).Trim
                 If ParQso(ind).Contains("TIME_OFF:") Then AppoggioStringa &= "<" & ParQso(ind).Trim
-                ' Matching is by substring, so an element containing several of these tags, e.g.
-                ' PROP_MODE: which also contains MODE:, is appended once per match.
-                If ParQso(ind).Contains("MODE:") Then AppoggioStringa &= "<" & ParQso(ind).Trim
+                ' PROP_MODE: also contains MODE: and has its own line below, so it is left to
+                ' that line. Other tags that contain a listed name, e.g. SUBMODE: or SAT_NAME:,
+                ' are carried once, for the import to read them again.
+                If ParQso(ind).Contains("MODE:") And Not ParQso(ind).Trim.StartsWith("PROP_MODE:") Then AppoggioStringa &= "<" & ParQso(ind).Trim
                 If ParQso(ind).Contains("BAND:") Then AppoggioStringa &= "<" & ParQso(ind).Trim
                 If ParQso(ind).Contains("FREQ:") Then AppoggioStringa &= "<" & ParQso(ind).Trim
                 If ParQso(ind).Contains("COMMENT:") Then AppoggioStringa &= "<" & ParQso(ind).Trim
