@@ -59,7 +59,7 @@ Partial Public Class ClassBBlogger
                 Case Is = ClassAward.tipoAward.IIA_NEW
                     ' IIA_NEW carries its own "IIA-" prefix. For that reason it is excluded from
                     ' the generic prefix step further down.
-                    Riferimento = "IIA-" & Qso.REF_AWD.IIA_NEW
+                    If Qso.REF_AWD.IIA_NEW <> String.Empty Then Riferimento = "IIA-" & Qso.REF_AWD.IIA_NEW
                 Case Is = ClassAward.tipoAward.IOTA
                     ' IOTA is taken from IOTA_REF on the QSO itself, not from REF_AWD.
                     Riferimento = Qso.IOTA_REF
@@ -533,12 +533,12 @@ Partial Public Class ClassBBlogger
     Public Function UpdateDateQsl(ParId As Integer, IsSent As Boolean, ParDate As Date, Optional ByRef Solo1900 As Boolean = False) As SqlState
 
         Dim Result As SqlState = SqlState.ExecSqlOK
+        Dim myRead As OleDbDataReader = Nothing
         Try
 
             ' Reads both dates so that the Solo1900 check can see what is already stored for this
             ' eid.
             Dim SqlCmd As String = "SELECT idc, dateqsls, dateqslr FROM eqsl WHERE eid=" & ParId
-            Dim myRead As OleDbDataReader = Nothing
             If OpenReaderOnDataBase(SqlCmd, myRead) = SqlState.ExecSqlOK Then
                 Dim dataRecord As DateTime
 
@@ -601,6 +601,7 @@ Partial Public Class ClassBBlogger
                 End If
                 ' A single statement is executed, either an INSERT or an UPDATE, and then the log
                 ' database is closed.
+                myRead.Close()
                 Result = ExecSqlOnDBLog(SqlCmd)
                 CloseDBLog()
             End If
@@ -608,6 +609,8 @@ Partial Public Class ClassBBlogger
         Catch ex As Exception
             ' Any exception is reported as ExecSqlError instead of being raised to the caller.
             Result = SqlState.ExecSqlError
+            If myRead IsNot Nothing AndAlso Not myRead.IsClosed Then myRead.Close()
+            CloseDBLog()
         End Try
 
         Return Result
