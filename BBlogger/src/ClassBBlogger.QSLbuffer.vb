@@ -400,6 +400,8 @@ Partial Public Class ClassBBlogger
                         If NTV(ObjReader("QSL_MANAGER"), "") <> "" Then
                             If ObjReader("QSL_MANAGER").ToString.ToUpper.Contains("DIRE") = False Then
                                 MyBuro = ObjDxcc.GetBureauOnCall(ObjReader("QSL_MANAGER"))
+                            Else
+                                MyBuro = String.Empty
                             End If
                         Else
                             MyBuro = ObjDxcc.GetBureauOnCall(ObjReader("CALLSIGN"))
