@@ -41,13 +41,13 @@ Partial Public Class ClassBBlogger
                         '
                         With ObjAward
                             Dim c = .GetTIMEZONEUSA(DxInfo.CODEDXCC, "NE")
-                            m_Zone = Val(c.TimeOfDay.TotalHours)
+                            m_Zone = Int(Val(c.TimeOfDay.TotalHours))
                             Dim QueryZ = DxInfo.TIMEDX.TimeOfDay
                             Dim CallZ = Val(QueryZ.TotalHours)
                         End With
                     Case Else
                         Dim m_TimeDx = DxInfo.TIMEDX.TimeOfDay
-                        m_Zone = Val(m_TimeDx.TotalHours)
+                        m_Zone = Int(Val(m_TimeDx.TotalHours))
                 End Select
                 ' Local hour 0–12 gives GM, 13–18 gives GA, and 19 onwards gives GE.
                 Select Case m_Zone
@@ -138,7 +138,7 @@ Partial Public Class ClassBBlogger
             CloseDBLog()
             objR = Nothing
         Catch ex As Exception
-
+            CloseDBLog()
         End Try
         Return OldId
     End Function
