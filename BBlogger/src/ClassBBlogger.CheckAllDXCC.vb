@@ -145,11 +145,12 @@ Partial Public Class ClassBBlogger
             End If
 
             Lista = Nothing
-            CloseDBLog()
             RCK = Nothing
 
         Catch ex As Exception
-
+            WriteErrorLog(ex.Message, nomefile)
+        Finally
+            CloseDBLog()
         End Try
 
 
