@@ -3,7 +3,7 @@ Partial Public Class ClassBBlogger
     Function SetAutoReferenceFromComment(ParRef As ClassAward.CUSTOMERaward, ByRef ObjList As ArrayList, ParQuery As String) As Integer
 
         ' The count lives in the function's return variable, so after an exception the caller gets
-        ' the rows done so far, the database is not closed and no summary line is added.
+        ' the rows done so far with the summary line and the error, and the database is not closed.
         SetAutoReferenceFromComment = 0
 
         Try
@@ -179,7 +179,8 @@ Partial Public Class ClassBBlogger
             ObjList.Add(GetResource("StringQsoaggiornati") & " : " & SetAutoReferenceFromComment)
 
         Catch ex As Exception
-
+            ObjList.Add(GetResource("StringQsoaggiornati") & " : " & SetAutoReferenceFromComment)
+            ObjList.Add(ex.Message)
         End Try
 
     End Function
@@ -233,7 +234,8 @@ Partial Public Class ClassBBlogger
             ObjList.Add(GetResource("StringQsoaggiornati") & " : " & SetAutoReferenceDCIFromQTH)
 
         Catch ex As Exception
-
+            ObjList.Add(GetResource("StringQsoaggiornati") & " : " & SetAutoReferenceDCIFromQTH)
+            ObjList.Add(ex.Message)
         End Try
 
     End Function
@@ -266,7 +268,8 @@ Partial Public Class ClassBBlogger
             ObjList.Add(GetResource("StringQsoaggiornati") & " : " & SetAutoReferenceVintage)
 
         Catch ex As Exception
-
+            ObjList.Add(GetResource("StringQsoaggiornati") & " : " & SetAutoReferenceVintage)
+            ObjList.Add(ex.Message)
         End Try
 
     End Function
@@ -366,7 +369,8 @@ Partial Public Class ClassBBlogger
             ObjList.Add(GetResource("StringQsoaggiornati") & " : " & SetAutoReference_CASTLE_WCA)
 
         Catch ex As Exception
-
+            ObjList.Add(GetResource("StringQsoaggiornati") & " : " & SetAutoReference_CASTLE_WCA)
+            ObjList.Add(ex.Message)
         End Try
 
     End Function

@@ -338,7 +338,8 @@ Partial Public Class ClassBBlogger
             ObjList.Add(GetResource("StringQsoaggiornati") & " : " & SetAutoReference)
 
         Catch ex As Exception
-
+            ObjList.Add(GetResource("StringQsoaggiornati") & " : " & SetAutoReference)
+            ObjList.Add(ex.Message)
         End Try
 
     End Function
