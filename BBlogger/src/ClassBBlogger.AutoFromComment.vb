@@ -299,7 +299,14 @@ Partial Public Class ClassBBlogger
             ParQuery &= " DCE <> '' OR"
             ParQuery &= " CASHOTA <> '' OR"
             ParQuery &= " GCOTA <> '' OR"
-            ParQuery &= " COTA_RUSSIA <> ''"
+            ParQuery &= " COTA_RUSSIA <> '' OR"
+            ParQuery &= " COTA_9A <> '' OR"
+            ParQuery &= " CCA_OK <> '' OR"
+            ParQuery &= " SCA_OM <> '' OR"
+            ParQuery &= " S5_WCA <> '' OR"
+            ParQuery &= " ZWP <> '' OR"
+            ParQuery &= " RHO <> '' OR"
+            ParQuery &= " COTA_YL <> ''"
             ' Empty text and NULL both count as a missing WCA, so an existing WCA is never
             ' overwritten.
             ParQuery &= ") AND (WCA='' or WCA IS NULL)"
@@ -462,9 +469,9 @@ Partial Public Class ClassBBlogger
 
                 Else
 
-                    ' CStr on a null band or mode throws here, which ends the whole batch through
-                    ' the empty Catch.
-                    TmpFreq = FrequencyToString(CStr(BandToFrequency(CStr(MyRow.Item("banda")), CStr(MyRow.Item("modo"))) / 1000))
+                    ' Appending "" turns a null band or mode into an empty string before the
+                    ' lookup.
+                    TmpFreq = FrequencyToString(CStr(BandToFrequency(MyRow.Item("banda") & "", MyRow.Item("modo") & "") / 1000))
 
                 End If
 
