@@ -36,6 +36,7 @@ Partial Public Class ClassBBlogger
             ' The total counts only rows that were actually updated, not rows scanned.
             MsgBox(GetResource("StringFineProcesso") & vbCrLf & "Total QSO update : " & TotUpdate, MsgBoxStyle.Information)
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
@@ -92,6 +93,7 @@ Partial Public Class ClassBBlogger
             Dt.Dispose()
             MsgBox(GetResource("StringFineProcesso") & vbCrLf & "Total QSO update : " & TotUpdate, MsgBoxStyle.Information)
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
