@@ -4,8 +4,8 @@ Imports BBlogger.ModuleGlobal
 Partial Public Class ClassBBlogger
 
     ''' <summary>
-    ''' Imports one contact from an exchange file. It returns the state from CheckDuplicateQso:
-    ''' ExecSqlOK when the contact was new and inserted, or ExecSqlDuplicate when the contact was
+    ''' Imports one contact from an exchange file. It returns ExecSqlOK when the contact was new
+    ''' and inserted, ExecSqlError when the insert failed, or ExecSqlDuplicate when the contact was
     ''' already logged, after any requested refresh. Any exception returns ExecSqlError.
     ''' </summary>
     Public Function WriteNewQsoFromAdif(ByVal Qso As QSOLOG, ByVal ParCheckQsls As Boolean, ByVal ParCheckQslr As Boolean, ByVal ParCheckComment As Boolean) As SqlState
@@ -110,14 +110,16 @@ Partial Public Class ClassBBlogger
             ' returns ExecSqlError even for a contact that would have been a duplicate.
             r = CheckDuplicateQso(Qso)
             If r = SqlState.ExecSqlOK Then
-                ' The result of the insert is not kept, so r stays ExecSqlOK from the duplicate
-                ' check.
-                ExecSqlOnDBLog(cmd)
+                ' The result of the insert is kept in r and returned.
+                r = ExecSqlOnDBLog(cmd)
 
-                ' The confirmation row is linked only when the last inserted ID is positive.
-                Qso.ID = GetLastQsoID()
-                If Qso.ID > 0 Then
-                    Call Inserimento_EQSL_LOTW(Qso)
+                ' The confirmation row is linked only when the insert succeeded and the last
+                ' inserted ID is positive.
+                If r = SqlState.ExecSqlOK Then
+                    Qso.ID = GetLastQsoID()
+                    If Qso.ID > 0 Then
+                        Call Inserimento_EQSL_LOTW(Qso)
+                    End If
                 End If
             ElseIf r = SqlState.ExecSqlDuplicate Then
                 ' questo caso in cui la QSO è già presente nel DataBase, forzo l'update delle conferme. 
@@ -149,7 +151,8 @@ Partial Public Class ClassBBlogger
 
     ''' <summary>
     ''' Runs the steps in this order: details, award references, confirmations, then the station's
-    ''' own awards. Each step overwrites stato, so only UpdateQsoLogMyAward's result is returned.
+    ''' own awards. The first failing result among details, award references and own awards is
+    ''' returned.
     ''' </summary>
     Public Function UpdateQso(ByVal Qso As QSOLOG) As SqlState
         Dim stato As SqlState = SqlState.ExecSqlUnknow
@@ -157,13 +160,15 @@ Partial Public Class ClassBBlogger
         Try
 
             stato = UpdateInfoQso(Qso)
-            stato = UpdateAwardQso(Qso)
+            Dim statoAward As SqlState = UpdateAwardQso(Qso)
+            If stato = SqlState.ExecSqlOK Then stato = statoAward
 
             ' Passing True for both flags takes the full-overwrite branch. eQSL sent and received
             ' are always written, LoTW and Club Log only when not empty, and both dates always.
             ' The literal False discards IsNewConfirm. The default flagChiudiDB closes the log.
             Call Aggiornamento_EQSL_LOTW(True, True, Qso.ID, Qso.eQsls, Qso.eQslr, Qso.LotwQsls, Qso.LotwQslr, False, Qso.ClubLogQslr, Qso.DateQSLs, Qso.DateQSLr)
-            stato = UpdateQsoLogMyAward(Qso)
+            Dim statoMyAward As SqlState = UpdateQsoLogMyAward(Qso)
+            If stato = SqlState.ExecSqlOK Then stato = statoMyAward
 
             Return stato
         Catch ex As Exception
