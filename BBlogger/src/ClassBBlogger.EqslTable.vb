@@ -82,7 +82,10 @@ Partial Public Class ClassBBlogger
             End If
             CloseDBLog()
         Catch ex As Exception
-
+            Try
+                CloseDBLog()
+            Catch
+            End Try
         End Try
 
     End Sub
