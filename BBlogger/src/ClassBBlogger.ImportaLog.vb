@@ -92,9 +92,9 @@ Partial Public Class ClassBBlogger
 					Miaqso.QTH = CStr(riga(("QTH")) & "")
 					Miaqso.DXCC = CStr(riga(("DXCC")) & "")
 					Miaqso.WAC = CStr(riga(("WAC")) & "")
-					' A null WAZ or ITU becomes "", and CShort("") throws, aborting the copy.
-					Miaqso.WAZ = CShort(riga(("WAZ")) & "")
-					Miaqso.ITU = CShort(riga(("ITU")) & "")
+					' A null WAZ or ITU becomes "", which Val turns into 0.
+					Miaqso.WAZ = CShort(Val(riga(("WAZ")) & ""))
+					Miaqso.ITU = CShort(Val(riga(("ITU")) & ""))
 					Miaqso.NAMEOM = CStr(riga(("NAMEOM")) & "")
 					Miaqso.WPX = CStr(riga(("WPX")) & "")
 					Miaqso.CODEDXCC = CShort(Val(riga(("CODEDXCC"))))
