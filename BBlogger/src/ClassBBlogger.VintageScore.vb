@@ -12,10 +12,9 @@ Partial Public Class ClassBBlogger
                 Dim ObjOriginal As QSOLOG = DigitalQso
                 DigitalQso.WAC = If(Dxcc.CONT, "")
                 DigitalQso.DXCC = If(Dxcc.COUNTRY, "")
-                ' Appending "" turns a missing zone into an empty string, and CShort("") throws.
-                ' The outer Catch then ends the save with nothing written.
-                DigitalQso.WAZ = CShort(Dxcc.CQ_ZONE & "")
-                DigitalQso.ITU = CShort(Dxcc.ITU_ZONE & "")
+                ' Appending "" turns a missing zone into an empty string, which Val reads as 0.
+                DigitalQso.WAZ = CShort(Val(Dxcc.CQ_ZONE & ""))
+                DigitalQso.ITU = CShort(Val(Dxcc.ITU_ZONE & ""))
                 DigitalQso.WPX = If(Dxcc.WPX, "")
                 DigitalQso.EURA = Dxcc.EURA
                 DigitalQso.CODEDXCC = Dxcc.CODEDXCC
@@ -115,9 +114,10 @@ Partial Public Class ClassBBlogger
                 ResultSelCountry = CStr(ArCountryFromPrefix(0))
             End If
 
-            ' This also runs when the prefix matches no historic country, so an entry is written
-            ' or updated with an empty country.
-            Call AggiornaQsoVintage(Qso, ResultSelCountry)
+            ' Nothing is written when no historic country was found or selected.
+            If ResultSelCountry <> "" Then
+                Call AggiornaQsoVintage(Qso, ResultSelCountry)
+            End If
         Catch ex As Exception
         End Try
     End Sub

@@ -9,6 +9,21 @@ Imports BBlogger.Tools.Tests.Programma
 Partial Public Class ToolsTests
 
     <Fact>
+    Public Sub VintageCheckOfAQsoWhosePrefixHadNoHistoricCountryWritesNoVintageRow()
+        Using p As New Programma()
+            p.Qso("TestLog", "DL1ABC", "20m", "GERMANY", #2012-03-01 10:00#)
+            Using f = p.Principale()
+                ' the job of the Settings window's "VINTAGE COUNTRIES 1937" on the log's QSOs
+                Dim righe As New ArrayList
+                Dim fatti = p.Bbl.SetAutoReferenceVintage(righe, "SELECT id FROM mylog WHERE logname='TestLog'")
+                Globale.GetField("ChiudiSubito").SetValue(Nothing, True)
+                Assert.Equal(1, fatti)
+                Assert.Equal(0L, CLng(p.Bbl.TabellaParametri("SELECT COUNT(*) FROM dxcc_vintage").Rows(0)(0)))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AwardReferenceFoundInOneQsoReloadsTheLogView()
         Using p As New Programma()
             p.Qso("TestLog", "DL1ABC", "20m", "GERMANY", #2024-03-01 10:00#)
