@@ -483,7 +483,7 @@ Partial Public Class ClassBBlogger
                     End If
 
                 Case "2mm"
-                    If FreqK > 119980000 Or FreqK < 142000000 Then
+                    If FreqK > 142000000 Or FreqK < 119980000 Then
                         CorrectFrequency = 142000
                     End If
 
