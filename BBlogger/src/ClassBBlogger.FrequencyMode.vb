@@ -282,6 +282,7 @@ Partial Public Class ClassBBlogger
 
             End If
 
+            If MyData IsNot Nothing Then MyData.Close()
             MyData = Nothing
 
         Catch ex As Exception
@@ -364,6 +365,7 @@ Partial Public Class ClassBBlogger
             TableQSO = Nothing
         End Try
 
+        If TableQSO Is Nothing OrElse TableQSO.Tables.Count = 0 Then Return New DataTable("mylog")
         Return TableQSO.Tables(0)
 
     End Function
@@ -394,6 +396,7 @@ Partial Public Class ClassBBlogger
         Catch ex As Exception
             dtMyLogDate = Nothing
         End Try
+        If dtMyLogDate Is Nothing OrElse dtMyLogDate.Tables.Count = 0 Then Return New DataTable("mylog")
         Return dtMyLogDate.Tables(0)
 
     End Function
