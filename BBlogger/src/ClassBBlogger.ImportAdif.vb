@@ -385,14 +385,22 @@ Partial Public Class ClassBBlogger
                                     NomeAdiflog = GetInfoTagAdif(DatiAdif(Y))
 
                                     If NomeAdiflog.Length = 8 Then
-                                        QsoinAdif.DateQSLr = New Date(CInt(NomeAdiflog.Substring(0, 4)), CInt(NomeAdiflog.Substring(4, 2)), CInt(NomeAdiflog.Substring(6, 2)))
+                                        Try
+                                            QsoinAdif.DateQSLr = New Date(CInt(NomeAdiflog.Substring(0, 4)), CInt(NomeAdiflog.Substring(4, 2)), CInt(NomeAdiflog.Substring(6, 2)))
+                                        Catch ex As Exception
+
+                                        End Try
                                     End If
                                 End If
                                 If DatiAdif(Y).StartsWith("QSLSDATE:") Then
                                     NomeAdiflog = String.Empty
                                     NomeAdiflog = GetInfoTagAdif(DatiAdif(Y))
                                     If NomeAdiflog.Length = 8 Then
-                                        QsoinAdif.DateQSLs = New Date(CInt(NomeAdiflog.Substring(0, 4)), CInt(NomeAdiflog.Substring(4, 2)), CInt(NomeAdiflog.Substring(6, 2)))
+                                        Try
+                                            QsoinAdif.DateQSLs = New Date(CInt(NomeAdiflog.Substring(0, 4)), CInt(NomeAdiflog.Substring(4, 2)), CInt(NomeAdiflog.Substring(6, 2)))
+                                        Catch ex As Exception
+
+                                        End Try
                                     End If
                                 End If
                                 If DatiAdif(Y).StartsWith("CONT:") Then

@@ -289,9 +289,13 @@ Partial Public Class ClassBBlogger
                                 Progress = String.Empty
                                 Progress = GetInfoTagAdif(ArrayAdi(Index))
                                 If Progress.Length = 8 Then
-                                    ' An impossible date throws out of the record loop to the
-                                    ' outer handler, which ends the whole batch.
-                                    RecQso.DateQSLr = New Date(CInt(Progress.Substring(0, 4)), CInt(Progress.Substring(4, 2)), CInt(Progress.Substring(6, 2)))
+                                    ' An impossible date is ignored, and the record keeps the
+                                    ' value that ClearQSO set.
+                                    Try
+                                        RecQso.DateQSLr = New Date(CInt(Progress.Substring(0, 4)), CInt(Progress.Substring(4, 2)), CInt(Progress.Substring(6, 2)))
+                                    Catch ex As Exception
+
+                                    End Try
                                 End If
                             End If
 
@@ -299,7 +303,11 @@ Partial Public Class ClassBBlogger
                                 Progress = String.Empty
                                 Progress = GetInfoTagAdif(ArrayAdi(Index))
                                 If Progress.Length = 8 Then
-                                    RecQso.DateQSLs = New Date(CInt(Progress.Substring(0, 4)), CInt(Progress.Substring(4, 2)), CInt(Progress.Substring(6, 2)))
+                                    Try
+                                        RecQso.DateQSLs = New Date(CInt(Progress.Substring(0, 4)), CInt(Progress.Substring(4, 2)), CInt(Progress.Substring(6, 2)))
+                                    Catch ex As Exception
+
+                                    End Try
                                 End If
                             End If
 
