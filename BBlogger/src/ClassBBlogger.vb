@@ -268,6 +268,8 @@ Partial Public Class ClassBBlogger
 
 
 
+                Else
+                    QSO_RECORD.Close()
                 End If
             End If
 
@@ -280,7 +282,7 @@ Partial Public Class ClassBBlogger
 
     ''' <summary>
     ''' Same import as ReadFromDM780_OLD, but reads TABLE_HRD_CONTACTS_V01 and also brings in
-    ''' propagation, satellite, eQSL, LoTW and county fields.
+    ''' propagation, satellite, eQSL, LoTW and state fields.
     ''' </summary>
     Public Function ReadFromDM780_NEW(ByVal ParDate As String, ByVal ParLog As VISTALOG) As Integer
         ReadFromDM780_NEW = 0
@@ -357,7 +359,7 @@ Partial Public Class ClassBBlogger
                                     AdifRec.QSLr = NTV(dr.Item("COL_QSL_RCVD"), "N")
                                     AdifRec.RSTr = NTV(dr.Item("COL_RST_RCVD"), 59)
                                     AdifRec.RSTs = NTV(dr.Item("COL_RST_SENT"), 59)
-                                    AdifRec.QSL_MANAGER = NTV(dr.Item("COL_QSL_SENT_VIA"), "")
+                                    AdifRec.QSL_MANAGER = NTV(dr.Item("COL_QSL_VIA"), "")
                                     AdifRec.TIPO_LOG = VistaLogOM.TIPOLOG
                                     AdifRec.PROPAGAZIONE = NTV(dr.Item("COL_PROP_MODE"), "")
                                     AdifRec.COMMENT = NTV(dr.Item("COL_COMMENT"), "")
@@ -380,8 +382,8 @@ Partial Public Class ClassBBlogger
                                     AdifRec.WAZ = adifDxccRec.CQ_ZONE
                                     AdifRec.ITU = adifDxccRec.ITU_ZONE
 
-                                    ' The county column fills the WAS award reference.
-                                    AdifRec.REF_AWD.WAS = NTV(dr.Item("COL_CNTY"), "")
+                                    ' The state column fills the WAS award reference.
+                                    AdifRec.REF_AWD.WAS = NTV(dr.Item("COL_STATE"), "")
 
                                     AdifRec.WPX = adifDxccRec.WPX
                                     AdifRec.EURA = ""
@@ -413,6 +415,8 @@ Partial Public Class ClassBBlogger
                     Next
 
 
+                Else
+                    QSO_RECORD.Close()
                 End If
             End If
 

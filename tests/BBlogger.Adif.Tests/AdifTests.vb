@@ -31,6 +31,29 @@ Public Class AdifTests
     End Sub
 
     <Fact>
+    Public Sub HrdLogImportTakesTheQslManagerAndTheStateOfTheQso()
+        Using p As New Programma
+            Using f = p.Importa()
+                ' a Ham Radio Deluxe log: a QSO whose QSL goes via the bureau to its manager
+                Dim hrd = Path.Combine(p.Cartella, "hrd.mdb")
+                Dim s = Process.Start(New ProcessStartInfo("sqlite3", """" & hrd & """") With {.UseShellExecute = False, .RedirectStandardInput = True})
+                s.StandardInput.WriteLine("CREATE TABLE TABLE_HRD_CONTACTS_V01 (COL_BAND,COL_CALL,COL_CNTY,COL_COMMENT,COL_CONT,COL_DXCC,COL_EQSL_QSL_RCVD,COL_EQSL_QSL_SENT," &
+                    "COL_GRIDSQUARE,COL_IOTA,COL_LOTW_QSL_RCVD,COL_LOTW_QSL_SENT,COL_MODE,COL_PROP_MODE,COL_QSLRDATE,COL_QSLSDATE,COL_QSL_RCVD,COL_QSL_RCVD_VIA," &
+                    "COL_QSL_SENT,COL_QSL_SENT_VIA,COL_QSL_VIA,COL_QTH,COL_RST_RCVD,COL_RST_SENT,COL_SAT_MODE,COL_SAT_NAME,COL_STATE,COL_NAME,COL_TIME_ON datetime,COL_TX_PWR);")
+                s.StandardInput.WriteLine("INSERT INTO TABLE_HRD_CONTACTS_V01 (COL_CALL,COL_TIME_ON,COL_BAND,COL_MODE,COL_QSL_VIA,COL_QSL_SENT_VIA,COL_STATE,COL_CNTY) " &
+                    "VALUES ('W1AW','2024-03-01 10:00:00','20m','SSB','W1XYZ','B','CT','CT,HARTFORD');")
+                s.StandardInput.Close()
+                s.WaitForExit()
+                Programma.Parte(Of TabControl)(f, "TabControl1").SelectedTab = Programma.Parte(Of TabPage)(f, "TabPage6")
+                Programma.Parte(Of TextBox)(f, "TextLinkDM780").Text = hrd
+                Programma.Parte(Of Button)(f, "BtnOKlinker").PerformClick()
+                Dim q = p.BBL.TabellaParametri("SELECT qsl_manager, was FROM mylog WHERE callsign=?", "W1AW")
+                Assert.Equal({"W1XYZ", "CT"}, q.Rows(0).ItemArray.Select(Function(v) v.ToString))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GenericExportWritesTheQsosWithoutPaperQslSent()
         Using p As New Programma
             Using f = p.Importa()
