@@ -308,8 +308,8 @@ Partial Public Class ClassBBlogger
                     objDT = ds.Tables(0)
 
                     Dim filterexpression As String = String.Format("mycall = '{0}' AND logname = '{1}'",
-                                                                    VistaLogOM.MYCALL,
-                                                                    VistaLogOM.LOGNAME)
+                                                                    Strings.Replace(VistaLogOM.MYCALL, "'", "''"),
+                                                                    Strings.Replace(VistaLogOM.LOGNAME, "'", "''"))
                     Dim foundrows() As DataRow = objDT.Select(filterexpression)
                     Dim objDTTemp As New DataTable("mylog")
                     objDTTemp = objDT.Clone
