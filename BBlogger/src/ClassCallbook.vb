@@ -333,39 +333,41 @@ Public Class ClassCallbook
                 'definisce il comando da inviare al database
                 Using objCMD As New OleDbCommand(sd, ModuleGlobal.BBL.CALLBOOK_IK1MTT)
                     drep = objCMD.ExecuteReader()
-                    If drep.HasRows Then
-                        'Scorre tutte le istanze individuate all'interno del database
-                        While drep.Read
-                            If fileinfo.Name.ToUpper = "ITALY.DBF" Then
-                                ' Only a row whose key equals the callsign exactly is taken, and
-                                ' the first match ends the loop.
-                                If drep("nomin") = objOM.CALLSIGN Then
-                                    ' Concatenating with "" turns DBNull columns into empty
-                                    ' strings.
-                                    objOM.NAMEOM = drep("nome") & ""
-                                    objOM.ADDRESS = drep("via") & ""
-                                    objOM.CITY = drep("citta") & ""
-                                    objOM.CAP = drep("cap") & ""
-                                    objOM.STATE = "ITALY"
-                                    objOM.LOCATOR = drep("loca") & ""
-                                    Exit While
+                    Using drep
+                        If drep.HasRows Then
+                            'Scorre tutte le istanze individuate all'interno del database
+                            While drep.Read
+                                If fileinfo.Name.ToUpper = "ITALY.DBF" Then
+                                    ' Only a row whose key equals the callsign exactly is taken, and
+                                    ' the first match ends the loop.
+                                    If drep("nomin") = objOM.CALLSIGN Then
+                                        ' Concatenating with "" turns DBNull columns into empty
+                                        ' strings.
+                                        objOM.NAMEOM = drep("nome") & ""
+                                        objOM.ADDRESS = drep("via") & ""
+                                        objOM.CITY = drep("citta") & ""
+                                        objOM.CAP = drep("cap") & ""
+                                        objOM.STATE = "ITALY"
+                                        objOM.LOCATOR = drep("loca") & ""
+                                        Exit While
+                                    End If
+                                ElseIf fileinfo.Name.ToUpper = "WORLD.DBF" Then
+                                    If drep("nomi") = objOM.CALLSIGN Then
+                                        objOM.NAMEOM = (drep("nome") & "").ToString.Trim
+                                        objOM.ADDRESS = (drep("indi") & "").ToString.Trim
+                                        ' WORLD rows have no city column. The postcode is therefore
+                                        ' derived from ADDRESS later.
+                                        objOM.CITY = ""
+                                        objOM.CAP = (drep("zipp") & "").ToString.Trim
+                                        objOM.STATE = (drep("stat") & "").ToString.Trim
+                                        objOM.LOCATOR = (drep("loca") & "").ToString.Trim
+                                        Exit While
+                                    End If
                                 End If
-                            ElseIf fileinfo.Name.ToUpper = "WORLD.DBF" Then
-                                If drep("nomi") = objOM.CALLSIGN Then
-                                    objOM.NAMEOM = (drep("nome") & "").ToString.Trim
-                                    objOM.ADDRESS = (drep("indi") & "").ToString.Trim
-                                    ' WORLD rows have no city column. The postcode is therefore
-                                    ' derived from ADDRESS later.
-                                    objOM.CITY = ""
-                                    objOM.CAP = (drep("zipp") & "").ToString.Trim
-                                    objOM.STATE = (drep("stat") & "").ToString.Trim
-                                    objOM.LOCATOR = (drep("loca") & "").ToString.Trim
-                                    Exit While
-                                End If
-                            End If
-                        End While
+                            End While
 
-                    End If
+                        End If
+                    End Using
                 End Using
                 drep = Nothing
             End If
@@ -393,20 +395,22 @@ Public Class ClassCallbook
                 'definisce il comando da inviare al database
                 Using objCMD As New OleDbCommand(sd, ModuleGlobal.BBL.CALLBOOK_RADAMATO)
                     drep = objCMD.ExecuteReader()
+                    Using drep
+                        If drep.HasRows Then
+                            'Scorre tutte le istanze individuate all'interno del database
+                            While drep.Read
+                                objOM.NAMEOM = (drep("nome") & Space(1) & drep("cognome") & "").ToString.Trim
+                                objOM.ADDRESS = (drep("indirizzo") & "").ToString.Trim
+                                ' The province is bracketed after the city, e.g. "ROMA [RM]". An empty
+                                ' province still adds "[]".
+                                objOM.CITY = (drep("citta") & " [" & drep("pr") & "]" & "").ToString.Trim
+                                objOM.CAP = (drep("cap") & "").ToString.Trim
+                                objOM.STATE = "ITALY"
+                                objOM.LOCATOR = (drep("qra") & "").ToString.Trim
+                            End While
+                        End If
+                    End Using
                 End Using
-                If drep.HasRows Then
-                    'Scorre tutte le istanze individuate all'interno del database
-                    While drep.Read
-                        objOM.NAMEOM = (drep("nome") & Space(1) & drep("cognome") & "").ToString.Trim
-                        objOM.ADDRESS = (drep("indirizzo") & "").ToString.Trim
-                        ' The province is bracketed after the city, e.g. "ROMA [RM]". An empty
-                        ' province still adds "[]".
-                        objOM.CITY = (drep("citta") & " [" & drep("pr") & "]" & "").ToString.Trim
-                        objOM.CAP = (drep("cap") & "").ToString.Trim
-                        objOM.STATE = "ITALY"
-                        objOM.LOCATOR = (drep("qra") & "").ToString.Trim
-                    End While
-                End If
                 drep = Nothing
             End If
         Catch ex As Exception
@@ -468,7 +472,7 @@ Public Class ClassCallbook
 
                     Case ClassBBlogger.TipoCallbook.RAC_DBF
                         GetCallbookInfoRAC(objOM, ParCodeDxcc)
-                        If objOM.MYNAME <> Nothing Then Exit Select
+                        If objOM.NAMEOM <> String.Empty Then Exit Select
                         GetCallbookDBF(objOM)
 
                     Case ClassBBlogger.TipoCallbook.RADAMATO_DBF
