@@ -572,9 +572,10 @@ Public Class ClassDXCC
             If tOffset.Contains(",") Then
                 Oreff = Val(tOffset.Substring(0, tOffset.IndexOf(",")))
 
-                ' The fraction is always added, whatever the sign of the hours, so "-3,50" gives
-                ' -180 + 30 = -150 minutes.
+                ' The fraction takes the sign of the hours, so "-3,50" gives
+                ' -180 - 30 = -210 minutes.
                 ParteDec = 60 / (100 / Val(tOffset.Substring(tOffset.IndexOf(",") + 1)))
+                If tOffset.Trim.StartsWith("-") Then ParteDec = -ParteDec
                 MinEff = Oreff * 60 + ParteDec
                 OffsetMin = MinEff
 
@@ -1190,6 +1191,8 @@ NextRecord:
                 Using oCmd As New OleDb.OleDbCommand(ParSql, Me.ObjConDBDxcc)
                     oCmd.ExecuteNonQuery()
                 End Using
+            Else
+                ExitCode = ClassBBlogger.SqlState.ExecSqlError
             End If
         Catch ex As Exception
             ExitCode = ClassBBlogger.SqlState.ExecSqlError
@@ -1208,6 +1211,8 @@ NextRecord:
                 Using oCmd As New OleDb.OleDbCommand(ParSql, Me.ObjConDBDxcc)
                     ParReader = oCmd.ExecuteReader()
                 End Using
+            Else
+                ExitCode = ClassBBlogger.SqlState.ExecSqlError
             End If
         Catch ex As Exception
             ExitCode = ClassBBlogger.SqlState.ExecSqlError
