@@ -10,7 +10,7 @@ Public Class ClassExcel
     ''' on row 2 and data from row 3. Excel is then shown to the user.
     ''' </summary>
     Public Shared Sub EsportaRicercheInExcel(nGrid As DataGridView, index As Short)
-        Dim RigaXls As Short = 1
+        Dim RigaXls As Integer = 1
         Dim ColonnaXls As Short = 1
 
         ' The culture is switched to en-US for the COM writes and restored to BBL.MyCulture only
@@ -46,10 +46,10 @@ Public Class ClassExcel
             Application.DoEvents()
 
             For Each c As DataGridViewCell In r.Cells
-                ' A cell that throws, such as a non-Date value in data1, is skipped without
-                ' advancing ColonnaXls, so later values in that row move one column left.
+                ' A cell that throws, such as a non-Date value in data1, is left empty and
+                ' ColonnaXls still advances, so later values in that row keep their columns.
                 Try
-                    If c.Visible = True And c.OwningColumn.Index > index Then
+                    If c.Visible = True And c.OwningColumn.Index > index And (c.OwningColumn.Name <> "qslcard") Then
                         Select Case c.OwningColumn.Name
                             Case "data1"
                                 appExcel.Worksheets(1).cells(RigaXls, ColonnaXls).Value = " " + DirectCast(c.Value, Date).ToString("dd-MM-yyyy") + " "
@@ -65,6 +65,7 @@ Public Class ClassExcel
                     End If
 
                 Catch ex As Exception
+                    ColonnaXls += 1
                 End Try
 
             Next
@@ -78,10 +79,16 @@ Public Class ClassExcel
     End Sub
 
     ''' <summary>
-    ''' Maps 1 to "A" through 26 to "Z"; only a single character is produced.
+    ''' Maps 1 to "A" through 26 to "Z", then 27 to "AA" and so on.
     ''' </summary>
     Private Shared Function GetColLetter(ByVal ParNum As Integer)
-        Return CStr(Chr(ParNum + 64))
+        Dim s As String = ""
+        Do While ParNum > 0
+            ParNum -= 1
+            s = CStr(Chr(65 + (ParNum Mod 26))) & s
+            ParNum \= 26
+        Loop
+        Return s
     End Function
 
     ''' <summary>
@@ -130,7 +137,7 @@ Public Class ClassExcel
                 For Each c As DataGridViewCell In r.Cells
 
                     Try
-                        If c.Visible = True And c.OwningColumn.Index > index Then
+                        If c.Visible = True And c.OwningColumn.Index > index And (c.OwningColumn.Name <> "qslcard") Then
                             Select Case c.OwningColumn.Name
                                 Case "data1"
                                     oSheet.getCellByPosition(RigaXls, ColonnaXls).Setstring(DirectCast(c.Value, Date).ToString("dd-MM-yyyy"))
@@ -139,12 +146,12 @@ Public Class ClassExcel
                                 Case Else
                                     oSheet.getCellByPosition(RigaXls, ColonnaXls).SetString(c.Value & "")
                             End Select
-                            ' As in the Excel export, a cell that throws is not counted, which
-                            ' shifts the rest of the row left.
                             RigaXls += 1
                         End If
                     Catch
-
+                        ' A cell that throws is left empty and still counted, so the rest of the
+                        ' row keeps its columns.
+                        RigaXls += 1
                     End Try
                 Next
                 ColonnaXls += 1
