@@ -108,7 +108,7 @@ Public Class ClassGeo
             If X = 1 Then
                 Return 90
             ElseIf X = -1 Then
-                Return 270
+                Return -90
             Else
                 ' Gives the arcsine in degrees, from -90 to 90, for |X| below 1.
                 Return Deg(Atan2(X, Sqrt(-X * X + 1)))
@@ -229,7 +229,7 @@ Public Class ClassGeo
         If da.Dist = 0 Or da.ShortAz = 0 Then
             dLon = 0
         Else
-            dLon = Deg(Atan2(Sind(da.ShortAz), (Cosd(pt.lat) / Tand(da.Dist / 60) + Cosd(da.ShortAz) * Sind(pt.lat))))
+            dLon = Deg(Atan2(Sind(da.ShortAz), (Cosd(pt.lat) / Tand(da.Dist / 60) - Cosd(da.ShortAz) * Sind(pt.lat))))
         End If
         ptP.lon = NormalizeLongitude(pt.lon + dLon)
         CalcPoint = ptP
