@@ -89,7 +89,9 @@ Public Class ClassLabelcustom
 
                                 If mCtrl.GetType().ToString() = "System.Windows.Forms.Label" Or mCtrl.GetType().ToString() = "System.Windows.Forms.TextBox" Then
 
-                                    e.Graphics.DrawString(mCtrl.Text, mCtrl.Font, New SolidBrush(mCtrl.ForeColor), mEtichette(mYE).X + mCtrl.Location.X, mEtichette(mYE).Y + mCtrl.Location.Y)
+                                    Using mBrush As New SolidBrush(mCtrl.ForeColor)
+                                        e.Graphics.DrawString(mCtrl.Text, mCtrl.Font, mBrush, mEtichette(mYE).X + mCtrl.Location.X, mEtichette(mYE).Y + mCtrl.Location.Y)
+                                    End Using
 
                                 End If
                             End If
@@ -125,7 +127,10 @@ Public Class ClassLabelcustom
 
             End If
         Catch ex As Exception
-
+            e.HasMorePages = False
+            NumEt = Etichette.Count
+            sheet = 0
+            Throw
         End Try
     End Sub
 End Class
