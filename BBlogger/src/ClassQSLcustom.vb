@@ -41,9 +41,13 @@ Public Class ClassQSLcustom
                     If mCtrl.GetType().ToString() = "System.Windows.Forms.PictureBox" Then
                         Dim mPictureGet As New PictureBox
                         mPictureGet = DirectCast(mCtrl, PictureBox)
-                        e.Graphics.DrawImage(mPictureGet.Image, mCtrl.Location.X, mCtrl.Location.Y, mCtrl.Width, mCtrl.Height)
+                        If mPictureGet.Image IsNot Nothing Then
+                            e.Graphics.DrawImage(mPictureGet.Image, mCtrl.Location.X, mCtrl.Location.Y, mCtrl.Width, mCtrl.Height)
+                        End If
                     ElseIf mCtrl.GetType().ToString() = "System.Windows.Forms.Label" Or mCtrl.GetType().ToString() = "System.Windows.Forms.RichTextBox" Or mCtrl.GetType().ToString() = "System.Windows.Forms.TextBox" Then
-                        e.Graphics.DrawString(mCtrl.Text, mCtrl.Font, New SolidBrush(mCtrl.ForeColor), mCtrl.Location.X, mCtrl.Location.Y)
+                        Using mBrush As New SolidBrush(mCtrl.ForeColor)
+                            e.Graphics.DrawString(mCtrl.Text, mCtrl.Font, mBrush, mCtrl.Location.X, mCtrl.Location.Y)
+                        End Using
                     ElseIf mCtrl.GetType().ToString() = "System.Windows.Forms.DataGridView" Then
                         DrawTable(e.Graphics, mCtrl)
                     End If
@@ -66,7 +70,10 @@ Public Class ClassQSLcustom
 
             End If
         Catch ex As Exception
-
+            e.HasMorePages = False
+            numberOfQsl = Qsls.Count
+            sheet = 0
+            Throw
         End Try
     End Sub
 
