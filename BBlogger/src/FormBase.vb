@@ -309,6 +309,7 @@ Public Class FormBase
         MenuBBTerm.Checked = False
         If Terminale IsNot Nothing Then
             Terminale.Dispose()
+            Terminale = Nothing
         End If
     End Sub
 
@@ -641,11 +642,13 @@ Public Class FormBase
             ' The previous logger is always disposed, even when no new one is created below.
             If MyLogger IsNot Nothing Then
                 MyLogger.Dispose()
+                MyLogger = Nothing
             End If
             ' An empty name lets the user choose; ScegliunLog calls ApriLog itself for the chosen
             ' log.
             If ParNamelog = "" Then
                 ScegliunLog()
+                Exit Sub
             End If
             ' A new logger is built only while a last-used log is recorded. The tab caption uses
             ' the name passed in.
@@ -902,6 +905,7 @@ Public Class FormBase
             BBL.ChiudiFinestraQSO()
             If MyLogger IsNot Nothing Then
                 MyLogger.Dispose()
+                MyLogger = Nothing
             End If
             Dim f As FormSceltaLog = New FormSceltaLog
             f.ShowDialog()
@@ -939,6 +943,7 @@ Public Class FormBase
         BBL.ChiudiFinestraQSO()
         B.ShowDialog()
         Dim logname As String = B.VarNameLog
+        B.Dispose()
         If logname <> vbNullString Then
             Try
                 Dim risp As Integer = MsgBox(BBL.GetResource("MsgDeleteLog") & Space(1) & logname & "?", vbYesNo)
@@ -964,7 +969,10 @@ Public Class FormBase
                     ' next start asks for a log.
                     If logname = LeggeFileIniBBlogger("MainConfiguration", "LastLogUsed") Then
                         ScriviFileIniBBlogger("MainConfiguration", "LastLogUsed", "")
-                        If MyLogger IsNot Nothing Then MyLogger.Dispose()
+                        If MyLogger IsNot Nothing Then
+                            MyLogger.Dispose()
+                            MyLogger = Nothing
+                        End If
                     End If
 
                 End If
@@ -1161,7 +1169,10 @@ Public Class FormBase
                     sql = "DELETE FROM tabellauser WHERE mycall=" & CTsql(om) & ""
                     BBL.ExecSqlOnDBLog(sql)
 
-                    If VistaLogOM.MYCALL = om Then MyLogger.Dispose()
+                    If VistaLogOM.MYCALL = om AndAlso MyLogger IsNot Nothing Then
+                        MyLogger.Dispose()
+                        MyLogger = Nothing
+                    End If
 
 
                 End If
