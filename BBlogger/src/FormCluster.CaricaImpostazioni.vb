@@ -433,17 +433,19 @@ Partial Public Class FormCluster
             ' Trimming starts once the grid holds more than twice numAutoClear rows. With the
             ' default 500, the 1001st row runs 501 removals. The counter is a Short, so
             ' numAutoClear must stay at or below 32767 or the loop throws into the empty Catch.
+            Dim idx As Integer = e.RowIndex
             If Gridspot.RowCount > numAutoClear * 2 Then
                 For j As Short = 0 To numAutoClear
-                    Gridspot.Rows.Remove(Gridspot.Rows(j))
+                    Gridspot.Rows.Remove(Gridspot.Rows(0))
                 Next
+                idx = idx - numAutoClear - 1
             End If
             ' onGrig is set only while the mouse is over a grid with scroll lock on. Then new rows
             ' neither scroll nor take the selection. For the first row the index is -1, which
             ' throws and also skips the selection.
             If Not onGrig Then
-                Gridspot.FirstDisplayedScrollingRowIndex = e.RowIndex - 1
-                Gridspot.Rows(e.RowIndex).Selected = True
+                Gridspot.FirstDisplayedScrollingRowIndex = idx - 1
+                Gridspot.Rows(idx).Selected = True
             End If
         Catch ex As Exception
         End Try
@@ -464,14 +466,16 @@ Partial Public Class FormCluster
 
     Private Sub GridBands_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles GridBands.RowsAdded
         Try
+            Dim idx As Integer = e.RowIndex
             If GridBands.RowCount > numAutoClear * 2 Then
                 For j As Short = 0 To numAutoClear
-                    GridBands.Rows.Remove(GridBands.Rows(j))
+                    GridBands.Rows.Remove(GridBands.Rows(0))
                 Next
+                idx = idx - numAutoClear - 1
             End If
             If Not onGrig Then
-                GridBands.FirstDisplayedScrollingRowIndex = e.RowIndex - 1
-                GridBands.Rows(e.RowIndex).Selected = True
+                GridBands.FirstDisplayedScrollingRowIndex = idx - 1
+                GridBands.Rows(idx).Selected = True
             End If
         Catch ex As Exception
         End Try

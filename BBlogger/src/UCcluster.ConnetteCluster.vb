@@ -122,20 +122,22 @@ Partial Class UCcluster
     End Sub
     Private Sub Gridspot_RowsAdded(ByVal sender As Object, ByVal e As DataGridViewRowsAddedEventArgs) Handles Gridspot.RowsAdded
         Try
+            Dim idx As Integer = e.RowIndex
             ' Trimming starts once the grid holds more than twice numAutoClear rows, e.g. 201 rows
             ' when numAutoClear is 100. It then removes the numAutoClear + 1 oldest rows.
             If Gridspot.RowCount > numAutoClear * 2 Then
                 For i As Short = 0 To numAutoClear
                     Gridspot.Rows.Remove(Gridspot.Rows(0))
                 Next
+                idx = idx - numAutoClear - 1
             End If
             ' onGrig is True only while the mouse is over a grid with CheckScroll checked. The
             ' view then stays put so the user can read without being scrolled away.
             If Not onGrig Then
                 ' For the first row this index is -1, which throws. The catch then skips selecting
                 ' the row.
-                Gridspot.FirstDisplayedScrollingRowIndex = e.RowIndex - 1
-                Gridspot.Rows(e.RowIndex).Selected = True
+                Gridspot.FirstDisplayedScrollingRowIndex = idx - 1
+                Gridspot.Rows(idx).Selected = True
             End If
         Catch ex As Exception
         End Try
@@ -148,14 +150,16 @@ Partial Class UCcluster
     End Sub
     Private Sub GridBands_RowsAdded(ByVal sender As Object, ByVal e As DataGridViewRowsAddedEventArgs) Handles GridBands.RowsAdded
         Try
+            Dim idx As Integer = e.RowIndex
             If GridBands.RowCount > numAutoClear * 2 Then
                 For i As Short = 0 To numAutoClear
                     GridBands.Rows.Remove(GridBands.Rows(0))
                 Next
+                idx = idx - numAutoClear - 1
             End If
             If Not onGrig Then
-                GridBands.FirstDisplayedScrollingRowIndex = e.RowIndex - 1
-                GridBands.Rows(e.RowIndex).Selected = True
+                GridBands.FirstDisplayedScrollingRowIndex = idx - 1
+                GridBands.Rows(idx).Selected = True
             End If
         Catch ex As Exception
         End Try
