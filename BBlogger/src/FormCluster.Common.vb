@@ -275,6 +275,7 @@ Partial Public Class FormCluster
           Loop
         End If
       End If
+      If aReader IsNot Nothing Then aReader.Close()
       aReader = Nothing
     Catch ex As Exception
     End Try
@@ -292,7 +293,7 @@ Partial Public Class FormCluster
           Do While aReader.Read()
             ' Types "T" and "C" are listed as telnet nodes; any other type, "R" included, is
             ' listed as a radio node.
-            If aReader("ptype") = "T" Or aReader("ptype") = "C" Then
+            If CStr(NTV(aReader("ptype"), "")) = "T" Or CStr(NTV(aReader("ptype"), "")) = "C" Then
               CmbListNodiTelnet.Items.Add(aReader("pname"))
             Else
               CmbListNodiRadio.Items.Add(aReader("pname"))
@@ -300,6 +301,7 @@ Partial Public Class FormCluster
           Loop
         End If
       End If
+      If aReader IsNot Nothing Then aReader.Close()
       aReader = Nothing
       ' The last used nodes are restored from the INI file; a name missing from the list still
       ' shows as combo text.
@@ -307,7 +309,7 @@ Partial Public Class FormCluster
       CmbListNodiTelnet.Text = LeggeFileIniBBLogger("ClusterConfiguration", "LastNodeTelnetUsed")
       ' The first radio node is chosen only when nothing was saved and the list is not empty.
       If CmbListNodiRadio.Text = "" And CmbListNodiRadio.Items.Count > 0 Then CmbListNodiRadio.SelectedIndex = 0
-      If CmbListNodiTelnet.Text = "" Then CmbListNodiTelnet.SelectedIndex = 0
+      If CmbListNodiTelnet.Text = "" And CmbListNodiTelnet.Items.Count > 0 Then CmbListNodiTelnet.SelectedIndex = 0
     Catch ex As Exception
     End Try
   End Sub
@@ -435,10 +437,14 @@ Partial Public Class FormCluster
       If Connesso = False Then
         TxtMonitor.Invoke(New Rx(AddressOf Rxmonitor), c)
       Else
-        TxtMonitor.Visible = False
+        TxtMonitor.Invoke(New MethodInvoker(AddressOf HideMonitor))
       End If
     Catch ex As Exception
     End Try
+  End Sub
+
+  Private Sub HideMonitor()
+    TxtMonitor.Visible = False
   End Sub
 
   Private Sub TxtMonitor_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMonitor.DoubleClick
