@@ -57,6 +57,9 @@ Partial Public Class FormCluster
             so.workSocket.BeginReceive(so.buffer, 0, so.BufferSize, SocketFlags.None, AddressOf ReceiveAsyncData, so)
 
         Catch ex As Exception
+            ' Disconnetti's BeginDisconnect also ends here, after it has set preDone; only a
+            ' failed connect is reported.
+            If Not preDone Then MsgBox(ex.Message, MsgBoxStyle.Exclamation)
 
         End Try
 
@@ -70,6 +73,11 @@ Partial Public Class FormCluster
             so = CType(ar.AsyncState, ClassIpStateObject)
 
             nBytesRec = so.workSocket.EndReceive(ar)
+            If nBytesRec = 0 Then
+                so.workSocket.Close()
+                Connesso = False
+                Exit Sub
+            End If
             'and add it to the string builder...
             so.data.Append(System.Text.Encoding.GetEncoding(1252).GetString(so.buffer, 0, nBytesRec))
             so.data = Nothing
@@ -81,6 +89,7 @@ Partial Public Class FormCluster
             so.workSocket.BeginReceive(so.buffer, 0, so.BufferSize, SocketFlags.None, AddressOf ReceiveAsyncData, so)
 
         Catch ex As Exception
+            Connesso = False
 
         End Try
 
@@ -174,7 +183,7 @@ Partial Public Class FormCluster
             Dim utc_time As String = ""
             Dim pos As Integer = 0
             If (File.Exists(sFileP)) Then
-                Dim Reader As New StreamReader(sFileP)
+                Using Reader As New StreamReader(sFileP)
                 While Not Reader.EndOfStream
 
                     NRecord = Reader.ReadLine()
@@ -210,7 +219,7 @@ Partial Public Class FormCluster
 
                     End If
                 End While
-                Reader.Close()
+                End Using
                 File.Delete(sFileP)
             End If
 
@@ -252,6 +261,12 @@ Partial Public Class FormCluster
             For CountSpot = 0 To StrInfo.Length - 1
                 Dim Filtro As Boolean = False
                 String_Note = String.Empty
+                Frequency = String.Empty
+                Call_Replace = String.Empty
+                Utc = String.Empty
+                String_Conv = String.Empty
+                f_num = 0
+                z_status = 0
                 System.Windows.Forms.Application.DoEvents()
                 StrSplitted = StrInfo(CountSpot).Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)
 

@@ -295,7 +295,10 @@ Partial Public Class UCcluster
             ' Only the bytesRead bytes of this completion are decoded. The receive is re-armed
             ' after the UI handler returns, because Invoke blocks until then.
             bytesRead = client.workSocket.EndReceive(ar)
-            If bytesRead = 0 Then Exit Sub
+            If bytesRead = 0 Then
+                Connesso = False
+                Exit Sub
+            End If
             client.data.Append(System.Text.Encoding.GetEncoding(1252).GetString(client.buffer, 0, bytesRead))
             client.data = Nothing
             client.data = New StringBuilder()
@@ -303,6 +306,7 @@ Partial Public Class UCcluster
             TextClusterRX.Invoke(New Rx(AddressOf Reception_SPOT), New Object() {sDataIncoming})
             client.workSocket.BeginReceive(client.buffer, 0, client.BufferSize, SocketFlags.None, New AsyncCallback(AddressOf ReceiveAsyncData), client)
         Catch ex As Exception
+            Connesso = False
         End Try
     End Sub
 
@@ -481,6 +485,12 @@ Partial Public Class UCcluster
             Dim it As Short
             For it = 0 To tmp.Length - 1
                 Nota = String.Empty
+                Zulu = String.Empty
+                qrg = String.Empty
+                Frequenza = String.Empty
+                call_ = String.Empty
+                from = 0
+                [Next] = 0
                 Application.DoEvents()
                 Dim word() As String = tmp(it).Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)
                 ' The first word must carry the colon that follows the spotter, for example

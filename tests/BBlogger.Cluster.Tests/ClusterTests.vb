@@ -127,4 +127,12 @@ Public Class ClusterTests
                      Assert.True(Parte(Of ToolStripButton)(cluster, "BtnConnect").Enabled)
                  End Sub)
     End Sub
+
+    <Fact>
+    Public Sub NodeClosingTheLinkLeavesThePanelNotConnected()
+        Connesso(Sub(cluster, server)
+                     server.Stop()
+                     Assert.True(Attendi(Function() Not cluster.Connesso))
+                 End Sub)
+    End Sub
 End Class
