@@ -79,7 +79,7 @@ Partial Public Class FormCluster
                             LblOther.BackColor = System.Drawing.Color.Cyan
                         End If
 
-                    ElseIf rc("QSLR") = "Y" Or rc("QSLR") = "D" Then
+                    ElseIf ModuleGlobal.NTV(rc("QSLR"), "") = "Y" Or ModuleGlobal.NTV(rc("QSLR"), "") = "D" Then
                         tmodo = rc("MODO")
                         If tmodo = "SSB" Then
                             If LblPhone.BackColor = System.Drawing.Color.White Or LblPhone.BackColor = System.Drawing.Color.Red Then
@@ -258,9 +258,9 @@ Partial Public Class FormCluster
             'modify the color of the line about this entity
             If CheckMarker.Checked = True Then
                 ' Reverse search finds the most recent line from this spotter. A match at position
-                ' 0 is not coloured, because the test is greater than 0.
+                ' 0 is coloured too; only -1 means not found.
                 Dim findIndex As Integer = Me.TextClusterRX.Find("DX de " & rowS(4), RichTextBoxFinds.Reverse)
-                If findIndex > 0 Then
+                If findIndex >= 0 Then
                     ' The selection length comes from SelectedString, not from the search text, so
                     ' it must cover the whole line to colour.
                     TextClusterRX.Select(findIndex, SelectedString.Length())
@@ -433,13 +433,14 @@ Partial Public Class FormCluster
             ' and day. logPath is expected without a trailing backslash.
             Dim logName As String = logPath & "\LogCluster_" & Now.ToString("yyyyMMdd") & ".txt"
             ' AppendText creates the file when it does not exist.
-            Dim logFile As StreamWriter = System.IO.File.AppendText(logName)
+            Using logFile As StreamWriter = System.IO.File.AppendText(logName)
 
             logFile.WriteLine(Partext)
             ' The writer is opened and closed for each spot, so no handle stays open between
             ' spots.
             logFile.Flush()
             logFile.Close()
+            End Using
 
         Catch ex As Exception
         End Try

@@ -210,7 +210,7 @@ Partial Public Class UCcluster
 
                             End Select
                             'Confirmed cluster
-                        Case row.Item("QSLR") = "Y" Or row.Item("QSLR") = "D"
+                        Case NTV(row.Item("QSLR"), "") = "Y" Or NTV(row.Item("QSLR"), "") = "D"
 
 
                             Select Case Modo

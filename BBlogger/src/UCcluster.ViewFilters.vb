@@ -60,9 +60,9 @@ Partial Public Class UCcluster
 
             If CheckMarker.Checked Then
                 ' Reverse search finds the most recent "DX de <spotter>" line. A match at offset 0
-                ' is not coloured, because the test is index > 0.
+                ' is coloured too; only -1 means not found.
                 Dim index As Integer = TextClusterRX.Find(("DX de " & rowS(4)), RichTextBoxFinds.Reverse)
-                If index > 0 Then
+                If index >= 0 Then
                     ' The highlight length comes from SelectedString, not from the searched text.
                     TextClusterRX.Select(index, SelectedString.Length)
 
@@ -192,11 +192,12 @@ Partial Public Class UCcluster
         Try
             ' Writes one file per local calendar day, named by yyyyMMdd, and opens and closes it
             ' on every line. Any I/O failure loses that line silently.
-            Dim w As IO.StreamWriter = IO.File.AppendText(logPath & "\LogCluster_" & Now.ToString("yyyyMMdd") & ".txt")
-            Dim logg As String = Partext
-            w.WriteLine(logg)
-            w.Flush()
-            w.Close()
+            Using w As IO.StreamWriter = IO.File.AppendText(logPath & "\LogCluster_" & Now.ToString("yyyyMMdd") & ".txt")
+                Dim logg As String = Partext
+                w.WriteLine(logg)
+                w.Flush()
+                w.Close()
+            End Using
         Catch ex As Exception
         End Try
     End Sub
