@@ -26,7 +26,10 @@ Partial Public Class FormCluster
                 For Each ButtonControl As Button In FlowCmd.Controls
                     RemoveHandler ButtonControl.Click, AddressOf ButtonCmdClick
                 Next
+                Dim OldButtons(FlowCmd.Controls.Count - 1) As Control
+                FlowCmd.Controls.CopyTo(OldButtons, 0)
                 FlowCmd.Controls.Clear()
+                DisposeOldButtons(OldButtons)
             End If
 
             With DgCmd
@@ -168,7 +171,10 @@ Partial Public Class FormCluster
                 For Each ButtonControl As Button In FlowCmd2.Controls
                     RemoveHandler ButtonControl.Click, AddressOf ButtonCmdClick
                 Next
+                Dim OldButtons(FlowCmd2.Controls.Count - 1) As Control
+                FlowCmd2.Controls.CopyTo(OldButtons, 0)
                 FlowCmd2.Controls.Clear()
+                DisposeOldButtons(OldButtons)
             End If
 
             With DgCmd
@@ -278,6 +284,14 @@ Partial Public Class FormCluster
         Catch ex As Exception
         End Try
     End Sub
+
+	Private Sub DisposeOldButtons(ByVal OldButtons As Control())
+		For Each OldButton As Control In OldButtons
+			Dim OldFont As Font = OldButton.Font
+			OldButton.Dispose()
+			OldFont.Dispose()
+		Next
+	End Sub
 
 	''' <summary>
 	''' Sends one of the three stored commands for the clicked slot. Nothing happens while not
@@ -671,7 +685,7 @@ Partial Public Class FormCluster
                 referdx = ""
                 ' Repeated spaces collapse, so fields are whitespace-separated tokens.
                 referer = infodx(i).Trim.Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)
-                If referer.Length >= 5 Then
+                If referer.Length >= 6 AndAlso (referer(1) <> "p" OrElse referer.Length >= 7) Then
                     ' Val reads the leading number. Headers and lines starting with 0 or text give
                     ' 0 and are skipped.
                     If Val(referer(0)) > 0 Then

@@ -213,7 +213,7 @@ Partial Public Class UCcluster
                 szMessage = Nothing
                 szMessageComplessivo = ""
                 szMessage = szLineDir(i).Trim.Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)
-                If szMessage.Length >= 5 AndAlso Val(szMessage(0)) > 0 Then
+                If szMessage.Length >= 6 AndAlso (szMessage(1) <> "p" OrElse szMessage.Length >= 7) AndAlso Val(szMessage(0)) > 0 Then
                     NewItem = New ListViewItem
                     NewItem.Text = Val(szMessage(0))
                     ' The message number in Tag is what the READ and DEL menu items send.

@@ -282,8 +282,10 @@ Partial Public Class UCcluster
                 For Each RigazioneGrid As Button In FlowCmd.Controls
                     RemoveHandler RigazioneGrid.Click, AddressOf ButtonCmdClick
                 Next
-
+                Dim OldButtons(FlowCmd.Controls.Count - 1) As Control
+                FlowCmd.Controls.CopyTo(OldButtons, 0)
                 FlowCmd.Controls.Clear()
+                DisposeOldButtons(OldButtons)
 
             End If
 
@@ -431,8 +433,10 @@ Partial Public Class UCcluster
                 For Each RigazioneGrid As Button In FlowCmd2.Controls
                     RemoveHandler RigazioneGrid.Click, AddressOf ButtonCmdClick
                 Next
-
+                Dim OldButtons(FlowCmd2.Controls.Count - 1) As Control
+                FlowCmd2.Controls.CopyTo(OldButtons, 0)
                 FlowCmd2.Controls.Clear()
+                DisposeOldButtons(OldButtons)
 
             End If
 
@@ -547,6 +551,14 @@ Partial Public Class UCcluster
 
         End Try
 
+    End Sub
+
+    Private Sub DisposeOldButtons(ByVal OldButtons As Control())
+        For Each OldButton As Control In OldButtons
+            Dim OldFont As Font = OldButton.Font
+            OldButton.Dispose()
+            OldFont.Dispose()
+        Next
     End Sub
 
     ''' <summary>
