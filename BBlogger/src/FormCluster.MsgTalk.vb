@@ -105,6 +105,7 @@ Partial Public Class FormCluster
             streamToPrint = New System.IO.StreamReader(mstream)
             Dim pd As PrintDocument = New PrintDocument()
             Dim pv As PrintPreviewDialog = New PrintPreviewDialog
+            AddHandler pd.BeginPrint, AddressOf pd_BeginPrint
             AddHandler pd.PrintPage, AddressOf pd_PrintPage
             pv.PrintPreviewControl.Zoom = 1
             pv.WindowState = FormWindowState.Maximized
@@ -140,6 +141,11 @@ Partial Public Class FormCluster
         End While
         ' If there is more text in the input file, print another page.'
         If Not (line Is Nothing) Then ev.HasMorePages = True Else ev.HasMorePages = False
+    End Sub
+    Private Sub pd_BeginPrint(ByVal sender As Object, ByVal ev As PrintEventArgs)
+        ' Each print run (preview or printer) starts reading the text from the beginning.
+        streamToPrint.DiscardBufferedData()
+        streamToPrint.BaseStream.Position = 0
     End Sub
     Private Sub BtnSendmsg_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnSendmsg.Click
         Try
@@ -428,7 +434,7 @@ Partial Public Class FormCluster
                     ' novità assoluta
                 End If
                 While drWp.Read
-                    If drWp.Item("BANDA") = strBand Then
+                    If drWp.Item("BANDA") & "" = strBand Then
                         BndFound = True
                         mystringband = strBand
                         Exit While
@@ -480,7 +486,7 @@ Partial Public Class FormCluster
                     ' novità assoluta
                 End If
                 While drWz.Read
-                    If drWz.Item("BANDA") = strBand Then
+                    If drWz.Item("BANDA") & "" = strBand Then
                         BndFound = True
                         mystringband = strBand
                         Exit While

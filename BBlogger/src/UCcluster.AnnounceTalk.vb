@@ -375,6 +375,7 @@ Partial Public Class UCcluster
                 streamToPrint = New IO.StreamReader(strm)
                 Dim pd As New Printing.PrintDocument
                 Dim preview As New PrintPreviewDialog
+                AddHandler pd.BeginPrint, AddressOf pd_BeginPrint
                 AddHandler pd.PrintPage, New Printing.PrintPageEventHandler(AddressOf pd_PrintPage)
                 preview.PrintPreviewControl.Zoom = 1.0
                 preview.WindowState = FormWindowState.Maximized
@@ -387,6 +388,12 @@ Partial Public Class UCcluster
         Catch ex As Exception
 
         End Try
+    End Sub
+
+    Private Sub pd_BeginPrint(ByVal sender As Object, ByVal ev As Printing.PrintEventArgs)
+        ' Each print run (preview or printer) starts reading the text from the beginning.
+        streamToPrint.DiscardBufferedData()
+        streamToPrint.BaseStream.Position = 0
     End Sub
 
     ''' <summary>
@@ -758,7 +765,7 @@ Partial Public Class UCcluster
             If OpenReaderDBcluster(WhereClause, reader) = SqlState.ExecSqlOK Then
                 If reader.HasRows Then
                     While reader.Read
-                        If reader("BANDA") = szBand Then
+                        If reader("BANDA") & "" = szBand Then
                             szBandFound = szBand
                             Exit While
                         End If

@@ -73,7 +73,7 @@ Partial Public Class UCcluster
                     Return rNewOne
                 Else
                     While oReadermywazcluster.Read
-                        If oReadermywazcluster("BANDA") = band Then
+                        If oReadermywazcluster("BANDA") & "" = band Then
                             result = band
                             Exit While
                         End If
