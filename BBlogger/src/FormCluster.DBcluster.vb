@@ -111,7 +111,6 @@ Partial Public Class FormCluster
             End If
         Catch ex As Exception
             OpenDBCluster = SqlState.ExecSqlError
-            End
         End Try
     End Function
 
@@ -122,6 +121,8 @@ Partial Public Class FormCluster
                 Using ObjCmd As New OleDbCommand(ParSql, ObjConDBLog)
                     ObjCmd.ExecuteNonQuery()
                 End Using
+            Else
+                ExecSqlOnDBcluster = SqlState.ExecSqlError
             End If
         Catch ex As Exception
             ExecSqlOnDBcluster = SqlState.ExecSqlError

@@ -314,7 +314,6 @@ Partial Public Class UCcluster
             If ObjConDBLog.State = ConnectionState.Closed Then ObjConDBLog.Open()
         Catch ex As Exception
             OpenDBCluster = ClassBBlogger.SqlState.ExecSqlError
-            End
         End Try
 
     End Function
@@ -329,6 +328,8 @@ Partial Public Class UCcluster
                     '////////////////EXECUTE////////////////////////
                     mySqlCommand.ExecuteNonQuery()
                 End Using
+            Else
+                ExecSqlOnDBcluster = ClassBBlogger.SqlState.ExecSqlError
             End If
         Catch ex As Exception
             ExecSqlOnDBcluster = ClassBBlogger.SqlState.ExecSqlError
