@@ -176,7 +176,13 @@ Public Class FormDataViewer
         ' QueryDatabase also sets which find items are visible, so calling it here keeps the menu
         ' in line with the columns being loaded.
         Dim mydataadapter As New OleDb.OleDbDataAdapter(QueryDatabase(), newdb.ObjConDBAward)
-        mydataadapter.Fill(ds)
+        Try
+          mydataadapter.Fill(ds)
+        Catch
+          newdb.ObjConDBAward.Close()
+          mydataadapter.Dispose()
+          Throw
+        End Try
         dv = New DataView(ds.Tables(0))
         MyBindingSource = New BindingSource
         MyBindingSource.DataSource = dv
@@ -340,7 +346,7 @@ Public Class FormDataViewer
         BtnfindLake.Visible = True
 
       Case ClassAward.DatabaseAward.FRENCH_ISLANDS
-        QueryDatabase = "SELECT distinct REF,NAME AS ISLAND,IOTA,GROUP AS LOCATION FROM DIFM ORDER BY REF ASC"
+        QueryDatabase = "SELECT distinct REF,NAME AS ISLAND,IOTA,[GROUP] AS LOCATION FROM DIFM ORDER BY REF ASC"
         BtnfindLocation.Visible = True
         BtnfindIsland.Visible = True
 
@@ -419,7 +425,7 @@ Public Class FormDataViewer
       Case ClassAward.DatabaseAward.ITALIAN_MUNICIPALITIES
         QueryDatabase = "SELECT distinct REF_DMI AS REF,COMUNE AS LOCATION,PROV,LOCATOR,WAIS"
         QueryDatabase &= " FROM DMI ORDER BY REF_DMI ASC"
-        BtnfindDescr.Visible = True
+        BtnfindLocation.Visible = True
 
       Case ClassAward.DatabaseAward.EPC_USERS
         QueryDatabase = "SELECT CALLSIGN AS REF,EPC_NR FROM epc ORDER BY CALLSIGN ASC"
@@ -500,7 +506,7 @@ Public Class FormDataViewer
         QueryDatabase &= " ORDER BY REF_DAS ASC"
 
       Case ClassAward.DatabaseAward.POLAND_AWARDS
-        QueryDatabase = "SELECT distinct codep AS [CODE P],POWIAT,WOJEWODZTWO,EURA,codew AS [CODE W],"
+        QueryDatabase = "SELECT distinct codep AS REF,POWIAT,WOJEWODZTWO,EURA,codew AS [CODE W],"
         QueryDatabase &= "PGA1 AS [PGA(1)],G_NAME1 AS [GMINA(1)],PGA2 AS [PGA(2)],G_NAME2 AS [GMINA(2)]"
         ' Rows with a null codep are excluded.
         QueryDatabase &= " FROM POLAND where not codep is null ORDER BY codep asc"
@@ -675,7 +681,7 @@ Public Class FormDataViewer
       Try
         ' CASTLE is tried first, then ABBEY, so the one menu item serves both castle lists and
         ' ITALIAN_ABBEYS.
-        filtro = "castle like '" + item.Trim.Replace("'", "''") + "%'"
+        filtro = If(dv.Table.Columns.Contains("castle"), "castle", "abbey") + " like '" + item.Trim.Replace("'", "''") + "%'"
         dv.RowFilter = filtro
         If dv.Count > 0 Then
           item = dv(0)("ref").ToString
@@ -699,14 +705,14 @@ Public Class FormDataViewer
     If item <> "" Then
       Dim filtro As String = ""
       Try
-        ' REF is tried first so an island reference typed here still works. The group name is only
-        ' searched when no reference starts with the input.
+        ' REF is tried first so an island reference typed here still works. The island or group name
+        ' is only searched when no reference starts with the input.
         filtro = "ref like '" + item.Trim.Replace("'", "''") + "%'"
         dv.RowFilter = filtro
         If dv.Count > 0 Then
           item = dv(0)("ref").ToString
         Else
-          filtro = "[Islands Group] like '" + item.Trim.Replace("'", "''") + "%'"
+          filtro = If(dv.Table.Columns.Contains("Islands Group"), "[Islands Group]", "island") + " like '" + item.Trim.Replace("'", "''") + "%'"
           dv.RowFilter = filtro
           If dv.Count > 0 Then
             item = dv(0)("ref").ToString
