@@ -298,13 +298,14 @@ Partial Public Class FormEtichette
                     End If
                 Next
                 ' Reload and close only after every row is written. An exception partway leaves
-                ' the earlier rows updated and the form open with no message.
+                ' the earlier rows updated, shows the error, reloads the log and keeps the form open.
                 BBL.RicaricaLog()
                 Me.Close()
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            BBL.RicaricaLog()
         End Try
         ' Placed outside the Try so the cursor is restored even when an update fails.
         Me.Cursor = Cursors.Default
