@@ -88,7 +88,7 @@ Partial Public Class FormEtichette
 
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
 
@@ -96,7 +96,7 @@ Partial Public Class FormEtichette
     ''' <summary>
     ''' Builds cards that group up to six QSOs with one callsign under station call CallLog. Every
     ''' placed QSO id is added to mDoc.listQso, and LabelCreate counts the cards kept. Any exception
-    ''' ends the pass silently.
+    ''' ends the pass and its message is shown.
     ''' </summary>
     Private Sub Elabora_MULTI_CALLS(ByVal ListOfQsoCalls As ArrayList, ByVal CallLog As String)
 
@@ -502,6 +502,7 @@ Partial Public Class FormEtichette
             End If
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
 
         End Try
 
@@ -511,7 +512,7 @@ Partial Public Class FormEtichette
     End Sub
     ''' <summary>
     ''' Builds one-QSO cards for printed rows under CallLog whose callsign is not in ListOfQsoCalls.
-    ''' Any exception ends the pass silently.
+    ''' Any exception ends the pass and its message is shown.
     ''' </summary>
     Private Sub Elabora_SINGLE_CALLS(ByVal ListOfQsoCalls As ArrayList, ByVal CallLog As String)
 
@@ -671,7 +672,7 @@ Partial Public Class FormEtichette
             Next
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
