@@ -103,7 +103,7 @@ Partial Public Class FormEtichette
                 End If
             Next
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
     Private Sub AddNewQso(ParId1 As Integer, ParId2 As Integer, ParId3 As Integer, ParId4 As Integer, ParId5 As Integer, ParId6 As Integer)
@@ -155,7 +155,7 @@ Partial Public Class FormEtichette
     'elenco stampante etichette
     'creazione etichette swl
     Private Sub CreaEtichetteSwl()
-        ' An error on any row ends the loop silently, keeping the labels built so far.
+        ' An error on any row ends the loop; it is reported and passed on to the caller.
         Try
             Me.Cursor = Cursors.WaitCursor
 
@@ -253,11 +253,13 @@ Partial Public Class FormEtichette
                     ' Must follow the Add above, since the sheet count is taken from
                     ' Etichette.Count.
                     AddNewQso(Idqso, 0, 0, 0, 0, 0)
+                    LabelCreate += 1
                 End If
 
             Next
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Throw
         End Try
 
     End Sub
@@ -427,18 +429,20 @@ Partial Public Class FormEtichette
 
                 Try
                     If mDoc.Etichette.Count > 0 Then
-                        Dim ppd As New PrintPreviewDialog
+                        Using ppd As New PrintPreviewDialog
 
-                        ppd.Document = mDoc
-                        ppd.WindowState = FormWindowState.Maximized
-                        ppd.ShowDialog()
+                            ppd.Document = mDoc
+                            ppd.WindowState = FormWindowState.Maximized
+                            ppd.ShowDialog()
+                        End Using
 
                         ' Runs once the preview is closed, whether or not the user printed from
-                        ' it.
+                        ' it. UpdateQSLbuffer asks the user before marking anything.
                         UpdateQSLbuffer()
                     End If
 
                 Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.Exclamation)
                 End Try
 
             End If

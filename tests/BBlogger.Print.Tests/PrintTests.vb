@@ -152,6 +152,30 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Public Sub EconomyLabelSheetOfAnSwlLogHoldsALabelForEachSelectedQso()
+        Dim vista As ClassBBlogger.VISTALOG = bbl.GetMyVistaData("TESTLOG")
+        vista.TIPOLOG = ClassBBlogger.TipoLOG.SWL
+        Globale.GetField("VistaLogOM").SetValue(Nothing, vista)
+        Risponditore.Start()
+        Using f As New FormEtichette()
+            f.Show()
+            Dim grid As DataGridView = Parte(Of DataGridView)(f, "GridQsl")
+            Attendi(Function() grid.RowCount = 3)
+            Parte(Of ToolStripButton)(f, "BtnSelAll").PerformClick()
+            Attendi(Function() Parte(Of ToolStripLabel)(f, "LblQsoSelected").Text.EndsWith(": 3"))
+            Parte(Of TabControl)(f, "TabControl1").SelectedIndex = 1
+            ' one sheet of three labels, filled by the three QSOs
+            Parte(Of NumericUpDown)(f, "NumCols").Value = 1
+            Parte(Of NumericUpDown)(f, "NumRows").Value = 3
+            Parte(Of CheckBox)(f, "CheckEconomy").Checked = True
+            Parte(Of Button)(f, "Btnprint").PerformClick()
+        End Using
+        Dim foglio As ClassLabelcustom = Assert.IsType(Of ClassLabelcustom)(anteprima)
+        Assert.Equal(3, foglio.Etichette.Count)
+        Assert.True(pixelPagina > 20)
+    End Sub
+
+    <Fact>
     Public Sub SavedLabelTemplateIsTheLayoutTheLabelFormOpensWith()
         Risponditore.Start()
         Using f As New FormEtichette()
