@@ -220,8 +220,9 @@ Partial Public Class FormEtichette
                 ' scrivo file INI
                 ScriviFileIniBBlogger("MainConfiguration", "LabelCustomDefault", SalvaDialog.FileName)
             End If
+            SalvaDialog.Dispose()
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 #End Region
