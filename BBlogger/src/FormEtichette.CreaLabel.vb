@@ -88,7 +88,7 @@ Partial Public Class FormEtichette
         TimerCounter.Stop()
         QsoSelected = 0
         qsoList.Clear()
-        For j As Short = 0 To CShort(GridQsl.Rows.Count - 1)
+        For j As Integer = 0 To GridQsl.Rows.Count - 1
             If GridQsl.Rows(j).Cells(2).Value = True Then
                 QsoSelected += 1
                 qsoList.Add(GridQsl.Rows(j).Cells(0).Value())
@@ -120,7 +120,7 @@ Partial Public Class FormEtichette
                 ' becomes O''K.
                 BufferTable.Select("callsign='" & ricerca.Replace("'", "''") & "'")
                 BufferTable.DefaultView.Sort = "callsign,datautc asc"
-                For j As Short = 0 To CShort(GridQsl.RowCount - 1)
+                For j As Integer = 0 To GridQsl.RowCount - 1
                     If GridQsl.Rows(j).Cells("callsign").Value.ToString.StartsWith(ricerca) Then
                         GridQsl.Rows(j).Selected = True
                         ' Scrolls the match into view and requires a column named mycall.
