@@ -66,6 +66,7 @@ Partial Public Class FormEtichette
             Me.labelTemplate.LblBand1.Location = New System.Drawing.Point(Me.labelTemplate.LblBand1.Location.X, CInt(Y))
             Me.labelTemplate.Lblrst1.Location = New System.Drawing.Point(Me.labelTemplate.Lblrst1.Location.X, CInt(Y))
             Me.labelTemplate.lblModo1.Location = New System.Drawing.Point(Me.labelTemplate.lblModo1.Location.X, CInt(Y))
+            Me.labelTemplate.Lblcomment1.Location = New System.Drawing.Point(Me.labelTemplate.Lblcomment1.Location.X, CInt(Y))
 
             ' Each row is placed from the previous row's rounded Y, so the rows must be set in
             ' order, 1 to 6.
@@ -76,6 +77,7 @@ Partial Public Class FormEtichette
             Me.labelTemplate.LblBand2.Location = New System.Drawing.Point(Me.labelTemplate.LblBand2.Location.X, CInt(Y))
             Me.labelTemplate.Lblrst2.Location = New System.Drawing.Point(Me.labelTemplate.Lblrst2.Location.X, CInt(Y))
             Me.labelTemplate.LblModo2.Location = New System.Drawing.Point(Me.labelTemplate.LblModo2.Location.X, CInt(Y))
+            Me.labelTemplate.Lblcomment2.Location = New System.Drawing.Point(Me.labelTemplate.Lblcomment2.Location.X, CInt(Y))
 
             Y = Me.labelTemplate.Lblqso2.Location.Y + deltaY
             Me.labelTemplate.Lblqso3.Location = New System.Drawing.Point(Me.labelTemplate.Lblqso3.Location.X, CInt(Y))
@@ -84,6 +86,7 @@ Partial Public Class FormEtichette
             Me.labelTemplate.LblBand3.Location = New System.Drawing.Point(Me.labelTemplate.LblBand3.Location.X, CInt(Y))
             Me.labelTemplate.Lblrst3.Location = New System.Drawing.Point(Me.labelTemplate.Lblrst3.Location.X, CInt(Y))
             Me.labelTemplate.LblModo3.Location = New System.Drawing.Point(Me.labelTemplate.LblModo3.Location.X, CInt(Y))
+            Me.labelTemplate.Lblcomment3.Location = New System.Drawing.Point(Me.labelTemplate.Lblcomment3.Location.X, CInt(Y))
 
             Y = Me.labelTemplate.Lblqso3.Location.Y + Me.deltaY
             Me.labelTemplate.Lblqso4.Location = New System.Drawing.Point(Me.labelTemplate.Lblqso4.Location.X, CInt(Y))
@@ -92,6 +95,7 @@ Partial Public Class FormEtichette
             Me.labelTemplate.LblBand4.Location = New System.Drawing.Point(Me.labelTemplate.LblBand4.Location.X, CInt(Y))
             Me.labelTemplate.Lblrst4.Location = New System.Drawing.Point(Me.labelTemplate.Lblrst4.Location.X, CInt(Y))
             Me.labelTemplate.LblModo4.Location = New System.Drawing.Point(Me.labelTemplate.LblModo4.Location.X, CInt(Y))
+            Me.labelTemplate.Lblcomment4.Location = New System.Drawing.Point(Me.labelTemplate.Lblcomment4.Location.X, CInt(Y))
 
             Y = Me.labelTemplate.Lblqso4.Location.Y + Me.deltaY
             Me.labelTemplate.Lblqso5.Location = New System.Drawing.Point(Me.labelTemplate.Lblqso5.Location.X, CInt(Y))
@@ -100,6 +104,7 @@ Partial Public Class FormEtichette
             Me.labelTemplate.LblBand5.Location = New System.Drawing.Point(Me.labelTemplate.LblBand5.Location.X, CInt(Y))
             Me.labelTemplate.Lblrst5.Location = New System.Drawing.Point(Me.labelTemplate.Lblrst5.Location.X, CInt(Y))
             Me.labelTemplate.LblModo5.Location = New System.Drawing.Point(Me.labelTemplate.LblModo5.Location.X, CInt(Y))
+            Me.labelTemplate.Lblcomment5.Location = New System.Drawing.Point(Me.labelTemplate.Lblcomment5.Location.X, CInt(Y))
 
             Y = Me.labelTemplate.Lblqso5.Location.Y + Me.deltaY
             Me.labelTemplate.Lblqso6.Location = New System.Drawing.Point(Me.labelTemplate.Lblqso6.Location.X, CInt(Y))
@@ -108,6 +113,7 @@ Partial Public Class FormEtichette
             Me.labelTemplate.LblBand6.Location = New System.Drawing.Point(Me.labelTemplate.LblBand6.Location.X, CInt(Y))
             Me.labelTemplate.Lblrst6.Location = New System.Drawing.Point(Me.labelTemplate.Lblrst6.Location.X, CInt(Y))
             Me.labelTemplate.LblModo6.Location = New System.Drawing.Point(Me.labelTemplate.LblModo6.Location.X, CInt(Y))
+            Me.labelTemplate.Lblcomment6.Location = New System.Drawing.Point(Me.labelTemplate.Lblcomment6.Location.X, CInt(Y))
 
 
         Catch ex As Exception

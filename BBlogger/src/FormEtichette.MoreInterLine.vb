@@ -187,6 +187,7 @@ Partial Public Class FormEtichette
             labelTemplate.LblBand1.Location = New Point(labelTemplate.LblBand1.Location.X, Math.Round(newlinedist))
             labelTemplate.Lblrst1.Location = New Point(labelTemplate.Lblrst1.Location.X, Math.Round(newlinedist))
             labelTemplate.lblModo1.Location = New Point(labelTemplate.lblModo1.Location.X, Math.Round(newlinedist))
+            labelTemplate.Lblcomment1.Location = New Point(labelTemplate.Lblcomment1.Location.X, Math.Round(newlinedist))
 
             ''line2
             newlinedist = labelTemplate.Lblqso1.Location.Y + deltaY
@@ -196,6 +197,7 @@ Partial Public Class FormEtichette
             labelTemplate.LblBand2.Location = New Point(labelTemplate.LblBand2.Location.X, Math.Round(newlinedist))
             labelTemplate.Lblrst2.Location = New Point(labelTemplate.Lblrst2.Location.X, Math.Round(newlinedist))
             labelTemplate.LblModo2.Location = New Point(labelTemplate.LblModo2.Location.X, Math.Round(newlinedist))
+            labelTemplate.Lblcomment2.Location = New Point(labelTemplate.Lblcomment2.Location.X, Math.Round(newlinedist))
 
             ''line3
             newlinedist = labelTemplate.Lblqso2.Location.Y + deltaY
@@ -205,6 +207,7 @@ Partial Public Class FormEtichette
             labelTemplate.LblBand3.Location = New Point(labelTemplate.LblBand3.Location.X, Math.Round(newlinedist))
             labelTemplate.Lblrst3.Location = New Point(labelTemplate.Lblrst3.Location.X, Math.Round(newlinedist))
             labelTemplate.LblModo3.Location = New Point(labelTemplate.LblModo3.Location.X, Math.Round(newlinedist))
+            labelTemplate.Lblcomment3.Location = New Point(labelTemplate.Lblcomment3.Location.X, Math.Round(newlinedist))
 
             ''line4
             newlinedist = labelTemplate.Lblqso3.Location.Y + deltaY
@@ -214,6 +217,7 @@ Partial Public Class FormEtichette
             labelTemplate.LblBand4.Location = New Point(labelTemplate.LblBand4.Location.X, Math.Round(newlinedist))
             labelTemplate.Lblrst4.Location = New Point(labelTemplate.Lblrst4.Location.X, Math.Round(newlinedist))
             labelTemplate.LblModo4.Location = New Point(labelTemplate.LblModo4.Location.X, Math.Round(newlinedist))
+            labelTemplate.Lblcomment4.Location = New Point(labelTemplate.Lblcomment4.Location.X, Math.Round(newlinedist))
 
             ''line5
             newlinedist = labelTemplate.Lblqso4.Location.Y + deltaY
@@ -223,6 +227,7 @@ Partial Public Class FormEtichette
             labelTemplate.LblBand5.Location = New Point(labelTemplate.LblBand5.Location.X, Math.Round(newlinedist))
             labelTemplate.Lblrst5.Location = New Point(labelTemplate.Lblrst5.Location.X, Math.Round(newlinedist))
             labelTemplate.LblModo5.Location = New Point(labelTemplate.LblModo5.Location.X, Math.Round(newlinedist))
+            labelTemplate.Lblcomment5.Location = New Point(labelTemplate.Lblcomment5.Location.X, Math.Round(newlinedist))
 
             ''line6
             newlinedist = labelTemplate.Lblqso5.Location.Y + deltaY
@@ -232,6 +237,7 @@ Partial Public Class FormEtichette
             labelTemplate.LblBand6.Location = New Point(labelTemplate.LblBand6.Location.X, Math.Round(newlinedist))
             labelTemplate.Lblrst6.Location = New Point(labelTemplate.Lblrst6.Location.X, Math.Round(newlinedist))
             labelTemplate.LblModo6.Location = New Point(labelTemplate.LblModo6.Location.X, Math.Round(newlinedist))
+            labelTemplate.Lblcomment6.Location = New Point(labelTemplate.Lblcomment6.Location.X, Math.Round(newlinedist))
 
         Catch ex As Exception
 
