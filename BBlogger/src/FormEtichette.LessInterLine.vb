@@ -133,6 +133,8 @@ Partial Public Class FormEtichette
         ' An empty setting falls back to the user's Pictures folder.
         If PathContest = "" Then
             PathContest = My.Computer.FileSystem.SpecialDirectories.MyPictures
+        Else
+            PathContest = System.IO.Path.GetDirectoryName(PathContest)
         End If
         Opf.InitialDirectory = PathContest
 
@@ -144,10 +146,12 @@ Partial Public Class FormEtichette
                 ' Image.FromFile keeps the file open while the image is in use. A failed load
                 ' keeps the old background and leaves the setting unchanged.
                 I = Image.FromFile(filename)
+                Dim OldImage As Image = Me.labelTemplate.BackgroundImage
                 Me.labelTemplate.BackgroundImage = I
+                If OldImage IsNot Nothing Then OldImage.Dispose()
                 Me.labelTemplate.BackgroundImageLayout = ImageLayout.Stretch
 
-                ' This saves the full file name, not its folder, and that name becomes the
+                ' This saves the full file name, and its folder becomes the
                 ' dialog's InitialDirectory next time.
                 ScriviFileIniBBlogger("MainConfiguration", "PathBckImageFile", Opf.FileName)
 
@@ -159,6 +163,7 @@ Partial Public Class FormEtichette
             Me.labelTemplate.BackgroundImage = Nothing
         End If
 
+        Opf.Dispose()
     End Sub
 
     ''' <summary>

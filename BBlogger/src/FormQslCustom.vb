@@ -1063,13 +1063,17 @@ Public Class FormQslCustom
         PictureDir = LeggeFileIniBBLogger("MainConfiguration", "PathBckImageFile")
         If PictureDir = "" Then
             PictureDir = My.Computer.FileSystem.SpecialDirectories.MyPictures
+        Else
+            PictureDir = System.IO.Path.GetDirectoryName(PictureDir)
         End If
         OpenFileDialog.InitialDirectory = PictureDir
         If OpenFileDialog.ShowDialog(Me) = DialogResult.OK Then
             FileName = OpenFileDialog.FileName
             Try
                 Dim myImg As Image = Image.FromFile(FileName)
+                Dim OldImage As Image = qslTemplate.PanelQsl.BackgroundImage
                 qslTemplate.PanelQsl.BackgroundImage = myImg
+                If OldImage IsNot Nothing Then OldImage.Dispose()
                 qslTemplate.PanelQsl.BackgroundImageLayout = ImageLayout.Stretch
                 ScriviFileIniBBlogger("MainConfiguration", "PathBckImageFile", OpenFileDialog.FileName)
             Catch ex As Exception
@@ -1078,6 +1082,7 @@ Public Class FormQslCustom
             ' Cancelling the dialog removes the background.
             qslTemplate.PanelQsl.BackgroundImage = Nothing
         End If
+        OpenFileDialog.Dispose()
 
     End Sub
 
