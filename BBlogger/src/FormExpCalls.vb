@@ -28,7 +28,7 @@ Public Class FormExpCalls
 
             BBL.CloseDBLog()
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
