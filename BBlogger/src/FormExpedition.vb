@@ -244,7 +244,8 @@ Public Class FormExpedition
                 End If
             End With
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
+            Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
         End Try
     End Sub
 
@@ -451,9 +452,9 @@ Public Class FormExpedition
             myQso.TIPO_LOG = VistaLogOM.TIPOLOG
             myQso.COMMENT = TextComment.Text
             myQso.LOCATOR = TextLOC.Text
-            ' Textqrb must hold a number. If it is empty or not numeric, CLng throws and the catch
-            ' below ends the save with nothing written and no message.
-            myQso.QRB = CLng(Textqrb.Text)
+            ' Textqrb is stored only when it holds a number. Otherwise QRB keeps the value set by
+            ' ClearQSO.
+            If IsNumeric(Textqrb.Text) Then myQso.QRB = CLng(Textqrb.Text)
             myQso.FREQ = BBL.FrequencyToString(BBL.BandToFrequency(CmbBanda.Text, CmbModo.Text) / 1000)
             ' All online confirmation flags start at "N".
             myQso.LotwQsls = "N"

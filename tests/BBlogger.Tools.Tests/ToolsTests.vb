@@ -193,6 +193,26 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub ExpeditionQsoWithoutLocatorAndQrbIsLogged()
+        Using p As New Programma()
+            LogSpedizione(p)
+            Dim f As New FormExpedition()
+            f.Show()
+            Dim call1 = Parte(Of TextBox)(f, "TextCall")
+            call1.Text = "DL1ABC"
+            call1.Modified = True
+            Chiama(f, "FindDataCall")
+            ' no locator known for the station, so no distance either
+            Parte(Of TextBox)(f, "TextLOC").Text = ""
+            Parte(Of TextBox)(f, "Textqrb").Text = ""
+            Durante(Sub() Parte(Of Button)(f, "BtnSave").PerformClick())
+            f.Close()
+            Dim r = p.Bbl.TabellaParametri("SELECT * FROM mylog WHERE LOGNAME=? AND CALLSIGN=?", "DXpedition", "DL1ABC")
+            Assert.Equal(1, r.Rows.Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PartialCallsWindowOfTheExpeditionOffersTheCallsOfTheLogAndFillsTheOneChosen()
         Using p As New Programma()
             LogSpedizione(p)
