@@ -297,6 +297,7 @@ Partial Public Class FormFile
             qso.BANDA = DgNotImported.SelectedRows.Item(0).Cells(2).Value
             qso.FREQ = DgNotImported.SelectedRows.Item(0).Cells(3).Value
             qso.MODO = DgNotImported.SelectedRows.Item(0).Cells(4).Value
+            ' The QSO forms' WriteCallToQso take the contact date and time from DateQSLr.
             qso.DateQSLr = DgNotImported.SelectedRows.Item(0).Cells(1).Value
             BBL.InviaSpotQso(qso, True, True)
 
@@ -486,6 +487,7 @@ Partial Public Class FormFile
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
 
@@ -586,12 +588,14 @@ Partial Public Class FormFile
 
 
         Catch ex As Exception
+            LogToReload = True
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
-        ' These lines run after every outcome, including a No answer and a swallowed error, so the
-        ' tabs end up disabled either way.
+        ' These lines run after every outcome, including a No answer and a reported error, so the
+        ' tabs end up enabled either way.
         BtnCancel.Visible = False
         Cursor = System.Windows.Forms.Cursors.Default
-        TabControl1.Enabled = False
+        TabControl1.Enabled = True
     End Sub
 
 
