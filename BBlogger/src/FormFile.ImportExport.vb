@@ -16,9 +16,10 @@ Partial Public Class FormFile
                 LogToReload = True
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
         ' This runs after the Try block, so the cursor is reset and the tabs are re-enabled even
-        ' when the import throws. The Catch swallows the error silently.
+        ' when the import throws. The Catch shows the error message.
         Me.Cursor = Cursors.Default
         TabControl1.Enabled = True
     End Sub
@@ -32,6 +33,7 @@ Partial Public Class FormFile
                 LogToReload = True
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
         Me.Cursor = Cursors.Default
         TabControl1.Enabled = True
@@ -56,6 +58,8 @@ Partial Public Class FormFile
                 LogToReload = True
             End If
         Catch ex As Exception
+            LogToReload = True
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
         Me.Cursor = Cursors.Default
         TabControl1.Enabled = True
@@ -152,6 +156,7 @@ Partial Public Class FormFile
                 End If
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
         Me.Cursor = Cursors.Default
         TabControl1.Enabled = True
@@ -531,8 +536,9 @@ Partial Public Class FormFile
             ScriviFileIniBBlogger("MainConfiguration", "LastFileExportPath", DirInfo.Parent.FullName)
             TextPathExport.Text = DirInfo.Parent.FullName
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
-        ' This runs even after an error, because the Catch swallows it.
+        ' This runs even after an error, because the Catch handles it.
         TabControl1.Enabled = True
     End Sub
 
