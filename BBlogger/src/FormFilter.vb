@@ -195,7 +195,18 @@ Public Class FormFilter
       Filtro = String.Empty
       ' Each branch ends with " AND " so that the logname condition can follow.
       If CmbFilter.Text = "$" Then
-         Filtro = "INSTR(" & CmbField.Text & "," & CTsql(TextValue.Text) & ")" & " AND "
+         Dim Campo As String = CmbField.Text
+         Dim Valore As String = TextValue.Text
+         If CmbField.Text = "BAND" Then
+            Campo = "BANDA"
+            Valore = CmbBand.Text
+         ElseIf CmbField.Text = "MODE" Then
+            Campo = "MODO"
+            Valore = CmbMode.Text
+         ElseIf CmbField.Text = "DXCC" Then
+            Valore = CmbDxcc.Text
+         End If
+         Filtro = "INSTR(" & Campo & "," & CTsql(Valore) & ")" & " AND "
       ElseIf CmbField.Text = "ITU" Then
          ' Val turns non-numeric text into 0.
          Filtro = "ITU " & CmbFilter.Text & Val(TextValue.Text) & " AND "
@@ -299,7 +310,7 @@ Public Class FormFilter
          Case 1
             Test = " AND mylog.dxcc=" & CTsql(CmbDxcc2.Text)
          Case 2
-            Test = " AND BURO=" & CmbBuro.Text
+            Test = " AND BURO=" & CTsql(CmbBuro.Text)
          Case 3
             ' Both sides are uppercased, so the match ignores case.
             Test = " AND instr(ucase(mylog.comment)," & CTsql(TextBuffer.Text.ToUpper) & ")"

@@ -89,6 +89,34 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub FilteredLogWithContainsTakesTheBandChosenInItsList()
+        Using p As New Programma()
+            p.Qso("TestLog", "DL1ABC", "20m", "GERMANY", #2024-03-01 10:00#)
+            p.Qso("TestLog", "OE1XYZ", "40m", "AUSTRIA", #2024-03-02 11:00#)
+            Dim f As New FormFilter()
+            Parte(Of TabControl)(f, "TabControl1").TabPages.Remove(Parte(Of TabPage)(f, "TabLogLog"))
+            Parte(Of TabControl)(f, "TabControl1").TabPages.Remove(Parte(Of TabPage)(f, "TabBufferFilter"))
+            Durante(Sub() f.ShowDialog(),
+                    ("FormSceltaLog", Sub(s)
+                                          Parte(Of ComboBox)(s, "CmbLogName").Text = "TestLog"
+                                          Parte(Of Button)(s, "BtnOK").PerformClick()
+                                      End Sub),
+                    ("FormFilter", Sub(x)
+                                       Parte(Of ComboBox)(x, "CmbField").Text = "BAND"
+                                       Parte(Of ComboBox)(x, "CmbFilter").Text = "$"
+                                       Parte(Of ComboBox)(x, "CmbBand").Text = "20m"
+                                       x.BeginInvoke(Sub() Parte(Of Button)(x, "BtnOk").PerformClick())
+                                   End Sub),
+                    ("Filtered Log", Sub(x)
+                                         x.Controls.OfType(Of TextBox).First().Text = "Has 20"
+                                         x.Controls.OfType(Of Button).First().PerformClick()
+                                     End Sub))
+            f.Dispose()
+            Assert.Equal("DL1ABC", p.Calls("Has_20"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LogMergedIntoAnotherLogBringsItsQsosThere()
         Using p As New Programma()
             p.Bbl.ExecSqlParametri("INSERT INTO viste (MYCALL, LOGNAME, TIPOLOG, FAVORITEBANDS, FAVORITEMODES, CUSTOMMODES) VALUES (?, ?, ?, ?, ?, ?)", "IK0TST", "Portable", 0, "", "", "FT8;")
