@@ -1,4 +1,5 @@
 Imports System.ComponentModel
+Imports System.Globalization
 Imports System.IO
 Imports System.Xml.Serialization
 
@@ -59,8 +60,8 @@ Public Class FormFilterFrMode
     ''' Gestisce l'evento di chiusura del form per avvisare l'utente di eventuali modifiche.
     ''' </summary>
     Private Sub FormFilterFrMode_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        ' Clicking Yes saves and lets the form close. If the save fails, its error is shown but
-        ' the close is not cancelled.
+        ' Clicking Yes saves and lets the form close. If the save fails, its error is shown and
+        ' the close is cancelled.
         If _isDirty Then
             ' C'è stato un cambiamento, chiedi all'utente cosa fare.
             Dim result As DialogResult = MessageBox.Show(
@@ -73,6 +74,7 @@ Public Class FormFilterFrMode
                 Case DialogResult.Yes
                     ' L'utente vuole salvare.
                     SaveRulesToFile(_filePath)
+                    If _isDirty Then e.Cancel = True
                 Case DialogResult.No
                     ' L'utente non vuole salvare, il form si chiude normalmente.
                 Case DialogResult.Cancel
@@ -199,14 +201,14 @@ Public Class FormFilterFrMode
     ''' Valida i dati inseriti nei controlli prima di creare o aggiornare una regola.
     ''' </summary>
     Private Function ValidateInput(ByRef startFreq As Single, ByRef endFreq As Single) As Boolean
-        ' Parsing uses the current culture, like the F4 text written by PopulateEditFields, so a
-        ' comma or a point is read as the local decimal separator.
-        If Not Single.TryParse(txtFreqInizio.Text, startFreq) Then
+        ' Parsing reads a comma or a point as the decimal separator, so the F4 text written by
+        ' PopulateEditFields in the current culture is read back the same.
+        If Not Single.TryParse(txtFreqInizio.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture, startFreq) Then
             MessageBox.Show(BBL.GetResource("FMFreqInizioNonValida"), BBL.GetResource("WsjtxErrore"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
             txtFreqInizio.Focus()
             Return False
         End If
-        If Not Single.TryParse(txtFreqFine.Text, endFreq) Then
+        If Not Single.TryParse(txtFreqFine.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture, endFreq) Then
             MessageBox.Show(BBL.GetResource("FMFreqFineNonValida"), BBL.GetResource("WsjtxErrore"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
             txtFreqFine.Focus()
             Return False
@@ -497,7 +499,7 @@ Public Class FormFilterFrMode
 
         _bandRules.Add(New FrequencyBandRule(144.000, 144.1499, False, False, True, False))
         _bandRules.Add(New FrequencyBandRule(144.15, 144.4, True, False, False, False))
-        _bandRules.Add(New FrequencyBandRule(144.174, 144.147, False, False, False, True))
+        _bandRules.Add(New FrequencyBandRule(144.147, 144.174, False, False, False, True))
         _bandRules.Add(New FrequencyBandRule(144.35, 144.37, False, False, False, True))
 
         SortRules()
