@@ -312,10 +312,11 @@ Partial Public Class FormGestioneAward
             ' Rows are sorted by reference only after every pass has added its rows.
             gAW.GridAward.Sort(gAW.GridAward.Columns("ref"), System.ComponentModel.ListSortDirection.Ascending)
         Catch ex As Exception
-
+            EndProcess()
+            MessageBox.Show(ex.Message)
+            Exit Sub
         End Try
-        ' The totals are still written when the block above failed, using whatever had been
-        ' counted by then.
+        ' The totals are written only when the block above completed.
         Dim TotalAward As Integer = AW.GetRecordCountAward(MyAward)
         ' inserisco i totali
         If ParUnique = 0 Then
@@ -374,7 +375,7 @@ Partial Public Class FormGestioneAward
                         ' characters of each reference, so it replaces the caller's ParValUnico on
                         ' every row. A reference starting "04" allows 3 credits, and one starting
                         ' "11" allows 1.
-                        nParamUnique = Val(riga(ParReference).ToString.Substring(0, 2))
+                        nParamUnique = Val(Strings.Left(riga(ParReference).ToString, 2))
                         ParValUnico = GetParUniqueWALA(nParamUnique)
                     End If
 
