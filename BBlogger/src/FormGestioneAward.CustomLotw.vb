@@ -8,8 +8,8 @@ Partial Public Class FormGestioneAward
                                  ParTable As DataTable, ByRef ParcountRefNotUniqueY As Short, ParDateValidity As DateTime, ByRef ParTabella As DataTable,
                                  Optional tabelelUsa As DataTable = Nothing)
         ' Walks ParTable and adds LoTW-confirmed contacts ("lotwqslr" = "Y") that pass the award's
-        ' reference rules and the validity date. Any exception ends the walk; grid rows,
-        ' ParTabella rows and counters added before it remain.
+        ' reference rules and the validity date. A row that throws is skipped and counted;
+        ' the count is shown after the walk.
         Try
             Dim zona As Short = 0
             Dim sFiltro As String = ""
@@ -18,6 +18,7 @@ Partial Public Class FormGestioneAward
             Dim breakbandRef As Boolean = False
             Dim rifr As DataRow
             Dim myOwnCallbook As String = ""
+            Dim righeScartate As Integer = 0
 
             Dim ListDomanda As ArrayList = Nothing
             ' The list is loaded once, before the loop. ListDomanda stays Nothing for other awards
@@ -28,6 +29,7 @@ Partial Public Class FormGestioneAward
 
             If ParTable IsNot Nothing Then
                 For Each r1 As DataRow In ParTable.Rows
+                    Try
                     ' DoEvents keeps the form responsive while large tables are walked.
                     Application.DoEvents()
                     '-- estrae tutti i lotw Y
@@ -37,9 +39,9 @@ Partial Public Class FormGestioneAward
                     If MyAward = ClassAward.tipoAward.WALA Then
                         ' WALA recomputes ParValUnico per row from the zone in the first two
                         ' characters of the reference, and Val gives 0 for non-digits. A reference
-                        ' shorter than two characters throws, which ends the loop in the Catch.
+                        ' shorter than two characters is read whole.
                         ' ParValUnico is ByVal, so the caller's value is unchanged.
-                        zona = Val(r1(ParReference).ToString.Substring(0, 2))
+                        zona = Val(Strings.Left(r1(ParReference).ToString, 2))
                         ParValUnico = GetParUniqueWALA(zona)
                     End If
 
@@ -238,7 +240,13 @@ Partial Public Class FormGestioneAward
                             End If
                         End If
                     End If
+                    Catch
+                        righeScartate += 1
+                    End Try
                 Next
+                If righeScartate > 0 Then
+                    MessageBox.Show("Rows not processed: " & righeScartate.ToString)
+                End If
             End If
 
         Catch ex As Exception
@@ -254,22 +262,23 @@ Partial Public Class FormGestioneAward
                                 ParTable As DataTable, ByRef ParcountRefNotUniqueY As Short, ParDateValidity As DateTime, ByRef ParTabella As DataTable,
                                 Parcolor As Color, Optional tabelelUsa As DataTable = Nothing)
 
-        ' Any exception ends the walk; grid rows, ParTabella rows and counters added before it
-        ' remain.
+        ' A row that throws is skipped and counted; the count is shown after the walk.
         Try
             Dim zona As Short = 0
             Dim sFiltro As String = ""
             Dim ss As String = ""
             Dim breakbandRef As Boolean = False
             Dim rifr As DataRow
+            Dim righeScartate As Integer = 0
 
             If ParTable IsNot Nothing Then
                 For Each r1 As DataRow In ParTable.Rows
+                    Try
                     Application.DoEvents()
                     '-- estrae tutti i lotw Y
                     breakbandRef = False ' se la reference è stata già confermata salta riga
                     If MyAward = ClassAward.tipoAward.WALA Then
-                        zona = Val(r1(ParReference).ToString.Substring(0, 2))
+                        zona = Val(Strings.Left(r1(ParReference).ToString, 2))
                         ParValUnico = GetParUniqueWALA(zona)
                     End If
 
@@ -434,7 +443,13 @@ Partial Public Class FormGestioneAward
                             End If
                         End If
                     End If
+                    Catch
+                        righeScartate += 1
+                    End Try
                 Next
+                If righeScartate > 0 Then
+                    MessageBox.Show("Rows not processed: " & righeScartate.ToString)
+                End If
             End If
 
         Catch ex As Exception
