@@ -14,8 +14,9 @@ Partial Public Class FormGestioneAward
     ''' <summary>
     ''' Lists eQSL-confirmed QSOs (eqslr = "Y") in the grid and records each listed QSO in
     ''' ParTabella as R (reference), C (callsign) and B (band). When ParValUnico is 0, a reference
-    ''' is listed once; otherwise it can be listed up to about ParValUnico times. Any exception is
-    ''' swallowed, so rows after a failing one are never listed.
+    ''' is listed once; otherwise it can be listed up to about ParValUnico times. A row that throws
+    ''' is skipped and counted, the loop goes on with the next row, and the count is shown after
+    ''' the walk.
     ''' </summary>
     Private Sub LoopCUSTOMER_Eqsl(ByRef ParBand As ClassAward.BandeOM, ByVal ParReference As String, ByVal ParValUnico As Short, _
                             ByVal ParTable As DataTable, _
@@ -37,6 +38,7 @@ Partial Public Class FormGestioneAward
             Dim MyTab2row As DataRow
 
             Dim MycallsignUSAca As String = ""
+            Dim righeScartate As Integer = 0
 
             ' 16/11/2022
             Dim ListCallUSER As ArrayList = Nothing
@@ -51,6 +53,7 @@ Partial Public Class FormGestioneAward
 
 
                 For Each TabRow As DataRow In ParTable.Rows
+                    Try
 
                     Application.DoEvents()
 
@@ -60,9 +63,9 @@ Partial Public Class FormGestioneAward
                     If MyAward = ClassAward.tipoAward.WALA Then
                         ' For WALA the limit depends on the first two characters of the reference,
                         ' read with Val, so non-numeric text gives 0. A reference shorter than two
-                        ' characters throws and ends the whole loop through the outer Try.
+                        ' characters is read whole.
                         ' ParValUnico is ByVal, so the caller keeps its own value.
-                        MyCCont = Val(TabRow.Item(ParReference).ToString.Substring(0, 2))
+                        MyCCont = Val(Strings.Left(TabRow.Item(ParReference).ToString, 2))
                         ParValUnico = GetParUniqueWALA(MyCCont)
                     End If
 
@@ -298,7 +301,13 @@ Partial Public Class FormGestioneAward
 
                     End If
 
+                    Catch ex As Exception
+                        righeScartate += 1
+                    End Try
                 Next
+                If righeScartate > 0 Then
+                    MessageBox.Show("Rows not processed: " & righeScartate.ToString)
+                End If
 
 
             End If
@@ -314,8 +323,9 @@ Partial Public Class FormGestioneAward
     ''' <summary>
     ''' Lists QSOs without any confirmation check, tagging each row "N". Entries already in
     ''' ParTabella, whether from earlier calls or from earlier rows of this loop, block repeats
-    ''' under the same rules as the eQSL pass, with SPPA taking the EU band rule. Exceptions are
-    ''' swallowed, and the loop stops at the first one.
+    ''' under the same rules as the eQSL pass, with SPPA taking the EU band rule. A row that throws
+    ''' is skipped and counted, the loop goes on with the next row, and the count is shown after
+    ''' the walk.
     ''' </summary>
     Private Sub LoopCUSTOMER_N(ByRef ParBand As ClassAward.BandeOM, ByVal ParReference As String, ByVal ParValUnico As Short, _
                             ByVal ParTable As DataTable, _
@@ -337,11 +347,13 @@ Partial Public Class FormGestioneAward
 
             Dim TrovatoInTab2 As Boolean = False
             Dim MyTab2row As DataRow
+            Dim righeScartate As Integer = 0
 
             If Not ParTable Is Nothing Then      ' c'è almeno un QSO per questo award
 
 
                 For Each TabRow As DataRow In ParTable.Rows
+                    Try
 
                     Application.DoEvents()
 
@@ -349,8 +361,8 @@ Partial Public Class FormGestioneAward
 
                     If MyAward = ClassAward.tipoAward.WALA Then
                         ' For WALA the per-reference limit again comes from the first two
-                        ' characters of the reference; a short reference ends the loop.
-                        MyCCont = Val(TabRow.Item(ParReference).ToString.Substring(0, 2))
+                        ' characters of the reference; a short reference is read whole.
+                        MyCCont = Val(Strings.Left(TabRow.Item(ParReference).ToString, 2))
                         ParValUnico = GetParUniqueWALA(MyCCont)
                     End If
 
@@ -530,7 +542,13 @@ Partial Public Class FormGestioneAward
 
                     End If
 
+                    Catch ex As Exception
+                        righeScartate += 1
+                    End Try
                 Next
+                If righeScartate > 0 Then
+                    MessageBox.Show("Rows not processed: " & righeScartate.ToString)
+                End If
 
             End If
 
@@ -659,9 +677,12 @@ Partial Public Class FormGestioneAward
             Dim MyFiltro As String
             MyFiltro = GetQueryIOTA()
 
-            ' An empty query leaves the sub here, before the totals, EndProcess and the detail
-            ' columns.
-            If MyFiltro = "" Then Exit Sub
+            ' An empty query ends the progress display and leaves the sub here, before the totals
+            ' and the detail columns.
+            If MyFiltro = "" Then
+                EndProcess()
+                Exit Sub
+            End If
 
             ' init
             CreaColonneIOTA()

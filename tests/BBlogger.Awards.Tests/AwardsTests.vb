@@ -135,6 +135,24 @@ Public Class AwardsTests
     End Sub
 
     <Fact>
+    Public Sub IslandAwardWithNoContinentLeavesTheWindowUsable()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Using f As New FormGestioneAward With {.SHOWAWARD = 3}
+                    f.Show()
+                    Application.DoEvents()
+                    Parte(Of ToolStripComboBox)(f, "CmbAward").Text = "IOTA"
+                    Dim continenti As CheckedListBox = Parte(Of CheckedListBox)(f, "CheckedCont")
+                    For i As Integer = 0 To continenti.Items.Count - 1
+                        continenti.SetItemChecked(i, False)
+                    Next
+                    Parte(Of ToolStripButton)(f, "BtnCalcola").PerformClick()
+                    Assert.True(Parte(Of ToolStrip)(f, "ToolStrip1").Enabled)
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DxccListShowsTheCountriesAndFiltersOne()
         ConIlLog(
             Sub(bbl, cartella)
