@@ -11,7 +11,7 @@ Partial Public Class FormGestioneAward
     ''' </summary>
     Private Sub LoopCQDXBand(ByRef ParTable As DataTable, ByRef ParBand As ClassAward.BandeOM, QslLeft As String, Qslvalue1 As String, Qslvalue2 As String)
 
-        ' Any exception inside the loops is caught and discarded by the Catch below. Cells and
+        ' Any exception inside the loops is caught and reported by the Catch below. Cells and
         ' counters updated before the failure stay as they are, and the remaining grid rows and
         ' log rows of this pass are not processed.
         Try
@@ -1434,7 +1434,7 @@ Partial Public Class FormGestioneAward
                 Next
             Next
         Catch ex As Exception
-
+            MessageBox.Show("Award calculation stopped before completion; counters and cells are incomplete." & Environment.NewLine & ex.Message, "Award", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
 
