@@ -165,7 +165,7 @@ Partial Public Class FormGestioneAward
     End Sub
 
     Private Sub GetTotalLotWDXCCtable()
-        ' Any exception ends the steps early but is swallowed, so EndProcess still runs.
+        ' Any exception ends the steps early and is reported, so EndProcess still runs.
         BeginProcess()
         Try
             ' The grid columns and rows must exist before the totals below write into them.
@@ -197,7 +197,7 @@ Partial Public Class FormGestioneAward
             ' Shown only when every step finished without an exception.
             BtnResetCredit.Visible = True
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         EndProcess()
 
