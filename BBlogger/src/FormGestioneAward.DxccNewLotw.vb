@@ -62,7 +62,7 @@ Partial Public Class FormGestioneAward
             ' other bands would count as new.
             condTmp = "SELECT distinct mylog.codedxcc FROM mylog LEFT JOIN EQSL ON EQSL.EID=MYLOG.ID"
             condTmp &= " WHERE mylog.mycall=" & CTsql(VistaLogOM.MYCALL)
-            condTmp &= " AND mylog.logname=" & CTsql(VistaLogOM.LOGNAME)
+            condTmp &= " AND mylog.logname=" & CTsql(VistaLogOM.LOGNAME) & " and mylog.codedxcc < 900"
             condTmp &= " AND mylog.banda IN ('160m','80m','40m','30m','20m','17m','15m','12m','10m','8m','6m','4m','2m')"
             condTmp &= " AND (eqsl.lotwqslr='Y')"
 
@@ -142,7 +142,7 @@ Partial Public Class FormGestioneAward
             condTmp &= " WHERE mylog.mycall=" & CTsql(VistaLogOM.MYCALL)
             condTmp &= " AND mylog.logname=" & CTsql(VistaLogOM.LOGNAME)
             condTmp &= " AND mylog.banda IN ('160m','80m','40m','30m','20m','17m','15m','12m','10m','8m','6m','4m','2m')"
-            condTmp &= " AND (eqsl.lotwqslr='Y')"
+            condTmp &= " AND (eqsl.lotwqslr='Y') and mylog.codedxcc < 900"
             condTmp &= " AND mylog.modo IN ('SSB','AM','FM')"
 
             BBL.GetTableAwardInLog(condTmp, mytable, True)
@@ -207,7 +207,7 @@ Partial Public Class FormGestioneAward
             condTmp &= " WHERE mylog.mycall=" & CTsql(VistaLogOM.MYCALL)
             condTmp &= " AND mylog.logname=" & CTsql(VistaLogOM.LOGNAME)
             condTmp &= " AND mylog.banda IN ('160m','80m','40m','30m','20m','17m','15m','12m','10m','8m','6m','4m','2m')"
-            condTmp &= " AND (eqsl.lotwqslr='Y')"
+            condTmp &= " AND (eqsl.lotwqslr='Y') and mylog.codedxcc < 900"
             condTmp &= " AND mylog.modo='CW'"
 
             BBL.GetTableAwardInLog(condTmp, mytable, True)
@@ -274,7 +274,7 @@ Partial Public Class FormGestioneAward
             condTmp &= " WHERE mylog.mycall=" & CTsql(VistaLogOM.MYCALL)
             condTmp &= " AND mylog.logname=" & CTsql(VistaLogOM.LOGNAME)
             condTmp &= " AND mylog.banda IN ('160m','80m','40m','30m','20m','17m','15m','12m','10m','8m','6m','4m','2m')"
-            condTmp &= " AND (eqsl.lotwqslr='Y')"
+            condTmp &= " AND (eqsl.lotwqslr='Y') and mylog.codedxcc < 900"
             condTmp &= " AND " & FieldDigi()
 
             BBL.GetTableAwardInLog(condTmp, mytable, True)
