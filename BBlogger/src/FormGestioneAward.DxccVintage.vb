@@ -25,8 +25,8 @@ Partial Public Class FormGestioneAward
             strSql += " AND " & wBand
             strSql += " AND " & wMode
             ' Only contacts dated within 2012 count; the # literals are Access date syntax in
-            ' month/day/year order, and BETWEEN includes both ends.
-            strSql += " AND datautc between #1/1/2012# And #12/31/2012#"
+            ' month/day/year order, and the upper bound excludes the first instant of 2013.
+            strSql += " AND datautc >= #1/1/2012# And datautc < #1/1/2013#"
         End If
 
 
@@ -63,8 +63,8 @@ Partial Public Class FormGestioneAward
             TabControl1.SelectedTab = TabLista
 
             SommarioDXCCDiamond(wBd)
-            EndProcess()
         End If
+        EndProcess()
     End Sub
 
 
@@ -89,10 +89,11 @@ Partial Public Class FormGestioneAward
 
             BBL.GetTableAwardInLog(wstrSQL, wtable, False)
             For Each r As DataRow In wtable.Rows
-                ' Hashtable.Add throws on a duplicate key; the empty Catch then ends the whole
-                ' cleanup, and nothing is deleted, because deletes only happen after both tables
-                ' are loaded.
-                tabvintage.Add(r("idqso"), r("callsign"))
+                ' A repeated idqso keeps the first callsign read; deletes by idqso remove every
+                ' row with that id.
+                If Not tabvintage.ContainsKey(r("idqso")) Then
+                    tabvintage.Add(r("idqso"), r("callsign"))
+                End If
             Next
 
             wtable.Dispose()
@@ -134,7 +135,7 @@ Partial Public Class FormGestioneAward
 
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
     End Sub
@@ -228,12 +229,6 @@ Partial Public Class FormGestioneAward
                         wNEWHEBRIDES_BRITISHVAL(4) = RW.Cells("banda").Value
                         wNEWHEBRIDES_BRITISHVAL(5) = RW.Cells("callsign").Tag
 
-                        If wNEWHEBRIDES_BRITISHVAL(5) = "Y" Then
-                            ParBand.TotQslY += 1
-                        Else
-                            ParBand.TotQslN += 1
-                        End If
-
                     End If
 
                 ElseIf RW.Cells("entity").Value = "NEW HEBRIDES, FRENCH" Then
@@ -247,12 +242,6 @@ Partial Public Class FormGestioneAward
                         wNEWHEBRIDES_FRENCHVAL(3) = RW.Cells("modo").Value
                         wNEWHEBRIDES_FRENCHVAL(4) = RW.Cells("banda").Value
                         wNEWHEBRIDES_FRENCHVAL(5) = RW.Cells("callsign").Tag
-
-                        If wNEWHEBRIDES_FRENCHVAL(5) = "Y" Then
-                            ParBand.TotQslY += 1
-                        Else
-                            ParBand.TotQslN += 1
-                        End If
 
                     End If
 
@@ -268,12 +257,6 @@ Partial Public Class FormGestioneAward
                         wNEWGUINEATERRITORYVAL(4) = RW.Cells("banda").Value
                         wNEWGUINEATERRITORYVAL(5) = RW.Cells("callsign").Tag
 
-                        If wNEWGUINEATERRITORYVAL(5) = "Y" Then
-                            ParBand.TotQslY += 1
-                        Else
-                            ParBand.TotQslN += 1
-                        End If
-
                     End If
 
                 ElseIf RW.Cells("entity").Value = "PAPUA TERRITORY" Then
@@ -288,12 +271,6 @@ Partial Public Class FormGestioneAward
                         wPAPUATERRITORYVAL(4) = RW.Cells("banda").Value
                         wPAPUATERRITORYVAL(5) = RW.Cells("callsign").Tag
 
-                        If wPAPUATERRITORYVAL(5) = "Y" Then
-                            ParBand.TotQslY += 1
-                        Else
-                            ParBand.TotQslN += 1
-                        End If
-
                     End If
 
 
@@ -306,12 +283,15 @@ Partial Public Class FormGestioneAward
             ' other row.
             If wNEWHEBRIDES_BRITISH And Not wNEWHEBRIDES_FRENCH Then   'copias val from end to st
                 ' If an entity name is absent from the grid, slot 0 stays "", this index
-                ' conversion throws, and the Catch ends the routine silently.
+                ' conversion throws, and the Catch ends the routine with a message.
                 gAW.GridAward.Rows(wNEWHEBRIDES_FRENCHVAL(0)).Cells("id").Value = wNEWHEBRIDES_BRITISHVAL(1)
                 gAW.GridAward.Rows(wNEWHEBRIDES_FRENCHVAL(0)).Cells("callsign").Value = wNEWHEBRIDES_BRITISHVAL(2)
                 gAW.GridAward.Rows(wNEWHEBRIDES_FRENCHVAL(0)).Cells("modo").Value = wNEWHEBRIDES_BRITISHVAL(3)
                 gAW.GridAward.Rows(wNEWHEBRIDES_FRENCHVAL(0)).Cells("banda").Value = wNEWHEBRIDES_BRITISHVAL(4)
                 gAW.GridAward.Rows(wNEWHEBRIDES_FRENCHVAL(0)).Cells("callsign").Tag = wNEWHEBRIDES_BRITISHVAL(5)
+                If wNEWHEBRIDES_BRITISHVAL(5) <> "Y" Then
+                    ParBand.TotQslN += 1
+                End If
                 gAW.GridAward.Rows(wNEWHEBRIDES_FRENCHVAL(0)).Cells("callsign").Style.BackColor = InteriorBrit
 
 
@@ -321,6 +301,9 @@ Partial Public Class FormGestioneAward
                 gAW.GridAward.Rows(wNEWHEBRIDES_BRITISHVAL(0)).Cells("modo").Value = wNEWHEBRIDES_FRENCHVAL(3)
                 gAW.GridAward.Rows(wNEWHEBRIDES_BRITISHVAL(0)).Cells("banda").Value = wNEWHEBRIDES_FRENCHVAL(4)
                 gAW.GridAward.Rows(wNEWHEBRIDES_BRITISHVAL(0)).Cells("callsign").Tag = wNEWHEBRIDES_FRENCHVAL(5)
+                If wNEWHEBRIDES_FRENCHVAL(5) <> "Y" Then
+                    ParBand.TotQslN += 1
+                End If
                 gAW.GridAward.Rows(wNEWHEBRIDES_BRITISHVAL(0)).Cells("callsign").Style.BackColor = InteriorFrench
 
             End If
@@ -332,6 +315,9 @@ Partial Public Class FormGestioneAward
                 gAW.GridAward.Rows(wPAPUATERRITORYVAL(0)).Cells("modo").Value = wNEWGUINEATERRITORYVAL(3)
                 gAW.GridAward.Rows(wPAPUATERRITORYVAL(0)).Cells("banda").Value = wNEWGUINEATERRITORYVAL(4)
                 gAW.GridAward.Rows(wPAPUATERRITORYVAL(0)).Cells("callsign").Tag = wNEWGUINEATERRITORYVAL(5)
+                If wNEWGUINEATERRITORYVAL(5) <> "Y" Then
+                    ParBand.TotQslN += 1
+                End If
                 gAW.GridAward.Rows(wPAPUATERRITORYVAL(0)).Cells("callsign").Style.BackColor = InteriorGuinea
 
             ElseIf Not wNEWGUINEATERRITORY And wPAPUATERRITORY Then    'copias val from st to end
@@ -340,13 +326,16 @@ Partial Public Class FormGestioneAward
                 gAW.GridAward.Rows(wNEWGUINEATERRITORYVAL(0)).Cells("modo").Value = wPAPUATERRITORYVAL(3)
                 gAW.GridAward.Rows(wNEWGUINEATERRITORYVAL(0)).Cells("banda").Value = wPAPUATERRITORYVAL(4)
                 gAW.GridAward.Rows(wNEWGUINEATERRITORYVAL(0)).Cells("callsign").Tag = wPAPUATERRITORYVAL(5)
+                If wPAPUATERRITORYVAL(5) <> "Y" Then
+                    ParBand.TotQslN += 1
+                End If
                 gAW.GridAward.Rows(wNEWGUINEATERRITORYVAL(0)).Cells("callsign").Style.BackColor = InteriorPapua
 
             End If
 
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
     End Sub

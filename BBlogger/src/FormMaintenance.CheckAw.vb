@@ -204,7 +204,7 @@ Partial Public Class FormMaintenance
             ' VINTAGE COUNTRIES 1937 ignores both the user's date range and StrCustom and uses its
             ' own fixed one-year window.
             If ComboAw.Text = "VINTAGE COUNTRIES 1937" Then
-                sel = sel & " AND datautc between #1/1/2012# And #12/31/2012#"
+                sel = sel & " AND datautc >= #1/1/2012# And datautc < #1/1/2013#"
             Else
                 sel = sel & strFilterDate
                 sel = sel & StrCustom
