@@ -23,8 +23,8 @@ Partial Public Class FormGestioneAward
     ''' status each cell ends up with.
     ''' </summary>
     Private Sub LoopWAZ(ByRef ParTable As DataTable, ByRef ParBand As BandeOM, ParColor As Color, QslLeft As String, QslRight As String, ListofCountry As ArrayList)
-        ' The Catch block is empty. Any exception stops the walk for every remaining contact row
-        ' without a message. Cells, tags and counters already updated before the exception keep
+        ' The Catch block shows the error message. Any exception stops the walk for every remaining
+        ' contact row. Cells, tags and counters already updated before the exception keep
         ' their values, so the grid and totals can be partly filled.
         Try
 
@@ -865,7 +865,7 @@ Partial Public Class FormGestioneAward
                 End If
             Next
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
