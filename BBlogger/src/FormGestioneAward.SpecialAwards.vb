@@ -120,8 +120,10 @@ Uscita1:
         End If
         strSQL &= " where MYCALL=" & CTsql(VistaLogOM.MYCALL) & " AND"
         strSQL &= " LOGNAME=" & CTsql(VistaLogOM.LOGNAME)
-        ' WAIL gets no non-empty filter, so every contact of the station and log is returned.
+        ' Each award gets a non-empty filter on its reference field.
         Select Case MyAward
+            Case ClassAward.tipoAward.WAIL
+                strSQL &= " AND mylog.LIGHTHOUSES <>''"
             Case ClassAward.tipoAward.DAI_VFOA
                 strSQL &= " AND mylog.DAI <>''"
             Case ClassAward.tipoAward.DDI
