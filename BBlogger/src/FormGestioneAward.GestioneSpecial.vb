@@ -282,7 +282,7 @@ Partial Public Class FormGestioneAward
                 gAW.GridAward.Sort(gAW.GridAward.Columns("ref"), System.ComponentModel.ListSortDirection.Ascending)
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         ' Only IDCA and DDI have maps, and they are fed the credited count alone.
         If MyAward = ClassAward.tipoAward.IDCA Then LoadMapsIDCA(bande0M.TotQslAcc) Else If MyAward = ClassAward.tipoAward.DDI Then LoadMapsDDI(bande0M.TotQslAcc)
@@ -340,7 +340,7 @@ Partial Public Class FormGestioneAward
 
             gAW.GridAward.Sort(gAW.GridAward.Columns("ref"), System.ComponentModel.ListSortDirection.Ascending)
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
         ' SIA total comes from AW.GetDataTable_SIA rather than GetRecordCountAward, and feeds the
