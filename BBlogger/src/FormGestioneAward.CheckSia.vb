@@ -324,7 +324,7 @@ Partial Public Class FormGestioneAward
                 End If
             Next
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
