@@ -193,8 +193,9 @@ Partial Public Class FormGestioneAward
                                 GV.Cells(6).Value = riga("modo").ToString
                                 GV.Cells(3).Style.BackColor = Color.Cyan
                                 gAW.GridAward.Rows.Add(GV)
-                                ' A credited reference adds to TotQslAcc only, not to TotQslY.
+                                ' A credited reference adds to both TotQslAcc and TotQslY.
                                 BO.TotQslAcc += 1
+                                BO.TotQslY += 1
 
                                 SetTotalOnBandWAB(BO, riga("banda").ToString, "Y")
 
@@ -381,7 +382,7 @@ Partial Public Class FormGestioneAward
                 For Each riga As DataRow In dt.Rows
                     Application.DoEvents()
 
-                    If riga("qslr") = "N" Then
+                    If riga("qslr") & "" = "N" Then
 
                         Fine = String.Empty
                         _CicloSecondario = False
@@ -468,7 +469,9 @@ Partial Public Class FormGestioneAward
             gAW.GridAward.Sort(gAW.GridAward.Columns("ref"), System.ComponentModel.ListSortDirection.Ascending)
 
         Catch ex As Exception
-
+            EndProcess()
+            MessageBox.Show(ex.Message)
+            Exit Sub
         End Try
 
 
@@ -501,7 +504,7 @@ Partial Public Class FormGestioneAward
         End Select
 
 
-        ' Worked references are TotQslY + TotQslN. Credited references are counted separately in
+        ' Worked references are TotQslY + TotQslN. Credited references are also counted in
         ' TotQslAcc.
         InsertAwardInfo(BBL.GetResource("Str_RefCollegate") & " : " & (BO.TotQslY + BO.TotQslN), ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
         ' Missing = TotRef minus worked. For example, on WAB_SQ with 100 confirmed and 50

@@ -20,6 +20,22 @@ Partial Public Class AwardsTests
     End Function
 
     <Fact>
+    Public Sub WabCountsACreditedSquareAsWorkedAndConfirmed()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Dim dblog As String = Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb")
+                Riga(dblog, "mylog", Qso & ",WAB_SQ", "I1TEST", "MAINLOG", "G3XYZ", New DateTime(2024, 2, 1, 10, 0, 0), "20m", "SSB", 223, "ENGLAND", "Y", "Y", 14, 27, "EU", "G3", 0, "", "", "SU12")
+                Riga(dblog, "AWDTABLE", "aIDQSO,aWAB_SQ", bbl.TabellaParametri("SELECT id FROM mylog WHERE callsign=?", "G3XYZ").Rows(0)(0), "A")
+                Using f As FormGestioneAward = Calcolato(1, "WAB_SQ", "OptOnlyQsl")
+                    Dim t As List(Of String) = Totali(f)
+                    Assert.Contains((bbl.GetResource("Str_RefCollegate") & " : 1").Trim(), t)
+                    Assert.Contains((bbl.GetResource("Str_RefConfermate") & " : 1").Trim(), t)
+                    Assert.Contains((bbl.GetResource("Str_accreditate") & " : 1").Trim(), t)
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AwardsCountCreditAndListTheQsosOfEveryBand()
         ConIlLog(
             Sub(bbl, cartella)
