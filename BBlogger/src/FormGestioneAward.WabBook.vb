@@ -220,7 +220,7 @@ Partial Public Class FormGestioneAward
                 dt.Dispose()
             End If
         Catch ex As Exception
-
+            System.Windows.Forms.MessageBox.Show(ex.Message, Me.Text, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
 
 
@@ -375,7 +375,7 @@ Partial Public Class FormGestioneAward
                 dt.Dispose()
             End If
         Catch ex As Exception
-
+            System.Windows.Forms.MessageBox.Show(ex.Message, Me.Text, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
 
 
@@ -664,7 +664,7 @@ Partial Public Class FormGestioneAward
             SummaryWabDX(VarBandOM)
 
         Catch ex As Exception
-
+            System.Windows.Forms.MessageBox.Show(ex.Message, Me.Text, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
 
         EndProcess()
