@@ -8,8 +8,8 @@ Partial Public Class FormGestioneAward
                             ByRef ParColor As System.Drawing.Color, _
                             ByVal ParMode As String, _
                             ByVal ParRangeBand As String)
-        ' Any exception ends both passes at once and is discarded, leaving the grid with the rows
-        ' added so far.
+        ' Any exception ends both passes at once and is passed to the caller, which shows it once
+        ' for the whole calculation.
         Try
             Dim myrif As String = ""
             Dim mydati(6) As String
@@ -149,6 +149,7 @@ Partial Public Class FormGestioneAward
                 End If
             Next
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -263,7 +264,7 @@ Partial Public Class FormGestioneAward
     ''' </summary>
     Private Sub GetTotalWabIslands()
         BeginProcess()
-        ' Declared before the Try so the totals reported after it survive an exception.
+        ' Declared before the Try so the totals reported after it are in scope there.
         Dim mybandaEte As New ClassAward.BandeOM
         Try
             CreaColonneWAB()
@@ -369,10 +370,13 @@ Partial Public Class FormGestioneAward
             End If
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
+            EndProcess()
+            Exit Sub
         End Try
         EndProcess()
-        ' This runs after EndProcess and outside the Try, so it reports even when loading stopped
-        ' early. The total counts only second-pass rows; the Cyan rows of the first pass are in
+        ' This runs after EndProcess and outside the Try, and only when loading completed.
+        ' The total counts only second-pass rows; the Cyan rows of the first pass are in
         ' TotQslAcc instead.
         InsertAwardInfo("Wab Islands : " & (mybandaEte.TotQslN + mybandaEte.TotQslY), ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne.IDALL)
         ListDetails.Columns.Add("REFERENCE", 200)
