@@ -316,20 +316,21 @@ Partial Public Class FormGestioneAward
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
         EndProcess()
 
         TabControl1.SelectedTab = TabLista
-        ' & binds looser than +, so the sum is computed first: TotQslY 12 and TotQslN 5 print as
-        ' ": 17".
-        InsertAwardInfo(BBL.GetResource("Str_RefCollegate") & " : " & BonusIARU.TotQslY + BonusIARU.TotQslN, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
-        ' Missing references are the list size less the worked ones, e.g. 340 - (12 + 5) = 323.
-        InsertAwardInfo(BBL.GetResource("Str_RefNonCollegate") & " : " & TotReference - (BonusIARU.TotQslY + BonusIARU.TotQslN), ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
+        ' & binds looser than +, so the sum is computed first: TotQslY 12, TotQslN 5 and TotQslAcc 3
+        ' print as ": 20".
+        InsertAwardInfo(BBL.GetResource("Str_RefCollegate") & " : " & BonusIARU.TotQslY + BonusIARU.TotQslN + BonusIARU.TotQslAcc, ClassAward.TipoCalcoloAward.TotColl, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
+        ' Missing references are the list size less the worked ones, e.g. 340 - (12 + 5 + 3) = 320.
+        InsertAwardInfo(BBL.GetResource("Str_RefNonCollegate") & " : " & TotReference - (BonusIARU.TotQslY + BonusIARU.TotQslN + BonusIARU.TotQslAcc), ClassAward.TipoCalcoloAward.TotNonColl, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
         InsertAwardInfo(BBL.GetResource("Str_RefConfermate") & " : " & BonusIARU.TotQslY, ClassAward.TipoCalcoloAward.TotQslY, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
         InsertAwardInfo(BBL.GetResource("Str_RefNonConfermate") & " : " & BonusIARU.TotQslN, ClassAward.TipoCalcoloAward.TotQslN, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
         InsertAwardInfo(BBL.GetResource("Str_accreditate") & " : " & BonusIARU.TotQslAcc, ClassAward.TipoCalcoloAward.TotQslAcc, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
-        ' Minus also binds tighter than &, so TotQslY 12 and TotQslAcc 4 print as ": 8".
-        InsertAwardInfo(BBL.GetResource("Str_nonaccreditate") & " : " & BonusIARU.TotQslY - BonusIARU.TotQslAcc, ClassAward.TipoCalcoloAward.TotQslNotAcc, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
+        ' Credited countries never enter TotQslY, so it already counts only the confirmed ones not credited.
+        InsertAwardInfo(BBL.GetResource("Str_nonaccreditate") & " : " & BonusIARU.TotQslY, ClassAward.TipoCalcoloAward.TotQslNotAcc, MyAward, ClassAward.NomiColonne.IDALL, Nothing, "", "")
 
         EndProcess()
         TabControl1.SelectedTab = TabLista

@@ -113,6 +113,23 @@ Public Class AwardsTests
     End Sub
 
     <Fact>
+    Public Sub IaruAwardCountsTheCreditedCountriesAsWorked()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Dim ccc As String = Path.Combine(cartella, "FilesAward", "CCC.mdb")
+                Riga(ccc, "IARU_R1", "CODE,COUNTRY,PREFIX", 230, "FEDERAL REPUBLIC OF GERMANY", "DL")
+                Riga(ccc, "IARU_R1", "CODE,COUNTRY,PREFIX", 339, "JAPAN", "JA")
+                Riga(ccc, "IARU_R1", "CODE,COUNTRY,PREFIX", 248, "ITALY", "I")
+                ' DL1ABC credited, JA1AA confirmed, I2BBB not confirmed: all three countries worked
+                Riga(Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb"), "AWDTABLE", "aIDQSO,aIARU_R1_ALL_BANDS", 1, "A")
+                Dim t As List(Of String) = Calcola(1, "IARU_R1_ALL_BANDS")
+                Assert.Contains(bbl.GetResource("Str_RefCollegate") & " : 3", t)
+                Assert.Contains(bbl.GetResource("Str_RefNonCollegate") & " : 0", t)
+                Assert.Contains(bbl.GetResource("Str_nonaccreditate") & " : 1", t)
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub IslandAwardsCountTheIotaReferencesOfTheLog()
         ConIlLog(
             Sub(bbl, cartella)
