@@ -312,7 +312,7 @@ Partial Public Class FormGestioneAward
         AW = New ClassAward
 
         ' Group 0 selects DXCC_MIXED by text. Every other group selects the first entry in the
-        ' list.
+        ' list, if it has one.
         If SHOWAWARD = 0 Then
             CmbAward.Text = "DXCC_MIXED"
 
@@ -343,7 +343,9 @@ Partial Public Class FormGestioneAward
                 Menuexport.Enabled = False
                 BtnExpNoCreditedExcel.Enabled = False
             End If
-            CmbAward.SelectedIndex = 0
+            If CmbAward.Items.Count > 0 Then
+                CmbAward.SelectedIndex = 0
+            End If
         End If
 
 
