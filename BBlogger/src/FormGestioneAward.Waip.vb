@@ -5,9 +5,9 @@ Partial Public Class FormGestioneAward
         Dim sSql As String = String.Empty
         Dim sQueryMode As String = GetModeCritery()
         Dim sQueryBand As String = GetBandCritery()
-        ' Without a mode criterion the result is an empty string, which callers take as nothing to
-        ' query.
-        If sQueryMode <> "" Then
+        ' Without a mode or band criterion the result is an empty string, which callers take as
+        ' nothing to query.
+        If sQueryMode <> "" And sQueryBand <> "" Then
             sSql = "SELECT distinct mylog.id,mylog.waip,mylog.banda,"
             sSql &= "mylog.datautc as data1,mylog.datautc as data2,"
             sSql &= "mylog.callsign,mylog.qslr,mylog.modo,awdtable.aWAIP"
@@ -53,7 +53,7 @@ Partial Public Class FormGestioneAward
                 sSql &= GetDateCritery()
                 sSql &= " order by waip asc"
                 BBL.GetTableAwardInLog(sSql, dtAwd, False)
-                If dtAwd IsNot Nothing Then
+                If dtAwd IsNot Nothing AndAlso dtAwd.Rows.Count > 0 Then
                     ' Grid row i is filled from table row i, which lines up only if the grid holds
                     ' no rows when this runs.
                     gAW.GridAward.Rows.Add(dtAwd.Rows.Count)
@@ -67,6 +67,7 @@ Partial Public Class FormGestioneAward
                 End If
             End If
         Catch ex As Exception
+            System.Windows.Forms.MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -76,7 +77,10 @@ Partial Public Class FormGestioneAward
         Try
             Dim sQuery As String = GetQueryWAIP_Mixed()
             Dim dtAwd As New DataTable
-            If sQuery = "" Then Exit Sub
+            If sQuery = "" Then
+                EndProcess()
+                Exit Sub
+            End If
             CreaColonneWAIP_Mixed()
             SetWaipList()
             BBL.GetTableAwardInLog(sQuery & " AND aWAIP='A'", dtAwd, False)
