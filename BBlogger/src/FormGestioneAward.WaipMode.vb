@@ -19,7 +19,7 @@ Partial Public Class FormGestioneAward
         Try
             sQueryBase = GetQueryWAIP_Mode(ParMode)
             ' With no query for this mode, nothing is built and no totals are shown.
-            If sQueryBase = "" Then Exit Sub
+            If sQueryBase = "" Then EndProcess() : Exit Sub
             CreaColonneWAIP_Mode(ParMode)
             TabStato = New DataTable()
             ' Column R holds the references already listed in the grid.
@@ -217,10 +217,9 @@ Partial Public Class FormGestioneAward
                                 NewRow.Cells(3).Tag = "N"
                                 ParBand.TotQslN += 1
                             End If
+                            ' Counted once per reference, on its first listed row.
+                            ParBand.TotQslAcc += 1
                         End If
-                        ' This sits outside the first-seen check, so it counts every credited log
-                        ' row, including repeats of a reference already listed.
-                        ParBand.TotQslAcc += 1
                     End If
                 Next
             End If
