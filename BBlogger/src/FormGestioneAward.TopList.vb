@@ -14,8 +14,7 @@ Partial Public Class FormGestioneAward
     ''' <summary>
     ''' Counts distinct confirmed DXCC codes on the nine bands from 160m to 10m for three mode
     ''' groups. A contact counts as confirmed when qslr is Y or D, or when eqslr or lotwqslr is Y.
-    ''' Any failure is swallowed, and the object is returned with only the counts assigned before
-    ''' it.
+    ''' Any failure is shown to the user and raised again to the caller.
     ''' </summary>
     Private Function GetTotalTOPModeonQslYD() As ClassAward.BandeOM
         Dim Bande As New ClassAward.BandeOM
@@ -72,7 +71,8 @@ Partial Public Class FormGestioneAward
 
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
+            Throw
         End Try
         Return Bande
     End Function
@@ -140,7 +140,7 @@ Partial Public Class FormGestioneAward
                 End If
             Next
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
@@ -298,7 +298,8 @@ Partial Public Class FormGestioneAward
             Bande.Y12 = CShort(Has12m.Count)
             Bande.Y10 = CShort(Has10m.Count)
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
+            Throw
         End Try
         Return Bande
     End Function
