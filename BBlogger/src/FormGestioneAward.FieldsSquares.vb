@@ -35,7 +35,7 @@ Partial Public Class FormGestioneAward
                     ' A field already confirmed on any band handled so far is left out of the
                     ' unconfirmed list.
                     For Each de As DictionaryEntry In ParHashField
-                        If fieldCfm.Contains(de.Key & "cfm") = False Then
+                        If fieldCfm.Contains(de.Key & "cfm") = False AndAlso fieldNcfm.Contains(de.Key & "ncfm") = False Then
                             fieldNcfm.Add(de.Key & "ncfm")
                         End If
                     Next
@@ -50,7 +50,7 @@ Partial Public Class FormGestioneAward
 
                 Case "SNOK"
                     For Each de As DictionaryEntry In ParHashSquares
-                        If squaresCfm.Contains(de.Key & "cfm") = False Then
+                        If squaresCfm.Contains(de.Key & "cfm") = False AndAlso squaresNcfm.Contains(de.Key & "ncfm") = False Then
                             squaresNcfm.Add(de.Key & "ncfm")
                         End If
                     Next
