@@ -49,8 +49,8 @@ Partial Public Class FormGestioneAward
             ' Adding custom modes
             Dim custModi As New ArrayList
             Dim CMode As String = ""
-            ' Pipe-delimited list of the built-in mode names. The trailing "|" lets the lookup
-            ' below match a whole name, not just its start.
+            ' Pipe-delimited list of the built-in mode names. The lookup below puts a "|" before
+            ' the list and around the name, so only a whole name matches.
             For Each cMod As String In [Enum].GetNames(GetType(ClassBBlogger.OMMode))
                 CMode &= cMod & "|"
             Next
@@ -61,7 +61,7 @@ Partial Public Class FormGestioneAward
                     icm += 1
                     ' The comparison ignores case, so a custom mode that repeats a built-in name
                     ' is skipped and does not get a second row.
-                    If InStr(CMode, (MM & "|"), CompareMethod.Text) < 1 Then
+                    If InStr("|" & CMode, ("|" & MM & "|"), CompareMethod.Text) < 1 Then
                         ' icm counts in step with the For Each, so this is the same string as MM.
                         custModi.Add(VistaLogOM.CustomModes.Item(icm))
                     End If
@@ -286,10 +286,10 @@ Partial Public Class FormGestioneAward
             UCS.DisegnaBarra()
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
-        ' Runs even after a swallowed exception, since it sits outside the Try. The grid may then
+        ' Runs even after an exception, since it sits outside the Try. The grid may then
         ' be only partly filled.
         EndProcess()
         TabControl1.SelectedTab = TabLista
