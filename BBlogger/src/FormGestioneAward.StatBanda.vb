@@ -88,7 +88,7 @@ Partial Public Class FormGestioneAward
 
                     For Each b As String In [Enum].GetNames(GetType(ClassBBlogger.OMBand))
                         Application.DoEvents()
-                        TotWKD += Val(dTable.Rows(0).Item(b.Replace("_", "")))
+                        TotWKD += Val(dTable.Rows(0).Item(b.Replace("_", "")).ToString)
                         TotQSLR += Val(dTable.Rows(0).Item("QSL" & b.Replace("_", "")).ToString)
                         TotEqslR += Val(dTable.Rows(0).Item("EQSL" & b.Replace("_", "")).ToString)
                         TotLoTW += Val(dTable.Rows(0).Item("LoTW" & b.Replace("_", "")).ToString)
@@ -179,9 +179,9 @@ Partial Public Class FormGestioneAward
 
             End With
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
-        ' The Catch swallows every error, so the busy state always ends and the list tab is always
+        ' The Catch handles every error, so the busy state always ends and the list tab is always
         ' selected, even after a failed query.
         EndProcess()
         TabControl1.SelectedTab = TabLista
@@ -260,12 +260,12 @@ Partial Public Class FormGestioneAward
 
                     For Worked = 1 To 40
                         Application.DoEvents()
-                        ' Val accepts the object directly. A DBNull sum, such as one from an empty
-                        ' log, would reach Val as a non-numeric value.
-                        TotWKD += Val(dTable.Rows(0).Item("cq" & Worked))
-                        TotQSLR += Val(dTable.Rows(0).Item("QSL" & Worked))
-                        TotEqslR += Val(dTable.Rows(0).Item("EQSL" & Worked))
-                        TotLoTW += Val(dTable.Rows(0).Item("LoTW" & Worked))
+                        ' The values are turned into strings first, so a DBNull sum, such as one
+                        ' from an empty log, reads as 0.
+                        TotWKD += Val(dTable.Rows(0).Item("cq" & Worked).ToString)
+                        TotQSLR += Val(dTable.Rows(0).Item("QSL" & Worked).ToString)
+                        TotEqslR += Val(dTable.Rows(0).Item("EQSL" & Worked).ToString)
+                        TotLoTW += Val(dTable.Rows(0).Item("LoTW" & Worked).ToString)
                     Next
                     TotQslNR = TotWKD - TotQSLR
 
@@ -342,7 +342,7 @@ Partial Public Class FormGestioneAward
                 End If
             End With
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
         EndProcess()
         TabControl1.SelectedTab = TabLista
