@@ -236,7 +236,7 @@ Partial Public Class FormGestioneAward
                     For Each row In gAW.GridAward.Rows
                         Application.DoEvents()
                         myREF = ""
-                        myREF = row.Cells("ref").Value.ToString.Substring(row.Cells("ref").Value.ToString.IndexOf("[") + 1, 2)
+                        myREF = row.Cells("ref").Value.ToString.Substring(row.Cells("ref").Value.ToString.IndexOf("[") + 1, 2).TrimEnd("]"c)
                         If myREF.Length < 2 Then
                             myREF = "0" & myREF
                         End If
