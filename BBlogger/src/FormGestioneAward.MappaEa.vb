@@ -130,9 +130,9 @@ Partial Public Class FormGestioneAward
                     Next
                     ' Hashtable.Add throws on a repeated ref and the empty Catch skips that row,
                     ' so the counts differ only when a ref occurs more than once or a row failed.
-                    ' When every ref is unique this block is skipped, hashQSLCbyColor stays empty
-                    ' and no region reaches the map.
-                    If gAW.GridAward.Rows.Count <> qsoColorRef.Count Then
+                    ' The block below runs whenever at least one ref was read, so unique refs
+                    ' also reach the map.
+                    If qsoColorRef.Count > 0 Then
                         For Each rowSel In gAW.GridAward.Rows
                             myRow = myTable.NewRow()
                             myRow("R") = rowSel.Cells("ref").Value.ToString
@@ -175,8 +175,8 @@ Partial Public Class FormGestioneAward
                         D = String.Empty
                         ' The key needs a "-", and the text before it becomes the region, so
                         ' "12-..." gives "SM_12". Without a "-", Substring throws and the map is
-                        ' not loaded. The index is taken on the untrimmed key.
-                        D = "SM_" & entryColorQSO.Key.ToString.Trim.Substring(0, entryColorQSO.Key.ToString.IndexOf("-"))
+                        ' not loaded. The index is taken on the trimmed key.
+                        D = "SM_" & entryColorQSO.Key.ToString.Trim.Substring(0, entryColorQSO.Key.ToString.Trim.IndexOf("-"))
                         Select Case colorQSO
                             Case Color.LightGreen
                                 D = D & "_V"
@@ -240,9 +240,9 @@ Partial Public Class FormGestioneAward
                         End Try
                     Next
 
-                    ' Same rule as the WASA branch: when every ref is unique, nothing is added to
-                    ' hashQSLCbyColor.
-                    If gAW.GridAward.Rows.Count <> qsoColorRef.Count Then
+                    ' Same rule as the WASA branch: the block runs whenever at least one ref was
+                    ' read.
+                    If qsoColorRef.Count > 0 Then
                         For Each rowSel In gAW.GridAward.Rows
                             myRow = myTable.NewRow()
                             myRow("R") = rowSel.Cells("ref").Value.ToString
@@ -327,9 +327,9 @@ Partial Public Class FormGestioneAward
                         Catch ex As Exception
                         End Try
                     Next
-                    ' Same rule as the WASA branch: when every ref is unique, nothing is added to
-                    ' hashQSLCbyColor.
-                    If gAW.GridAward.Rows.Count <> qsoColorRef.Count Then
+                    ' Same rule as the WASA branch: the block runs whenever at least one ref was
+                    ' read.
+                    If qsoColorRef.Count > 0 Then
                         For Each rowSel In gAW.GridAward.Rows
                             myRow = myTable.NewRow()
                             myRow("R") = rowSel.Cells("ref").Value.ToString

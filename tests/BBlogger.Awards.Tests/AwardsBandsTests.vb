@@ -20,6 +20,25 @@ Partial Public Class AwardsTests
     End Function
 
     <Fact>
+    Public Sub AwardMapDrawsARegionWorkedOnce()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Dim dblog As String = Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb")
+                Riga(dblog, "mylog", Qso & ",WASA", "I1TEST", "MAINLOG", "SM5ABC", New DateTime(2024, 2, 1, 10, 0, 0), "20m", "SSB", 284, "SWEDEN", "Y", "Y", 14, 18, "EU", "SM5", 0, "", "", "12-UPPLAND")
+                ' WASA map: the region of its only (confirmed) QSO is drawn
+                Using f As FormGestioneAward = Calcolato(1, "WASA", "OptOnlyQsl")
+                    Dim mappa As BBMaps.MapControl = Parte(Of TabPage)(f, "TabMaps").Controls.OfType(Of BBMaps.MapControl)().Single()
+                    Dim atteso As New BBMaps4.UCMap(BBMaps4.UCMap.tipoAward.WASA)
+                    atteso.Font = mappa.Font
+                    atteso.LoadMaps(New ArrayList From {"SM_12_G"})
+                    Dim a As Bitmap = CType(atteso.Viewer.Image, Bitmap), b As Bitmap = CType(mappa.Viewer.Image, Bitmap)
+                    Assert.Equal(a.Size, b.Size)
+                    Assert.True(Enumerable.Range(0, a.Width * a.Height).All(Function(p) a.GetPixel(p Mod a.Width, p \ a.Width) = b.GetPixel(p Mod a.Width, p \ a.Width)))
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub WabCountsACreditedSquareAsWorkedAndConfirmed()
         ConIlLog(
             Sub(bbl, cartella)
