@@ -140,6 +140,7 @@ Partial Public Class FormGestioneAward
             TabMaps.Controls.Add(Mappa)
             Mappa.LoadMaps(aMuniCui)
         Catch ex As Exception
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -214,6 +215,7 @@ Partial Public Class FormGestioneAward
             TabMaps.Controls.Add(Mappa)
             Mappa.LoadMaps(aMuniCui)
         Catch ex As Exception
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
