@@ -166,9 +166,10 @@ Partial Public Class FormGestioneAward
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, vbCritical)
         End Try
         ' Placed after the Try block, so the form is unlocked even when the export throws, because
-        ' the empty Catch swallows the error.
+        ' the Catch handles the error.
         SbloccaForm()
 
     End Sub
@@ -208,6 +209,7 @@ Partial Public Class FormGestioneAward
                 StampaScalc(creditoDirectDownload, False)
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, vbCritical)
         End Try
         SbloccaForm()
 
@@ -239,10 +241,12 @@ Partial Public Class FormGestioneAward
                     EsportaCreditoSCalc()
                 End If
             Else
+                SbloccaForm()
                 Exit Sub
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, vbCritical)
         End Try
 
         SbloccaForm()
@@ -266,6 +270,7 @@ Partial Public Class FormGestioneAward
                 StampaScalc(False, True)
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, vbCritical)
         End Try
 
         SbloccaForm()
