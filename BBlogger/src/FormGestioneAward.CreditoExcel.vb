@@ -5,10 +5,12 @@ Partial Public Class FormGestioneAward
 
     ''' <summary>
     ''' Fills a new Excel workbook with one row per award entry and leaves it open for the user;
-    ''' nothing is saved to disk. Any exception is swallowed, so the culture is reset after the Try
-    ''' block.
+    ''' nothing is saved to disk. Any exception is reported to the user, and the culture is reset
+    ''' after the Try block.
     ''' </summary>
     Private Sub EsportaCreditoExcel()
+
+        Dim ExcelFile As Object = Nothing
 
         Try
 
@@ -22,7 +24,6 @@ Partial Public Class FormGestioneAward
 
             System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.CreateSpecificCulture("en-US")
 
-            Dim ExcelFile As Object
             ExcelFile = CreateObject("Excel.Application")
             ExcelFile.Workbooks.Add()
 
@@ -126,10 +127,10 @@ Partial Public Class FormGestioneAward
                                     ElseIf MyAward = ClassAward.tipoAward.DAI_VFOA Then
                                         newrow("DAI") = myrow.REF_AWD.DAI
                                     ElseIf MyAward = ClassAward.tipoAward.EUCC Then
-                                        ' Any QSLr other than "N" counts as confirmed. Otherwise
+                                        ' A QSLr of "Y" or "D" counts as confirmed. Otherwise
                                         ' the value comes from eQslr through NTV, with "N" as its
                                         ' second argument.
-                                        newrow("QSLr") = IIf(myrow.QSLr <> "N", "Y", NTV(myrow.eQslr, "N"))
+                                        newrow("QSLr") = IIf(myrow.QSLr = "Y" OrElse myrow.QSLr = "D", "Y", NTV(myrow.eQslr, "N"))
                                         newrow("QTH") = If(myrow.QTH, "")
                                         If VistaLogOM.TIPOLOG = ClassBBlogger.TipoLOG.SWL Then
                                             newrow("CALLS2") = myrow.CALLSIGN2
@@ -272,7 +273,14 @@ Partial Public Class FormGestioneAward
             releaseObject(ExcelFile)
 
         Catch ex As Exception
-
+            If ExcelFile IsNot Nothing Then
+                Try
+                    ExcelFile.Quit()
+                Catch
+                End Try
+                releaseObject(ExcelFile)
+            End If
+            MessageBox.Show(ex.Message)
         End Try
 
         System.Threading.Thread.CurrentThread.CurrentCulture = BBL.MyCulture

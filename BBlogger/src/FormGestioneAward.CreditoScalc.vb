@@ -132,12 +132,12 @@ Partial Public Class FormGestioneAward
                                     ElseIf MyAward = tipoAward.DAI_VFOA Then
                                         newRow("DAI") = MyQso.REF_AWD.DAI
                                     ElseIf MyAward = tipoAward.EUCC Then
-                                        ' A paper QSL other than "N" counts as "Y". Otherwise
+                                        ' A paper QSL of "Y" or "D" counts as "Y". Otherwise
                                         ' NTV(eQslr, "N") decides. IIf evaluates both arms. The
                                         ' "QSLR" lookup finds the "QSLr" column because the
                                         ' DataTable matches column names without regard to case
                                         ' when no exact match exists.
-                                        newRow("QSLR") = IIf(MyQso.QSLr <> "N", "Y", NTV(MyQso.eQslr, "N"))
+                                        newRow("QSLR") = IIf(MyQso.QSLr = "Y" OrElse MyQso.QSLr = "D", "Y", NTV(MyQso.eQslr, "N"))
 
 
                                         ' A QTH of Nothing becomes an empty string.
