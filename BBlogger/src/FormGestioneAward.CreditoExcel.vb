@@ -118,9 +118,8 @@ Partial Public Class FormGestioneAward
                                         If ListDetails.Items(i).Text.Length = 2 Then
                                             newrow("FIELDS") = ListDetails.Items(i).Text
                                         ElseIf ListDetails.Items(i).Text.Length = 4 Then
-                                            ' Once any square appears, column 8 shows SQUARES for
-                                            ' every row, so rows holding fields show an empty cell
-                                            ' there.
+                                            ' Once any square appears, column 8 shows SQUARES, and
+                                            ' a row without a square shows its field there.
                                             isonly2 = True
                                             newrow("SQUARES") = ListDetails.Items(i).Text
                                         End If
@@ -222,7 +221,7 @@ Partial Public Class FormGestioneAward
                     ElseIf MyAward = ClassAward.tipoAward.TOP_FIELDS_SQUARES Then
                         ExcelFile.Worksheets(1).cells(row, 7).Value = rowd("PROP")
                         If isonly2 Then
-                            ExcelFile.Worksheets(1).cells(row, 8).Value = rowd("SQUARES")
+                            ExcelFile.Worksheets(1).cells(row, 8).Value = If(IsDBNull(rowd("SQUARES")), rowd("FIELDS"), rowd("SQUARES"))
                         Else
                             ExcelFile.Worksheets(1).cells(row, 8).Value = rowd("FIELDS")
                         End If

@@ -7,7 +7,7 @@ Partial Public Class FormGestioneAward
     ''' <summary>
     ''' Builds one DataTable row per item in ListDetails and copies the table into a new Calc
     ''' document through late-bound UNO calls. Everything runs inside the Try, so any failure ends
-    ''' the export with no message.
+    ''' the export and shows the error message.
     ''' </summary>
     Private Sub EsportaCreditoSCalc()
 
@@ -122,8 +122,8 @@ Partial Public Class FormGestioneAward
                                             newRow("FIELDS") = ListDetails.Items.Item(Mye).Text
                                         ElseIf ListDetails.Items.Item(Mye).Text.Length = 4 Then
                                             ' Once a single square is seen, column 7 of the sheet
-                                            ' shows SQUARES for every row, and FIELDS values are
-                                            ' not written.
+                                            ' shows SQUARES, and a row without a square shows its
+                                            ' field there.
                                             trovatoSquare = True
                                             newRow("SQUARES") = ListDetails.Items.Item(Mye).Text
                                         End If
@@ -205,68 +205,68 @@ Partial Public Class FormGestioneAward
 
                 ActiveSheet.getCellByPosition(0, cont).SetString("")
 
-                ActiveSheet.getCellByPosition(0, cont).cellbackcolor = 3
+                ActiveSheet.getCellByPosition(0, cont).cellbackcolor = &HC0C0C0
                 ActiveSheet.getCellByPosition(1, cont).SetString("CALL")
-                ActiveSheet.getCellByPosition(1, cont).cellbackcolor = 3
+                ActiveSheet.getCellByPosition(1, cont).cellbackcolor = &HC0C0C0
 
 
                 ActiveSheet.getCellByPosition(2, cont).SetString("QSO DATE (DD| MM |YY)")
-                ActiveSheet.getCellByPosition(2, cont).cellbackcolor = 3
+                ActiveSheet.getCellByPosition(2, cont).cellbackcolor = &HC0C0C0
 
 
                 ActiveSheet.getCellByPosition(3, cont).SetString("BAND")
-                ActiveSheet.getCellByPosition(3, cont).cellbackcolor = 3
+                ActiveSheet.getCellByPosition(3, cont).cellbackcolor = &HC0C0C0
 
 
                 ActiveSheet.getCellByPosition(4, cont).SetString("MODE")
-                ActiveSheet.getCellByPosition(4, cont).cellbackcolor = 3
+                ActiveSheet.getCellByPosition(4, cont).cellbackcolor = &HC0C0C0
 
 
                 ActiveSheet.getCellByPosition(5, cont).SetString("ENTITY")
-                ActiveSheet.getCellByPosition(5, cont).cellbackcolor = 3
+                ActiveSheet.getCellByPosition(5, cont).cellbackcolor = &HC0C0C0
 
                 If MyAward = tipoAward.DXCC_SAT Then
 
                     ActiveSheet.getCellByPosition(6, cont).SetString("PROP")
-                    ActiveSheet.getCellByPosition(6, cont).cellbackcolor = 3
+                    ActiveSheet.getCellByPosition(6, cont).cellbackcolor = &HC0C0C0
 
                     ActiveSheet.getCellByPosition(7, cont).SetString("SATNAME")
-                    ActiveSheet.getCellByPosition(7, cont).cellbackcolor = 3
+                    ActiveSheet.getCellByPosition(7, cont).cellbackcolor = &HC0C0C0
 
                     ActiveSheet.getCellByPosition(8, cont).SetString("SATMODE")
-                    ActiveSheet.getCellByPosition(8, cont).cellbackcolor = 3
+                    ActiveSheet.getCellByPosition(8, cont).cellbackcolor = &HC0C0C0
 
                 ElseIf MyAward = tipoAward.TOP_FIELDS_SQUARES Then
 
                     ActiveSheet.getCellByPosition(6, cont).SetString("PROP")
-                    ActiveSheet.getCellByPosition(6, cont).cellbackcolor = 3
+                    ActiveSheet.getCellByPosition(6, cont).cellbackcolor = &HC0C0C0
 
 
                     If trovatoSquare = True Then
 
                         ActiveSheet.getCellByPosition(7, cont).SetString("SQUARES")
-                        ActiveSheet.getCellByPosition(7, cont).cellbackcolor = 3
+                        ActiveSheet.getCellByPosition(7, cont).cellbackcolor = &HC0C0C0
                     Else
                         ActiveSheet.getCellByPosition(7, cont).SetString("FIELDS")
-                        ActiveSheet.getCellByPosition(7, cont).cellbackcolor = 3
+                        ActiveSheet.getCellByPosition(7, cont).cellbackcolor = &HC0C0C0
                     End If
                 ElseIf MyAward = tipoAward.DAI_VFOA Then
 
 
                     ActiveSheet.getCellByPosition(6, cont).SetString("DAI")
-                    ActiveSheet.getCellByPosition(6, cont).cellbackcolor = 3
+                    ActiveSheet.getCellByPosition(6, cont).cellbackcolor = &HC0C0C0
                 ElseIf MyAward = tipoAward.EUCC Then
 
 
                     ActiveSheet.getCellByPosition(6, cont).SetString("QTH")
-                    ActiveSheet.getCellByPosition(6, cont).cellbackcolor = 3
+                    ActiveSheet.getCellByPosition(6, cont).cellbackcolor = &HC0C0C0
 
 
                     ActiveSheet.getCellByPosition(7, cont).SetString("CFM")
-                    ActiveSheet.getCellByPosition(7, cont).cellbackcolor = 3
+                    ActiveSheet.getCellByPosition(7, cont).cellbackcolor = &HC0C0C0
                     If VistaLogOM.TIPOLOG = TipoLOG.SWL Then
                         ActiveSheet.getCellByPosition(8, cont).SetString("In QSO With")
-                        ActiveSheet.getCellByPosition(8, cont).cellbackcolor = 3
+                        ActiveSheet.getCellByPosition(8, cont).cellbackcolor = &HC0C0C0
                     End If
                 End If
 
@@ -300,7 +300,7 @@ Partial Public Class FormGestioneAward
                         ' agree.
                         If trovatoSquare Then
 
-                            ActiveSheet.getCellByPosition(7, cont).SetString(row("SQUARES"))
+                            ActiveSheet.getCellByPosition(7, cont).SetString(If(IsDBNull(row("SQUARES")), row("FIELDS"), row("SQUARES")))
                         Else
                             ActiveSheet.getCellByPosition(7, cont).SetString(row("FIELDS"))
                         End If
@@ -325,10 +325,10 @@ Partial Public Class FormGestioneAward
             Else
 
                 ActiveSheet.getCellByPosition(0, cont).SetString("")
-                ActiveSheet.getCellByPosition(0, cont).cellbackcolor = 3
+                ActiveSheet.getCellByPosition(0, cont).cellbackcolor = &HC0C0C0
 
                 ActiveSheet.getCellByPosition(1, cont).SetString("ENTITY")
-                ActiveSheet.getCellByPosition(1, cont).cellbackcolor = 3
+                ActiveSheet.getCellByPosition(1, cont).cellbackcolor = &HC0C0C0
 
 
                 ' In this layout only ENTITY is written, under the running number.
@@ -344,9 +344,9 @@ Partial Public Class FormGestioneAward
             End If
             args1 = Nothing 'pulisco la variabile
             Dim oStar As Object = Nothing
-            ' Sizes one sheet column per DataTable column, starting at column 0. paraAdjust 0 is
-            ' the UNO value for left alignment.
-            For OO As Integer = 0 To TabAward.Columns.Count - 1
+            ' Sizes the running-number column and one sheet column per DataTable column, starting
+            ' at column 0. paraAdjust 0 is the UNO value for left alignment.
+            For OO As Integer = 0 To TabAward.Columns.Count
                 oStar = ActiveSheet.getColumns.getByIndex(OO)
                 oStar.paraAdjust = 0
                 oStar.OptimalWidth = True
@@ -361,7 +361,7 @@ Partial Public Class FormGestioneAward
 
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
