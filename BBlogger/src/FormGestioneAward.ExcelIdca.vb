@@ -55,7 +55,7 @@ Partial Public Class FormGestioneAward
             riga = 11
             ' c is zero-based. The sheet shows c + 1, so Case 24 fires after the 25th qualifying
             ' contact.
-            For c As Short = 0 To arrRowGood.Count - 1
+            For c As Integer = 0 To arrRowGood.Count - 1
                 Dim dgr As DataGridViewRow
                 dgr = gAW.GridAward.Rows(arrRowGood(c))
                 Application.DoEvents()

@@ -8,6 +8,7 @@ Partial Public Class FormGestioneAward
 
     Private Sub StampaExcel(OnlyConfirmed As Boolean, ParBlankRows As Boolean)
 
+        Dim ObjXls As Object = Nothing
         Try
             Dim xrow As Integer = 0
             Dim xcol As Integer = 0
@@ -17,7 +18,6 @@ Partial Public Class FormGestioneAward
             ' settings. The previous culture is put back after the Try block.
             Thread.CurrentThread.CurrentCulture = CultureInfo.CreateSpecificCulture("en-US")
 
-            Dim ObjXls As Object
             ' Late binding: every Excel member below is resolved only at run time.
             ObjXls = CreateObject("Excel.Application")
 
@@ -154,7 +154,7 @@ Partial Public Class FormGestioneAward
                     xcol = 1
                     xrow = 11
                     ' Rows are written in the order collected in m, one Excel row each.
-                    For x As Short = 0 To m.Count - 1
+                    For x As Integer = 0 To m.Count - 1
                         r = gAW.GridAward.Rows(m.Item(x))
                         Application.DoEvents()
                         xcol = 1
@@ -250,7 +250,7 @@ Partial Public Class FormGestioneAward
                     xcol = 1
                     xrow = 11
 
-                    For x As Short = 0 To m.Count - 1
+                    For x As Integer = 0 To m.Count - 1
                         r = gAW.GridAward.Rows(m.Item(x))
                         Application.DoEvents()
                         xcol = 1
@@ -391,7 +391,17 @@ Partial Public Class FormGestioneAward
 
             releaseObject(ObjXls)
         Catch ex As Exception
-
+            If ObjXls IsNot Nothing Then
+                Try
+                    If Not ObjXls.Visible Then
+                        ObjXls.DisplayAlerts = False
+                        ObjXls.Quit()
+                    End If
+                Catch
+                End Try
+                releaseObject(ObjXls)
+            End If
+            MessageBox.Show(ex.Message)
         End Try
 
         ' This runs after the Catch, so the culture is restored whether or not the export

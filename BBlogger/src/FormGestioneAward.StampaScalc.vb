@@ -153,9 +153,7 @@ Partial Public Class FormGestioneAward
                     Next
                     cellindex = 0
                     Rowindex = 11
-                    ' Idx is a Short, so more than 32767 selected rows overflows and ends the
-                    ' export.
-                    For Idx As Short = 0 To ArrayRowSelected.Count - 1
+                    For Idx As Integer = 0 To ArrayRowSelected.Count - 1
                         Dim Riga As DataGridViewRow = gAW.GridAward.Rows(ArrayRowSelected.Item(Idx))
                         Application.DoEvents()
                         cellindex = 0
@@ -225,7 +223,7 @@ Partial Public Class FormGestioneAward
                     End If
                     cellindex = 0
                     Rowindex = 11
-                    For Idx As Short = 0 To ArrayRowSelected.Count - 1
+                    For Idx As Integer = 0 To ArrayRowSelected.Count - 1
                         Dim Riga As DataGridViewRow = gAW.GridAward.Rows(ArrayRowSelected.Item(Idx))
                         Application.DoEvents()
                         cellindex = 0

@@ -79,7 +79,7 @@ Partial Public Class FormGestioneMyAward
             xlApp.sheets(1).Range("A" & QsoRange & ":Z" & QsoRange).Font.Bold = True
             colRange = 1
             QsoRange = 11
-            Dim i As Short
+            Dim i As Integer
             Dim myRow As Windows.Forms.DataGridViewRow
 
             For i = 0 To RowListIndex.Count - 1

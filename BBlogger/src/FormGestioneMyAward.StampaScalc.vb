@@ -11,7 +11,7 @@ Partial Public Class FormGestioneMyAward
     Private Sub StampaScalc(ByVal OnlyConfirmed As Boolean, ByVal ParBlankRows As Boolean)
         Try
 
-            Dim ActualRow As Short = 0, ActualCol As Short = 0
+            Dim ActualRow As Integer = 0, ActualCol As Short = 0
             Dim ColLogIndex As Short = gAW.GridAward.Columns("data1").Index
             Dim Righe As New ArrayList
 
@@ -101,7 +101,7 @@ Partial Public Class FormGestioneMyAward
             ActualCol = 0
             ActualRow = 11
 
-            For nn As Short = 0 To Righe.Count - 1
+            For nn As Integer = 0 To Righe.Count - 1
                 Dim dr As DataGridViewRow = gAW.GridAward.Rows(CInt(Righe(nn)))
                 Application.DoEvents()
                 ActualCol = 0
