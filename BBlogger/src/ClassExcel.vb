@@ -123,7 +123,7 @@ Public Class ClassExcel
             For Each oCol In nGrid.Columns
                 If oCol.Visible = True And oCol.Index > index And (oCol.Name <> "qslcard") Then
                     oSheet.getCellByPosition(RigaXls, ColonnaXls).SetString(oCol.HeaderText)
-                    oSheet.getCellByPosition(RigaXls, ColonnaXls).cellbackcolor = 3
+                    oSheet.getCellByPosition(RigaXls, ColonnaXls).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
                     RigaXls += 1
                 End If
             Next

@@ -83,22 +83,22 @@ Partial Public Class FormGestioneAward
             nrCol = 9
 
             oSheet.getCellByPosition(0, nrCol).SetString("")
-            oSheet.getCellByPosition(0, nrCol).cellbackcolor = 3
+            oSheet.getCellByPosition(0, nrCol).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
 
             oSheet.getCellByPosition(1, nrCol).SetString("CALLSIGN")
-            oSheet.getCellByPosition(1, nrCol).cellbackcolor = 3
+            oSheet.getCellByPosition(1, nrCol).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
 
             oSheet.getCellByPosition(2, nrCol).SetString("QSO DATE (DD| MM |YY)")
-            oSheet.getCellByPosition(2, nrCol).cellbackcolor = 3
+            oSheet.getCellByPosition(2, nrCol).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
 
             oSheet.getCellByPosition(3, nrCol).SetString("BAND")
-            oSheet.getCellByPosition(3, nrCol).cellbackcolor = 3
+            oSheet.getCellByPosition(3, nrCol).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
 
             oSheet.getCellByPosition(4, nrCol).SetString("MODE")
-            oSheet.getCellByPosition(4, nrCol).cellbackcolor = 3
+            oSheet.getCellByPosition(4, nrCol).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
 
             oSheet.getCellByPosition(5, nrCol).SetString("ENTITY")
-            oSheet.getCellByPosition(5, nrCol).cellbackcolor = 3
+            oSheet.getCellByPosition(5, nrCol).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
 
             nrCol += 1
 

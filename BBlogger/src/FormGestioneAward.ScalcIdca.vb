@@ -65,7 +65,7 @@ Partial Public Class FormGestioneAward
             y = 9
             x = 0
             oSheet.getCellByPosition(x, y).SetString("Qso n°")
-            oSheet.getCellByPosition(x, y).cellbackcolor = 3
+            oSheet.getCellByPosition(x, y).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
             x = x + 1
 
             ' Header cells must use the same filter as the data loop below (visible columns from
@@ -73,7 +73,7 @@ Partial Public Class FormGestioneAward
             For i = indStartZero To gAW.GridAward.Columns.Count - 1
                 If gAW.GridAward.Columns(i).Visible Then
                     oSheet.getCellByPosition(x, y).SetString(gAW.GridAward.Columns(i).HeaderText)
-                    oSheet.getCellByPosition(x, y).cellbackcolor = 3
+                    oSheet.getCellByPosition(x, y).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
                     x = x + 1
                 End If
             Next

@@ -123,7 +123,7 @@ Partial Public Class FormGestioneAward
                 Next
             Next
             ' CreateObject throws if no office suite has registered the ServiceManager, and the
-            ' catch then ends the export with nothing shown.
+            ' catch then ends the export and shows the error message.
             Dim sgl = CreateObject("com.sun.star.ServiceManager")
             Dim oDesk = sgl.createInstance("com.sun.star.frame.Desktop")
             ' An upper bound of -1 gives a zero-length array, meaning no load properties.
@@ -147,7 +147,7 @@ Partial Public Class FormGestioneAward
                     For ColIndx As Short = FirstColumnIndexForEntity To gAW.GridAward.Columns.Count - 1
                         If gAW.GridAward.Columns(ColIndx).Visible Then
                             oSheet.getCellByPosition(cellindex, Rowindex).SetString(gAW.GridAward.Columns(ColIndx).HeaderText)
-                            oSheet.getCellByPosition(cellindex, Rowindex).cellbackcolor = 3
+                            oSheet.getCellByPosition(cellindex, Rowindex).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
                             cellindex += 1
                         End If
                     Next
@@ -203,13 +203,13 @@ Partial Public Class FormGestioneAward
                     ' The "Qso n°" counter occupies sheet column 0, so every grid column moves one
                     ' to the right.
                     oSheet.getCellByPosition(cellindex, Rowindex).SetString("Qso n°")
-                    oSheet.getCellByPosition(cellindex, Rowindex).cellbackcolor = 3
+                    oSheet.getCellByPosition(cellindex, Rowindex).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
                     cellindex = cellindex + 1
                     For ColIndx As Short = FirstColumnIndexForEntity To gAW.GridAward.Columns.Count - 1
 
                         If gAW.GridAward.Columns(ColIndx).Visible Then
                             oSheet.getCellByPosition(cellindex, Rowindex).SetString(gAW.GridAward.Columns(ColIndx).HeaderText)
-                            oSheet.getCellByPosition(cellindex, Rowindex).cellbackcolor = 3
+                            oSheet.getCellByPosition(cellindex, Rowindex).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
                             cellindex = cellindex + 1
                         End If
                     Next
@@ -297,9 +297,8 @@ Partial Public Class FormGestioneAward
                     Next
             End Select
             If MyAward = ClassAward.tipoAward.SOTA Then
-                ' With no selected rows, cellindex is still 0 here, so column -1 is requested.
-                ' Calc rejects that position and the exception skips the title and applicant rows.
-                oSheet.getCellByPosition(cellindex - 1, Rowindex).SetString("Total points : " & totalpoints)
+                ' With no selected rows, cellindex is still 0 here, so the total goes in column 0.
+                oSheet.getCellByPosition(Math.Max(cellindex - 1, 0), Rowindex).SetString("Total points : " & totalpoints)
             End If
             ' dimensione celle
             Dim oCol As Object = Nothing
@@ -323,6 +322,7 @@ Partial Public Class FormGestioneAward
             oSheet.getCellByPosition(0, 5).SetString("Address : " & VistaLogOM.VarUser.ADDRESS)
             oSheet.getCellByPosition(0, 6).SetString("City/State/Zip/Country : " & VistaLogOM.VarUser.CITY & " - " & VistaLogOM.VarUser.MYZIP & " - " & VistaLogOM.VarUser.STATE)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 End Class

@@ -84,7 +84,7 @@ Partial Public Class FormGestioneMyAward
 
             oSheet.getCellByPosition(ActualCol, ActualRow).SetString("Qso n°")
 
-            oSheet.getCellByPosition(ActualCol, ActualRow).cellbackcolor = 3
+            oSheet.getCellByPosition(ActualCol, ActualRow).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
 
             ActualCol += 1
             ' The export starts at the data1 column, so the grid columns before it never reach the
@@ -93,7 +93,7 @@ Partial Public Class FormGestioneMyAward
                 If gAW.GridAward.Columns(iii).Visible Then
                     oSheet.getCellByPosition(ActualCol, ActualRow).SetString(gAW.GridAward.Columns(iii).HeaderText)
                     ' SET BACK COLOR HEADER
-                    oSheet.getCellByPosition(ActualCol, ActualRow).cellbackcolor = 3
+                    oSheet.getCellByPosition(ActualCol, ActualRow).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
                     ActualCol += 1
                 End If
             Next

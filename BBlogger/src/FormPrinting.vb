@@ -646,33 +646,33 @@ Public Class FormPrinting
                             Case "DATAUTC"
                                 oCell = document2.getCellByPosition(riga, col)
                                 oCell.SetString("DD-MM-YYYY")
-                                oCell.cellbackcolor = 3
+                                oCell.cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
 
                                 riga = riga + 1
                                 oCell = document2.getCellByPosition(riga, col)
                                 oCell.SetString("T-On")
-                                oCell.cellbackcolor = 3
+                                oCell.cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
                             Case "DATAUTCOFF"
                                 oCell = document2.getCellByPosition(riga, col)
                                 oCell.SetString("T-Off")
-                                oCell.cellbackcolor = 3
+                                oCell.cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
 
                             Case "CALLSIGN"
                                 oCell = document2.getCellByPosition(riga, col)
                                 oCell.SetString("CALLSIGN")
-                                oCell.cellbackcolor = 3
+                                oCell.cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
                             Case "MODO"
                                 oCell = document2.getCellByPosition(riga, col)
                                 oCell.SetString("MODE")
-                                oCell.cellbackcolor = 3
+                                oCell.cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
                             Case "BANDA"
                                 oCell = document2.getCellByPosition(riga, col)
                                 oCell.SetString("BAND")
-                                oCell.cellbackcolor = 3
+                                oCell.cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
                             Case Else
                                 oCell = document2.getCellByPosition(riga, col)
                                 oCell.SetString(dt.Columns(j).ColumnName.ToString.Replace(",", "."))
-                                oCell.cellbackcolor = 3
+                                oCell.cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
                         End Select
                         riga = riga + 1
                     Next
