@@ -82,7 +82,7 @@ Partial Public Class FormGestioneAward
                         MyXL.Worksheets(1).cells(r, 1).value = r1
                         MyXL.Worksheets(1).cells(r, 2).value = rigav.Item("CALLS")
                         ' The date goes in as space-padded text, e.g. " 05-03-21 ". A null date
-                        ' fails the cast and the Catch silently ends the export.
+                        ' fails the cast and the Catch ends the export with an error message.
                         MyXL.Worksheets(1).cells(r, 3).value = " " & DirectCast(rigav.Item("QSODATE"), Date).ToString("dd-MM-yy") & " "
                         MyXL.Worksheets(1).cells(r, 4).value = rigav.Item("BAND")
                         MyXL.Worksheets(1).cells(r, 5).value = rigav.Item("MODE")
@@ -112,7 +112,7 @@ Partial Public Class FormGestioneAward
 
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         Threading.Thread.CurrentThread.CurrentCulture = BBL.MyCulture
 
