@@ -65,9 +65,9 @@ Partial Public Class FormGestioneAward
             r = r + 1
 
             Dim TabDView As New DataView(tablex)
-            ' Rows are written in 28 filter groups from GetDefFilter, each sorted by prefix. A row
+            ' Rows are written in 29 filter groups from GetDefFilter, each sorted by prefix. A row
             ' matching no filter is never written, and one matching two is written twice.
-            For q As Short = 1 To 28
+            For q As Short = 1 To 29
                 TabDView.RowFilter = Nothing
                 defFilter = GetDefFilter((q))
                 TabDView.RowFilter = defFilter

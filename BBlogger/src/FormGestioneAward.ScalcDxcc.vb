@@ -109,7 +109,7 @@ Partial Public Class FormGestioneAward
 
             ' Bands are written in the order of GetDefFilter's cases, from 2190m downward. A
             ' contact whose BAND text matches none of the filters never reaches the sheet.
-            For iii As Short = 1 To 28
+            For iii As Short = 1 To 29
 
                 ' The filter is cleared before the next band's expression is applied.
                 DVTOT.RowFilter = Nothing : filttmp = GetDefFilter(iii) : DVTOT.RowFilter = filttmp
@@ -158,6 +158,7 @@ Partial Public Class FormGestioneAward
             oSheet.getCellByPosition(0, 6).SetString("City/State/Zip/Country : " & VistaLogOM.VarUser.CITY & " - " & VistaLogOM.VarUser.MYZIP & " - " & VistaLogOM.VarUser.STATE)
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
