@@ -315,88 +315,99 @@ Partial Public Class FormGestioneAward
 
     ''' <summary>
     ''' Exports the award grid's contacts to an ADIF file chosen by the user. If the dialog is
-    ''' cancelled, the export text is empty, or any step throws, nothing is written and no message
-    ''' is shown.
+    ''' cancelled or the export text is empty, nothing is written and no message is shown. If any
+    ''' step throws, the error message is shown.
     ''' </summary>
     Private Sub ExportAllInAdif(OnlyConfirmed As Boolean, eMAILaddress As String)
 
 
         Try
 
-            Dim OFDcer As New SaveFileDialog()
+            Using OFDcer As New SaveFileDialog()
 
 
-            Dim MYFILENAME As String = ""
-            Dim IdCampo As String = ""
+                Dim MYFILENAME As String = ""
+                Dim IdCampo As String = ""
 
-            ' DAI gets a per-callsign name that separates SWL logs from the others. Every other
-            ' award is named after its enum value, for example "WAIP.adi".
-            If MyAward = ClassAward.tipoAward.DAI Then
+                ' DAI gets a per-callsign name that separates SWL logs from the others. Every other
+                ' award is named after its enum value, for example "WAIP.adi".
+                If MyAward = ClassAward.tipoAward.DAI Then
 
-                If (VistaLogOM.TIPOLOG = ClassBBlogger.TipoLOG.SWL) Then
-                    MYFILENAME = VistaLogOM.MYCALL & "_DAISWL.adi"
+                    If (VistaLogOM.TIPOLOG = ClassBBlogger.TipoLOG.SWL) Then
+                        MYFILENAME = VistaLogOM.MYCALL & "_DAISWL.adi"
+                    Else
+                        MYFILENAME = VistaLogOM.MYCALL & "_DAIH.adi"
+                    End If
                 Else
-                    MYFILENAME = VistaLogOM.MYCALL & "_DAIH.adi"
+                    MYFILENAME = MyAward.ToString & ".adi"
                 End If
-            Else
-                MYFILENAME = MyAward.ToString & ".adi"
-            End If
 
 
-            ' This only proposes a start folder. The user may save anywhere.
-            OFDcer.InitialDirectory = Application.StartupPath & "\FilesAdif"
+                ' This only proposes a start folder. The user may save anywhere.
+                OFDcer.InitialDirectory = Application.StartupPath & "\FilesAdif"
 
-            OFDcer.FileName = MYFILENAME
-            OFDcer.Filter = "File ADIF Log (*.adi)|*.adi"
+                OFDcer.FileName = MYFILENAME
+                OFDcer.Filter = "File ADIF Log (*.adi)|*.adi"
 
-            If OFDcer.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
+                If OFDcer.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
 
-                Dim AdifReturn As String = ""
-                Dim QsoIds As New ArrayList
+                    Dim AdifReturn As String = ""
+                    Dim QsoIds As New ArrayList
 
-                For Each riga As DataGridViewRow In gAW.GridAward.Rows
+                    For Each riga As DataGridViewRow In gAW.GridAward.Rows
 
-                    ' Keeps the form responsive while large grids are scanned.
-                    Application.DoEvents()
-                    IdCampo = ""
+                        ' Keeps the form responsive while large grids are scanned.
+                        Application.DoEvents()
+                        IdCampo = ""
 
-                    If MyAward = ClassAward.tipoAward.WAIP Then
+                        If MyAward = ClassAward.tipoAward.WAIP Then
 
-                        ' A WAIP grid with more than 7 columns has per-band cells, so a row can
-                        ' add one ID per band. A narrower grid has one contact per row, read from
-                        ' "id".
-                        If gAW.GridAward.ColumnCount > 7 Then
-                            If OnlyConfirmed = True Then
-                                For Each cella As DataGridViewCell In riga.Cells
-                                    ' Only columns after index 26 are scanned. A band cell counts
-                                    ' as confirmed when its Tag is "Y".
-                                    If cella.ColumnIndex > 26 AndAlso (cella.Value IsNot Nothing And cella.Tag = "Y") Then
-                                        ' Columns that are not WAIP bands map to "" and are
-                                        ' skipped, so a non-empty non-band cell here adds nothing.
-                                        IdCampo = GetIdWaip(cella.OwningColumn.Name)
-                                        If IdCampo <> "" Then
-                                            QsoIds.Add(riga.Cells(IdCampo).Value)
+                            ' A WAIP grid with more than 7 columns has per-band cells, so a row can
+                            ' add one ID per band. A narrower grid has one contact per row, read from
+                            ' "id".
+                            If gAW.GridAward.ColumnCount > 7 Then
+                                If OnlyConfirmed = True Then
+                                    For Each cella As DataGridViewCell In riga.Cells
+                                        ' Only columns after index 26 are scanned. A band cell counts
+                                        ' as confirmed when its Tag is "Y".
+                                        If cella.ColumnIndex > 26 AndAlso (cella.Value IsNot Nothing And cella.Tag = "Y") Then
+                                            ' Columns that are not WAIP bands map to "" and are
+                                            ' skipped, so a non-empty non-band cell here adds nothing.
+                                            IdCampo = GetIdWaip(cella.OwningColumn.Name)
+                                            If IdCampo <> "" Then
+                                                QsoIds.Add(riga.Cells(IdCampo).Value)
+
+                                            End If
 
                                         End If
+                                    Next
+                                Else
+                                    For Each cella As DataGridViewCell In riga.Cells
+                                        If cella.ColumnIndex > 26 AndAlso cella.Value IsNot Nothing Then
+                                            IdCampo = GetIdWaip(cella.OwningColumn.Name)
+                                            If IdCampo <> "" Then
+                                                QsoIds.Add(riga.Cells(IdCampo).Value)
 
-                                    End If
-                                Next
+                                            End If
+
+                                        End If
+                                    Next
+                                End If
                             Else
-                                For Each cella As DataGridViewCell In riga.Cells
-                                    If cella.ColumnIndex > 26 AndAlso cella.Value IsNot Nothing Then
-                                        IdCampo = GetIdWaip(cella.OwningColumn.Name)
-                                        If IdCampo <> "" Then
-                                            QsoIds.Add(riga.Cells(IdCampo).Value)
 
-                                        End If
+                                ' In the one-contact-per-row layout, confirmation is read from the
+                                ' callsign cell's Tag rather than from band cells.
+                                If OnlyConfirmed = True Then
+                                    If riga.Cells("callsign") IsNot Nothing AndAlso riga.Cells("callsign").Tag = "Y" Then
+                                        QsoIds.Add(riga.Cells("id").Value)
 
                                     End If
-                                Next
+                                Else
+                                    QsoIds.Add(riga.Cells("id").Value)
+                                End If
                             End If
-                        Else
 
-                            ' In the one-contact-per-row layout, confirmation is read from the
-                            ' callsign cell's Tag rather than from band cells.
+                        Else
                             If OnlyConfirmed = True Then
                                 If riga.Cells("callsign") IsNot Nothing AndAlso riga.Cells("callsign").Tag = "Y" Then
                                     QsoIds.Add(riga.Cells("id").Value)
@@ -407,38 +418,30 @@ Partial Public Class FormGestioneAward
                             End If
                         End If
 
-                    Else
-                        If OnlyConfirmed = True Then
-                            If riga.Cells("callsign") IsNot Nothing AndAlso riga.Cells("callsign").Tag = "Y" Then
-                                QsoIds.Add(riga.Cells("id").Value)
+                    Next
+                    ' IDs are passed as gathered. Duplicates and Nothing values from empty ID cells
+                    ' are not filtered here.
+                    AdifReturn = BBL.ExportAwardLogAdif(QsoIds, MyAward, False, "")
 
-                            End If
-                        Else
-                            QsoIds.Add(riga.Cells("id").Value)
-                        End If
+                    ' An empty result ends the export silently, without creating the file.
+                    If AdifReturn = "" Then
+                        Exit Sub
                     End If
 
-                Next
-                ' IDs are passed as gathered. Duplicates and Nothing values from empty ID cells
-                ' are not filtered here.
-                AdifReturn = BBL.ExportAwardLogAdif(QsoIds, MyAward, False, "")
+                    ' WriteAllText replaces any existing file of that name.
+                    System.IO.File.WriteAllText(OFDcer.FileName, AdifReturn)
+                    ' The count is the number of IDs gathered, not the number of records in the
+                    ' written text.
+                    MsgBox(QsoIds.Count & " Qso " & BBL.GetResource("MsgExportSuccess") & vbCrLf & OFDcer.FileName, vbInformation)
 
-                ' An empty result ends the export silently, without creating the file.
-                If AdifReturn = "" Then
-                    Exit Sub
+
                 End If
 
-                ' WriteAllText replaces any existing file of that name.
-                System.IO.File.WriteAllText(OFDcer.FileName, AdifReturn)
-                ' The count is the number of IDs gathered, not the number of records in the
-                ' written text.
-                MsgBox(QsoIds.Count & " Qso " & BBL.GetResource("MsgExportSuccess") & vbCrLf & OFDcer.FileName, vbInformation)
-
-
-            End If
+            End Using
 
         Catch ex As Exception
 
+            MsgBox(ex.Message, vbCritical)
 
         End Try
 
