@@ -52,6 +52,7 @@ Partial Public Class FormGestioneAward
                 End If
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
 
         End Try
     End Sub
