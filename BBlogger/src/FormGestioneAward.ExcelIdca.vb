@@ -71,6 +71,9 @@ Partial Public Class FormGestioneAward
                             app.Worksheets(1).cells(riga, colonna).Interior.ColorIndex = ModuleGlobal.ConverColorExcelIndex(cella.Style.BackColor)
                         End If
                     End If
+                    ' Every cell moves colonna on, the hidden id column 0 too, so with data1 at
+                    ' index 1 (CreaColonne_SPECIAL_AWARDS) cell k lands in sheet column k + 1,
+                    ' under its header above.
                     colonna = colonna + 1
                 Next
                 ' A level line takes its own sheet row under the contact that reached it. riga
@@ -141,7 +144,7 @@ Partial Public Class FormGestioneAward
                         Case 249
                             riga = riga + 1
                             app.Worksheets(1).cells(riga, 1).Value = "Level X"
-                        Case Is >= 263
+                        Case 263
                             riga = riga + 1
                             app.Worksheets(1).cells(riga, 1).Value = "Honor Roll reached"
 
