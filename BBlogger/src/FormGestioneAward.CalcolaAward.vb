@@ -415,8 +415,8 @@ Partial Public Class FormGestioneAward
             Dim CheckIDexist As Boolean = False
 
             ' Only grids with an "id" column, matched case-insensitively, can be credited row by
-            ' row. Other grids return silently. An empty grid makes Rows(0) throw, which the Catch
-            ' below swallows, so nothing is credited.
+            ' row. Other grids, and an empty grid, return silently, so nothing is credited.
+            If gAW.GridAward.Rows.Count = 0 Then Return
             For Each C As DataGridViewCell In gAW.GridAward.Rows(0).Cells
                 If C.OwningColumn.Name.ToLower = "id" Then
                     CheckIDexist = True
@@ -441,7 +441,8 @@ Partial Public Class FormGestioneAward
                         ' DoEvents keeps the window repainting during a long per-row update.
                         Windows.Forms.Application.DoEvents()
                         ' CInt fails on a row with no id value. The exception ends the loop, rows
-                        ' already processed stay credited, and the Catch swallows the error.
+                        ' already processed stay credited, and the Catch reports the error and
+                        ' recomputes the table.
                         T = CInt(R.Cells("id").Value)
                         BBL.SetCreditOnTableAWD(MyAward.ToString, T, "A", "", True)
                     Next
@@ -456,10 +457,11 @@ Partial Public Class FormGestioneAward
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            CalcolaAward()
         End Try
 
-        ' This runs outside the Try, so the wait cursor is cleared even after a swallowed
+        ' This runs outside the Try, so the wait cursor is cleared even after an
         ' exception.
         Me.Cursor = Cursors.Default
 
