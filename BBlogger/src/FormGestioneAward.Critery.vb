@@ -130,6 +130,9 @@ Partial Public Class FormGestioneAward
 
     Private Sub LoadBonusObject(ByVal Parband As ClassAward.BandeOM)
         ' Cleared first so at most one bonus panel is shown, even when the award changes.
+        Do While Me.SplitContainer2.Panel1.Controls.Count > 0
+            Me.SplitContainer2.Panel1.Controls(0).Dispose()
+        Loop
         Me.SplitContainer2.Panel1.Controls.Clear()
         ' Both credit buttons become visible even for awards whose bonus pane is collapsed below.
         Me.BtnSetAllCredits.Visible = True
@@ -187,7 +190,7 @@ Partial Public Class FormGestioneAward
 
             ElseIf OpteQslAndQsl.Checked Then
                 If MyAward = tipoAward.IOTA Then
-                    If ParRow("clublogqslr") & "" = "Y" Then
+                    If ParRow("clublogqslr") & "" = "Y" Or ParRow("lotwqslr") & "" = "Y" Then
                         QsoIsConfirmed = True
                     End If
                 Else

@@ -367,6 +367,9 @@ Partial Public Class FormGestioneAward
         Try
             ' The side panel is emptied and collapsed so only the information text remains
             ' visible.
+            Do While SplitContainer2.Panel1.Controls.Count > 0
+                SplitContainer2.Panel1.Controls(0).Dispose()
+            Loop
             SplitContainer2.Panel1.Controls.Clear()
             SplitContainer2.Panel1Collapsed = True
             TextInfo.Clear()
