@@ -203,6 +203,9 @@ Partial Public Class FormGestioneAward
                 End If
 
             Catch ex As Exception
+                EndProcess()
+                System.Windows.Forms.MessageBox.Show(ex.Message)
+                Exit Sub
             End Try
         End With
 
