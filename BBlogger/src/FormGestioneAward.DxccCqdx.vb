@@ -99,7 +99,7 @@ Partial Public Class FormGestioneAward
             Next
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -453,12 +453,8 @@ Partial Public Class FormGestioneAward
 
         Try
             Dim myQuery As String = GetQueryCQDX()
-            If myQuery = "" Then Exit Sub
+            If myQuery = "" Then EndProcess() : Exit Sub
             CreaColonneCQDXBand()
-
-            ' Replaces every occurrence of CONT in the query text, so the continent condition
-            ' reads WAC.
-            myQuery = myQuery.Replace("CONT", "WAC")
 
             Dim TableLoC As New DataTable
             ' Passes run in a fixed order: credited first, then confirmed by the chosen option,
@@ -513,7 +509,9 @@ Partial Public Class FormGestioneAward
             If TableLoC IsNot Nothing Then TableLoC.Dispose()
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
+            EndProcess()
+            Exit Sub
         End Try
 
         gAW.GridAward.Sort(gAW.GridAward.Columns("pfx"), System.ComponentModel.ListSortDirection.Ascending)

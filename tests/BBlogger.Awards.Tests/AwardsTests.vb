@@ -130,6 +130,27 @@ Public Class AwardsTests
     End Sub
 
     <Fact>
+    Public Sub CqDxCountsTheQsosOfTheContestiaMode()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Riga(Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb"), "mylog", Qso, "I1TEST", "MAINLOG", "VK2AA", New DateTime(2024, 3, 5, 10, 0, 0), "20m", "CONTESTI", 150, "AUSTRALIA", "N", "Y", 30, 59, "OC", "VK2", 0, "", "")
+                Using f As New FormGestioneAward With {.SHOWAWARD = 6}
+                    f.Show()
+                    Application.DoEvents()
+                    Parte(Of ToolStripComboBox)(f, "CmbAward").Text = "CQ_DX"
+                    Dim classici As CheckedListBox = Parte(Of CheckedListBox)(f, "CheckedClassicMode")
+                    For i As Integer = 0 To classici.Items.Count - 1
+                        classici.SetItemChecked(i, False)
+                    Next
+                    Dim digitali As CheckedListBox = Parte(Of CheckedListBox)(f, "CheckedDigiMode")
+                    digitali.SetItemChecked(digitali.Items.IndexOf("CONTESTI"), True)
+                    Parte(Of ToolStripButton)(f, "BtnCalcola").PerformClick()
+                    Assert.Contains(bbl.GetResource("Str_Collegati") & " : 1", Totali(f))
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub IslandAwardsCountTheIotaReferencesOfTheLog()
         ConIlLog(
             Sub(bbl, cartella)
