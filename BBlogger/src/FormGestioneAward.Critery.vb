@@ -215,6 +215,14 @@ Partial Public Class FormGestioneAward
                 If ParRow("qslr") & "" = "Y" Or ParRow("qslr") & "" = "D" Then
                     QsoIsConfirmed = True
                 End If
+
+            ElseIf Opt_Low_Qsl_EQsl.Checked Then
+                If ParRow("lotwqslr") & "" = "Y" Or ParRow("eqslr") & "" = "Y" Then
+                    QsoIsConfirmed = True
+                End If
+                If ParRow("qslr") & "" = "Y" Or ParRow("qslr") & "" = "D" Then
+                    QsoIsConfirmed = True
+                End If
             End If
 
 

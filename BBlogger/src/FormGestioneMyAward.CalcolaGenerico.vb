@@ -196,6 +196,10 @@ Partial Public Class FormGestioneMyAward
 
         Catch EG As Exception
 
+            MsgBox(EG.Message, MsgBoxStyle.Critical)
+            EndProcess()
+            Exit Sub
+
         End Try
 
         ' MORE STATISTICS
@@ -510,6 +514,7 @@ Partial Public Class FormGestioneMyAward
 
                             myrowinfo.Cells(3).Tag = "N"
                             ParBand.TotQslN += 1
+                            ParBand.NAAcc += 1
 
                         End If
 
@@ -721,6 +726,20 @@ Partial Public Class FormGestioneMyAward
             ElseIf OptLotwAndQsl.Checked Then
 
                 If ParRow("lotwqslr") & "" = "Y" Then
+
+                    Tornavalore = True
+
+                End If
+
+                If ParRow("qslr") & "" = "Y" Or ParRow("qslr") & "" = "D" Then
+
+                    Tornavalore = True
+
+                End If
+
+            ElseIf Opt_Low_Qsl_EQsl.Checked Then
+
+                If ParRow("lotwqslr") & "" = "Y" Or ParRow("eqslr") & "" = "Y" Then
 
                     Tornavalore = True
 
