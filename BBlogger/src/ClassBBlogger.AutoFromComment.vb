@@ -3,7 +3,7 @@ Partial Public Class ClassBBlogger
     Function SetAutoReferenceFromComment(ParRef As ClassAward.CUSTOMERaward, ByRef ObjList As ArrayList, ParQuery As String) As Integer
 
         ' The count lives in the function's return variable, so after an exception the caller gets
-        ' the rows done so far, the database is not closed and no summary line is added.
+        ' the rows done so far with the summary line and the error, and the database is not closed.
         SetAutoReferenceFromComment = 0
 
         Try
@@ -179,7 +179,8 @@ Partial Public Class ClassBBlogger
             ObjList.Add(GetResource("StringQsoaggiornati") & " : " & SetAutoReferenceFromComment)
 
         Catch ex As Exception
-
+            ObjList.Add(GetResource("StringQsoaggiornati") & " : " & SetAutoReferenceFromComment)
+            ObjList.Add(ex.Message)
         End Try
 
     End Function
@@ -233,7 +234,8 @@ Partial Public Class ClassBBlogger
             ObjList.Add(GetResource("StringQsoaggiornati") & " : " & SetAutoReferenceDCIFromQTH)
 
         Catch ex As Exception
-
+            ObjList.Add(GetResource("StringQsoaggiornati") & " : " & SetAutoReferenceDCIFromQTH)
+            ObjList.Add(ex.Message)
         End Try
 
     End Function
@@ -266,7 +268,8 @@ Partial Public Class ClassBBlogger
             ObjList.Add(GetResource("StringQsoaggiornati") & " : " & SetAutoReferenceVintage)
 
         Catch ex As Exception
-
+            ObjList.Add(GetResource("StringQsoaggiornati") & " : " & SetAutoReferenceVintage)
+            ObjList.Add(ex.Message)
         End Try
 
     End Function
@@ -296,7 +299,14 @@ Partial Public Class ClassBBlogger
             ParQuery &= " DCE <> '' OR"
             ParQuery &= " CASHOTA <> '' OR"
             ParQuery &= " GCOTA <> '' OR"
-            ParQuery &= " COTA_RUSSIA <> ''"
+            ParQuery &= " COTA_RUSSIA <> '' OR"
+            ParQuery &= " COTA_9A <> '' OR"
+            ParQuery &= " CCA_OK <> '' OR"
+            ParQuery &= " SCA_OM <> '' OR"
+            ParQuery &= " S5_WCA <> '' OR"
+            ParQuery &= " ZWP <> '' OR"
+            ParQuery &= " RHO <> '' OR"
+            ParQuery &= " COTA_YL <> ''"
             ' Empty text and NULL both count as a missing WCA, so an existing WCA is never
             ' overwritten.
             ParQuery &= ") AND (WCA='' or WCA IS NULL)"
@@ -366,7 +376,8 @@ Partial Public Class ClassBBlogger
             ObjList.Add(GetResource("StringQsoaggiornati") & " : " & SetAutoReference_CASTLE_WCA)
 
         Catch ex As Exception
-
+            ObjList.Add(GetResource("StringQsoaggiornati") & " : " & SetAutoReference_CASTLE_WCA)
+            ObjList.Add(ex.Message)
         End Try
 
     End Function
@@ -458,9 +469,9 @@ Partial Public Class ClassBBlogger
 
                 Else
 
-                    ' CStr on a null band or mode throws here, which ends the whole batch through
-                    ' the empty Catch.
-                    TmpFreq = FrequencyToString(CStr(BandToFrequency(CStr(MyRow.Item("banda")), CStr(MyRow.Item("modo"))) / 1000))
+                    ' Appending "" turns a null band or mode into an empty string before the
+                    ' lookup.
+                    TmpFreq = FrequencyToString(CStr(BandToFrequency(MyRow.Item("banda") & "", MyRow.Item("modo") & "") / 1000))
 
                 End If
 

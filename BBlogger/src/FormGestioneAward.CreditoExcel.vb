@@ -5,10 +5,12 @@ Partial Public Class FormGestioneAward
 
     ''' <summary>
     ''' Fills a new Excel workbook with one row per award entry and leaves it open for the user;
-    ''' nothing is saved to disk. Any exception is swallowed, so the culture is reset after the Try
-    ''' block.
+    ''' nothing is saved to disk. Any exception is reported to the user, and the culture is reset
+    ''' after the Try block.
     ''' </summary>
     Private Sub EsportaCreditoExcel()
+
+        Dim ExcelFile As Object = Nothing
 
         Try
 
@@ -22,7 +24,6 @@ Partial Public Class FormGestioneAward
 
             System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.CreateSpecificCulture("en-US")
 
-            Dim ExcelFile As Object
             ExcelFile = CreateObject("Excel.Application")
             ExcelFile.Workbooks.Add()
 
@@ -117,19 +118,18 @@ Partial Public Class FormGestioneAward
                                         If ListDetails.Items(i).Text.Length = 2 Then
                                             newrow("FIELDS") = ListDetails.Items(i).Text
                                         ElseIf ListDetails.Items(i).Text.Length = 4 Then
-                                            ' Once any square appears, column 8 shows SQUARES for
-                                            ' every row, so rows holding fields show an empty cell
-                                            ' there.
+                                            ' Once any square appears, column 8 shows SQUARES, and
+                                            ' a row without a square shows its field there.
                                             isonly2 = True
                                             newrow("SQUARES") = ListDetails.Items(i).Text
                                         End If
                                     ElseIf MyAward = ClassAward.tipoAward.DAI_VFOA Then
                                         newrow("DAI") = myrow.REF_AWD.DAI
                                     ElseIf MyAward = ClassAward.tipoAward.EUCC Then
-                                        ' Any QSLr other than "N" counts as confirmed. Otherwise
+                                        ' A QSLr of "Y" or "D" counts as confirmed. Otherwise
                                         ' the value comes from eQslr through NTV, with "N" as its
                                         ' second argument.
-                                        newrow("QSLr") = IIf(myrow.QSLr <> "N", "Y", NTV(myrow.eQslr, "N"))
+                                        newrow("QSLr") = IIf(myrow.QSLr = "Y" OrElse myrow.QSLr = "D", "Y", NTV(myrow.eQslr, "N"))
                                         newrow("QTH") = If(myrow.QTH, "")
                                         If VistaLogOM.TIPOLOG = ClassBBlogger.TipoLOG.SWL Then
                                             newrow("CALLS2") = myrow.CALLSIGN2
@@ -221,7 +221,7 @@ Partial Public Class FormGestioneAward
                     ElseIf MyAward = ClassAward.tipoAward.TOP_FIELDS_SQUARES Then
                         ExcelFile.Worksheets(1).cells(row, 7).Value = rowd("PROP")
                         If isonly2 Then
-                            ExcelFile.Worksheets(1).cells(row, 8).Value = rowd("SQUARES")
+                            ExcelFile.Worksheets(1).cells(row, 8).Value = If(IsDBNull(rowd("SQUARES")), rowd("FIELDS"), rowd("SQUARES"))
                         Else
                             ExcelFile.Worksheets(1).cells(row, 8).Value = rowd("FIELDS")
                         End If
@@ -272,7 +272,14 @@ Partial Public Class FormGestioneAward
             releaseObject(ExcelFile)
 
         Catch ex As Exception
-
+            If ExcelFile IsNot Nothing Then
+                Try
+                    ExcelFile.Quit()
+                Catch
+                End Try
+                releaseObject(ExcelFile)
+            End If
+            MessageBox.Show(ex.Message)
         End Try
 
         System.Threading.Thread.CurrentThread.CurrentCulture = BBL.MyCulture

@@ -65,9 +65,9 @@ Partial Public Class FormGestioneAward
             r = r + 1
 
             Dim TabDView As New DataView(tablex)
-            ' Rows are written in 28 filter groups from GetDefFilter, each sorted by prefix. A row
+            ' Rows are written in 29 filter groups from GetDefFilter, each sorted by prefix. A row
             ' matching no filter is never written, and one matching two is written twice.
-            For q As Short = 1 To 28
+            For q As Short = 1 To 29
                 TabDView.RowFilter = Nothing
                 defFilter = GetDefFilter((q))
                 TabDView.RowFilter = defFilter
@@ -82,7 +82,7 @@ Partial Public Class FormGestioneAward
                         MyXL.Worksheets(1).cells(r, 1).value = r1
                         MyXL.Worksheets(1).cells(r, 2).value = rigav.Item("CALLS")
                         ' The date goes in as space-padded text, e.g. " 05-03-21 ". A null date
-                        ' fails the cast and the Catch silently ends the export.
+                        ' fails the cast and the Catch ends the export with an error message.
                         MyXL.Worksheets(1).cells(r, 3).value = " " & DirectCast(rigav.Item("QSODATE"), Date).ToString("dd-MM-yy") & " "
                         MyXL.Worksheets(1).cells(r, 4).value = rigav.Item("BAND")
                         MyXL.Worksheets(1).cells(r, 5).value = rigav.Item("MODE")
@@ -112,7 +112,7 @@ Partial Public Class FormGestioneAward
 
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         Threading.Thread.CurrentThread.CurrentCulture = BBL.MyCulture
 

@@ -35,7 +35,7 @@ Partial Public Class FormGestioneAward
                     ' A field already confirmed on any band handled so far is left out of the
                     ' unconfirmed list.
                     For Each de As DictionaryEntry In ParHashField
-                        If fieldCfm.Contains(de.Key & "cfm") = False Then
+                        If fieldCfm.Contains(de.Key & "cfm") = False AndAlso fieldNcfm.Contains(de.Key & "ncfm") = False Then
                             fieldNcfm.Add(de.Key & "ncfm")
                         End If
                     Next
@@ -50,7 +50,7 @@ Partial Public Class FormGestioneAward
 
                 Case "SNOK"
                     For Each de As DictionaryEntry In ParHashSquares
-                        If squaresCfm.Contains(de.Key & "cfm") = False Then
+                        If squaresCfm.Contains(de.Key & "cfm") = False AndAlso squaresNcfm.Contains(de.Key & "ncfm") = False Then
                             squaresNcfm.Add(de.Key & "ncfm")
                         End If
                     Next
@@ -527,7 +527,7 @@ Partial Public Class FormGestioneAward
                     Application.DoEvents()
                     ' Only "Y" and "D" count as confirmed. Rows with any other value take no part
                     ' in this pass.
-                    If Riga("qslr") = "Y" Or Riga("qslr") = "D" Then
+                    If Riga("qslr") & "" = "Y" Or Riga("qslr") & "" = "D" Then
 
                         StrField = Riga("locator").ToString.Substring(0, 2)
                         StrSquare = Riga("locator").ToString.Substring(0, 4)
@@ -561,7 +561,7 @@ Partial Public Class FormGestioneAward
 
                     ' Only "N" counts as unconfirmed. The Add still throws on a repeat key, so the
                     ' first unconfirmed row wins.
-                    If Riga("qslr") = "N" Then
+                    If Riga("qslr") & "" = "N" Then
 
                         Try
 

@@ -83,22 +83,22 @@ Partial Public Class FormGestioneAward
             nrCol = 9
 
             oSheet.getCellByPosition(0, nrCol).SetString("")
-            oSheet.getCellByPosition(0, nrCol).cellbackcolor = 3
+            oSheet.getCellByPosition(0, nrCol).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
 
             oSheet.getCellByPosition(1, nrCol).SetString("CALLSIGN")
-            oSheet.getCellByPosition(1, nrCol).cellbackcolor = 3
+            oSheet.getCellByPosition(1, nrCol).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
 
             oSheet.getCellByPosition(2, nrCol).SetString("QSO DATE (DD| MM |YY)")
-            oSheet.getCellByPosition(2, nrCol).cellbackcolor = 3
+            oSheet.getCellByPosition(2, nrCol).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
 
             oSheet.getCellByPosition(3, nrCol).SetString("BAND")
-            oSheet.getCellByPosition(3, nrCol).cellbackcolor = 3
+            oSheet.getCellByPosition(3, nrCol).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
 
             oSheet.getCellByPosition(4, nrCol).SetString("MODE")
-            oSheet.getCellByPosition(4, nrCol).cellbackcolor = 3
+            oSheet.getCellByPosition(4, nrCol).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
 
             oSheet.getCellByPosition(5, nrCol).SetString("ENTITY")
-            oSheet.getCellByPosition(5, nrCol).cellbackcolor = 3
+            oSheet.getCellByPosition(5, nrCol).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
 
             nrCol += 1
 
@@ -109,7 +109,7 @@ Partial Public Class FormGestioneAward
 
             ' Bands are written in the order of GetDefFilter's cases, from 2190m downward. A
             ' contact whose BAND text matches none of the filters never reaches the sheet.
-            For iii As Short = 1 To 28
+            For iii As Short = 1 To 29
 
                 ' The filter is cleared before the next band's expression is applied.
                 DVTOT.RowFilter = Nothing : filttmp = GetDefFilter(iii) : DVTOT.RowFilter = filttmp
@@ -158,6 +158,7 @@ Partial Public Class FormGestioneAward
             oSheet.getCellByPosition(0, 6).SetString("City/State/Zip/Country : " & VistaLogOM.VarUser.CITY & " - " & VistaLogOM.VarUser.MYZIP & " - " & VistaLogOM.VarUser.STATE)
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

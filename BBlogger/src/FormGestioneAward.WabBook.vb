@@ -195,7 +195,7 @@ Partial Public Class FormGestioneAward
                                             gAW.GridAward.Rows.Add(colum)
                                             ' Any value other than "N" is shown as confirmed, in
                                             ' light green.
-                                            If row("qslr") = "N" Then
+                                            If row("qslr") & "" = "N" Then
                                                 gAW.GridAward.Rows(gAW.GridAward.Rows.Count - 1).Cells(2).Style.BackColor = Color.OrangeRed
                                             Else
                                                 gAW.GridAward.Rows(gAW.GridAward.Rows.Count - 1).Cells(2).Style.BackColor = Color.LightGreen
@@ -220,7 +220,7 @@ Partial Public Class FormGestioneAward
                 dt.Dispose()
             End If
         Catch ex As Exception
-
+            System.Windows.Forms.MessageBox.Show(ex.Message, Me.Text, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
 
 
@@ -345,7 +345,7 @@ Partial Public Class FormGestioneAward
                                     If AW.AwardIsValid(MyAward.ToString(), CDate(row("datautc")), False, 0) Then
                                         gAW.GridAward.Rows.Add(colum)
                                         ' Any value other than "N" is counted as confirmed.
-                                        If row("qslr") = "N" Then
+                                        If row("qslr") & "" = "N" Then
                                             VarBandOM.TotQslN += 1
                                             gAW.GridAward.Rows(gAW.GridAward.Rows.Count - 1).Cells(3).Style.BackColor = Color.OrangeRed
                                         Else
@@ -375,7 +375,7 @@ Partial Public Class FormGestioneAward
                 dt.Dispose()
             End If
         Catch ex As Exception
-
+            System.Windows.Forms.MessageBox.Show(ex.Message, Me.Text, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
 
 
@@ -664,7 +664,7 @@ Partial Public Class FormGestioneAward
             SummaryWabDX(VarBandOM)
 
         Catch ex As Exception
-
+            System.Windows.Forms.MessageBox.Show(ex.Message, Me.Text, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
 
         EndProcess()

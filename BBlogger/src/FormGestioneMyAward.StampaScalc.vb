@@ -11,7 +11,7 @@ Partial Public Class FormGestioneMyAward
     Private Sub StampaScalc(ByVal OnlyConfirmed As Boolean, ByVal ParBlankRows As Boolean)
         Try
 
-            Dim ActualRow As Short = 0, ActualCol As Short = 0
+            Dim ActualRow As Integer = 0, ActualCol As Short = 0
             Dim ColLogIndex As Short = gAW.GridAward.Columns("data1").Index
             Dim Righe As New ArrayList
 
@@ -84,7 +84,7 @@ Partial Public Class FormGestioneMyAward
 
             oSheet.getCellByPosition(ActualCol, ActualRow).SetString("Qso n°")
 
-            oSheet.getCellByPosition(ActualCol, ActualRow).cellbackcolor = 3
+            oSheet.getCellByPosition(ActualCol, ActualRow).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
 
             ActualCol += 1
             ' The export starts at the data1 column, so the grid columns before it never reach the
@@ -93,7 +93,7 @@ Partial Public Class FormGestioneMyAward
                 If gAW.GridAward.Columns(iii).Visible Then
                     oSheet.getCellByPosition(ActualCol, ActualRow).SetString(gAW.GridAward.Columns(iii).HeaderText)
                     ' SET BACK COLOR HEADER
-                    oSheet.getCellByPosition(ActualCol, ActualRow).cellbackcolor = 3
+                    oSheet.getCellByPosition(ActualCol, ActualRow).cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
                     ActualCol += 1
                 End If
             Next
@@ -101,7 +101,7 @@ Partial Public Class FormGestioneMyAward
             ActualCol = 0
             ActualRow = 11
 
-            For nn As Short = 0 To Righe.Count - 1
+            For nn As Integer = 0 To Righe.Count - 1
                 Dim dr As DataGridViewRow = gAW.GridAward.Rows(CInt(Righe(nn)))
                 Application.DoEvents()
                 ActualCol = 0
@@ -166,6 +166,7 @@ Partial Public Class FormGestioneMyAward
 
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Sub
@@ -196,7 +197,7 @@ Partial Public Class FormGestioneMyAward
                     ListIdLog.Add(drg.Cells("id").Value)
                 Next
                 AdifStr = BBL.ExportAwardLogAdif(ListIdLog, ClassAward.tipoAward.CUSTOMIZE, False, CmbAward.Text)
-                If AdifStr = "" Then Exit Sub
+                If AdifStr = "" Then SbloccaForm() : Exit Sub
                 File.WriteAllText(savefile.FileName, AdifStr)
 
                 MsgBox(ListIdLog.Count & " Qso " & BBL.GetResource("MsgExportSuccess") & vbCrLf & savefile.FileName, MsgBoxStyle.Information)
@@ -204,7 +205,7 @@ Partial Public Class FormGestioneMyAward
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
         SbloccaForm()

@@ -213,7 +213,7 @@ Partial Public Class UCcluster
                 szMessage = Nothing
                 szMessageComplessivo = ""
                 szMessage = szLineDir(i).Trim.Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)
-                If szMessage.Length >= 5 AndAlso Val(szMessage(0)) > 0 Then
+                If szMessage.Length >= 6 AndAlso (szMessage(1) <> "p" OrElse szMessage.Length >= 7) AndAlso Val(szMessage(0)) > 0 Then
                     NewItem = New ListViewItem
                     NewItem.Text = Val(szMessage(0))
                     ' The message number in Tag is what the READ and DEL menu items send.
@@ -375,6 +375,7 @@ Partial Public Class UCcluster
                 streamToPrint = New IO.StreamReader(strm)
                 Dim pd As New Printing.PrintDocument
                 Dim preview As New PrintPreviewDialog
+                AddHandler pd.BeginPrint, AddressOf pd_BeginPrint
                 AddHandler pd.PrintPage, New Printing.PrintPageEventHandler(AddressOf pd_PrintPage)
                 preview.PrintPreviewControl.Zoom = 1.0
                 preview.WindowState = FormWindowState.Maximized
@@ -387,6 +388,12 @@ Partial Public Class UCcluster
         Catch ex As Exception
 
         End Try
+    End Sub
+
+    Private Sub pd_BeginPrint(ByVal sender As Object, ByVal ev As Printing.PrintEventArgs)
+        ' Each print run (preview or printer) starts reading the text from the beginning.
+        streamToPrint.DiscardBufferedData()
+        streamToPrint.BaseStream.Position = 0
     End Sub
 
     ''' <summary>
@@ -758,7 +765,7 @@ Partial Public Class UCcluster
             If OpenReaderDBcluster(WhereClause, reader) = SqlState.ExecSqlOK Then
                 If reader.HasRows Then
                     While reader.Read
-                        If reader("BANDA") = szBand Then
+                        If reader("BANDA") & "" = szBand Then
                             szBandFound = szBand
                             Exit While
                         End If

@@ -113,6 +113,44 @@ Public Class AwardsTests
     End Sub
 
     <Fact>
+    Public Sub IaruAwardCountsTheCreditedCountriesAsWorked()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Dim ccc As String = Path.Combine(cartella, "FilesAward", "CCC.mdb")
+                Riga(ccc, "IARU_R1", "CODE,COUNTRY,PREFIX", 230, "FEDERAL REPUBLIC OF GERMANY", "DL")
+                Riga(ccc, "IARU_R1", "CODE,COUNTRY,PREFIX", 339, "JAPAN", "JA")
+                Riga(ccc, "IARU_R1", "CODE,COUNTRY,PREFIX", 248, "ITALY", "I")
+                ' DL1ABC credited, JA1AA confirmed, I2BBB not confirmed: all three countries worked
+                Riga(Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb"), "AWDTABLE", "aIDQSO,aIARU_R1_ALL_BANDS", 1, "A")
+                Dim t As List(Of String) = Calcola(1, "IARU_R1_ALL_BANDS")
+                Assert.Contains(bbl.GetResource("Str_RefCollegate") & " : 3", t)
+                Assert.Contains(bbl.GetResource("Str_RefNonCollegate") & " : 0", t)
+                Assert.Contains(bbl.GetResource("Str_nonaccreditate") & " : 1", t)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CqDxCountsTheQsosOfTheContestiaMode()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Riga(Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb"), "mylog", Qso, "I1TEST", "MAINLOG", "VK2AA", New DateTime(2024, 3, 5, 10, 0, 0), "20m", "CONTESTI", 150, "AUSTRALIA", "N", "Y", 30, 59, "OC", "VK2", 0, "", "")
+                Using f As New FormGestioneAward With {.SHOWAWARD = 6}
+                    f.Show()
+                    Application.DoEvents()
+                    Parte(Of ToolStripComboBox)(f, "CmbAward").Text = "CQ_DX"
+                    Dim classici As CheckedListBox = Parte(Of CheckedListBox)(f, "CheckedClassicMode")
+                    For i As Integer = 0 To classici.Items.Count - 1
+                        classici.SetItemChecked(i, False)
+                    Next
+                    Dim digitali As CheckedListBox = Parte(Of CheckedListBox)(f, "CheckedDigiMode")
+                    digitali.SetItemChecked(digitali.Items.IndexOf("CONTESTI"), True)
+                    Parte(Of ToolStripButton)(f, "BtnCalcola").PerformClick()
+                    Assert.Contains(bbl.GetResource("Str_Collegati") & " : 1", Totali(f))
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub IslandAwardsCountTheIotaReferencesOfTheLog()
         ConIlLog(
             Sub(bbl, cartella)
@@ -120,6 +158,35 @@ Public Class AwardsTests
                 Dim t As List(Of String) = Calcola(3, "IOTA", Sub(f) Assert.Contains("Sponsor  : " & vbTab & "RSGB", Parte(Of RichTextBox)(f, "TextInfo").Text))
                 Assert.Contains(bbl.GetResource("Str_RefCollegate") & " : 2", t)
                 Assert.Contains(bbl.GetResource("Str_RefNonCollegate") & " : 1", t)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub IslandAwardsListTheUnconfirmedReferencesAfterAQsoWithNoQslState()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Dim dblog As String = Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb")
+                Riga(dblog, "mylog", Qso, "I1TEST", "MAINLOG", "JA2BB", New DateTime(2024, 3, 5, 9, 0, 0), "20m", "CW", 339, "JAPAN", "N", DBNull.Value, 25, 45, "AS", "JA2", 0, "AS-007", "")
+                Riga(dblog, "mylog", Qso, "I1TEST", "MAINLOG", "IT9AA", New DateTime(2024, 3, 6, 9, 0, 0), "20m", "SSB", 248, "ITALY", "Y", "N", 15, 28, "EU", "IT9", 0, "EU-025", "")
+                Assert.Contains(bbl.GetResource("Str_RefCollegate") & " : 3", Calcola(3, "IOTA"))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub IslandAwardWithNoContinentLeavesTheWindowUsable()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Using f As New FormGestioneAward With {.SHOWAWARD = 3}
+                    f.Show()
+                    Application.DoEvents()
+                    Parte(Of ToolStripComboBox)(f, "CmbAward").Text = "IOTA"
+                    Dim continenti As CheckedListBox = Parte(Of CheckedListBox)(f, "CheckedCont")
+                    For i As Integer = 0 To continenti.Items.Count - 1
+                        continenti.SetItemChecked(i, False)
+                    Next
+                    Parte(Of ToolStripButton)(f, "BtnCalcola").PerformClick()
+                    Assert.True(Parte(Of ToolStrip)(f, "ToolStrip1").Enabled)
+                End Using
             End Sub)
     End Sub
 
@@ -139,6 +206,27 @@ Public Class AwardsTests
                     Dim filtro As ToolStripComboBox = Parte(Of ToolStripComboBox)(f, "CmbFilterDxcc")
                     filtro.SelectedItem = "JAPAN"
                     Assert.All(griglia.Rows.Cast(Of DataGridViewRow)(), Sub(r) Assert.Equal("JAPAN", r.Cells("country").Value))
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DxccListNoFilterEntryShowsAllCountriesAgain()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Using f As New FormListDxcc()
+                    f.Show()
+                    Dim fine As DateTime = DateTime.Now.AddSeconds(5)
+                    While Not f.Text.StartsWith("DXCC : ") AndAlso DateTime.Now < fine
+                        Application.DoEvents()
+                    End While
+                    Dim griglia As DataGridView = Parte(Of DataGridView)(f, "DataGridDxcc")
+                    Dim tutte As Integer = griglia.RowCount
+                    Dim filtro As ToolStripComboBox = Parte(Of ToolStripComboBox)(f, "CmbFilterDxcc")
+                    Assert.Equal("--FilterNone--", filtro.Text)
+                    filtro.SelectedItem = "JAPAN"
+                    filtro.SelectedItem = "--FilterNone--"
+                    Assert.Equal(tutte, griglia.RowCount)
                 End Using
             End Sub)
     End Sub
@@ -209,6 +297,19 @@ Public Class AwardsTests
                     Assert.Equal(2, g.RowCount)
                     Assert.Equal("AB001", g.Rows(0).Cells(0).Value)
                 End Using
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ItalianProvinceOfAZipIsTheOneValidOnTheQsoDate()
+        ConIlLog(
+            Sub(bbl, cartella)
+                ' the zip's province up to 2009, and the one that took it over in 2010
+                Dim italy As String = Path.Combine(cartella, "FilesAward", "ITALY.mdb")
+                Riga(italy, "ITALYCAP", "CCODE,CODE,PROVINCE,ZIP_DA,ZIP_A,VALID_UNTIL", "248", 72, "BARI", "70051", "70051", New DateTime(2009, 12, 31))
+                Riga(italy, "ITALYCAP", "CCODE,CODE,PROVINCE,ZIP_DA,ZIP_A,VALID_FROM,VALID_UNTIL", "248", 110, "BARLETTA", "70051", "70051", New DateTime(2010, 1, 1), New DateTime(2099, 12, 31))
+                Assert.Equal(New Object() {"[72] BARI"}, New ClassAward().GetItalianProvince("70051", New DateTime(2005, 6, 1), 248, "").ToArray())
+                Assert.Equal(New Object() {"[110] BARLETTA"}, New ClassAward().GetItalianProvince("70051", New DateTime(2024, 3, 4), 248, "").ToArray())
             End Sub)
     End Sub
 
