@@ -469,11 +469,7 @@ Partial Public Class FormCluster
                 Dim vecchi(FlowBands.Controls.Count - 1) As Control
                 FlowBands.Controls.CopyTo(vecchi, 0)
                 FlowBands.Controls.Clear()
-                For Each vecchio As Control In vecchi
-                    Dim carattere As Font = vecchio.Font
-                    vecchio.Dispose()
-                    carattere.Dispose()
-                Next
+                DisposeOldButtons(vecchi)
             End If
             ' Only checked bands get a button, in list order.
             For i As Int16 = 0 To CheckBandFilter.Items.Count - 1

@@ -141,11 +141,7 @@ Partial Public Class UCcluster
                 Dim OldButtons(FlowBands.Controls.Count - 1) As Control
                 FlowBands.Controls.CopyTo(OldButtons, 0)
                 FlowBands.Controls.Clear()
-                For Each OldButton As Control In OldButtons
-                    Dim OldFont As Font = OldButton.Font
-                    OldButton.Dispose()
-                    OldFont.Dispose()
-                Next
+                DisposeOldButtons(OldButtons)
             End If
             ' There is one button per checked band, labelled with the band's item text.
             For I As Int16 = 0 To CheckBandFilter.Items.Count - 1
