@@ -360,7 +360,7 @@ Partial Public Class FormGestioneMyAward
             Next
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
 
         End Try
@@ -443,7 +443,7 @@ Partial Public Class FormGestioneMyAward
             Next
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
 
         End Try
@@ -525,7 +525,7 @@ Partial Public Class FormGestioneMyAward
             Next
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
 
         End Try
@@ -594,7 +594,7 @@ Partial Public Class FormGestioneMyAward
             Next
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
 
         End Try
@@ -668,7 +668,7 @@ Partial Public Class FormGestioneMyAward
 
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
 
         End Try

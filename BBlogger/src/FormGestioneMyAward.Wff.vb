@@ -244,7 +244,7 @@ Partial Public Class FormGestioneMyAward
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
@@ -274,7 +274,7 @@ Partial Public Class FormGestioneMyAward
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
         ' Outside the Try so the form is unlocked even when the export fails.
         SbloccaForm()
