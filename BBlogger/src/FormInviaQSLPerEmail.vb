@@ -238,6 +238,16 @@ Public Class FormInviaQSLPerEmail
             dlgApri.Title = BBL.GetResource("QSLSelezionaTitolo")
 
             If dlgApri.ShowDialog() = DialogResult.OK Then
+                Dim resizedImage As Image
+                Try
+                    Dim sourceImage As Image = Image.FromFile(dlgApri.FileName)
+                    resizedImage = ScaleImage(sourceImage, PictureBox1.Width, PictureBox1.Height)
+                    sourceImage.Dispose()
+                Catch ex As Exception
+                    MessageBox.Show(ex.Message, "BBLogger", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Exit Sub
+                End Try
+
                 ' File.Copy without overwrite throws if the target exists, so the old card is
                 ' deleted first. This works only because the loaded image no longer holds the
                 ' file.
@@ -246,10 +256,9 @@ Public Class FormInviaQSLPerEmail
                 End If
                 File.Copy(dlgApri.FileName, TornaPercorsoImmagine(vLog))
 
-                Dim sourceImage As Image = Image.FromFile(TornaPercorsoImmagine(vLog))
-                Dim resizedImage As Image = ScaleImage(sourceImage, PictureBox1.Width, PictureBox1.Height)
+                Dim oldImage As Image = PictureBox1.Image
                 PictureBox1.Image = resizedImage
-                sourceImage.Dispose()
+                If oldImage IsNot Nothing Then oldImage.Dispose()
 
             End If
         End Using
@@ -260,22 +269,23 @@ Public Class FormInviaQSLPerEmail
         ' DrawToBitmap captures PictureBox1 with its children, which are picDatiQso and the lblMy*
         ' labels moved there at load. The QSO labels are still children of PanelQsl, so each one
         ' is painted by hand onto the bitmap.
-        Dim bmp As New Bitmap(PictureBox1.Width, PictureBox1.Height)
+        Using bmp As New Bitmap(PictureBox1.Width, PictureBox1.Height)
 
-        Using g = Graphics.FromImage(bmp)
-            PictureBox1.DrawToBitmap(bmp, New Rectangle(0, 0, PictureBox1.Width, PictureBox1.Height))
-            DisegnaLabel(g, lblBanda, "Arial", 10, FontStyle.Bold, Color.Black)
-            DisegnaLabel(g, lblData, "Arial", 10, FontStyle.Bold, Color.Black)
-            DisegnaLabel(g, lblModo, "Arial", 10, FontStyle.Bold, Color.Black)
-            DisegnaLabel(g, lblNote, "Arial", 10, FontStyle.Bold, Color.Black)
-            DisegnaLabel(g, lblRPT, "Arial", 10, FontStyle.Bold, Color.Black)
-            DisegnaLabel(g, lblUTC, "Arial", 10, FontStyle.Bold, Color.Black)
-            DisegnaLabel(g, lblTo, "Arial", 12, FontStyle.Bold, Color.Red)
-            DisegnaLabel(g, lblGenerataDa, "Arial", 6, FontStyle.Regular, Color.Black)
+            Using g = Graphics.FromImage(bmp)
+                PictureBox1.DrawToBitmap(bmp, New Rectangle(0, 0, PictureBox1.Width, PictureBox1.Height))
+                DisegnaLabel(g, lblBanda, "Arial", 10, FontStyle.Bold, Color.Black)
+                DisegnaLabel(g, lblData, "Arial", 10, FontStyle.Bold, Color.Black)
+                DisegnaLabel(g, lblModo, "Arial", 10, FontStyle.Bold, Color.Black)
+                DisegnaLabel(g, lblNote, "Arial", 10, FontStyle.Bold, Color.Black)
+                DisegnaLabel(g, lblRPT, "Arial", 10, FontStyle.Bold, Color.Black)
+                DisegnaLabel(g, lblUTC, "Arial", 10, FontStyle.Bold, Color.Black)
+                DisegnaLabel(g, lblTo, "Arial", 12, FontStyle.Bold, Color.Red)
+                DisegnaLabel(g, lblGenerataDa, "Arial", 6, FontStyle.Regular, Color.Black)
 
+            End Using
+
+            bmp.Save(nomeFile, System.Drawing.Imaging.ImageFormat.Png)
         End Using
-
-        bmp.Save(nomeFile, System.Drawing.Imaging.ImageFormat.Png)
 
     End Function
 
@@ -284,19 +294,19 @@ Public Class FormInviaQSLPerEmail
     ''' differ from the screen.
     ''' </summary>
     Private Sub DisegnaLabel(g As Graphics, labelC As Label, fontT As String, dimensioneT As Single, stileF As FontStyle, coloreT As Color)
-        Dim fontDisegno As New Font(fontT, dimensioneT, stileF)
-        Dim brushTesto As New SolidBrush(coloreT)
+        Using fontDisegno As New Font(fontT, dimensioneT, stileF), brushTesto As New SolidBrush(coloreT)
 
-        Dim stringSize As SizeF = g.MeasureString(labelC.Text, fontDisegno)
+            Dim stringSize As SizeF = g.MeasureString(labelC.Text, fontDisegno)
 
-        Dim centerPosition As New Point(labelC.Left, labelC.Top)
-        ' Centres the text inside the label's bounds. For a 60 px wide label and 40 px of text, X
-        ' moves right by 10. Text wider than the label gives a negative shift and starts left of
-        ' the label.
-        centerPosition.X += CLng(labelC.Width - stringSize.Width) \ 2
-        centerPosition.Y += CLng(labelC.Height - stringSize.Height) \ 2
+            Dim centerPosition As New Point(labelC.Left, labelC.Top)
+            ' Centres the text inside the label's bounds. For a 60 px wide label and 40 px of text,
+            ' X moves right by 10. Text wider than the label gives a negative shift and starts left
+            ' of the label.
+            centerPosition.X += CLng(labelC.Width - stringSize.Width) \ 2
+            centerPosition.Y += CLng(labelC.Height - stringSize.Height) \ 2
 
-        g.DrawString(labelC.Text, fontDisegno, brushTesto, centerPosition)
+            g.DrawString(labelC.Text, fontDisegno, brushTesto, centerPosition)
+        End Using
     End Sub
 
 
