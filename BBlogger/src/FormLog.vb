@@ -599,6 +599,7 @@ Public Class FormLog
     ''' turns on Score Keeper by default.
     ''' </summary>
     Private Sub CmbAwdType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CmbAwdType.SelectedIndexChanged
+        CmbAttivazione.Items.Clear()
         CmbAttivazione.Text = ""
         CheckScore.Visible = False
         CheckScore.Checked = False
@@ -609,7 +610,7 @@ Public Class FormLog
             For Each el As String In lists
                 CmbAttivazione.Items.Add(el)
             Next
-            If CmbAttivazione.Text = "" Then CmbAttivazione.SelectedIndex = 0
+            If CmbAttivazione.Text = "" And CmbAttivazione.Items.Count > 0 Then CmbAttivazione.SelectedIndex = 0
             CheckScore.Visible = True
             CheckScore.Checked = True
         End If
@@ -717,11 +718,10 @@ Public Class FormLog
             ofd.Filter = "File Excel/Txt |*.xls;*.xlsx;*.txt"
 
             If ofd.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                ' The extension test is case-sensitive, so names ending in ".XLS" or ".TXT" import
-                ' nothing.
-                If ofd.FileName.EndsWith(".xls") Or ofd.FileName.EndsWith(".xlsx") Then
+                ' The extension test ignores case.
+                If ofd.FileName.EndsWith(".xls", StringComparison.OrdinalIgnoreCase) Or ofd.FileName.EndsWith(".xlsx", StringComparison.OrdinalIgnoreCase) Then
                     GetReferenceExcel(ofd.FileName)
-                ElseIf ofd.FileName.EndsWith(".txt") Then
+                ElseIf ofd.FileName.EndsWith(".txt", StringComparison.OrdinalIgnoreCase) Then
                     GetReferenceTxt(ofd.FileName)
                 End If
 
@@ -790,7 +790,7 @@ Public Class FormLog
                     If MsgBox(BBL.GetResource("String195") & " ->  " & Dir(fileName) & vbCrLf & " in Award -> " & TextMyAWDname.Text, MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                         ' An existing XML file for the award is replaced, and only after the user
                         ' confirms.
-                        Dim xmlpath As String = Application.StartupPath & "\filesaward\" & TextMyAWDname.Text & ".xml"
+                        Dim xmlpath As String = Application.StartupPath & "\filesaward\" & TextMyAWDname.Text.Replace(" ", "_") & ".xml"
                         If System.IO.File.Exists(xmlpath) Then System.IO.File.Delete(xmlpath)
                         tabletoreference.WriteXml(xmlpath)
                         MsgBox(BBL.GetResource("StringSuccesso"), MsgBoxStyle.Information)
@@ -799,10 +799,13 @@ Public Class FormLog
                 End If
 
             End If
-            ExcelApp.quit()
 
         Catch ex As Exception
             MsgBox("Error reading file excel", MsgBoxStyle.Critical)
+        End Try
+        Try
+            If ExcelApp IsNot Nothing Then ExcelApp.quit()
+        Catch
         End Try
         Try
             BBlogger.releaseObject(ExcelApp)
@@ -859,7 +862,7 @@ Public Class FormLog
             If (tabletoreference.Rows.Count > 0) Then
                 If Not (hasLocator) Then tabletoreference.Columns.Remove("l")
                 If MsgBox(BBL.GetResource("String195") & " ->  " & Dir(fileName) & vbCrLf & " in Award -> " & TextMyAWDname.Text, MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                    Dim xmlpath As String = Application.StartupPath & "\filesaward\" & TextMyAWDname.Text & ".xml"
+                    Dim xmlpath As String = Application.StartupPath & "\filesaward\" & TextMyAWDname.Text.Replace(" ", "_") & ".xml"
                     If System.IO.File.Exists(xmlpath) Then System.IO.File.Delete(xmlpath)
                     tabletoreference.WriteXml(xmlpath)
                     MsgBox(BBL.GetResource("StringSuccesso"), MsgBoxStyle.Information)
