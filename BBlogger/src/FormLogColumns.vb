@@ -118,12 +118,12 @@ Public Class FormLogColumns
                 If .SelectedIndex > 0 Then
                     Dim selectedIndex As Integer = .SelectedIndex
                     Dim selectedText As String = .Items.Item(.SelectedIndex).ToString
+                    Dim selectedState As CheckState = .GetItemCheckState(selectedIndex)
                     .Items.Remove(selectedText)
                     .Items.Insert(selectedIndex - 1, selectedText)
                     .SelectedIndex = selectedIndex - 1
-                    ' A moved column is always checked after the move, whatever its state was
-                    ' before.
-                    .SetItemCheckState(.SelectedIndex, CheckState.Checked)
+                    ' A moved column keeps the check state it had before the move.
+                    .SetItemCheckState(.SelectedIndex, selectedState)
                 End If
             End With
 
@@ -140,10 +140,11 @@ Public Class FormLogColumns
                 If .SelectedIndex < .Items.Count - 1 Then
                     Dim selectedIndex As Integer = .SelectedIndex
                     Dim selectedText As String = .Items.Item(.SelectedIndex).ToString
+                    Dim selectedState As CheckState = .GetItemCheckState(selectedIndex)
                     .Items.Remove(selectedText)
                     .Items.Insert(selectedIndex + 1, selectedText)
                     .SelectedIndex = selectedIndex + 1
-                    .SetItemCheckState(.SelectedIndex, CheckState.Checked)
+                    .SetItemCheckState(.SelectedIndex, selectedState)
                 End If
             End With
         Catch ex As Exception
