@@ -96,8 +96,9 @@ Partial Public Class FormLogger
                 Me.Close()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
-        ' Cursor and wait form are reset on every path, including when an exception was swallowed
+        ' Cursor and wait form are reset on every path, including when an exception was reported
         ' above.
         Me.Cursor = Cursors.Default
         Fw.Dispose()
@@ -162,8 +163,10 @@ Partial Public Class FormLogger
                 Id = ParId
             End If
             BBL.CancellaSingoloQso(Id)
-            ' The grid always drops its top row, whatever id was deleted from the database.
-            GridLog.Rows.Remove(GridLog.Rows(0))
+            ' The grid drops the row whose id was deleted from the database.
+            For Each GridRow As DataGridViewRow In GridLog.Rows
+                If GridRow.Cells(0).Value = Id Then GridLog.Rows.Remove(GridRow) : Exit For
+            Next
         Catch ex As Exception
         End Try
     End Sub
@@ -173,8 +176,7 @@ Partial Public Class FormLogger
             Try
                 Dim Row As Integer = GridLog.SelectedRows(0).Index
                 Dim Id As Integer = GridLog.Rows(Row).Cells(0).Value
-                BBL.CancellaSingoloQso(Id)
-                GridLog.Rows.Remove(GridLog.SelectedRows(0))
+                If BBL.CancellaSingoloQso(Id) Then GridLog.Rows.Remove(GridLog.SelectedRows(0))
             Catch ex As Exception
             End Try
         End If
@@ -339,7 +341,7 @@ Partial Public Class FormLogger
         Try : GridLog.Rows(Irow).Cells("QTH").Value = qso.QTH : Catch ex As Exception : End Try
         Try : GridLog.Rows(Irow).Cells("COMMENT").Value = qso.COMMENT : Catch ex As Exception : End Try
         Try : GridLog.Rows(Irow).Cells("QSL_MANAGER").Value = qso.QSL_MANAGER : Catch ex As Exception : End Try
-        Try : GridLog.Rows(Irow).Cells("LOCATOR").Value = qso.LOCATOR : Catch ex As Exception : End Try
+        Try : GridLog.Rows(Irow).Cells("WWL").Value = qso.LOCATOR : Catch ex As Exception : End Try
         Try : GridLog.Rows(Irow).Cells("PROP").Value = qso.PROPAGAZIONE : Catch ex As Exception : End Try
         Try : GridLog.Rows(Irow).Cells("QRB").Value = qso.QRB : Catch ex As Exception : End Try
         Try : GridLog.Rows(Irow).Cells("FREQ").Value = qso.FREQ : Catch ex As Exception : End Try

@@ -473,7 +473,7 @@ Partial Public Class UCLogger
                 idday = ParId
             End If
             '' delete From LogBook
-            BBL.CancellaSingoloQso(idday)
+            If Not BBL.CancellaSingoloQso(idday) Then Exit Sub
             '' delete Row from Datagrid (the row of this QSO, not always the first)
             ' Through the bound row: under Mono, Rows.Remove on a bound grid drops another row and leaves the table.
             CType(GridLog.Rows(RicercaTrovata(idday)).DataBoundItem, DataRowView).Delete()
