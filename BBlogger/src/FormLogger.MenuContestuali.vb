@@ -29,7 +29,7 @@ Partial Public Class FormLogger
 
             For Each iID As Integer In mySelection
                 Result = "UPDATE mylog SET qsls=" & CTsql(arg) & " WHERE ID = " & iID
-                BBL.ExecSqlOnDBLog(Result)
+                If BBL.ExecSqlOnDBLog(Result) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each Record As DataGridViewRow In Me.GridLog.Rows
                     ' The first cell holds the record ID. The scan stops at the first matching
                     ' row, so each ID costs one pass over the grid.
@@ -69,7 +69,7 @@ Partial Public Class FormLogger
 
             For Each iID As Integer In mySelection
                 Result = "UPDATE mylog SET qslr=" & CTsql(arg) & " WHERE ID = " & iID
-                BBL.ExecSqlOnDBLog(Result)
+                If BBL.ExecSqlOnDBLog(Result) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each Record As DataGridViewRow In Me.GridLog.Rows
                     If Record.Cells(0).Value = iID Then
                         Try
@@ -103,7 +103,7 @@ Partial Public Class FormLogger
 
             For Each iID As Integer In mySelection
                 Result = "UPDATE mylog SET COMMENT=" & CTsql(arg) & " WHERE ID = " & iID
-                BBL.ExecSqlOnDBLog(Result)
+                If BBL.ExecSqlOnDBLog(Result) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each Record As DataGridViewRow In Me.GridLog.Rows
                     If Record.Cells(0).Value = iID Then
                         Try
@@ -138,7 +138,7 @@ Partial Public Class FormLogger
 
             For Each iID As Integer In mySelection
                 Result = "UPDATE mylog SET banda=" & CTsql(arg) & ",freq='' WHERE ID = " & iID
-                BBL.ExecSqlOnDBLog(Result)
+                If BBL.ExecSqlOnDBLog(Result) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each Record As DataGridViewRow In Me.GridLog.Rows
                     If Record.Cells(0).Value = iID Then
                         Try
@@ -174,7 +174,7 @@ Partial Public Class FormLogger
             For Each iID As Integer In mySelection
 
                 Result = "UPDATE mylog SET modo=" & CTsql(arg) & " WHERE ID = " & iID
-                BBL.ExecSqlOnDBLog(Result)
+                If BBL.ExecSqlOnDBLog(Result) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each Record As DataGridViewRow In Me.GridLog.Rows
                     If Record.Cells(0).Value = iID Then
                         Try
@@ -250,7 +250,7 @@ Partial Public Class FormLogger
                         Catch ex As Exception
                         End Try
                         Try
-                            r.Cells("locator").Value = qsodata.LOCATOR
+                            r.Cells("WWL").Value = qsodata.LOCATOR
                         Catch ex As Exception
                         End Try
                     End If
@@ -282,7 +282,7 @@ Partial Public Class FormLogger
             For Each iID As Integer In mySelection
 
                 Result = "UPDATE mylog SET rstr=" & CTsql(arg) & " WHERE ID = " & iID
-                BBL.ExecSqlOnDBLog(Result)
+                If BBL.ExecSqlOnDBLog(Result) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each Record As DataGridViewRow In Me.GridLog.Rows
                     If Record.Cells(0).Value = iID Then
                         Try
@@ -504,9 +504,8 @@ Partial Public Class FormLogger
                 For Each row As DataGridViewRow In Me.GridLog.SelectedRows
                     Application.DoEvents()
                     ' Val and CInt turn a non-numeric first cell into 0 instead of throwing. Each
-                    ' row is removed from the grid right after its delete call, with no reload.
-                    BBL.CancellaSingoloQso(CInt(Val(row.Cells(0).Value)))
-                    GridLog.Rows.Remove(row)
+                    ' row is removed from the grid right after a successful delete call, with no reload.
+                    If BBL.CancellaSingoloQso(CInt(Val(row.Cells(0).Value))) Then GridLog.Rows.Remove(row)
                 Next
 
             Catch ex As Exception

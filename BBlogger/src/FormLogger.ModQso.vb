@@ -390,7 +390,7 @@ Partial Public Class FormLogger
                 ' Single quotes in the value are doubled so it stays inside the SQL string
                 ' literal.
                 MySql = "UPDATE mylog SET pwr='" & Replace(arg, "'", "''") & "' WHERE ID = " & IdQso
-                BBL.ExecSqlOnDBLog(MySql)
+                If BBL.ExecSqlOnDBLog(MySql) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 ' Only the matching grid row's cell is updated, so the log is not reloaded. The
                 ' loop stops at the first row with this ID.
                 For Each rg As DataGridViewRow In Me.GridLog.Rows
@@ -429,7 +429,7 @@ Partial Public Class FormLogger
 
             For Each IdQso As Integer In MySelectedQso
                 MySql = "UPDATE mylog SET freq='" & Replace(tmp, "'", "''") & "' WHERE ID = " & IdQso
-                BBL.ExecSqlOnDBLog(MySql)
+                If BBL.ExecSqlOnDBLog(MySql) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each rg As DataGridViewRow In Me.GridLog.Rows
                     If rg.Cells(0).Value = IdQso Then
                         Try
@@ -461,7 +461,7 @@ Partial Public Class FormLogger
                 ' The value goes through CTsql here instead of the inline quote doubling used for
                 ' pwr and freq.
                 MySql = "UPDATE mylog SET qsl_manager=" & CTsql(arg) & " WHERE ID = " & IdQso
-                BBL.ExecSqlOnDBLog(MySql)
+                If BBL.ExecSqlOnDBLog(MySql) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each rg As DataGridViewRow In Me.GridLog.Rows
                     If rg.Cells(0).Value = IdQso Then
                         Try
@@ -492,7 +492,7 @@ Partial Public Class FormLogger
             GetMySelectedID(MySelectedQso)
             For Each IdQso As Integer In MySelectedQso
                 MySql = "UPDATE mylog SET prop=" & CTsql(arg) & " WHERE ID = " & IdQso
-                BBL.ExecSqlOnDBLog(MySql)
+                If BBL.ExecSqlOnDBLog(MySql) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each rg As DataGridViewRow In Me.GridLog.Rows
                     If rg.Cells(0).Value = IdQso Then
                         Try

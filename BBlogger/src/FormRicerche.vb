@@ -1252,7 +1252,7 @@ Public Class FormRicerche
 
             For Each ID As Integer In ListOfId
                 SQL = "UPDATE mylog SET pwr='" & Replace(arg, "'", "''") & "' WHERE ID = " & ID
-                BBL.ExecSqlOnDBLog(SQL)
+                If BBL.ExecSqlOnDBLog(SQL) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
 
                 For Each row As DataGridViewRow In GridFound.Rows
                     If row.Cells(1).Value = ID Then
@@ -1324,7 +1324,7 @@ Public Class FormRicerche
             Dim frq As String = arg.Replace(",", ".")
             For Each ID As Integer In ListOfId
                 SQL = "UPDATE mylog SET freq='" & frq.Replace("'", "''") & "' WHERE ID = " & ID
-                BBL.ExecSqlOnDBLog(SQL)
+                If BBL.ExecSqlOnDBLog(SQL) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
 
                 For Each row As DataGridViewRow In GridFound.Rows
                     If row.Cells(1).Value = ID Then
@@ -1420,7 +1420,7 @@ Public Class FormRicerche
 
             For Each ID As Integer In ListOfId
                 SQL = "UPDATE mylog SET rstr=" & CTsql(arg) & " WHERE ID = " & ID
-                BBL.ExecSqlOnDBLog(SQL)
+                If BBL.ExecSqlOnDBLog(SQL) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
 
                 For Each row As DataGridViewRow In GridFound.Rows
                     If row.Cells(1).Value = ID Then
@@ -1453,7 +1453,7 @@ Public Class FormRicerche
 
             For Each ID As Integer In ListOfId
                 SQL = "UPDATE mylog SET rsts=" & CTsql(arg) & " WHERE ID = " & ID
-                BBL.ExecSqlOnDBLog(SQL)
+                If BBL.ExecSqlOnDBLog(SQL) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
 
                 For Each row As DataGridViewRow In GridFound.Rows
                     If row.Cells(1).Value = ID Then
@@ -1486,7 +1486,7 @@ Public Class FormRicerche
 
             For Each ID As Integer In ListOfId
                 SQL = "UPDATE mylog SET modo=" & CTsql(arg) & " WHERE ID = " & ID
-                BBL.ExecSqlOnDBLog(SQL)
+                If BBL.ExecSqlOnDBLog(SQL) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
 
                 For Each row As DataGridViewRow In GridFound.Rows
                     If row.Cells(1).Value = ID Then
@@ -1519,7 +1519,7 @@ Public Class FormRicerche
 
             For Each ID As Integer In ListOfId
                 SQL = "UPDATE mylog SET qsl_manager=" & CTsql(arg) & " WHERE ID = " & ID
-                BBL.ExecSqlOnDBLog(SQL)
+                If BBL.ExecSqlOnDBLog(SQL) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
 
                 For Each row As DataGridViewRow In GridFound.Rows
                     If row.Cells(1).Value = ID Then
@@ -1552,7 +1552,7 @@ Public Class FormRicerche
 
             For Each ID As Integer In ListOfId
                 SQL = "UPDATE mylog SET MYLOCATOR=" & CTsql(arg) & " WHERE ID = " & ID
-                BBL.ExecSqlOnDBLog(SQL)
+                If BBL.ExecSqlOnDBLog(SQL) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
 
                 For Each row As DataGridViewRow In GridFound.Rows
                     If row.Cells(1).Value = ID Then
@@ -1584,7 +1584,7 @@ Public Class FormRicerche
 
             For Each ID As Integer In ListOfId
                 SQL = "UPDATE mylog SET OPERATOR=" & CTsql(arg) & " WHERE ID = " & ID
-                BBL.ExecSqlOnDBLog(SQL)
+                If BBL.ExecSqlOnDBLog(SQL) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
 
                 For Each row As DataGridViewRow In GridFound.Rows
                     If row.Cells(1).Value = ID Then
@@ -1618,7 +1618,7 @@ Public Class FormRicerche
 
             For Each ID As Integer In ListOfId
                 SQL = "UPDATE mylog SET prop=" & CTsql(arg) & " WHERE ID = " & ID
-                BBL.ExecSqlOnDBLog(SQL)
+                If BBL.ExecSqlOnDBLog(SQL) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
 
                 For Each row As DataGridViewRow In GridFound.Rows
                     If row.Cells(1).Value = ID Then
@@ -1649,7 +1649,7 @@ Public Class FormRicerche
 
             For Each ID As Integer In ListOfId
                 SQL = "UPDATE mylog SET qsls=" & CTsql(arg) & " WHERE ID = " & ID
-                BBL.ExecSqlOnDBLog(SQL)
+                If BBL.ExecSqlOnDBLog(SQL) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
 
                 For Each row As DataGridViewRow In GridFound.Rows
                     If row.Cells(1).Value = ID Then
@@ -1692,7 +1692,7 @@ Public Class FormRicerche
 
             For Each ID As Integer In ListOfId
                 SQL = "UPDATE mylog SET qslr=" & CTsql(arg) & " WHERE ID = " & ID
-                BBL.ExecSqlOnDBLog(SQL)
+                If BBL.ExecSqlOnDBLog(SQL) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
 
                 For Each row As DataGridViewRow In GridFound.Rows
                     If row.Cells(1).Value = ID Then
@@ -1734,7 +1734,7 @@ Public Class FormRicerche
 
             For Each ID As Integer In ListOfId
                 SQL = "UPDATE mylog SET COMMENT=" & CTsql(arg) & " WHERE ID = " & ID
-                BBL.ExecSqlOnDBLog(SQL)
+                If BBL.ExecSqlOnDBLog(SQL) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
 
                 For Each row As DataGridViewRow In GridFound.Rows
                     If row.Cells(1).Value = ID Then
@@ -1767,7 +1767,7 @@ Public Class FormRicerche
 
             For Each ID As Integer In ListOfId
                 SQL = "UPDATE mylog SET banda=" & CTsql(arg) & ",freq='' WHERE ID = " & ID
-                BBL.ExecSqlOnDBLog(SQL)
+                If BBL.ExecSqlOnDBLog(SQL) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
 
                 For Each row As DataGridViewRow In GridFound.Rows
                     If row.Cells(1).Value = ID Then
