@@ -64,6 +64,7 @@ Partial Public Class FormLogger
 
             For i As Integer = 0 To GridLog.RowCount - 1
                 If GridLog.Rows(i).Cells("dxcc").Value.ToString.StartsWith(e.KeyCode.ToString) Then
+                    GridLog.ClearSelection()
                     GridLog.Rows(i).Selected = True
                     ' This scrolls the match into view at column index 2.
                     GridLog.FirstDisplayedCell = GridLog.Item(2, i)
@@ -134,6 +135,7 @@ Partial Public Class FormLogger
             coleQslr = False
             colQslr = False
             colQsls = False
+            colLotW = False
 
             ModoColumn = Val(LeggeFileIniBBLogger("MainConfiguration", "ModeColumns"))
             ' A missing or zero setting falls back to 10, which is

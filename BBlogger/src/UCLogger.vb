@@ -98,6 +98,7 @@ Partial Public Class UCLogger
                 ' keys give names like "D1", so they find no match. A null cell value throws and
                 ' ends the search silently.
                 If GridLog.Rows(i).Cells("dxcc").Value.ToString.StartsWith(e.KeyCode.ToString) Then
+                    GridLog.ClearSelection()
                     GridLog.Rows(i).Selected = True
                     GridLog.FirstDisplayedCell = GridLog(2, i)
                     Exit For
