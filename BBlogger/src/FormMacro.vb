@@ -60,14 +60,15 @@ Public Class FormMacro
 
         ' A macro holding <AUTOCQ> is shown as <AUTOREPEAT>, so the next save writes the new tag.
         mytext = mytext.Replace("<AUTOCQ>", "<AUTOREPEAT>")
-        ' Option tags are removed so they are not edited as text; BtnOk_Click appends them again
-        ' from the checkboxes.
-        mytext = mytext.Replace("<TXON>", "")
-        mytext = mytext.Replace("<TXOFF>", "")
-        mytext = mytext.Replace("<AUTOTX>", "")
-        mytext = mytext.Replace("<NOAUTOTX>", "")
-        mytext = mytext.Replace("<CLEARTX>", "")
-        mytext = mytext.Replace("<NOCLEARTX>", "")
+        ' Option tags are removed with the padding BtnOk_Click put around them (the ini read drops
+        ' the last tag's trailing space), so they are not edited as text; BtnOk_Click appends them
+        ' again from the checkboxes.
+        mytext = mytext.Replace(" <TXON> ", "").Replace(" <TXON>", "").Replace("<TXON>", "")
+        mytext = mytext.Replace(" <TXOFF> ", "").Replace(" <TXOFF>", "").Replace("<TXOFF>", "")
+        mytext = mytext.Replace(" <AUTOTX> ", "").Replace(" <AUTOTX>", "").Replace("<AUTOTX>", "")
+        mytext = mytext.Replace(" <NOAUTOTX> ", "").Replace(" <NOAUTOTX>", "").Replace("<NOAUTOTX>", "")
+        mytext = mytext.Replace(" <CLEARTX> ", "").Replace(" <CLEARTX>", "").Replace("<CLEARTX>", "")
+        mytext = mytext.Replace(" <NOCLEARTX> ", "").Replace(" <NOCLEARTX>", "").Replace("<NOCLEARTX>", "")
 
         TextMacro.Text = mytext
 
