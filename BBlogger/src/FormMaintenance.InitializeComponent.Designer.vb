@@ -949,7 +949,7 @@ Partial Class FormMaintenance
         Me.txtRtrIP.ForeColor = System.Drawing.Color.Black
         Me.txtRtrIP.Location = New System.Drawing.Point(34, 26)
         Me.txtRtrIP.Margin = New System.Windows.Forms.Padding(2, 4, 2, 4)
-        Me.txtRtrIP.MaxLength = 12
+        Me.txtRtrIP.MaxLength = 15
         Me.txtRtrIP.Name = "txtRtrIP"
         Me.txtRtrIP.Size = New System.Drawing.Size(84, 21)
         Me.txtRtrIP.TabIndex = 129
