@@ -81,7 +81,6 @@ Partial Public Class FormMaintenance
                     AwCustom = ClassAward.CUSTOMERaward.DDFM
                     StrCustom = " AND CODEDXCC IN (214,227)"
                 Case "CCC"
-                    BBL.ExecSqlOnDBLog(sel)
                     AwCustom = ClassAward.CUSTOMERaward.CCC
                     StrCustom = " and CODEDXCC IN (1,4,11,12,13,16,31,33,34,35,38,46,48,60,62,"
                     StrCustom &= "64,65,66,69,77,82,83,89,90,94,95,96,97,98,106,114,122,129,133,141,"
