@@ -148,6 +148,7 @@ Partial Public Class FormMaintenance
         Sql = Sql & CriterioData
 
         BBL.SetAutoQRBglobal(Sql)
+        RemoveHandler ModuleGlobal.BBL.UpdateLogChecking, AddressOf IncreaseJobLog
 
         MsgBox(ModuleGlobal.BBL.GetResource("StringFineProcesso"), MsgBoxStyle.Information)
 
@@ -188,6 +189,7 @@ Partial Public Class FormMaintenance
         Sql = Sql & CriterioData
 
         BBL.SetAutoFreqGlobal(Sql)
+        RemoveHandler ModuleGlobal.BBL.UpdateLogChecking, AddressOf IncreaseJobLog
 
         MsgBox(ModuleGlobal.BBL.GetResource("StringFineProcesso"), MsgBoxStyle.Information)
 
@@ -228,6 +230,7 @@ Partial Public Class FormMaintenance
         AddHandler ModuleGlobal.BBL.UpdateLogChecking, AddressOf IncreaseJobLog
 
         BBL.CheckAllDXCCinLog(CriterioData)
+        RemoveHandler ModuleGlobal.BBL.UpdateLogChecking, AddressOf IncreaseJobLog
 
         MsgBox(ModuleGlobal.BBL.GetResource("StringFineProcesso"), MsgBoxStyle.Information)
 
@@ -266,6 +269,7 @@ Partial Public Class FormMaintenance
 
         ' NumericUpDown.Value is a Decimal and is passed in its string form, so 100 becomes "100".
         BBL.SetAutoPowerGlobal(sql, PwrDigi.Value.ToString, PwrPhone.Value.ToString, PwrCw.Value.ToString, PwrRtty.Value.ToString)
+        RemoveHandler ModuleGlobal.BBL.UpdateLogChecking, AddressOf IncreaseJobLog
 
         MsgBox(ModuleGlobal.BBL.GetResource("StringFineProcesso"), MsgBoxStyle.Information)
 
@@ -312,6 +316,7 @@ Partial Public Class FormMaintenance
         sql = sql & CriterioData
 
         BBL.SetAutoManagersGlobal(sql)
+        RemoveHandler ModuleGlobal.BBL.UpdateLogChecking, AddressOf IncreaseJobLog
 
         RaiseEvent ReloadLog()
 
@@ -377,6 +382,7 @@ Partial Public Class FormMaintenance
         Sql = Sql & CriterioData
 
         BBL.SetAutoCommentSWL(Sql)
+        RemoveHandler ModuleGlobal.BBL.UpdateLogChecking, AddressOf IncreaseJobLog
 
         RaiseEvent ReloadLog()
 
