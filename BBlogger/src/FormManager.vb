@@ -162,6 +162,7 @@ Public Class FormManager
     End Sub
 
     Private Sub CancellaManager_Click(sender As Object, e As EventArgs) Handles CancellaManager.Click
+        If DataGridMng.SelectedRows.Count = 0 Then Exit Sub
 
         Me.Cursor = Cursors.WaitCursor
 
@@ -189,6 +190,7 @@ Public Class FormManager
     End Sub
 
     Private Sub EditaManager()
+        If DataGridMng.SelectedRows.Count = 0 Then Exit Sub
         TabNewManager.Text = "Edit Manager"
         Dim idx As Integer = DataGridMng.SelectedRows(0).Index
         idManager = DataGridMng.Rows(idx).Cells(0).Value
