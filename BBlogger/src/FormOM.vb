@@ -286,7 +286,6 @@ Public Class FormOM
 
         BBL.GetMyDataOM(OMuser)
 
-        OMuser.ALRAVIO_PW = ""
         TextAddress.Text = OMuser.ADDRESS
         TextCity.Text = OMuser.CITY
         TextEmailAddres.Text = OMuser.EMAIL
@@ -309,7 +308,7 @@ Public Class FormOM
         oldCall = OMuser.MYCALL
 
         TextCodeHrdnet.Text = OMuser.CodeHRDNet
-        TextPwAlravioLog.Text = OMuser.ALRAVIO_PW
+        TextPwAlravioLog.Text = OMuser.ENZO_PW
         TextUserAlravioLog.Text = OMuser.ENZO_USER
         TextMailClubLog.Text = OMuser.CLUBLOG_MAIL
         TextPswClubLog.Text = OMuser.CLUBLOG_PSW
