@@ -94,7 +94,7 @@ Public Class FormPontScore
             LblFinPoint.Text = "Final Points : " & IIf(VistaLogOM.Portable, mys.TotalPoints, mys.TotalPoints / 2)
 
         Catch ex As Exception
-
+            MessageBox.Show("Unable to calculate the score: " & ex.Message, "Score", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
