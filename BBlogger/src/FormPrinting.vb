@@ -222,7 +222,7 @@ Public Class FormPrinting
             End If
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "BBLogger", MessageBoxButtons.OK, MessageBoxIcon.Stop)
         End Try
 
         Wbox.Close()
@@ -411,10 +411,10 @@ Public Class FormPrinting
         End If
 
         ' These replacements run before the FROM and WHERE text is appended, so the log name in
-        ' the WHERE clause is never rewritten. They act on the whole select list, so any selected
-        ' field whose name contains NAME, IOTA or MANAGER is rewritten as well.
-        strSQL1 = strSQL1.Replace("NAME", "NAMEOM AS NAME")
-        strSQL1 = strSQL1.Replace("IOTA", "IOTA_REF AS IOTA")
+        ' the WHERE clause is never rewritten. NAME and IOTA are matched with their leading comma,
+        ' so SATNAME and GIOTA keep their own columns; any field containing MANAGER is rewritten.
+        strSQL1 = strSQL1.Replace(",NAME", ",NAMEOM AS NAME")
+        strSQL1 = strSQL1.Replace(",IOTA", ",IOTA_REF AS IOTA")
         strSQL1 = strSQL1.Replace("MANAGER", "QSL_MANAGER AS MANAGER")
 
         strSQL1 = strSQL1 & " FROM mylog WHERE logname=" & CTsql(CmbLogNameImp.Text)
@@ -896,10 +896,9 @@ Public Class FormPrinting
                                 ' by 0.254 give that unit. The default 210 x 297 mm becomes about
                                 ' 827 x 1169.
                                 PrintDocument1.DefaultPageSettings.PaperSize = New Drawing.Printing.PaperSize("Custom", Convert.ToDouble(SheetWidth.Value) / 0.254, Convert.ToDouble(SheetHeight.Value) / 0.254)
-                                Dim fprint As Double = 0
+                                Dim fprint As Double = 7
                                 ' A sheet at least as large as 210 x 297 mm in both directions
-                                ' prints at 8.25 points. A sheet smaller in both directions prints
-                                ' at 7 points.
+                                ' prints at 8.25 points. Any other sheet prints at 7 points.
                                 If 297 - SheetHeight.Value <= 0 And 210 - SheetWidth.Value <= 0 Then
                                     fprint = 8.25
                                 ElseIf 297 - SheetHeight.Value > 0 And 210 - SheetWidth.Value > 0 Then
@@ -914,6 +913,7 @@ Public Class FormPrinting
                             End If
 
                         Catch ex As Exception
+                            MessageBox.Show(ex.Message, "BBLogger", MessageBoxButtons.OK, MessageBoxIcon.Stop)
                         End Try
 
 
@@ -924,6 +924,7 @@ Public Class FormPrinting
 
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "BBLogger", MessageBoxButtons.OK, MessageBoxIcon.Stop)
         End Try
 
         Me.Cursor = Cursors.Default
@@ -1086,7 +1087,7 @@ Public Class FormPrinting
                 dt = BBL.GetDataTableFromLog(CreaPrintQuery())
                 Wbox.Show()
                 Wbox.PB1.Style = ProgressBarStyle.Blocks
-                Wbox.PB1.Maximum = dt.Rows.Count - 1
+                Wbox.PB1.Maximum = Math.Max(0, dt.Rows.Count - 1)
 
                 Using writer As StreamWriter = New StreamWriter(SaveFileDialog1.FileName)
 
