@@ -25,6 +25,7 @@ Public Class FormQARTest
     Private flagCaricaTutto As Boolean = False
     Private aw As ClassAward
     Private objconDB As OleDb.OleDbConnection
+    Private dbLock As New Object
     Private nDxcc As ClassDXCC.DXCC
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         LoadGrid()
@@ -34,8 +35,8 @@ Public Class FormQARTest
         Dim sqlResult As SqlState = SqlState.ExecSqlOK
 
         Try
-            ' The connection is opened on first use and left open. It is shared by the UI thread,
-            ' the receive thread and the send thread.
+            ' The connection is opened on first use and left open until the form closes. It is
+            ' shared by the UI thread, the receive thread and the send thread, each under dbLock.
             If objconDB.State = ConnectionState.Closed Then
                 objconDB.Open()
             End If
@@ -49,9 +50,11 @@ Public Class FormQARTest
     Private Sub CloseDBLog()
 
         Try
-            If objconDB.State = ConnectionState.Open Then
-                objconDB.Close()
-            End If
+            SyncLock dbLock
+                If objconDB.State = ConnectionState.Open Then
+                    objconDB.Close()
+                End If
+            End SyncLock
         Catch ex As Exception
         End Try
 
@@ -60,20 +63,22 @@ Public Class FormQARTest
         Dim res As SqlState = SqlState.ExecSqlOK
 
         Try
-            Dim resOpenCon As SqlState = OpenConnToDBLog()
-            If resOpenCon <> SqlState.ExecSqlOK Then
-                Return SqlState.ExecSqlError
-            End If
+            SyncLock dbLock
+                Dim resOpenCon As SqlState = OpenConnToDBLog()
+                If resOpenCon <> SqlState.ExecSqlOK Then
+                    Return SqlState.ExecSqlError
+                End If
 
-            Using objcmdDB As New OleDb.OleDbCommand(ParSql, objconDB)
-                For Each parValue As Object In ParValues
-                    ' Parameters are positional. A Nothing value is sent as an empty string, not
-                    ' as NULL.
-                    objcmdDB.Parameters.AddWithValue("?", If(parValue, String.Empty))
-                Next
+                Using objcmdDB As New OleDb.OleDbCommand(ParSql, objconDB)
+                    For Each parValue As Object In ParValues
+                        ' Parameters are positional. A Nothing value is sent as an empty string, not
+                        ' as NULL.
+                        objcmdDB.Parameters.AddWithValue("?", If(parValue, String.Empty))
+                    Next
 
-                objcmdDB.ExecuteNonQuery()
-            End Using
+                    objcmdDB.ExecuteNonQuery()
+                End Using
+            End SyncLock
 
         Catch ex As Exception
             res = SqlState.ExecSqlError
@@ -126,6 +131,7 @@ Public Class FormQARTest
             Exit Sub
         End If
         start(port)
+        If receiveThread Is Nothing OrElse Not receiveThread.IsAlive Then Exit Sub
         btnStart.Text = BBL.GetResource("QARTestStop")
         btnReset.Enabled = False
         txtDelay.Enabled = False
@@ -241,6 +247,7 @@ Public Class FormQARTest
             Ferma()
         End If
         If flagCaricaTutto Then FermaCaricaTutto()
+        CloseDBLog()
         SalvaIni()
 
         QARTestAperta = False
@@ -248,26 +255,28 @@ Public Class FormQARTest
 
     Private Sub LoadData()
         Try
-            Dim dtb As New DataTable
-            Dim Res As SqlState
-            Dim SqlDXCC As String
-            Dim myreader As Data.OleDb.OleDbDataReader = Nothing
-            ' Empty results sort first, so rows still waiting to be sent appear at the top. The
-            ' aliases RESULT and ID are read by name in RowPrePaint and in the delete handlers.
-            SqlDXCC = $"Select DATAORA As [Date Time], TRIM(CALLS) As Callsign, TRIM(CONTESTN) As Contest, TRIM(RISULTATO) As RESULT, TRIM(RPTSEND) As RSTs, TRIM(RPTRX) As RSTr, TRIM(MODO) As Mode, TRIM(BANDA) As [Band], TRIM(FREQUENZA) As Frequency, TRIM(EXCH1) As P1, TRIM(EXCH2) As P2, TRIM(EXCH3) As P3, TRIM(Operator) As Operatore, TRIM(MYLOCATOR) As MyLocator, ID  FROM {tableName} ORDER BY RISULTATO, DATAORA"
+            SyncLock dbLock
+                Dim dtb As New DataTable
+                Dim Res As SqlState
+                Dim SqlDXCC As String
+                Dim myreader As Data.OleDb.OleDbDataReader = Nothing
+                ' Empty results sort first, so rows still waiting to be sent appear at the top. The
+                ' aliases RESULT and ID are read by name in RowPrePaint and in the delete handlers.
+                SqlDXCC = $"Select DATAORA As [Date Time], TRIM(CALLS) As Callsign, TRIM(CONTESTN) As Contest, TRIM(RISULTATO) As RESULT, TRIM(RPTSEND) As RSTs, TRIM(RPTRX) As RSTr, TRIM(MODO) As Mode, TRIM(BANDA) As [Band], TRIM(FREQUENZA) As Frequency, TRIM(EXCH1) As P1, TRIM(EXCH2) As P2, TRIM(EXCH3) As P3, TRIM(Operator) As Operatore, TRIM(MYLOCATOR) As MyLocator, ID  FROM {tableName} ORDER BY RISULTATO, DATAORA"
 
 
-            Res = OpenReaderOnDataBase(SqlDXCC, myreader)
-            If Res = SqlState.ExecSqlOK Then
-                dtb.Load(myreader)
-            End If
-            ' dtb is never Nothing, so a failed read binds an empty table to the grid.
-            If Not IsNothing(dtb) Then
-                grdView1.DataSource = dtb
-                grdView1.Refresh()
-            End If
-            If IsNothing(myreader) Then Exit Sub
-            myreader.Close()
+                Res = OpenReaderOnDataBase(SqlDXCC, myreader)
+                If Res = SqlState.ExecSqlOK Then
+                    dtb.Load(myreader)
+                End If
+                ' dtb is never Nothing, so a failed read binds an empty table to the grid.
+                If Not IsNothing(dtb) Then
+                    grdView1.DataSource = dtb
+                    grdView1.Refresh()
+                End If
+                If IsNothing(myreader) Then Exit Sub
+                myreader.Close()
+            End SyncLock
         Catch ex As Exception
 
         End Try
@@ -308,6 +317,7 @@ Public Class FormQARTest
 
 
         Catch ex As Exception
+            ScriviMsgThread(ex.Message)
         End Try
     End Sub
     Private Sub LoadGrid()
@@ -481,8 +491,8 @@ Public Class FormQARTest
 
 
                 ' A QSO is processed only while no datagram is being written and no other QSO is
-                ' being handled. The flags keep the receive thread and this thread from using the
-                ' shared objconDB connection at the same time.
+                ' being handled. dbLock keeps the threads from using the shared objconDB connection
+                ' at the same time.
                 If Not flagElabora And Not flagRiceve Then
 
                     LeggiTabellaQsoDaInviare()
@@ -511,24 +521,28 @@ Public Class FormQARTest
     Private Sub LeggiTabellaQsoDaInviare()
 
         Try
-            Dim sql As String
-            OpenConnToDBLog()
-            ' TOP 1 with ORDER BY DATAORA takes the oldest row whose RISULTATO is empty or NULL.
-            ' Once SegnaRecordBad writes any text into RISULTATO, that row is never picked again.
-            ' A row is retried on every cycle only while RISULTATO stays empty.
-            sql = $"Select TOP 1 DATAORA As [Date Time], TRIM(CALLS) As Callsign, TRIM(CONTESTN) As Contest, TRIM(RISULTATO) As RESULT, TRIM(RPTSEND) As RSTs, TRIM(RPTRX) As RSTr, TRIM(MODO) As Mode, TRIM(BANDA) As [Band], TRIM(FREQUENZA) As Frequency, TRIM(EXCH1) As P1, TRIM(EXCH2) As P2, TRIM(EXCH3) As P3, TRIM(OPERATOR) As Operatore, TRIM(MYLOCATOR) As MyLocator, ID  FROM {tableName} WHERE TRIM(RISULTATO)='' OR RISULTATO IS NULL ORDER BY DATAORA"
+            SyncLock dbLock
+                Dim sql As String
+                OpenConnToDBLog()
+                ' TOP 1 with ORDER BY DATAORA takes the oldest row whose RISULTATO is empty or NULL.
+                ' Once SegnaRecordBad writes any text into RISULTATO, that row is never picked again.
+                ' A row is retried on every cycle only while RISULTATO stays empty.
+                sql = $"Select TOP 1 DATAORA As [Date Time], TRIM(CALLS) As Callsign, TRIM(CONTESTN) As Contest, TRIM(RISULTATO) As RESULT, TRIM(RPTSEND) As RSTs, TRIM(RPTRX) As RSTr, TRIM(MODO) As Mode, TRIM(BANDA) As [Band], TRIM(FREQUENZA) As Frequency, TRIM(EXCH1) As P1, TRIM(EXCH2) As P2, TRIM(EXCH3) As P3, TRIM(OPERATOR) As Operatore, TRIM(MYLOCATOR) As MyLocator, ID  FROM {tableName} WHERE TRIM(RISULTATO)='' OR RISULTATO IS NULL ORDER BY DATAORA"
 
-            Dim cmd = New OleDb.OleDbCommand(sql, objconDB)
-            Dim reader = cmd.ExecuteReader
+                Using cmd As New OleDb.OleDbCommand(sql, objconDB)
+                    Using reader = cmd.ExecuteReader
 
-            rowContent = ""
+                        rowContent = ""
 
-            If reader.Read Then
-                For i As Integer = 0 To reader.FieldCount - 1
-                    rowContent &= reader.Item(i).ToString & " | "
-                Next
-            End If
-            reader.Close()
+                        If reader.Read Then
+                            For i As Integer = 0 To reader.FieldCount - 1
+                                rowContent &= reader.Item(i).ToString & " | "
+                            Next
+                        End If
+                        reader.Close()
+                    End Using
+                End Using
+            End SyncLock
 
         Catch ex As Exception
         End Try
@@ -1274,12 +1288,13 @@ Public Class FormQARTest
             ScriviMsgThread("")
             Exit Sub
         End If
+        Dim port = txtPort.Text
+        CaricaTuttoIlLog(port)
+        If Not flagCaricaTutto Then Exit Sub
         btnStart.Enabled = False
         grdView1.Visible = False
         btnCaricaTutto.Text = BBL.GetResource("QARTestStop")
         ScriviMsgThreadOut(BBL.GetResource("QARTestFermaTutto"))
-        Dim port = txtPort.Text
-        CaricaTuttoIlLog(port)
 
 
     End Sub
@@ -1291,6 +1306,7 @@ Public Class FormQARTest
         Try
             flagCaricaTutto = True
             flagElabora = True
+            flagRiceve = False
             udpClient = New UdpClient(port)
             receiveThread = New Thread(New ThreadStart(AddressOf ReceiveData))
 
@@ -1302,6 +1318,8 @@ Public Class FormQARTest
 
 
         Catch ex As Exception
+            flagCaricaTutto = False
+            ScriviMsgThread(ex.Message)
         End Try
     End Sub
     Private Sub FermaCaricaTutto()

@@ -292,26 +292,23 @@ Partial Public Class FormQSOFast
             ' it is never picked again, so marking a row is what stops it from being retried on
             ' every pass.
             Dim sql As String = String.Format("Select TOP 1 *  FROM {0} WHERE TRIM(RISULTATO)='' OR RISULTATO IS NULL ORDER BY DATAORA", tableName)
-            Dim objcmd1 As OleDbCommand
-            objcmd1 = New OleDbCommand(sql, objconDB)
-            Dim objDReader As OleDbDataReader
-            objDReader = objcmd1.ExecuteReader()
-            ' Cleared before reading so that an empty table yields an empty string rather than the
-            ' previous row.
-            rowContent = ""
-            If objDReader.Read() Then
+            Using objcmd1 As New OleDbCommand(sql, objconDB), objDReader As OleDbDataReader = objcmd1.ExecuteReader()
+                ' Cleared before reading so that an empty table yields an empty string rather than
+                ' the previous row.
+                rowContent = ""
+                If objDReader.Read() Then
 
-                Dim rowitem As String
-                ' Join all the columns of the row
-                Dim i As Integer
-                For i = 0 To objDReader.FieldCount - 1
-                    rowitem = objDReader(i).ToString
-                    ' Values are trimmed and joined with " | ", the separator ElaboraQSO splits
-                    ' on.
-                    rowContent = rowContent & rowitem.Trim & " | "
-                Next i
-            End If
-            objDReader.Close()
+                    Dim rowitem As String
+                    ' Join all the columns of the row
+                    Dim i As Integer
+                    For i = 0 To objDReader.FieldCount - 1
+                        rowitem = objDReader(i).ToString
+                        ' Values are trimmed and joined with " | ", the separator ElaboraQSO splits
+                        ' on.
+                        rowContent = rowContent & rowitem.Trim & " | "
+                    Next i
+                End If
+            End Using
 
         Catch ex As Exception
 

@@ -294,6 +294,7 @@ Partial Public Class FormQSOFast
         FermaWsjtx()
 
         If Not IsNothing(sendQSOThread) AndAlso sendQSOThread.IsAlive Then sendQSOThread.Abort()
+        objconDB.Close()
 
         'salva posizione form
         If Me.WindowState <> FormWindowState.Minimized Then
