@@ -377,6 +377,7 @@ Public Class FormQslPicture
                 ' The slot is empty: the viewer is cleared and a picture can be loaded into this
                 ' slot.
                 Panel2.Visible = False
+                If Viewer.Image IsNot Nothing Then Viewer.Image.Dispose()
                 Viewer.Image = Nothing
                 BtnDelete.Enabled = False
                 btnStampa.Enabled = False
@@ -401,6 +402,7 @@ Public Class FormQslPicture
                 BtnOpen.Enabled = False
             Else
                 Panel2.Visible = False
+                If Viewer.Image IsNot Nothing Then Viewer.Image.Dispose()
                 Viewer.Image = Nothing
                 BtnDelete.Enabled = False
                 btnStampa.Enabled = False
@@ -425,6 +427,7 @@ Public Class FormQslPicture
                 BtnOpen.Enabled = False
             Else
                 Panel2.Visible = False
+                If Viewer.Image IsNot Nothing Then Viewer.Image.Dispose()
                 Viewer.Image = Nothing
                 BtnDelete.Enabled = False
                 btnStampa.Enabled = False
@@ -449,6 +452,7 @@ Public Class FormQslPicture
                 BtnOpen.Enabled = False
             Else
                 Panel2.Visible = False
+                If Viewer.Image IsNot Nothing Then Viewer.Image.Dispose()
                 Viewer.Image = Nothing
                 BtnDelete.Enabled = False
                 btnStampa.Enabled = False
@@ -473,6 +477,7 @@ Public Class FormQslPicture
                 BtnOpen.Enabled = False
             Else
                 Panel2.Visible = False
+                If Viewer.Image IsNot Nothing Then Viewer.Image.Dispose()
                 Viewer.Image = Nothing
                 BtnDelete.Enabled = False
                 btnStampa.Enabled = False
@@ -497,6 +502,7 @@ Public Class FormQslPicture
                 BtnOpen.Enabled = False
             Else
                 Panel2.Visible = False
+                If Viewer.Image IsNot Nothing Then Viewer.Image.Dispose()
                 Viewer.Image = Nothing
                 BtnDelete.Enabled = False
                 btnStampa.Enabled = False
