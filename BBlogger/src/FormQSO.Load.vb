@@ -196,7 +196,7 @@ Partial Public Class FormQSO
             spotRCV = True
             TextCall.Text = ParQSO.CALLSIGN  'aggiorna la call 
             If ParQSO.MODO <> "" Then
-                If CShort(Me.CmbModo.FindString(ParQSO.MODO)) = -1 Then
+                If CShort(Me.CmbModo.FindStringExact(ParQSO.MODO)) = -1 Then
                     CmbModo.Items.Add(ParQSO.MODO)
                     CmbModo.Text = ParQSO.MODO
                 Else
@@ -205,7 +205,7 @@ Partial Public Class FormQSO
             End If
 
             If ParQSO.BANDA <> "" Then
-                If CShort(Me.CmbBanda.FindString(ParQSO.BANDA)) = -1 Then
+                If CShort(Me.CmbBanda.FindStringExact(ParQSO.BANDA)) = -1 Then
                     CmbBanda.Items.Add(ParQSO.BANDA)
                     CmbBanda.Text = ParQSO.BANDA
                 Else

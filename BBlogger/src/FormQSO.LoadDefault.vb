@@ -178,7 +178,7 @@ Partial Public Class FormQSO
             If TextFreq.Text.Contains(".") Then
                 Dim bndCATIN = TextFreq.Text.Substring(0, TextFreq.Text.IndexOf("."))
                 Dim bndCATMODO = fm.Substring(0, fm.IndexOf("."))
-                If bndCATIN <> bndCATMODO Then
+                If bndCATIN <> bndCATMODO And Not freqOk Then
                     TextFreq.Text = fm
                     ' The stored per-band default frequency only applies to a new contact (IDqso =
                     ' 0), so loading a saved contact never overwrites its logged frequency.
@@ -380,6 +380,7 @@ Partial Public Class FormQSO
                 End If
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
         TextCall.Select()
     End Sub
@@ -504,16 +505,16 @@ Partial Public Class FormQSO
                     TxtOperatore.Text = VistaLogOM.MYCALL
                     .Operatore = VistaLogOM.MYCALL
                 End If
-                ' FindString is a case-insensitive prefix match. A mode or band outside the
+                ' FindStringExact is a case-insensitive whole-text match. A mode or band outside the
                 ' favourites is added, so the saved value still shows.
-                If CmbModo.FindString(.MODO, 0) = -1 Then
+                If CmbModo.FindStringExact(.MODO, 0) = -1 Then
                     CmbModo.Items.Add(.MODO)
                     CmbModo.Text = .MODO
                 Else
                     CmbModo.Text = .MODO
                 End If
 
-                If CmbBanda.FindString(.BANDA, 0) = -1 Then
+                If CmbBanda.FindStringExact(.BANDA, 0) = -1 Then
                     CmbBanda.Items.Add(.BANDA)
                     CmbBanda.Text = .BANDA
                 Else
@@ -609,6 +610,7 @@ Partial Public Class FormQSO
                 AggiornaTastoInviaEmail(editQso)
             End With
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
         ' Reset after the Try, so it also runs when loading fails.
         varAwards.nonVerificare = False

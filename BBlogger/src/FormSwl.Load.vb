@@ -312,9 +312,9 @@ Partial Public Class FormSwl
             spotRCV = True
             TextCall.Text = ParQSO.CALLSIGN
             If ParQSO.MODO <> "" Then
-                ' FindString matches a case-insensitive prefix. A mode that is the prefix of an
-                ' existing item is therefore not added. Example: "FT" when "FT8" is listed.
-                If CmbModo.FindString(ParQSO.MODO, 0) = -1 Then
+                ' FindStringExact matches a whole item, ignoring case. A mode that is only the prefix
+                ' of an existing item is therefore added. Example: "FT" when "FT8" is listed.
+                If CmbModo.FindStringExact(ParQSO.MODO, 0) = -1 Then
                     CmbModo.Items.Add(ParQSO.MODO)
                     CmbModo.Text = ParQSO.MODO
                 Else
@@ -322,7 +322,7 @@ Partial Public Class FormSwl
                 End If
             End If
             If ParQSO.BANDA <> "" Then
-                If CmbBanda.FindString(ParQSO.BANDA, 0) = -1 Then
+                If CmbBanda.FindStringExact(ParQSO.BANDA, 0) = -1 Then
                     CmbBanda.Items.Add(ParQSO.BANDA)
                     CmbBanda.Text = ParQSO.BANDA
                 Else
@@ -478,13 +478,13 @@ Partial Public Class FormSwl
                     .MyLocator = VistaLogOM.LOCATOR
                 End If
 
-                If CmbModo.FindString(.MODO, 0) = -1 Then
+                If CmbModo.FindStringExact(.MODO, 0) = -1 Then
                     CmbModo.Items.Add(.MODO)
                     CmbModo.Text = .MODO
                 Else
                     CmbModo.Text = .MODO
                 End If
-                If CmbBanda.FindString(.BANDA, 0) = -1 Then
+                If CmbBanda.FindStringExact(.BANDA, 0) = -1 Then
                     CmbBanda.Items.Add(.BANDA)
                     CmbBanda.Text = .BANDA
                 Else
