@@ -262,9 +262,9 @@ Partial Public Class FormQSO
             If BBL.ListOfMyAwards.Count > 0 Then
                 If varMyAwards.FlowAW.Controls.Count > 0 Then
                     If varAwards.FlowAW.Controls.Count = 0 Then
-                        TabLog.TabPages.Insert(TabLog.TabIndex, TabMyAward)
+                        TabLog.TabPages.Insert(Math.Min(2, TabLog.TabPages.Count), TabMyAward)
                     Else
-                        TabLog.TabPages.Insert(TabLog.TabIndex + 1, TabMyAward)
+                        TabLog.TabPages.Insert(TabLog.TabPages.IndexOf(TabAward) + 1, TabMyAward)
                     End If
 
                 End If
@@ -342,19 +342,22 @@ Partial Public Class FormQSO
                 FResult.ShowDialog()
 
                 ' The first field of the chosen result is matched against COUNTRY; if nothing
-                ' matches, nDxcc keeps its previous value and the function still returns True.
+                ' matches, the function returns False.
                 Dim risultato() As String = FResult.result.Split("|")
+                Dim trovato As Boolean = False
 
                 For Each risult In _lista
 
                     Application.DoEvents()
                     If risult.COUNTRY = risultato(0) Then
                         nDxcc = risult
+                        trovato = True
                         Exit For
                     End If
                 Next
 
                 FResult.Dispose()
+                If Not trovato Then Return False
 
 
             ElseIf _lista.Count = 1 Then
@@ -402,7 +405,7 @@ Partial Public Class FormQSO
 
         Catch ex As Exception
         End Try
-        ' Stays False if an exception occurs before 347; the error is swallowed.
+        ' Stays False if an exception occurs before _id is set; the error is swallowed.
         Return _id
 
     End Function
