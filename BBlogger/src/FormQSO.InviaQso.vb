@@ -373,7 +373,7 @@ Partial Public Class FormQSO
         Try
             Dim lQsl As String = String.Empty
             ' An "AW" credit selection is sent as QSLr "A" on the contact passed in.
-            If CmbCreditDxcc.Text.ToUpper.Substring(0, 2) = "AW" Then
+            If CmbCreditDxcc.Text.ToUpper.PadRight(2).Substring(0, 2) = "AW" Then
                 ParQso.QSLr = "A"
             End If
             idQsoInviato = ParQso.ID
@@ -505,7 +505,7 @@ Partial Public Class FormQSO
             ' Maps the first two letters of the credit choice to one letter: "AW" to "A", "AP" to
             ' "P", "RE" to "R", "NO" to "N"; any other text leaves an empty code. Nothing is
             ' written for an unsaved contact.
-            Select Case CmbCreditDxcc.Text.ToUpper.Substring(0, 2)
+            Select Case CmbCreditDxcc.Text.ToUpper.PadRight(2).Substring(0, 2)
                 Case "AW"
                     parCredit = "A"
                 Case "AP"
@@ -627,7 +627,7 @@ Partial Public Class FormQSO
     Private Function ConvertiFrequenza(ByVal ParFreq As Long) As String
         Try
             Dim Sfreq As String = ""
-            Dim freq As Single = ParFreq / 1000000
+            Dim freq As Double = ParFreq / 1000000
             If freq > 0 Then
                 Sfreq = Format(freq, "#0.0000").Replace(",", ".")
             End If

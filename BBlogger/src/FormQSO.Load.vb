@@ -159,7 +159,7 @@ Partial Public Class FormQSO
             Dim Banda As String = ""
             ' ParFreq is in Hz, and dividing by 1,000,000 gives MHz, e.g. 14074000 becomes 14.074
             ' and is shown as "14.0740".
-            Dim Freq As Single = CSng(ParFreq / 1000000)
+            Dim Freq As Double = ParFreq / 1000000
             If Freq > 0 Then
                 ' Format follows the current culture, so a comma decimal separator is turned back
                 ' into a dot.
