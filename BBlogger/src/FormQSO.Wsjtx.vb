@@ -16,7 +16,7 @@ Partial Public Class FormQSO
         Me.Cursor = Cursors.WaitCursor
         If chkWsjtx.Checked = True Then
             AvviaWsjtx()
-            ScriviFileIniBBlogger("WSJT_I", "WSJT-X", "1")
+            If chkWsjtx.Checked = True Then ScriviFileIniBBlogger("WSJT_I", "WSJT-X", "1") Else ScriviFileIniBBlogger("WSJT_I", "WSJT-X", "0")
         Else
             FermaWsjtx()
             ScriviFileIniBBlogger("WSJT_I", "WSJT-X", "0")
@@ -97,7 +97,7 @@ Partial Public Class FormQSO
                 wsjtxClass.nominativo = datiWsjt(5)
                 wsjtxClass.loc = datiWsjt(6)
                 wsjtxClass.rptSend = datiWsjt(7)
-                wsjtxClass.id = datiWsjt(9) 'per avere Wsjtx version 2.x x id
+                If datiWsjt.Length > 9 Then wsjtxClass.id = datiWsjt(9) Else wsjtxClass.id = "" 'per avere Wsjtx version 2.x x id
             End If
             If datiWsjt(0).Trim = "5" Then
                 wsjtxClass.inizio = datiWsjt(1)
@@ -180,6 +180,9 @@ Partial Public Class FormQSO
                                 TextLOC.Text = wsjtxClass.loc
                                 ElaboraLocator()
                             End If
+                        Else
+                            TextLOC.Text = wsjtxClass.loc
+                            ElaboraLocator()
                         End If
                         If String.IsNullOrWhiteSpace(TextLOC.Text) = True Then TextLOC.Text = wsjtxClass.loc
                         TextLOC.Text = TextLOC.Text.ToUpper
