@@ -81,9 +81,9 @@ Partial Public Class FormQSO
 
     Private Sub txtRtrUDP_Leave(sender As System.Object, e As System.EventArgs) Handles txtRtrUDP.Leave
         Dim sPort As String = txtRtrUDP.Text
-        ' Any text IsNumeric accepts is stored. InviaAlRotatore falls back to 12000 if it is not a
-        ' whole number.
-        If IsNumeric(sPort) Then
+        ' Any text IsNumeric accepts in the range 0-65535 is stored. InviaAlRotatore falls back to
+        ' 12000 if it is not a whole number.
+        If IsNumeric(sPort) AndAlso CDbl(sPort) >= 0 AndAlso CDbl(sPort) <= 65535 Then
             ScriviFileIniBBlogger("Rotator", "Port", sPort)
         End If
     End Sub
@@ -147,7 +147,7 @@ Partial Public Class FormQSO
             frmImg.BringToFront()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Sub
