@@ -90,6 +90,8 @@ Partial Public Class FormQSOFast
                     If TextLOC.TextLength >= wsjtxClass.loc.Length Then
                         Lettura = TextLOC.Text.Substring(0, wsjtxClass.loc.Length)
                         If Lettura <> wsjtxClass.loc Then TextLOC.Text = wsjtxClass.loc
+                    Else
+                        TextLOC.Text = wsjtxClass.loc
                     End If
                     If String.IsNullOrWhiteSpace(TextLOC.Text) Then TextLOC.Text = wsjtxClass.loc
                     TextLOC.Text = TextLOC.Text.ToUpper
@@ -186,6 +188,8 @@ Partial Public Class FormQSOFast
             wsjtxClass.letta = 0
             timerWsjtx = True
             timeOnWsjt = False
+            Me.Cursor = Cursors.Default
+            MsgBox(BBL.GetResource("WsjtxVerificaQSO"), MsgBoxStyle.MsgBoxSetForeground, BBL.GetResource("WsjtxAttenzione"))
         End Try
 
     End Sub
