@@ -622,6 +622,7 @@ Partial Public Class FormQSO
                 btnUDP1.BackColor = btnSP.BackColor
                 btnUDP1.Enabled = False
             Else
+                btnUDP1.Enabled = True
                 aux = LeggeFileIniBBLogger("MainConfiguration", "QSOUDP1")
                 If aux = "1" Then
                     qsoudp(0).InvioAttivo = True
@@ -638,6 +639,7 @@ Partial Public Class FormQSO
                 btnUDP2.BackColor = btnSP.BackColor
                 btnUDP2.Enabled = False
             Else
+                btnUDP2.Enabled = True
                 aux = LeggeFileIniBBLogger("MainConfiguration", "QSOUDP2")
                 If aux = "1" Then
                     qsoudp(1).InvioAttivo = True
@@ -654,6 +656,7 @@ Partial Public Class FormQSO
                 btnUDP3.BackColor = btnSP.BackColor
                 btnUDP3.Enabled = False
             Else
+                btnUDP3.Enabled = True
                 aux = LeggeFileIniBBLogger("MainConfiguration", "QSOUDP3")
                 If aux = "1" Then
                     qsoudp(2).InvioAttivo = True

@@ -235,7 +235,7 @@ Partial Public Class FormQSOFast
 
 
             Dim strBand As String = ""
-            Dim fmega As Single
+            Dim fmega As Double
 
             ' Hz to MHz, for example 14074000 becomes 14.074 and is shown as "14.0740". The comma
             ' is replaced for cultures that use it as the decimal separator.
@@ -274,7 +274,7 @@ Partial Public Class FormQSOFast
 
             TextCall.Text = ParQSO.CALLSIGN
             If ParQSO.MODO <> "" Then
-                If CShort(CmbModo.FindString(ParQSO.MODO, 0)) = -1 Then
+                If CShort(CmbModo.FindStringExact(ParQSO.MODO, 0)) = -1 Then
                     CmbModo.Items.Add(ParQSO.MODO)
                     CmbModo.Text = ParQSO.MODO
                 Else
@@ -356,6 +356,7 @@ Partial Public Class FormQSOFast
                 btnUDP1.BackColor = btnReset.BackColor
                 btnUDP1.Enabled = False
             Else
+                btnUDP1.Enabled = True
                 Dim stato As String = LeggeFileIniBBLogger("MainConfiguration", "QSOUDP1")
                 If stato = "1" Then
                     qsoudp(0).InvioAttivo = True
@@ -374,6 +375,7 @@ Partial Public Class FormQSOFast
                 btnUDP2.BackColor = btnReset.BackColor
                 btnUDP2.Enabled = False
             Else
+                btnUDP2.Enabled = True
                 Dim stato As String = LeggeFileIniBBLogger("MainConfiguration", "QSOUDP2")
                 If stato = "1" Then
                     qsoudp(1).InvioAttivo = True
@@ -391,6 +393,7 @@ Partial Public Class FormQSOFast
                 btnUDP3.BackColor = btnReset.BackColor
                 btnUDP3.Enabled = False
             Else
+                btnUDP3.Enabled = True
                 Dim stato As String = LeggeFileIniBBLogger("MainConfiguration", "QSOUDP3")
                 If stato = "1" Then
                     qsoudp(2).InvioAttivo = True
