@@ -57,9 +57,10 @@ Partial Public Class FormQSOFast
             q.MyLocator = TxtMyLocator.Text.Trim
             q.CALLSIGN = TextCall.Text.Trim
             ' Both times take the date from DatePicker. Only the time of day comes from each time
-            ' picker.
+            ' picker; an end time earlier than the start time is moved to the next day.
             q.DATAUTC_ON = New Date(DatePicker.Value.Year, DatePicker.Value.Month, DatePicker.Value.Day, TimePicker.Value.Hour, TimePicker.Value.Minute, TimePicker.Value.Second)
             q.DATAUTC_OFF = New Date(DatePicker.Value.Year, DatePicker.Value.Month, DatePicker.Value.Day, TimePicker2.Value.Hour, TimePicker2.Value.Minute, TimePicker2.Value.Second)
+            If q.DATAUTC_OFF < q.DATAUTC_ON Then q.DATAUTC_OFF = q.DATAUTC_OFF.AddDays(1)
             q.MODO = CmbModo.Text
             q.BANDA = CmbBanda.Text
             q.QTH = TextQth.Text.Trim
@@ -231,7 +232,7 @@ Partial Public Class FormQSOFast
             Exit Sub
         End If
         Try
-            Dim id As Integer = Convert.ToInt32(grdView1.SelectedRows(0).Cells("ID").Value)
+            Dim id As Integer = Convert.ToInt32(e.Row.Cells("ID").Value)
             CancellaRecord(id)
             LoadGrid()
         Catch
@@ -429,7 +430,9 @@ Partial Public Class FormQSOFast
                 If Not AwardResult.Contains("MULTI") Then
                     AwardResult = "CHECK REF"
                 End If
-                SegnaRecordBad(idRec, CStr(AwardResult))
+                If flagSalva Then
+                    SegnaRecordBad(idRec, CStr(AwardResult))
+                End If
                 flagSalva = False
             End If
             ' Only acts when the lookup changed the locator and the typed one has at least four
