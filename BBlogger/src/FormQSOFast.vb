@@ -367,7 +367,7 @@ Partial Public Class FormQSOFast
         Try
 
             Dim strFreq As String = ""
-            Dim freq As Single
+            Dim freq As Double
 
             ' Example: 14074000 becomes "14.0740"; zero or negative input gives an empty string.
             freq = (ParFreq / 1000000)
@@ -399,7 +399,7 @@ Partial Public Class FormQSOFast
         Me.Cursor = Cursors.WaitCursor
         If chkWsjtx.Checked = True Then
             AvviaWsjtx()
-            ScriviFileIniBBlogger("WSJT_I", "WSJT-X", "1")
+            If chkWsjtx.Checked = True Then ScriviFileIniBBlogger("WSJT_I", "WSJT-X", "1")
         Else
             FermaWsjtx()
             ScriviFileIniBBlogger("WSJT_I", "WSJT-X", "0")
@@ -491,7 +491,7 @@ Partial Public Class FormQSOFast
                 wsjtxClass.nominativo = sArray(5)
                 wsjtxClass.loc = sArray(6)
                 wsjtxClass.rptSend = sArray(7)
-                wsjtxClass.id = sArray(9)
+                If sArray.Length > 9 Then wsjtxClass.id = sArray(9) Else wsjtxClass.id = ""
             End If
             ' Type "5" also carries start and end time, received report, power, comments,
             ' propagation and satellite data in fields 1, 2, 8 and 10 to 14.
