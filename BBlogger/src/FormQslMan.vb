@@ -475,7 +475,12 @@ Public Class FormQslMan
                 Next
                 Adif = BBL.ExportAwardLogAdif(ListId, ClassAward.tipoAward.TOP_LIST, False, "")
                 If Adif = "" Then Exit Sub
-                File.WriteAllText(fileDlg.FileName, Adif)
+                Try
+                    File.WriteAllText(fileDlg.FileName, Adif)
+                Catch exWrite As Exception
+                    MsgBox(exWrite.Message & vbCrLf & fileDlg.FileName, MsgBoxStyle.Critical)
+                    Exit Sub
+                End Try
                 MsgBox(Me.GridQsl.Rows.Count & " Qso " & BBL.GetResource("MsgExportSuccess") & vbCrLf & fileDlg.FileName, MsgBoxStyle.Information)
             End If
         Catch ex As Exception
