@@ -210,9 +210,11 @@ Public Class FormQsoChange
             DataQsls.Enabled = True
             OptDatQsls.Enabled = True
             DataQsls.Font = Font1
+            FontQsls1900.Dispose()
         Else
             DataQsls.Enabled = False
             DataQsls.Font = FontQsls1900
+            Font1.Dispose()
             OptDatQsls.Enabled = False
             OptDatQsls.Font = New Font(OptDatQsls.Font, FontStyle.Regular)
             OptDatQsls.BackColor = Color.White
@@ -243,9 +245,11 @@ Public Class FormQsoChange
             DataQslr.Enabled = True
             OptDatQslr.Enabled = True
             DataQslr.Font = Font1
+            FontQslr1900.Dispose()
         Else
             DataQslr.Enabled = False
             DataQslr.Font = FontQslr1900
+            Font1.Dispose()
             OptDatQslr.Enabled = False
             OptDatQslr.Font = New Font(OptDatQslr.Font, FontStyle.Regular)
             OptDatQslr.BackColor = Color.White
