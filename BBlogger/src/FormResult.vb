@@ -18,6 +18,10 @@ Public Class FormResult
 
     Private Sub DGresult_DoubleClick(sender As Object, e As EventArgs) Handles DGresult.DoubleClick
 
+        ' A double-click on a column header is not a pick.
+        Dim hit As DataGridView.HitTestInfo = DGresult.HitTest(DGresult.PointToClient(Control.MousePosition).X, DGresult.PointToClient(Control.MousePosition).Y)
+        If hit.Type = DataGridViewHitTestType.ColumnHeader Then Exit Sub
+
         Try
             If DGresult.Columns.Count > 1 Then
                 ' With two or more columns, only the first two cells are joined with "|", e.g.
