@@ -41,7 +41,7 @@ Partial Public Class FormSwl
                 ' rsts
                 wsjtxClass.rptSend = param(7)
 
-                wsjtxClass.id = param(9)
+                If param.Length > 9 Then wsjtxClass.id = param(9) Else wsjtxClass.id = ""
 
             End If
 
@@ -82,7 +82,7 @@ Partial Public Class FormSwl
 
             ' For example, 7074000 becomes 7.074 and is shown as "7.0740". Zero or negative input
             ' changes nothing.
-            Dim f As Single = CSng(ParFreq / 1000000)
+            Dim f As Double = ParFreq / 1000000
             If f > 0 Then
 
                 ' Format follows the current culture, so a comma decimal separator is turned into
@@ -180,14 +180,15 @@ Partial Public Class FormSwl
 
                 If Not String.IsNullOrWhiteSpace(wsjtxClass.loc) Then
                     If wsjtxClass.loc <> TextLOC.Text Then
-                        ' The locator is replaced only when the current text is at least as long
-                        ' and its leading part differs. A shorter entry in the box is left
-                        ' untouched.
+                        ' The locator is replaced when the current text is shorter but not empty, or
+                        ' when it is at least as long and its leading part differs.
                         If TextLOC.TextLength >= wsjtxClass.loc.Length Then
                             TextWsk = TextLOC.Text.Substring(0, wsjtxClass.loc.Length)
                             If TextWsk <> wsjtxClass.loc Then
                                 TextLOC.Text = wsjtxClass.loc
                             End If
+                        ElseIf TextLOC.TextLength > 0 Then
+                            TextLOC.Text = wsjtxClass.loc
                         End If
                     End If
                 End If
@@ -335,6 +336,7 @@ Partial Public Class FormSwl
         ' running before.
         FermaWsjtx()
         formIcomAuto.ShowDialog()
+        formIcomAuto.Dispose()
         If riavviawsjtx Then AvviaWsjtx()
     End Sub
 
