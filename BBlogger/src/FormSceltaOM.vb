@@ -12,9 +12,9 @@ Public Class FormSceltaOM
     End Sub
 
     Private Sub FormSceltaOM_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Dim tbs As OleDbDataReader = Nothing
         Try
             Me.Text = BBL.GetResource("String204")              'Scegliere il Call User
-            Dim tbs As OleDbDataReader = Nothing
             Dim sqlr As String = "SELECT distinct mycall FROM tabellauser order by mycall asc"
             If BBL.OpenReaderOnDataBase(sqlr, tbs) = ClassBBlogger.SqlState.ExecSqlOK Then
                 If tbs.HasRows Then
@@ -29,8 +29,10 @@ Public Class FormSceltaOM
                     CmbMycall.Text = CmbMycall.Items(0)
                 End If
             End If
-            tbs = Nothing
         Catch ex As Exception
+        Finally
+            If tbs IsNot Nothing Then tbs.Close()
+            tbs = Nothing
         End Try
     End Sub
 
