@@ -44,6 +44,7 @@ Public Class FormSpeedSearch
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
 
         End Try
 
@@ -80,7 +81,7 @@ Public Class FormSpeedSearch
                     ' only non-empty references.
                     If NTV(row(nref), "") <> "" Then CmbSearch.Items.Add(row(nref))
                 Next
-                CmbSearch.SelectedIndex = 0
+                If CmbSearch.Items.Count > 0 Then CmbSearch.SelectedIndex = 0
                 LblTot.Text = "Tot : " & CmbSearch.Items.Count
             End If
 
