@@ -39,9 +39,11 @@ Public Class FormSpotDx
             Dim s As String = ("DX" & " " & TextCall.Text & Space(1) & TextFq.Text & Space(1) & TextInfo.Text).Trim
             RaiseEvent BtnInvioSpot(s)
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Exit Sub
         End Try
-        ' Also reached after a swallowed exception, closing without the event; validation failures
-        ' exit earlier and keep the dialog open.
+        ' Reached only after the event was raised; errors and validation failures exit earlier
+        ' and keep the dialog open.
         Me.Close()
     End Sub
 
