@@ -375,6 +375,9 @@ Public Class FormStatusDxcc
       End If
       If dtrLocalDcc Is Nothing = False Then dtrLocalDcc.Dispose()
     Catch ex As Exception
+      If dtrLocalDcc Is Nothing = False Then dtrLocalDcc.Dispose()
+      Me.GridDxcc.Rows.Clear()
+      MsgBox(ex.Message, MsgBoxStyle.Exclamation)
     End Try
   End Sub
   ' Premuto tasto nella Grid tasto dx mouse
