@@ -174,7 +174,7 @@ Public Class FormStoricoQso
             dtqso.Dispose()
 
         Catch ex As Exception
-
+            LblInfo.Text = ex.Message
         End Try
         ' Runs after the catch too, so the cursor is reset even when the query fails.
         Me.Cursor = Cursors.Default
