@@ -433,6 +433,7 @@ Public Class FormExpedition
             myQso.CALLSIGN2 = String.Empty
             myQso.DATAUTC_ON = New Date(DatePicker.Value.Year, DatePicker.Value.Month, DatePicker.Value.Day, TimePicker.Value.Hour, TimePicker.Value.Minute, TimePicker.Value.Second)
             myQso.DATAUTC_OFF = New Date(DatePicker.Value.Year, DatePicker.Value.Month, DatePicker.Value.Day, TimePicker2.Value.Hour, TimePicker2.Value.Minute, TimePicker2.Value.Second)
+            If myQso.DATAUTC_OFF < myQso.DATAUTC_ON Then myQso.DATAUTC_OFF = myQso.DATAUTC_OFF.AddDays(1)
             myQso.MODO = CmbModo.Text
             myQso.BANDA = CmbBanda.Text
             myQso.QTH = TextQth.Text

@@ -49,18 +49,19 @@ Partial Public Class FormQSO
             newqso.CALLSIGN = TextCall.Text.Trim
             newqso.CALLSIGN2 = String.Empty
             ' Both ON and OFF take their date from DatePicker and only the time from each picker.
-            ' For ON 23:59:30 and OFF 00:00:30, OFF becomes 00:00:30 on the same day.
+            ' For ON 23:59:30 and OFF 00:00:30, OFF becomes 00:00:30 on the next day.
             newqso.DATAUTC_ON = New Date(DatePicker.Value.Year, DatePicker.Value.Month, DatePicker.Value.Day _
                                          , TimePicker.Value.Hour, TimePicker.Value.Minute, TimePicker.Value.Second)
             newqso.DATAUTC_OFF = New Date(DatePicker.Value.Year, DatePicker.Value.Month, DatePicker.Value.Day _
                                           , TimePicker2.Value.Hour, TimePicker2.Value.Minute, TimePicker2.Value.Second)
+            If newqso.DATAUTC_OFF < newqso.DATAUTC_ON Then newqso.DATAUTC_OFF = newqso.DATAUTC_OFF.AddDays(1)
             newqso.MODO = CmbModo.Text
             newqso.BANDA = CmbBanda.Text
             newqso.QTH = TextQth.Text.Trim
             newqso.DXCC = LblCountry.Text.Trim
             newqso.WAC = LblCO.Text.Trim
             ' Both zone fields must hold whole numbers in Short range. Otherwise CShort throws,
-            ' and the outer Catch drops the whole save with no message.
+            ' and the outer Catch drops the whole save with a message.
             newqso.WAZ = CShort(TxtCQ.Text.Trim)
             newqso.ITU = CShort(TxtItu.Text.Trim)
             newqso.NAMEOM = TextNameOM.Text.Trim
@@ -223,7 +224,7 @@ Partial Public Class FormQSO
             If FStatusCALL IsNot Nothing Then FStatusCALL.GridQso.Rows.Clear()
             If FStatusDXCC IsNot Nothing Then FStatusDXCC.VarDxcc = 0 : FStatusDXCC.Text = ""
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
 

@@ -316,8 +316,9 @@ Partial Public Class FormSwl
             Dim result = BBL.ObjDxcc.GetDXCC_Info(TextCall.Text, DatePicker.Value.Date)
 
             ' The chosen line is split on "|" and its first field is matched to COUNTRY; if
-            ' nothing matches, nDxcc keeps its previous value and the function still returns True.
+            ' nothing matches, the function returns False.
             If result.Count > 1 Then
+                Dim bFound As Boolean = False
                 Dim f As New FormResult
                 f.LblHeader.Text = "Multi DXCC Results for > " & TextCall.Text
                 f.LoadResult(result)
@@ -327,10 +328,12 @@ Partial Public Class FormSwl
                     Application.DoEvents()
                     If COUNTRIES.COUNTRY = arrResult(0) Then
                         nDxcc = COUNTRIES
+                        bFound = True
                         Exit For
                     End If
                 Next
                 f.Dispose()
+                If Not bFound Then Exit Function
             Else
                 If result.Count = 1 Then
                     nDxcc = result(0)
@@ -431,10 +434,11 @@ Partial Public Class FormSwl
 
             objQso.CALLSIGN = TextCall.Text
             objQso.CALLSIGN2 = TextCall2.Text
-            ' Both times take their date from DatePicker, so a start of 23:50 and an end of 00:10
-            ' are stored on the same day, with the end before the start.
+            ' Both times take their date from DatePicker; an end time earlier than the start time
+            ' is moved to the next day.
             objQso.DATAUTC_ON = New Date(DatePicker.Value.Year, DatePicker.Value.Month, DatePicker.Value.Day, TimePicker.Value.Hour, TimePicker.Value.Minute, TimePicker.Value.Second)
             objQso.DATAUTC_OFF = New Date(DatePicker.Value.Year, DatePicker.Value.Month, DatePicker.Value.Day, TimePicker2.Value.Hour, TimePicker2.Value.Minute, TimePicker2.Value.Second)
+            If objQso.DATAUTC_OFF < objQso.DATAUTC_ON Then objQso.DATAUTC_OFF = objQso.DATAUTC_OFF.AddDays(1)
             objQso.MODO = CmbModo.Text
             objQso.BANDA = CmbBanda.Text
             objQso.QTH = TextQth.Text.Trim
@@ -561,7 +565,8 @@ Partial Public Class FormSwl
             End If
 
         Catch ex As Exception
-            ' Any failure returns False without a message.
+            ' Any failure shows its message and returns False.
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             Return False
         End Try
 
