@@ -465,7 +465,7 @@ Partial Public Class FormSwl
             If TextFreq.Text.Contains(".") Then
                 Dim ParteIntera As String = TextFreq.Text.Substring(0, TextFreq.Text.IndexOf("."))
                 Dim ParteInteraOther As String = FromBandToFreq.Substring(0, FromBandToFreq.IndexOf("."))
-                If ParteIntera <> ParteInteraOther Then
+                If ParteIntera <> ParteInteraOther And freqOk = False Then
                     TextFreq.Text = FromBandToFreq
                     ' The per-band default from the ini file is used only for a new contact, never
                     ' when editing a saved one.
@@ -538,7 +538,7 @@ Partial Public Class FormSwl
     Private Function ConvertiFrequenza(parFreq As Long) As String
         Try
             Dim valorePrnt As String = ""
-            Dim freq As Single = parFreq / 1000000
+            Dim freq As Double = parFreq / 1000000
             If freq > 0 Then
                 valorePrnt = Format(freq, "#0.0000").Replace(",", ".")
             End If
@@ -553,7 +553,7 @@ Partial Public Class FormSwl
         If chkWsjtx.Checked Then
             AvviaWsjtx()
             ' The ini flag records whether the WSJT-X link is on.
-            ScriviFileIniBBlogger("WSJT_I", "WSJT-X", "1")
+            ScriviFileIniBBlogger("WSJT_I", "WSJT-X", If(chkWsjtx.Checked, "1", "0"))
         Else
             FermaWsjtx()
             ScriviFileIniBBlogger("WSJT_I", "WSJT-X", "0")
