@@ -98,7 +98,7 @@ Partial Public Class FormSwl
     ''' </summary>
     Private Sub txtRtrUDP_Leave(sender As Object, e As EventArgs) Handles txtRtrUDP.Leave
         Dim Valore As String = txtRtrUDP.Text
-        If IsNumeric(Valore) Then
+        If IsNumeric(Valore) AndAlso CDbl(Valore) >= 0 AndAlso CDbl(Valore) <= 65535 Then
             ScriviFileIniBBlogger("Rotator", "Port", Valore)
         End If
     End Sub
