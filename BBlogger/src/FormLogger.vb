@@ -81,6 +81,7 @@ Partial Public Class FormLogger
     ''' destroyed, not on a cancellable close.
     ''' </summary>
     Private Sub FormLogger_HandleDestroyed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.HandleDestroyed
+        If Me.RecreatingHandle Then Exit Sub
         SalvaLogColumnsWidth()
         BBL.CloseDBLog()
     End Sub

@@ -51,6 +51,7 @@ Partial Public Class UCLogger
     ''' Widths are read from the grid, so they are saved before the database is closed.
     ''' </summary>
     Private Sub UCLogger_HandleDestroyed(sender As Object, e As EventArgs) Handles Me.HandleDestroyed
+        If Me.RecreatingHandle Then Exit Sub
         SalvaLogColumnsWidth()
 
         BBL.CloseDBLog()

@@ -3,9 +3,11 @@ Partial Public Class UCbbterm
 
     ''' <summary>
     ''' HandleDestroyed also fires when Windows Forms re-creates the window handle, not only on
-    ''' close, so the settings are written and the event raised every time that happens.
+    ''' close, so that case is skipped: the settings are written and the event raised only when
+    ''' the handle is really destroyed.
     ''' </summary>
     Private Sub FormTerm_HandleDestroyed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.HandleDestroyed
+        If Me.RecreatingHandle Then Exit Sub
         Try
             ' All six keys go to the MainConfiguration section. Each value is the control's
             ' current text, passed on without validation.
