@@ -532,9 +532,9 @@ Partial Public Class UCbbterm
         Try
             Dim pttline As Byte
             Dim tt1 As String = "", tt2 As String = ""
-            ' CShort throws on an empty or missing entry. The catch then skips every setting after
-            ' this line, including the sound card, gain, auto-CQ delay and PTT lines.
-            ComAlwaysOpen = CShort(LeggeFileIniBBTerm("MainConfiguration", "ComPortOpen"))
+            ' An empty or missing entry reads as 0, so the port is treated as not always open and
+            ' the settings after this line are still applied.
+            ComAlwaysOpen = CShort(Val(LeggeFileIniBBTerm("MainConfiguration", "ComPortOpen")))
             If ComAlwaysOpen = 1 Then
                 tt1 = LeggeFileIniBBTerm("MainConfiguration", "Comport")
                 If tt1 <> "" Then
