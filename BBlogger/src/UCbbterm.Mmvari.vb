@@ -119,7 +119,7 @@ Partial Public Class UCbbterm
             Next
             AlreadyConnected()
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "BBTerm", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
         ' This runs outside the Try, so the waterfall is re-centred even when the mode setup threw
         ' part-way.
