@@ -26,7 +26,7 @@ Partial Public Class FormTerm
             varQSO.QSLs = CmbQslS.Text
             BBL.InviaSpotQso(varQSO, True, True)
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -43,9 +43,9 @@ Partial Public Class FormTerm
                 Else
                     varQSO.MODO = CmbMode.Text
                 End If
-                ' Here the frequency is the dial frequency alone, without the receive carrier that
-                ' the double-click path adds.
-                varQSO.FREQ = BBL.FrequencyToString(Val((XMMVView.dwFreqHz)) / 1000000)
+                ' Here the frequency is the dial frequency plus the receive carrier, as in the
+                ' double-click path.
+                varQSO.FREQ = BBL.FrequencyToString((MMVARI.wRxCarrier(0) + XMMVView.dwFreqHz) / 1000000)
                 varQSO.COMMENT = TextCOMMENT.Text
                 varQSO.QSLs = CmbQslS.Text
                 BBL.InviaSpotQso(varQSO, False, True)
