@@ -162,7 +162,7 @@ Partial Public Class ServerWebHttp
                         WriteResponse(response, cancelResponse, "application/json")
                     Catch ex As Exception
                         response.StatusCode = 500
-                        WriteResponse(response, "{""success"":false,""error"":""" & ex.Message & """}", "application/json")
+                        WriteResponse(response, JsonConvert.SerializeObject(New With {.success = False, .error = ex.Message}), "application/json")
                     End Try
 
                 Case "/import-adif-settings"
@@ -180,7 +180,7 @@ Partial Public Class ServerWebHttp
                         WriteResponse(response, json, "application/json")
                     Catch ex As Exception
                         response.StatusCode = 500
-                        WriteResponse(response, "{""error"":""" & ex.Message & """}", "application/json")
+                        WriteResponse(response, JsonConvert.SerializeObject(New With {.error = ex.Message}), "application/json")
                     End Try
 
                 Case "/check-import-status"
@@ -375,6 +375,11 @@ Partial Public Class ServerWebHttp
 
 #Region "Gestione Log dei QSO"
                 Case "/qso"
+                    If Not IsSessionValid(request) Then
+                        response.StatusCode = 401
+                        WriteResponse(response, "{""error"":""Unauthorized""}", "application/json")
+                        Return
+                    End If
                     'ricevuto il DELETE il cui invio è attivato da elimina qso, un pulsante nella tabella dei qso
                     If request.HttpMethod = "DELETE" Then
                         Dim qsoId As String = request.QueryString("id")
@@ -512,7 +517,7 @@ Partial Public Class ServerWebHttp
 
                         Catch ex As Exception
                             response.StatusCode = 500
-                            WriteResponse(response, "{""error"":""" & ex.Message.Replace("""", "'") & """}", "application/json")
+                            WriteResponse(response, JsonConvert.SerializeObject(New With {.error = ex.Message}), "application/json")
                         End Try
                     End If
 
@@ -562,7 +567,7 @@ Partial Public Class ServerWebHttp
                             End If
                         Catch ex As Exception
                             response.StatusCode = 500
-                            WriteResponse(response, "{""error"":""" & ex.Message.Replace("""", "'") & """}", "application/json")
+                            WriteResponse(response, JsonConvert.SerializeObject(New With {.error = ex.Message}), "application/json")
                         End Try
                     Else
                         response.StatusCode = 405 ' Method Not Allowed per richieste non POST
@@ -906,7 +911,8 @@ Partial Public Class ServerWebHttp
                                     deletedCount += 1
                                 End If
                             Catch ex As Exception
-                                ' Ignora gli errori di cancellazione
+                                ' Propaga l'errore di cancellazione
+                                Throw
                             End Try
                         Next
 
@@ -1287,7 +1293,7 @@ Partial Public Class ServerWebHttp
 
                         Catch ex As Exception
                             response.StatusCode = 500
-                            WriteResponse(response, "{""error"":""" & ex.Message.Replace("""", "'") & """}", "application/json")
+                            WriteResponse(response, JsonConvert.SerializeObject(New With {.error = ex.Message}), "application/json")
                         End Try
                     Else
                         response.StatusCode = 405
@@ -1312,7 +1318,7 @@ Partial Public Class ServerWebHttp
 
                     Catch ex As Exception
                         response.StatusCode = 500
-                        WriteResponse(response, "{""error"":""" & ex.Message.Replace("""", "'") & """}", "application/json")
+                        WriteResponse(response, JsonConvert.SerializeObject(New With {.error = ex.Message}), "application/json")
                     End Try
                 Case "/get-eqsl-message"
                     'Legge dal file di configurazione il messaggio che verrà inviato a eQSL
