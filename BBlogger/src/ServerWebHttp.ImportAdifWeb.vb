@@ -50,7 +50,11 @@ Partial Public Class ServerWebHttp
 
             ' Upper-casing makes tag matching case-insensitive but also upper-cases every value,
             ' including comments, names and QTH.
-            AdifString = objread.ReadToEnd().ToUpper()
+            Try
+                AdifString = objread.ReadToEnd().ToUpper()
+            Finally
+                objread.Close()
+            End Try
 
             ErrMsgTemp = BBL.NomeAdif(AdifString)
             'Check HRD swl log
@@ -59,9 +63,9 @@ Partial Public Class ServerWebHttp
             End If
             ErrMsgTemp = String.Empty
 
-            ' Everything up to and including <EOH> (5 characters) is dropped; nothing in the
-            ' header is read after this.
-            AdifString = AdifString.Substring(AdifString.IndexOf("<EOH>") + 5)
+            ' When a header is present, everything up to and including <EOH> (5 characters) is
+            ' dropped; nothing in the header is read after this.
+            If AdifString.Contains("<EOH>") Then AdifString = AdifString.Substring(AdifString.IndexOf("<EOH>") + 5)
             Dim SplAdif() As String = Nothing
             Dim mySplAdif() As String = AdifString.Split(New String() {"<EOR>"}, StringSplitOptions.RemoveEmptyEntries)
 
@@ -349,9 +353,9 @@ Partial Public Class ServerWebHttp
                             ' absent.
                             rec.FREQ = BBL.FrequencyToString(CStr(BBL.BandToFrequency(rec.BANDA, rec.MODO) / 1000))
                         ElseIf rec.BANDA = "" And rec.FREQ <> "" Then
-                            ' CSng is culture-sensitive; the dot is swapped for a comma so the
-                            ' value parses under a comma-decimal culture.
-                            rec.BANDA = BBL.FreqToBand(CSng(rec.FREQ.Replace(".", ",")))
+                            ' Any comma is swapped for a dot and the value is parsed with the
+                            ' invariant culture, so it reads the same under every culture.
+                            rec.BANDA = BBL.FreqToBand(Single.Parse(rec.FREQ.Replace(",", "."), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture))
                         End If
 
                         ' "0" or a missing report defaults to 59 for SSB, AM and FM and to 599 for
@@ -439,6 +443,7 @@ Partial Public Class ServerWebHttp
                         End If
 
                     Catch exa As Exception
+                        ErrorMessages.Add("Qso Error FREQ or BAND: " & rec.CALLSIGN & " - " & exa.Message)
                         Continue For
                     End Try
                     ErrMsgTemp = ""
@@ -594,8 +599,9 @@ Partial Public Class ServerWebHttp
             ' zero counts even if some records were already written.
             result.QsoUpdated = UpdateQso
             result.QsoSkipped = SkippedDuped
+            ErrorMessages.InsertRange(0, result.ErrorMessages)
             result.ErrorMessages = ErrorMessages
-            result.Success = True
+            If Not cancellationToken.IsCancellationRequested OrElse ix >= numQso Then result.Success = True
             result.TotalRecords = numQso
 
             ' Update progress: Completed
