@@ -103,6 +103,7 @@ Partial Public Class ServerWebHttp
         Me.AuthPassword = password
         _startUpEvent = New ManualResetEvent(False) ' Crea l'evento
         _startUpError = String.Empty ' Resetta l'error
+        Dim avviato As Boolean
 
         listenerAttivo = True
         listenerThread = New Thread(AddressOf StartHttpListener)
@@ -111,7 +112,13 @@ Partial Public Class ServerWebHttp
 
         ' Start succeeds only if the listener thread signals within 5 seconds and reports no
         ' error; on timeout the thread keeps running without being waited for.
-        If _startUpEvent.WaitOne(5000) AndAlso String.IsNullOrEmpty(_startUpError) Then
+        avviato = _startUpEvent.WaitOne(5000)
+        If avviato Then
+            ' Pulisci l'evento: il thread lo ha già segnalato
+            _startUpEvent.Dispose()
+            _startUpEvent = Nothing
+        End If
+        If avviato AndAlso String.IsNullOrEmpty(_startUpError) Then
             GeneraEventi()
             UCLogger.SettabWebAttivo(True)
             Return True
@@ -131,8 +138,8 @@ Partial Public Class ServerWebHttp
     End Function
 
     ''' <summary>
-    ''' Stop never removes these handlers, so each successful Start adds one more subscription to
-    ''' every event.
+    ''' Stop removes these handlers through RimuoviEventi, so each successful Start adds a single
+    ''' subscription to every event.
     ''' </summary>
     Sub GeneraEventi()
         AddHandler Deleterecord, AddressOf ModuleGlobal.MyLogger.deleteRecordContestual
@@ -158,11 +165,25 @@ Partial Public Class ServerWebHttp
         AddHandler AggiornaLotwQslInviata, AddressOf ModuleGlobal.MyLogger.RefreshLogAfterChangeLotwQslTx
     End Sub
 
+    Private Sub RimuoviEventi()
+        RemoveHandler Deleterecord, AddressOf ModuleGlobal.MyLogger.deleteRecordContestual
+        RemoveHandler ModuleGlobal.MyLogger.AggiornaGrigliaWeb, AddressOf AggiornaGrigliaWeb
+        RemoveHandler Aggiornarecord, AddressOf ModuleGlobal.MyLogger.RefreshLogAfterChange
+        RemoveHandler RefreshLogAfterQslSend, AddressOf ModuleGlobal.MyLogger.RefreshLogAfterQslViaEmail
+        RemoveHandler AggiornaQslRicevuta, AddressOf ModuleGlobal.MyLogger.RefreshLogAfterChangeQslRx
+        RemoveHandler AggiornaQslInviata, AddressOf ModuleGlobal.MyLogger.RefreshLogAfterChangeQslTx
+        RemoveHandler AggiornaeQslRicevuta, AddressOf ModuleGlobal.MyLogger.RefreshLogAfterChangeEQslRx
+        RemoveHandler AggiornaeQslInviata, AddressOf ModuleGlobal.MyLogger.RefreshLogAfterChangeEQslTx
+        RemoveHandler AggiornaLotwQslRicevuta, AddressOf ModuleGlobal.MyLogger.RefreshLogAfterChangeLotwQslRx
+        RemoveHandler AggiornaLotwQslInviata, AddressOf ModuleGlobal.MyLogger.RefreshLogAfterChangeLotwQslTx
+    End Sub
+
 
 
     Public Sub [Stop]()
         listenerAttivo = False
         UCLogger.SettabWebAttivo(False)
+        If ModuleGlobal.MyLogger IsNot Nothing Then RimuoviEventi()
 
 
         ' --- Cancella tutti i token di import quando si stoppa il server ---
@@ -239,11 +260,6 @@ Partial Public Class ServerWebHttp
             End If
         Finally
             listener?.Close()
-            ' Pulisci l'evento
-            If _startUpEvent IsNot Nothing Then
-                _startUpEvent.Dispose()
-                _startUpEvent = Nothing
-            End If
         End Try
     End Sub
 
