@@ -48,7 +48,7 @@ Partial Public Class UCLogger
             Try : GridLog.Rows(p).Cells("QTH").Value = qso.QTH : Catch ex As Exception : End Try
             Try : GridLog.Rows(p).Cells("COMMENT").Value = qso.COMMENT : Catch ex As Exception : End Try
             Try : GridLog.Rows(p).Cells("QSL_MANAGER").Value = qso.QSL_MANAGER : Catch ex As Exception : End Try
-            Try : GridLog.Rows(p).Cells("LOCATOR").Value = qso.LOCATOR : Catch ex As Exception : End Try
+            Try : GridLog.Rows(p).Cells("WWL").Value = qso.LOCATOR : Catch ex As Exception : End Try
             Try : GridLog.Rows(p).Cells("PROP").Value = qso.PROPAGAZIONE : Catch ex As Exception : End Try
             Try : GridLog.Rows(p).Cells("QRB").Value = qso.QRB : Catch ex As Exception : End Try
             Try : GridLog.Rows(p).Cells("FREQ").Value = qso.FREQ : Catch ex As Exception : End Try
@@ -167,8 +167,8 @@ Partial Public Class UCLogger
             mytable = GridLog.DataSource
             mytable.Rows.Add(myarray)
 
-            ' Sorting descending by DATA1 puts the newest contact at row 0, which the selection
-            ' and scroll below depend on.
+            ' Sorting descending by DATA1 orders the contacts by start time; the selection and
+            ' scroll below locate the new contact by its ID.
             GridLog.Sort(GridLog.Columns("DATA1"), System.ComponentModel.ListSortDirection.Descending)
 
             UpdateStatusBar()
@@ -180,10 +180,12 @@ Partial Public Class UCLogger
             End If
             GridLog.MultiSelect = False
             GridLog.MultiSelect = True
-            ' Row 0 is the newest contact after the sort above.
-            GridLog.Rows(0).Selected = True
+            ' The new contact's row is found by ID after the sort above, which selected row 0.
+            GridLog.ClearSelection()
+            Dim p As Integer = RicercaTrovata(qso.ID)
+            GridLog.Rows(p).Selected = True
 
-            GridLog.FirstDisplayedScrollingRowIndex = GridLog.Rows(0).Index
+            GridLog.FirstDisplayedScrollingRowIndex = GridLog.Rows(p).Index
         Catch ex As Exception
 
         End Try
