@@ -176,7 +176,7 @@ Partial Public Class UCLogger
                 ' Single quotes are doubled so the power text stays one SQL string literal, for
                 ' example O'K becomes O''K.
                 MySql = "UPDATE mylog SET pwr='" & Replace(arg, "'", "''") & "' WHERE ID = " & s
-                BBL.ExecSqlOnDBLog(MySql)
+                If BBL.ExecSqlOnDBLog(MySql) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each r As DataGridViewRow In GridLog.Rows
                     ' Only the first row with this ID is patched.
                     If r.Cells(0).Value = s Then
@@ -192,7 +192,7 @@ Partial Public Class UCLogger
                 Next
             Next
         Catch ex As Exception
-
+            MsgBox(ex.Message, vbExclamation)
         End Try
 
         ' MultiSelect ends as True whatever its value was before.
@@ -214,7 +214,7 @@ Partial Public Class UCLogger
         Try
             For Each s As Integer In myArray
                 MySql = "UPDATE mylog SET freq='" & Replace(Myfreq, "'", "''") & "' WHERE ID = " & s
-                BBL.ExecSqlOnDBLog(MySql)
+                If BBL.ExecSqlOnDBLog(MySql) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each r As DataGridViewRow In GridLog.Rows
                     If r.Cells(0).Value = s Then
                         Try
@@ -244,7 +244,7 @@ Partial Public Class UCLogger
         Try
             For Each s As Integer In myArray
                 MySql = "UPDATE mylog SET qsl_manager=" & CTsql(arg) & " WHERE ID = " & s
-                BBL.ExecSqlOnDBLog(MySql)
+                If BBL.ExecSqlOnDBLog(MySql) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each r As DataGridViewRow In GridLog.Rows
                     If r.Cells(0).Value = s Then
                         Try
@@ -275,7 +275,7 @@ Partial Public Class UCLogger
         Try
             For Each s As Integer In myArray
                 MySql = "UPDATE mylog SET MYLOCATOR=" & CTsql(arg) & " WHERE ID = " & s
-                BBL.ExecSqlOnDBLog(MySql)
+                If BBL.ExecSqlOnDBLog(MySql) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each r As DataGridViewRow In GridLog.Rows
                     If r.Cells(0).Value = s Then
                         Try
@@ -305,7 +305,7 @@ Partial Public Class UCLogger
         Try
             For Each s As Integer In myArray
                 MySql = "UPDATE mylog SET OPERATOR=" & CTsql(arg) & " WHERE ID = " & s
-                BBL.ExecSqlOnDBLog(MySql)
+                If BBL.ExecSqlOnDBLog(MySql) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each r As DataGridViewRow In GridLog.Rows
                     If r.Cells(0).Value = s Then
                         Try
@@ -336,7 +336,7 @@ Partial Public Class UCLogger
         Try
             For Each s As Integer In myArray
                 MySql = "UPDATE mylog SET prop=" & CTsql(arg) & " WHERE ID = " & s
-                BBL.ExecSqlOnDBLog(MySql)
+                If BBL.ExecSqlOnDBLog(MySql) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each r As DataGridViewRow In GridLog.Rows
                     If r.Cells(0).Value = s Then
                         Try
@@ -369,7 +369,7 @@ Partial Public Class UCLogger
         Try
             For Each s As Integer In myArray
                 MySql = "UPDATE mylog SET qsls=" & CTsql(arg) & " WHERE ID = " & s
-                BBL.ExecSqlOnDBLog(MySql)
+                If BBL.ExecSqlOnDBLog(MySql) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each r As DataGridViewRow In GridLog.Rows
                     If r.Cells(0).Value = s Then
                         Try
@@ -414,7 +414,7 @@ Partial Public Class UCLogger
         Try
             For Each s As Integer In myArray
                 MySql = "UPDATE mylog SET qslr=" & CTsql(arg) & " WHERE ID = " & s
-                BBL.ExecSqlOnDBLog(MySql)
+                If BBL.ExecSqlOnDBLog(MySql) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each r As DataGridViewRow In GridLog.Rows
                     If r.Cells(0).Value = s Then
                         Try
@@ -456,7 +456,7 @@ Partial Public Class UCLogger
         Try
             For Each s As Integer In myArray
                 MySql = "UPDATE mylog SET COMMENT=" & CTsql(arg) & " WHERE ID = " & s
-                BBL.ExecSqlOnDBLog(MySql)
+                If BBL.ExecSqlOnDBLog(MySql) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each r As DataGridViewRow In GridLog.Rows
                     If r.Cells(0).Value = s Then
                         Try
@@ -488,7 +488,7 @@ Partial Public Class UCLogger
                 ' Changing the band also blanks the frequency in the same statement, so a
                 ' frequency from the previous band is not kept.
                 MySql = "UPDATE mylog SET banda=" & CTsql(arg) & ",freq='' WHERE ID = " & s
-                BBL.ExecSqlOnDBLog(MySql)
+                If BBL.ExecSqlOnDBLog(MySql) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each r As DataGridViewRow In GridLog.Rows
                     If r.Cells(0).Value = s Then
                         Try
