@@ -20,7 +20,7 @@ Partial Public Class UCLogger
             For Each myid As Integer In vettID
 
                 mysqlu = "UPDATE mylog SET modo=" & CTsql(arg) & " WHERE ID = " & myid
-                BBL.ExecSqlOnDBLog(mysqlu)
+                If BBL.ExecSqlOnDBLog(mysqlu) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each rowselected As DataGridViewRow In GridLog.Rows
                     ' Column 0 holds the record ID. The scan stops at the first row with that ID,
                     ' even when setting the cell fails.
@@ -36,6 +36,7 @@ Partial Public Class UCLogger
             Next
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
         ' Every bulk handler here ends with the same MultiSelect off/on toggle. It runs after the
         ' Try, so multi-selection is turned back on even when an update fails.
@@ -69,6 +70,7 @@ Partial Public Class UCLogger
                 BBL.ExecSqlOnDBLog(mysqlu)
             Next
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
         ' The grid is reloaded from the database after all dates are written, rather than patched
@@ -124,7 +126,7 @@ Partial Public Class UCLogger
                             Catch ex As Exception
                             End Try
                             Try
-                                riga.Cells("locator").Value = RetOM.LOCATOR
+                                riga.Cells("WWL").Value = RetOM.LOCATOR
                             Catch ex As Exception
                             End Try
                         End If
@@ -152,7 +154,7 @@ Partial Public Class UCLogger
             For Each myid As Integer In vettID
 
                 mysqlu = "UPDATE mylog SET rstr=" & CTsql(arg) & " WHERE ID = " & myid
-                BBL.ExecSqlOnDBLog(mysqlu)
+                If BBL.ExecSqlOnDBLog(mysqlu) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each rowselected As DataGridViewRow In GridLog.Rows
                     If rowselected.Cells(0).Value = myid Then
                         Try
@@ -184,7 +186,7 @@ Partial Public Class UCLogger
             For Each myid As Integer In vettID
 
                 mysqlu = "UPDATE mylog SET rsts=" & CTsql(arg) & " WHERE ID = " & myid
-                BBL.ExecSqlOnDBLog(mysqlu)
+                If BBL.ExecSqlOnDBLog(mysqlu) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each rowselected As DataGridViewRow In GridLog.Rows
                     If rowselected.Cells(0).Value = myid Then
                         Try
@@ -338,7 +340,7 @@ Partial Public Class UCLogger
                 For Each riga As DataGridViewRow In GridLog.SelectedRows
                     Application.DoEvents()
                     ' The record is deleted from the database before its row leaves the grid.
-                    BBL.CancellaSingoloQso(CInt(Val(riga.Cells(0).Value)))
+                    If Not BBL.CancellaSingoloQso(CInt(Val(riga.Cells(0).Value))) Then Continue For
                     ' Through the bound row: under Mono, Rows.Remove on a bound grid drops another row and leaves the table.
                     CType(riga.DataBoundItem, DataRowView).Delete()
                 Next
@@ -465,7 +467,7 @@ Partial Public Class UCLogger
         Try
             Dim rigaC As Integer = GridLog.SelectedRows(0).Index
             Dim myID As Integer = GridLog.Rows(rigaC).Cells(0).Value
-            BBL.CancellaSingoloQso(myID)
+            If Not BBL.CancellaSingoloQso(myID) Then Exit Sub
             ' Through the bound row: under Mono, Rows.Remove on a bound grid drops another row and leaves the table.
             CType(GridLog.SelectedRows(0).DataBoundItem, DataRowView).Delete()
 
