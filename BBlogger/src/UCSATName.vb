@@ -8,8 +8,12 @@ Public Class UCSATName
         If Not String.IsNullOrEmpty(filePath) Then
 
 
-            OrdinaESalva()
-            Me.Close()
+            Try
+                OrdinaESalva()
+                Me.Close()
+            Catch ex As Exception
+                MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End Try
         Else
             System.IO.File.WriteAllText(filePath, newText)
             Me.Close()
@@ -30,7 +34,7 @@ Public Class UCSATName
     End Sub
 
     Private Sub OrdinaESalva()
-        ' Any failure is swallowed, so the window still closes when the file cannot be written.
+        ' Any failure is passed to the caller, so the window stays open when the file cannot be written.
         Try
             ' Leggi il contenuto della TextBox
             Dim lines() As String = TextBox1.Text.Split(New String() {Environment.NewLine}, StringSplitOptions.None)
@@ -47,6 +51,7 @@ Public Class UCSATName
 
         Catch ex As Exception
             ' Gestisci eventuali eccezioni
+            Throw
         End Try
     End Sub
 
