@@ -40,9 +40,8 @@ Public Class UCaward
         Try
             If Type = ClassAward.CUSTOMERaward.SCA Then
                 If TxtRefAW.Text <> "" Then
-                    ' With no dash in the text, IndexOf returns -1, Substring throws and the empty
-                    ' Catch swallows it, so ButtonClick is not raised.
-                    refAward = TxtRefAW.Text.Substring(0, TxtRefAW.Text.IndexOf("-"))
+                    ' With no dash in the text, the whole text is sent.
+                    refAward = If(TxtRefAW.Text.Contains("-"), TxtRefAW.Text.Substring(0, TxtRefAW.Text.IndexOf("-")), TxtRefAW.Text)
                 End If
                 RaiseEvent ButtonClick(Type, refAward)
 
@@ -158,37 +157,36 @@ Public Class UCaward
 
     Private Sub TxtRefAW_TextChanged(sender As Object, e As EventArgs) Handles TxtRefAW.TextChanged
         Try
-            ' Assigning trimmed text that differs re-enters this handler once, and that pass finds
-            ' nothing left to trim.
-            TxtRefAW.Text = TxtRefAW.Text.Trim()
+            ' The checks use the trimmed text; the box itself is trimmed on LostFocus.
+            Dim refText As String = TxtRefAW.Text.Trim()
             TxtRefAW.BackColor = Color.White
             ToolTip1.SetToolTip(TxtRefAW, "")
-            If TxtRefAW.Text.Length > 0 Then
+            If refText.Length > 0 Then
                 ' For these types the change is reported only once the length fits the expected
                 ' shape; every other type reports each edit.
                 Select Case Type
                     Case ClassAward.CUSTOMERaward.DAI
-                        If TxtRefAW.Text.Length = 6 Then
+                        If refText.Length = 6 Then
                             'cerco la provin.
-                            RaiseEvent RefCambiata(TxtRefAW.Text, Type)
+                            RaiseEvent RefCambiata(refText, Type)
                         End If
                     Case ClassAward.CUSTOMERaward.DAIN
-                        If TxtRefAW.Text.Length > 7 Then
+                        If refText.Length > 7 Then
                             '  cerco la provin.
-                            RaiseEvent RefCambiata(TxtRefAW.Text, Type)
+                            RaiseEvent RefCambiata(refText, Type)
                         End If
                     Case ClassAward.CUSTOMERaward.DCI
-                        If TxtRefAW.Text.Length = 9 Then
-                            RaiseEvent RefCambiata(TxtRefAW.Text, Type)
+                        If refText.Length = 9 Then
+                            RaiseEvent RefCambiata(refText, Type)
                         End If
                     Case ClassAward.CUSTOMERaward.DCIN
-                        If TxtRefAW.Text.Length = 10 Then
-                            RaiseEvent RefCambiata(TxtRefAW.Text, Type)
+                        If refText.Length = 10 Then
+                            RaiseEvent RefCambiata(refText, Type)
                         End If
                     Case ClassAward.CUSTOMERaward.DCE, ClassAward.CUSTOMERaward.DCS
-                        RaiseEvent RefCambiata(TxtRefAW.Text, Type)
+                        RaiseEvent RefCambiata(refText, Type)
                     Case Else
-                        RaiseEvent RefCambiata(TxtRefAW.Text, Type)
+                        RaiseEvent RefCambiata(refText, Type)
                 End Select
             End If
         Catch ex As Exception

@@ -27,8 +27,9 @@ Partial Public Class UCvariAwards
             ' the later one in panel order decides the field.
             For Each Ctr As UCaward In FlowAW.Controls
                 ' An empty box counts as "nothing entered", and the matching field on the contact
-                ' is not touched, so a value already on ParQso survives. Text made only of spaces
-                ' is not empty here, so it goes through the check and is stored as typed.
+                ' is not touched, so a value already on ParQso survives. The text is trimmed first,
+                ' as the box is trimmed only when it loses the focus.
+                Ctr.TxtRefAW.Text = Ctr.TxtRefAW.Text.Trim()
                 If Ctr.TxtRefAW.Text <> "" Then
                     ' Most cases pass the enum member name from Type.ToString as the key for
                     ' AwardIsValid. Renaming a CUSTOMERaward member therefore changes the key that

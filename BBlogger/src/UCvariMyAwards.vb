@@ -138,7 +138,7 @@ Public Class UCvariMyAwards
                 MyAw.AWD_GRANT = "N"
                 MyAw.AWD_DESCR = ""
                 MyAw.AWD_DXCC = ""
-                MyAw.AWD_REF = ControlAwrd.TxtRefAW.Text
+                MyAw.AWD_REF = ControlAwrd.TxtRefAW.Text.Trim()
                 ParQso.REF_MyAWD.Add(MyAw)
             Next
         Catch ex As Exception
