@@ -129,7 +129,7 @@ Partial Public Class UCbbterm
 
             BBL.InviaSpotQso(varQSO, True, True)
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -146,7 +146,7 @@ Partial Public Class UCbbterm
                     varQSO.MODO = CmbMode.Text
                 End If
 
-                Dim FreqVal As String = Val(XMMVView.dwFreqHz) / 1000000
+                Dim FreqVal As String = (MMVARI.wRxCarrier(0) + Val(XMMVView.dwFreqHz)) / 1000000
                 varQSO.FREQ = BBL.FrequencyToString(FreqVal)       'MHz
                 varQSO.COMMENT = TextCOMMENT.Text
                 varQSO.QSLs = CmbQslS.Text
