@@ -38,34 +38,34 @@ Public Class UCbonusAward
         ' VistaLogOM.MYCALL must already hold the operator's call.
         Dim MyInfoOm As ClassBBlogger.InfoCallOm = BBL.GetOwnCallForDxccWpx(VistaLogOM.MYCALL)
         'UK O ACCENTRATE
-        If MyInfoOm.HisWPX.Contains("G") Or
-            MyInfoOm.HisWPX.Contains("M") Or
-            MyInfoOm.HisWPX.Contains("2E") Or
-            MyInfoOm.HisWPX.Contains("GX") Or
-            MyInfoOm.HisWPX.Contains("GJ") Or
-            MyInfoOm.HisWPX.Contains("MJ") Or
-            MyInfoOm.HisWPX.Contains("2J") Or
-            MyInfoOm.HisWPX.Contains("GH") Or
-            MyInfoOm.HisWPX.Contains("GM") Or
-            MyInfoOm.HisWPX.Contains("MM") Or
-            MyInfoOm.HisWPX.Contains("2M") Or
-            MyInfoOm.HisWPX.Contains("GS") Or
-            MyInfoOm.HisWPX.Contains("GW") Or
-            MyInfoOm.HisWPX.Contains("MW") Or
-            MyInfoOm.HisWPX.Contains("2W") Or
-            MyInfoOm.HisWPX.Contains("GC") Or
-            MyInfoOm.HisWPX.Contains("GD") Or
-            MyInfoOm.HisWPX.Contains("MD") Or
-            MyInfoOm.HisWPX.Contains("2D") Or
-            MyInfoOm.HisWPX.Contains("GT") Or
-            MyInfoOm.HisWPX.Contains("GI") Or
-            MyInfoOm.HisWPX.Contains("MI") Or
-            MyInfoOm.HisWPX.Contains("2I") Or
-            MyInfoOm.HisWPX.Contains("GN") Or
-            MyInfoOm.HisWPX.Contains("GU") Or
-            MyInfoOm.HisWPX.Contains("MU") Or
-            MyInfoOm.HisWPX.Contains("2U") Or
-            MyInfoOm.HisWPX.Contains("GP") Then
+        If MyInfoOm.HisWPX.StartsWith("G") Or
+            MyInfoOm.HisWPX.StartsWith("M") Or
+            MyInfoOm.HisWPX.StartsWith("2E") Or
+            MyInfoOm.HisWPX.StartsWith("GX") Or
+            MyInfoOm.HisWPX.StartsWith("GJ") Or
+            MyInfoOm.HisWPX.StartsWith("MJ") Or
+            MyInfoOm.HisWPX.StartsWith("2J") Or
+            MyInfoOm.HisWPX.StartsWith("GH") Or
+            MyInfoOm.HisWPX.StartsWith("GM") Or
+            MyInfoOm.HisWPX.StartsWith("MM") Or
+            MyInfoOm.HisWPX.StartsWith("2M") Or
+            MyInfoOm.HisWPX.StartsWith("GS") Or
+            MyInfoOm.HisWPX.StartsWith("GW") Or
+            MyInfoOm.HisWPX.StartsWith("MW") Or
+            MyInfoOm.HisWPX.StartsWith("2W") Or
+            MyInfoOm.HisWPX.StartsWith("GC") Or
+            MyInfoOm.HisWPX.StartsWith("GD") Or
+            MyInfoOm.HisWPX.StartsWith("MD") Or
+            MyInfoOm.HisWPX.StartsWith("2D") Or
+            MyInfoOm.HisWPX.StartsWith("GT") Or
+            MyInfoOm.HisWPX.StartsWith("GI") Or
+            MyInfoOm.HisWPX.StartsWith("MI") Or
+            MyInfoOm.HisWPX.StartsWith("2I") Or
+            MyInfoOm.HisWPX.StartsWith("GN") Or
+            MyInfoOm.HisWPX.StartsWith("GU") Or
+            MyInfoOm.HisWPX.StartsWith("MU") Or
+            MyInfoOm.HisWPX.StartsWith("2U") Or
+            MyInfoOm.HisWPX.StartsWith("GP") Then
             isUK = True
         End If
         varParBand = ParBand
@@ -123,9 +123,9 @@ Public Class UCbonusAward
             LblSapphire2.Visible = False
 
 
-            ' / is floating-point division and CInt rounds to nearest (ties to even). For example,
-            ' 121 of 242 gives 50 (BASIC), and 145 gives 59.917, which rounds to 60 (BRONZE).
-            PERCENT = CInt(varParBand.TotQslY * 100 / 242)
+            ' / is floating-point division and Math.Floor rounds down. For example,
+            ' 121 of 242 gives 50 (BASIC), and 145 gives 59.917, which stays at 59 (not BRONZE).
+            PERCENT = CInt(Math.Floor(varParBand.TotQslY * 100 / 242))
             ' The tiers are independent Ifs, not ElseIf, so reaching a higher tier also highlights
             ' every lower one. The same holds in every loader below.
             If PERCENT >= 50 Then
