@@ -260,8 +260,8 @@ Partial Public Class UCcluster
                 ' an add, bufferCount points one past the last entry, so the next Up shows the
                 ' newest command. A repeated command leaves bufferCount where it was.
                 If bufferTx.ContainsValue(Partext) = False Then
+                    bufferTx.Add(bufferTx.Count + 1, Partext)
                     bufferCount = bufferTx.Count + 1
-                    bufferTx.Add(bufferCount, Partext)
                 End If
                 TextClusterTX.Clear()
             ElseIf e.KeyCode = Keys.Up Then
@@ -273,13 +273,13 @@ Partial Public Class UCcluster
                     TextClusterTX.SelectionStart = TextClusterTX.Text.Length
                     Exit Sub
                 End If
+                bufferCount -= 1
                 ' Clamps the position to the first entry before reading it.
                 If bufferCount < 1 Then
-                    bufferCount += 1
+                    bufferCount = 1
                 End If
                 TextClusterTX.Text = bufferTx(bufferCount).ToString.Trim
                 TextClusterTX.SelectionStart = TextClusterTX.Text.Length
-                bufferCount += 1
 
             ElseIf e.KeyCode = Keys.Down Then
                 ' Below the first entry: move onto entry 1 and show it.
@@ -289,12 +289,12 @@ Partial Public Class UCcluster
                     TextClusterTX.SelectionStart = TextClusterTX.Text.Length
                     Exit Sub
                 End If
+                bufferCount += 1
                 If bufferCount > bufferTx.Count Then
-                    bufferCount -= 1
+                    bufferCount = bufferTx.Count
                 End If
                 TextClusterTX.Text = bufferTx(bufferCount).ToString.Trim
                 TextClusterTX.SelectionStart = TextClusterTX.Text.Length
-                bufferCount -= 1
             End If
         Catch ex As Exception
             ' Reaching a missing key throws, for example with empty history. The text box is then
