@@ -53,10 +53,12 @@ Partial Public Class UCcluster
 
     ''' <summary>
     ''' Runs when the window handle goes away, so settings are saved and the port released even if
-    ''' the parent never calls a close method. Everything shares one Try, so a failure in
-    ''' SalvaConfig skips closing the port, stopping and raising ClusterChiuso.
+    ''' the parent never calls a close method. SalvaConfig catches its own errors, so a failure
+    ''' there still lets the port close, Stop run and ClusterChiuso be raised. A handle that is only
+    ''' being re-created is skipped.
     ''' </summary>
     Private Sub UCcluster_HandleDestroyed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.HandleDestroyed
+        If Me.RecreatingHandle Then Exit Sub
         Try
             SalvaConfig()
             If RS232 IsNot Nothing Then
@@ -279,8 +281,12 @@ Partial Public Class UCcluster
             CmbHandshake.Items.Add("XON_XOFF_RTS")
             HandShake = LeggeFileIniBBLogger("ClusterConfiguration", "HandShake")
             If HandShake <> "" Then
-                ' A non-numeric value throws here and skips the rest of the loading.
-                CmbHandshake.SelectedIndex = CInt(HandShake)
+                ' A non-numeric value falls back to NONE.
+                Try
+                    CmbHandshake.SelectedIndex = CInt(HandShake)
+                Catch ex As Exception
+                    CmbHandshake.SelectedIndex = 0
+                End Try
             Else
                 CmbHandshake.SelectedIndex = 0
             End If
@@ -342,15 +348,20 @@ Partial Public Class UCcluster
             If FontValue <> "" Then
                 ' Stored as "name#size#style", for example "Consolas#9.75#1" gives Consolas at
                 ' 9.75 points in Bold. CSng uses the current culture, so the size must use that
-                ' culture's decimal separator. Fewer than three parts throws and skips the rest of
-                ' the loading.
+                ' culture's decimal separator. A malformed value keeps the current font.
                 FontParts = FontValue.Split("#"c)
-                TextClusterTX.Font = New Font(FontParts(0), CSng(FontParts(1)), CType(CInt(FontParts(2)), FontStyle), GraphicsUnit.Point)
+                Try
+                    TextClusterTX.Font = New Font(FontParts(0), CSng(FontParts(1)), CType(CInt(FontParts(2)), FontStyle), GraphicsUnit.Point)
+                Catch ex As Exception
+                End Try
             End If
             FontValue = LeggeFileIniBBLogger("ClusterConfiguration", "TextClusterRXFont")
             If FontValue <> "" Then
                 FontParts = FontValue.Split("#"c)
-                TextClusterRX.Font = New Font(FontParts(0), CSng(FontParts(1)), CType(CInt(FontParts(2)), FontStyle), GraphicsUnit.Point)
+                Try
+                    TextClusterRX.Font = New Font(FontParts(0), CSng(FontParts(1)), CType(CInt(FontParts(2)), FontStyle), GraphicsUnit.Point)
+                Catch ex As Exception
+                End Try
             End If
             AssignedToText()
             ' Auto-connection is tried only once MyLogger has been set.
