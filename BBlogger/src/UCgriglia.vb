@@ -536,7 +536,7 @@ Public Class UCgriglia
                     F.ShowDialog()
                     ' Cancelling the picker leaves result Nothing, and nothing in the grid or the
                     ' database changes.
-                    If F.result Is Nothing Then Exit Sub
+                    If F.result Is Nothing Then F.Dispose() : Exit Sub
                     Dim ar() As String
                     ' The picked row comes back as "id|...", and only its first field, the QSO id,
                     ' is used.
@@ -719,7 +719,19 @@ Public Class UCgriglia
                                 ' GetIdQSO on this cell return the new contact.
                                 GridAward.Rows(GridAward.CurrentRow.Index).Cells(colname).Value = iq
 
+                            Else
+                                Exit Sub
                             End If
+
+                        Case ClassAward.tipoAward.CUSTOMIZE
+                            GridAward.Rows(GridAward.CurrentRow.Index).Cells(GridAward.CurrentCell.OwningColumn.Name).Style.BackColor = Color.Cyan
+                            Dim My_Award As New ClassBBlogger.MY_AWARD
+                            My_Award.AWD_REF = GridAward.Rows(GridAward.CurrentRow.Index).Cells("ref").Value
+                            My_Award.AWD_NAME = nAwardName
+                            My_Award.AWD_GRANT = "A"
+                            BBL.SetCreditOnTableMyAWD(My_Award, iq)
+                            GridAward.CurrentCell.Value = QSo.CALLSIGN
+                            GridAward.Rows(GridAward.CurrentRow.Index).Cells(colname).Value = iq
 
                         Case Else
                             GridAward.Rows(GridAward.CurrentRow.Index).Cells(GridAward.CurrentCell.OwningColumn.Name).Style.BackColor = Color.Cyan
@@ -734,7 +746,15 @@ Public Class UCgriglia
                     ' credit.
                     If iq <> iqorgnal Then
 
-                        BBL.SetCreditOnTableAWD(nAward.ToString, iqorgnal, "N", "", True)
+                        If nAward = ClassAward.tipoAward.CUSTOMIZE Then
+                            Dim My_Award As New ClassBBlogger.MY_AWARD
+                            My_Award.AWD_REF = GridAward.Rows(GridAward.CurrentRow.Index).Cells("ref").Value
+                            My_Award.AWD_NAME = nAwardName
+                            My_Award.AWD_GRANT = "N"
+                            BBL.SetCreditOnTableMyAWD(My_Award, iqorgnal)
+                        Else
+                            BBL.SetCreditOnTableAWD(nAward.ToString, iqorgnal, "N", "", True)
+                        End If
 
                     End If
                     QSo = Nothing
@@ -787,6 +807,7 @@ Public Class UCgriglia
                         Case "23cm" : c = "ID230"
                         Case "33cm" : c = "ID330"
                         Case "13cm" : c = "ID130"
+                        Case "9cm" : c = "ID900"
                         Case "6cm" : c = "ID600"
                         Case "3cm" : c = "ID300"
                         Case "12mm" : c = "ID1200"
