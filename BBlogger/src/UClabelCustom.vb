@@ -44,6 +44,7 @@ Public Class UClabelCustom
     Private Sub MenuElimina_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuElimina.Click
         Try
             Me.Controls.Remove(obj)
+            obj.Dispose()
         Catch ex As Exception
         End Try
     End Sub
@@ -61,7 +62,7 @@ Public Class UClabelCustom
         obj = sender
         ' Attaches the edit menu to whichever field was pressed.
         obj.ContextMenuStrip = MenuModifica
-        MenuModifica.Show()
+        MenuModifica.Show(Control.MousePosition)
     End Sub
     Private Sub Obj_Click(ByVal sender As System.Windows.Forms.Control)
         Dim Contr As Control
