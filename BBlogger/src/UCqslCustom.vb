@@ -40,20 +40,21 @@ Public Class UCqslCustom
 
     Private Sub MenuChangeImage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuChangeImage.Click
         Try
-            Dim op As New OpenFileDialog
-            Dim filename As String = String.Empty
-            If obj.ImageLocation IsNot Nothing Then
-                op.InitialDirectory = obj.ImageLocation
-            Else
-                op.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyPictures
-            End If
+            Using op As New OpenFileDialog
+                Dim filename As String = String.Empty
+                If obj.ImageLocation IsNot Nothing Then
+                    op.InitialDirectory = System.IO.Path.GetDirectoryName(obj.ImageLocation)
+                Else
+                    op.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyPictures
+                End If
 
-            If op.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                filename = op.FileName
-            End If
-            ' A cancelled dialog leaves the name empty and the current image unchanged.
-            If filename = String.Empty Then Exit Sub
-            obj.ImageLocation = filename
+                If op.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                    filename = op.FileName
+                End If
+                ' A cancelled dialog leaves the name empty and the current image unchanged.
+                If filename = String.Empty Then Exit Sub
+                obj.ImageLocation = filename
+            End Using
         Catch ex As Exception
 
         End Try
@@ -61,6 +62,7 @@ Public Class UCqslCustom
     Private Sub MenuElimina_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuElimina.Click
         Try
             Me.PanelQsl.Controls.Remove(obj)
+            obj.Dispose()
         Catch ex As Exception
 
         End Try
@@ -88,7 +90,7 @@ Public Class UCqslCustom
                 Me.MenuFont.Visible = False
                 Me.MenuChangeImage.Visible = True
         End Select
-        Me.MenuModifica.Show()
+        Me.MenuModifica.Show(Control.MousePosition)
     End Sub
 
 
