@@ -219,8 +219,9 @@ Public Class UCqslHorOMxSwl
 
     Private Sub MenuElimina_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuElimina.Click
         Try
-            ' The control is only detached from the panel; its field still refers to it.
+            ' The control is detached from the panel and disposed; its field still refers to it.
             PanelQsl.Controls.Remove(obj)
+            obj.Dispose()
         Catch ex As Exception
 
         End Try
@@ -228,52 +229,53 @@ Public Class UCqslHorOMxSwl
 
     Private Sub MenuChangeImage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuChangeImage.Click
         Try
-            Dim OFD As New OpenFileDialog
-            Dim Fn As String = String.Empty
+            Using OFD As New OpenFileDialog
+                Dim Fn As String = String.Empty
 
-            If obj.name = "PictLogo" Then
+                If obj.name = "PictLogo" Then
 
-                If PictLogo.ImageLocation IsNot Nothing Then
-                    OFD.InitialDirectory = PictLogo.ImageLocation
-                Else
-                    OFD.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyPictures
+                    If PictLogo.ImageLocation IsNot Nothing Then
+                        OFD.InitialDirectory = System.IO.Path.GetDirectoryName(PictLogo.ImageLocation)
+                    Else
+                        OFD.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyPictures
+                    End If
+
+                    If OFD.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                        Fn = OFD.FileName
+                    End If
+
+                    ' Fn is still empty when the dialog is not confirmed, which leaves the current
+                    ' image in place.
+                    If Fn = String.Empty Then
+                        Exit Sub
+                    End If
+
+                    ' Loads the image from the chosen file in place of the one embedded by the
+                    ' designer.
+                    PictLogo.ImageLocation = Fn
+
                 End If
 
-                If OFD.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                    Fn = OFD.FileName
+                If obj.name = "PictSign" Then
+
+                    If PictSign.ImageLocation IsNot Nothing Then
+                        OFD.InitialDirectory = System.IO.Path.GetDirectoryName(PictSign.ImageLocation)
+                    Else
+                        OFD.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyPictures
+                    End If
+
+                    If OFD.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                        Fn = OFD.FileName
+                    End If
+
+                    If Fn = String.Empty Then
+                        Exit Sub
+                    End If
+
+                    PictSign.ImageLocation = Fn
+
                 End If
-
-                ' Fn is still empty when the dialog is not confirmed, which leaves the current
-                ' image in place.
-                If Fn = String.Empty Then
-                    Exit Sub
-                End If
-
-                ' Loads the image from the chosen file in place of the one embedded by the
-                ' designer.
-                PictLogo.ImageLocation = Fn
-
-            End If
-
-            If obj.name = "PictSign" Then
-
-                If PictSign.ImageLocation IsNot Nothing Then
-                    OFD.InitialDirectory = PictSign.ImageLocation
-                Else
-                    OFD.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyPictures
-                End If
-
-                If OFD.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                    Fn = OFD.FileName
-                End If
-
-                If Fn = String.Empty Then
-                    Exit Sub
-                End If
-
-                PictSign.ImageLocation = Fn
-
-            End If
+            End Using
 
 
         Catch ex As Exception
@@ -283,10 +285,12 @@ Public Class UCqslHorOMxSwl
 
     Private Sub MenuTestoH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuTestoH.Click
         Try
-            ' InputBox returns an empty string on Cancel, so cancelling blanks the header.
+            ' InputBox returns an empty string on Cancel, so an empty answer keeps the header.
             Dim TextQ As String = InputBox(BBL.GetResource("String27"))
             With TableQso
-                .Columns("colnote").HeaderText = TextQ
+                If TextQ <> String.Empty Then
+                    .Columns("colnote").HeaderText = TextQ
+                End If
             End With
         Catch ex As Exception
 
