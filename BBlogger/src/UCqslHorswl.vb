@@ -194,9 +194,10 @@ Public Class UCqslHorswl
 
     Private Sub MenuElimina_Click(sender As Object, e As EventArgs) Handles MenuElimina.Click
         Try
-            ' Removes the control from the panel without disposing it. Its handlers and the obj
+            ' Removes the control from the panel and disposes it. Its handlers and the obj
             ' reference stay.
             PanelQsl.Controls.Remove(obj)
+            obj.Dispose()
         Catch ex As Exception
 
         End Try
@@ -205,24 +206,25 @@ Public Class UCqslHorswl
 
     Private Sub MenuChangeImage_Click(sender As Object, e As EventArgs) Handles MenuChangeImage.Click
         Try
-            Dim openPictdDialog As New OpenFileDialog
-            Dim PictPath As String = String.Empty
-            ' The designer image comes from resources, so ImageLocation stays Nothing until a file
-            ' is chosen, and the dialog starts in My Pictures.
-            If PictLogo.ImageLocation IsNot Nothing Then
-                openPictdDialog.InitialDirectory = PictLogo.ImageLocation
-            Else
-                openPictdDialog.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyPictures
-            End If
-            If openPictdDialog.ShowDialog(Me) = DialogResult.OK Then
-                PictPath = openPictdDialog.FileName
-            End If
-            ' PictPath is still empty when the dialog is cancelled.
-            If PictPath = String.Empty Then
-                Exit Sub
-            Else
-                PictLogo.ImageLocation = PictPath
-            End If
+            Using openPictdDialog As New OpenFileDialog
+                Dim PictPath As String = String.Empty
+                ' The designer image comes from resources, so ImageLocation stays Nothing until a
+                ' file is chosen, and the dialog starts in My Pictures.
+                If PictLogo.ImageLocation IsNot Nothing Then
+                    openPictdDialog.InitialDirectory = IO.Path.GetDirectoryName(PictLogo.ImageLocation)
+                Else
+                    openPictdDialog.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyPictures
+                End If
+                If openPictdDialog.ShowDialog(Me) = DialogResult.OK Then
+                    PictPath = openPictdDialog.FileName
+                End If
+                ' PictPath is still empty when the dialog is cancelled.
+                If PictPath = String.Empty Then
+                    Exit Sub
+                Else
+                    PictLogo.ImageLocation = PictPath
+                End If
+            End Using
         Catch ex As Exception
 
         End Try
