@@ -257,67 +257,69 @@ Public Class UCqslVertOM
     End Sub
     Private Sub MenuElimina_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuElimina.Click
         Try
-            ' This only takes the control out of the panel. It is not disposed, and obj still
+            ' This takes the control out of the panel and disposes it, though obj still
             ' refers to it.
             PanelQsl.Controls.Remove(obj)
+            obj.Dispose()
         Catch ex As Exception
         End Try
     End Sub
     Private Sub MenuChangeImage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuChangeImage.Click
         Try
-            Dim opf As New OpenFileDialog()
-            Dim dirpath As String = String.Empty
+            Using opf As New OpenFileDialog()
+                Dim dirpath As String = String.Empty
 
-            ' The target is matched by control name, so renaming PictLogo or PictSign in the
-            ' designer stops this from acting on it.
-            If obj.name = "PictLogo" Then
+                ' The target is matched by control name, so renaming PictLogo or PictSign in the
+                ' designer stops this from acting on it.
+                If obj.name = "PictLogo" Then
 
-                If PictLogo.ImageLocation IsNot Nothing Then
-                    opf.InitialDirectory = PictLogo.ImageLocation
-                Else
-                    opf.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyPictures
-                End If
-                If opf.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
-                    dirpath = opf.FileName
-                End If
-                ' dirpath stays empty when the dialog is cancelled, and the current image is kept.
-                If dirpath = String.Empty Then
-                    Exit Sub
-                Else
-                    ' Setting ImageLocation loads the image from that path.
-                    PictLogo.ImageLocation = dirpath
-                End If
+                    If PictLogo.ImageLocation IsNot Nothing Then
+                        opf.InitialDirectory = System.IO.Path.GetDirectoryName(PictLogo.ImageLocation)
+                    Else
+                        opf.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyPictures
+                    End If
+                    If opf.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
+                        dirpath = opf.FileName
+                    End If
+                    ' dirpath stays empty when the dialog is cancelled, and the current image is
+                    ' kept.
+                    If dirpath = String.Empty Then
+                        Exit Sub
+                    Else
+                        ' Setting ImageLocation loads the image from that path.
+                        PictLogo.ImageLocation = dirpath
+                    End If
 
-            End If
-            '
-            If obj.name = "PictSign" Then
-
-                If PictSign.ImageLocation IsNot Nothing Then
-                    opf.InitialDirectory = PictSign.ImageLocation
-
-                Else
-                    opf.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyPictures
                 End If
-                If opf.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
-                    dirpath = opf.FileName
-                End If
-                If dirpath = String.Empty Then
-                    Exit Sub
-                Else
-                    PictSign.ImageLocation = dirpath
-                End If
+                '
+                If obj.name = "PictSign" Then
 
-            End If
+                    If PictSign.ImageLocation IsNot Nothing Then
+                        opf.InitialDirectory = System.IO.Path.GetDirectoryName(PictSign.ImageLocation)
+
+                    Else
+                        opf.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyPictures
+                    End If
+                    If opf.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
+                        dirpath = opf.FileName
+                    End If
+                    If dirpath = String.Empty Then
+                        Exit Sub
+                    Else
+                        PictSign.ImageLocation = dirpath
+                    End If
+
+                End If
+            End Using
         Catch ex As Exception
         End Try
     End Sub
     Private Sub MenuTestoH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuTestoH.Click
         Try
-            ' InputBox returns an empty string on Cancel, and that empty string becomes the
-            ' header.
+            ' InputBox returns an empty string on Cancel, and then the header is kept.
             Dim y As String = InputBox(BBL.GetResource("String27"), "", "")
             ' The column is looked up by the name set in the designer.
-            TableQso.Columns("colnote").HeaderText = y
+            If y <> String.Empty Then TableQso.Columns("colnote").HeaderText = y
         Catch ex As Exception
         End Try
 
