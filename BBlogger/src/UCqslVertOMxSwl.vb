@@ -182,35 +182,37 @@ Public Class UCqslVertOMxSwl
     Private Sub MenuElimina_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuElimina.Click
         Try
             PanelQsl.Controls.Remove(obj)
+            CType(obj, Control).Dispose()
         Catch ex As Exception
         End Try
     End Sub
     Private Sub MenuChangeImage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuChangeImage.Click
         Try
-            Dim myOpenFileDialog As OpenFileDialog = New OpenFileDialog()
-            Dim str As String = String.Empty
-            ' obj is Object, so Name is resolved at run time.
-            If obj.name = "PictLogo" Then
-                If PictLogo.ImageLocation IsNot Nothing Then
-                    myOpenFileDialog.InitialDirectory = PictLogo.ImageLocation
-                Else
-                    myOpenFileDialog.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyPictures
+            Using myOpenFileDialog As OpenFileDialog = New OpenFileDialog()
+                Dim str As String = String.Empty
+                ' obj is Object, so Name is resolved at run time.
+                If obj.name = "PictLogo" Then
+                    If PictLogo.ImageLocation IsNot Nothing Then
+                        myOpenFileDialog.InitialDirectory = System.IO.Path.GetDirectoryName(PictLogo.ImageLocation)
+                    Else
+                        myOpenFileDialog.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyPictures
+                    End If
+                    If myOpenFileDialog.ShowDialog(Me) = DialogResult.OK Then str = myOpenFileDialog.FileName
+                    ' A cancelled dialog leaves str empty and keeps the current image.
+                    If str = String.Empty Then Return
+                    PictLogo.ImageLocation = str
                 End If
-                If myOpenFileDialog.ShowDialog(Me) = DialogResult.OK Then str = myOpenFileDialog.FileName
-                ' A cancelled dialog leaves str empty and keeps the current image.
-                If str = String.Empty Then Return
-                PictLogo.ImageLocation = str
-            End If
-            If obj.name = "PictSign" Then
-                If PictSign.ImageLocation IsNot Nothing Then
-                    myOpenFileDialog.InitialDirectory = PictSign.ImageLocation
-                Else
-                    myOpenFileDialog.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyPictures
+                If obj.name = "PictSign" Then
+                    If PictSign.ImageLocation IsNot Nothing Then
+                        myOpenFileDialog.InitialDirectory = System.IO.Path.GetDirectoryName(PictSign.ImageLocation)
+                    Else
+                        myOpenFileDialog.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyPictures
+                    End If
+                    If myOpenFileDialog.ShowDialog(Me) = DialogResult.OK Then str = myOpenFileDialog.FileName
+                    If str = String.Empty Then Return
+                    PictSign.ImageLocation = str
                 End If
-                If myOpenFileDialog.ShowDialog(Me) = DialogResult.OK Then str = myOpenFileDialog.FileName
-                If str = String.Empty Then Return
-                PictSign.ImageLocation = str
-            End If
+            End Using
 
         Catch ex As Exception
 
@@ -218,9 +220,10 @@ Public Class UCqslVertOMxSwl
     End Sub
     Private Sub MenuTestoH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuTestoH.Click
         Try
-            ' InputBox returns an empty string on cancel, so cancelling clears the header. The
+            ' InputBox returns an empty string on cancel, so an empty answer keeps the header. The
             ' column stays hidden unless made visible elsewhere.
             Dim str As String = InputBox(BBL.GetResource("String27"))
+            If str = String.Empty Then Return
             TableQso.Columns("colnote").HeaderText = str
         Catch ex As Exception
 
