@@ -18,9 +18,8 @@ Partial Public Class UCvariAwards
                 DataGridAwd.Sort(DataGridAwd.Columns(j), System.ComponentModel.ListSortDirection.Ascending)
                 For i As Integer = 0 To DataGridAwd.RowCount - 1
                     ' The comparison is case-insensitive because both sides are upper-cased. A
-                    ' cell with no value throws here, and the empty Catch ends the whole search
-                    ' quietly.
-                    If DataGridAwd.Rows(i).Cells(j).Value.ToString.ToUpper().StartsWith(textSearchName.Text.ToUpper()) Then
+                    ' cell with no value is read as empty text.
+                    If Convert.ToString(DataGridAwd.Rows(i).Cells(j).Value).ToUpper().StartsWith(textSearchName.Text.ToUpper()) Then
 
                         DataGridAwd.Rows(i).Selected = True
                         ' This scrolls the grid so the matching cell is the first one shown.
@@ -58,7 +57,7 @@ Partial Public Class UCvariAwards
                 DataGridAwd.Sort(DataGridAwd.Columns(j), System.ComponentModel.ListSortDirection.Ascending)
                 For i As Integer = 0 To DataGridAwd.RowCount - 1
 
-                    If DataGridAwd.Rows(i).Cells(j).Value.ToString.ToUpper().Contains(textSearchName.Text.ToUpper()) Then
+                    If Convert.ToString(DataGridAwd.Rows(i).Cells(j).Value).ToUpper().Contains(textSearchName.Text.ToUpper()) Then
 
                         DataGridAwd.Rows(i).Selected = True
                         DataGridAwd.FirstDisplayedCell = DataGridAwd(j, i)
@@ -82,6 +81,9 @@ Partial Public Class UCvariAwards
 
     Public Sub LoadControlAward(ByVal ParQso As ClassBBlogger.QSOLOG)
         'Pulisce il flowpanel e la griglia
+        For k As Integer = FlowAW.Controls.Count - 1 To 0 Step -1
+            FlowAW.Controls(k).Dispose()
+        Next
         FlowAW.Controls.Clear()
         ' The reference grid is emptied as well. Until it is filled again, both searches exit at
         ' once on RowCount = 0.

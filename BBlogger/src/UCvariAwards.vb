@@ -183,6 +183,9 @@ Partial Public Class UCvariAwards
     ''' </summary>
     Public Sub ClearControl()
         LblInfoGridAwd.Text = String.Empty
+        Do While FlowAW.Controls.Count > 0
+            FlowAW.Controls(0).Dispose()
+        Loop
         FlowAW.Controls.Clear()
         DataGridAwd.DataSource = Nothing
         textSearchName.Text = String.Empty
