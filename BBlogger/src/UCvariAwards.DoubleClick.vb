@@ -11,7 +11,7 @@ Partial Public Class UCvariAwards
         Dim hr As String = ""
         Dim arPgaInfo As ArrayList = Nothing
         ' Any exception, such as no selected row, an unknown column name or a short lookup result,
-        ' ends the handler without a message. Fills already written stay in place and the two
+        ' ends the handler with a message. Fills already written stay in place and the two
         ' trailing lookups at the end do not run.
         Try
             'CLeaning EUCC
@@ -626,6 +626,7 @@ Partial Public Class UCvariAwards
             FindFor_Iota_Eura_WFF_WCA()
             FindForEUCC()
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly)
         End Try
     End Sub
 
