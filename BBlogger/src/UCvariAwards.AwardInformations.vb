@@ -268,8 +268,10 @@ Partial Public Class UCvariAwards
                     WAIPreference = Risultato.result
                     ' WAIPreference must have at least three characters; characters 1 and 2 form
                     ' the EUCC suffix.
-                    EUCCreference = "EUCC-IT-" & WAIPreference.Substring(1, 2)
-                    EURAreference = varAward.GetItalianEURAFromWaip(WAIPreference, nQso.WPX)
+                    If WAIPreference <> "" Then
+                        EUCCreference = "EUCC-IT-" & WAIPreference.Substring(1, 2)
+                        EURAreference = varAward.GetItalianEURAFromWaip(WAIPreference, nQso.WPX)
+                    End If
                     ' Disposed only after the choice has been read from result.
                     Risultato.Dispose()
                 ElseIf listresult.Count = 1 Then
@@ -321,13 +323,13 @@ Partial Public Class UCvariAwards
                     Risultato.ShowDialog()
                     ' A dialog result without "|" leaves both references empty, so the boxes below
                     ' are cleared.
-                    If Risultato.result.Contains("|") Then
+                    If (Risultato.result & "").Contains("|") Then
                         EUCCreference = Risultato.result.Split("|")(0)
                         EURAreference = Risultato.result.Split("|")(2)
                     End If
                     Risultato.Dispose()
 
-                ElseIf listresult(0).ToString.Contains("|") Then
+                ElseIf listresult.Count = 1 AndAlso listresult(0).ToString.Contains("|") Then
                     EUCCreference = listresult(0).ToString.Split("|")(0)
                     EURAreference = listresult(0).ToString.Split("|")(2)
                 End If
@@ -369,8 +371,10 @@ Partial Public Class UCvariAwards
                     Next
                     Risultato.LoadResult(listtemp, "URDA")
                     Risultato.ShowDialog()
-                    URDAreference = Risultato.result.ToString.Substring(0, listresult(0).ToString.IndexOf("|"))
-                    WAUreference = Risultato.result.ToString.Substring(listresult(0).ToString.IndexOf("|") + 1)
+                    If (Risultato.result & "").Contains("|") Then
+                        URDAreference = Risultato.result.ToString.Substring(0, Risultato.result.ToString.IndexOf("|"))
+                        WAUreference = Risultato.result.ToString.Substring(Risultato.result.ToString.IndexOf("|") + 1)
+                    End If
                     Risultato.Dispose()
 
                 ElseIf listresult.Count = 1 Then
