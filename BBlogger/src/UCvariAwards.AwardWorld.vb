@@ -45,27 +45,30 @@ Partial Public Class UCvariAwards
                 If DatiPolonia.Count > 1 Then
                     'ricerca multipla
                     Dim fr As New FormResult
-                    fr.LblHeader.Text = "Multi PGA Results for > " & nQso.CALLSIGN
-                    fr.LoadResultPgaDoppi(DatiPolonia)
-                    fr.ShowDialog()
-                    Dim pgaCampionato As String = fr.result.Split("|")(0)
-                    For i As Int16 = 0 To DatiPolonia.Count - 1
-                        ' The choice is matched against field 4 of each row and the first match
-                        ' wins; if no row matches, every reference stays empty and the textboxes
-                        ' below are cleared.
-                        If DatiPolonia(i).ToString.Split("|")(4) = pgaCampionato Then
-                            ArrayRiga = DatiPolonia(i).ToString.Split("|")
-                            pga = ArrayRiga(4)
-                            ' Bracketed form "[code] name": fields "AB" and "Name" give "[AB]
-                            ' Name".
-                            Pgareference = "[" & ArrayRiga(1) & "] " & ArrayRiga(2)
-                            ReferenceVoivodato = "[" & ArrayRiga(0) & "] " & ArrayRiga(3)
-                            ReferenceEuaCC = ArrayRiga(8)
-                            PolandRef = ArrayRiga(9)
-                            Exit For
-                        End If
-                    Next
-                    fr.Dispose()
+                    Try
+                        fr.LblHeader.Text = "Multi PGA Results for > " & nQso.CALLSIGN
+                        fr.LoadResultPgaDoppi(DatiPolonia)
+                        fr.ShowDialog()
+                        Dim pgaCampionato As String = fr.result.Split("|")(0)
+                        For i As Int16 = 0 To DatiPolonia.Count - 1
+                            ' The choice is matched against field 4 of each row and the first
+                            ' match wins; if no row matches, every reference stays empty and the
+                            ' textboxes below are cleared.
+                            If DatiPolonia(i).ToString.Split("|")(4) = pgaCampionato Then
+                                ArrayRiga = DatiPolonia(i).ToString.Split("|")
+                                pga = ArrayRiga(4)
+                                ' Bracketed form "[code] name": fields "AB" and "Name" give "[AB]
+                                ' Name".
+                                Pgareference = "[" & ArrayRiga(1) & "] " & ArrayRiga(2)
+                                ReferenceVoivodato = "[" & ArrayRiga(0) & "] " & ArrayRiga(3)
+                                ReferenceEuaCC = ArrayRiga(8)
+                                PolandRef = ArrayRiga(9)
+                                Exit For
+                            End If
+                        Next
+                    Finally
+                        fr.Dispose()
+                    End Try
                 Else
                     If DatiPolonia.Count = 1 Then
                         ArrayRiga = DatiPolonia(0).ToString.Split("|")
@@ -74,24 +77,27 @@ Partial Public Class UCvariAwards
                         ' taken directly.
                         If ArrayRiga(6).Length = 4 Then
                             Dim fr As New FormResult
-                            fr.LblHeader.Text = "Multi PGA Results for > " & nQso.CALLSIGN
-                            fr.LoadResultPgaDuplicati(DatiPolonia)
-                            fr.ShowDialog()
-                            Dim pgaCampionato As String = fr.result.Split("|")(0)
-                            If DatiPolonia(0).ToString.Split("|")(4) = pgaCampionato Then
-                                pga = ArrayRiga(4)
-                                Pgareference = "[" & ArrayRiga(1) & "] " & ArrayRiga(2)
-                                ReferenceVoivodato = "[" & ArrayRiga(0) & "] " & ArrayRiga(3)
-                                ReferenceEuaCC = ArrayRiga(8)
-                                PolandRef = ArrayRiga(9)
-                            ElseIf DatiPolonia(0).ToString.Split("|")(6) = pgaCampionato Then
-                                pga = ArrayRiga(6)
-                                Pgareference = "[" & ArrayRiga(1) & "] " & ArrayRiga(2)
-                                ReferenceVoivodato = "[" & ArrayRiga(0) & "] " & ArrayRiga(3)
-                                ReferenceEuaCC = ArrayRiga(8)
-                                PolandRef = ArrayRiga(9)
-                            End If
-                            fr.Dispose()
+                            Try
+                                fr.LblHeader.Text = "Multi PGA Results for > " & nQso.CALLSIGN
+                                fr.LoadResultPgaDuplicati(DatiPolonia)
+                                fr.ShowDialog()
+                                Dim pgaCampionato As String = fr.result.Split("|")(0)
+                                If DatiPolonia(0).ToString.Split("|")(4) = pgaCampionato Then
+                                    pga = ArrayRiga(4)
+                                    Pgareference = "[" & ArrayRiga(1) & "] " & ArrayRiga(2)
+                                    ReferenceVoivodato = "[" & ArrayRiga(0) & "] " & ArrayRiga(3)
+                                    ReferenceEuaCC = ArrayRiga(8)
+                                    PolandRef = ArrayRiga(9)
+                                ElseIf DatiPolonia(0).ToString.Split("|")(6) = pgaCampionato Then
+                                    pga = ArrayRiga(6)
+                                    Pgareference = "[" & ArrayRiga(1) & "] " & ArrayRiga(2)
+                                    ReferenceVoivodato = "[" & ArrayRiga(0) & "] " & ArrayRiga(3)
+                                    ReferenceEuaCC = ArrayRiga(8)
+                                    PolandRef = ArrayRiga(9)
+                                End If
+                            Finally
+                                fr.Dispose()
+                            End Try
                         Else
                             pga = ArrayRiga(4)
                             Pgareference = "[" & ArrayRiga(1) & "] " & ArrayRiga(2)
@@ -135,27 +141,30 @@ Partial Public Class UCvariAwards
             ' DBNull) into "" before Length is read.
             If (DataGridAwd.SelectedRows(0).Cells(2).Value & "").ToString.Length = 4 Then
                 Dim FF As New FormResult
-                FF.LblHeader.Text = "Multi PGA Results for > " & nQso.CALLSIGN
-                FF.LoadResultPgaDoppiaRiga(DataGridAwd.SelectedRows(0))
-                FF.ShowDialog()
-                ReferenziaPoland = FF.result.Split("|")(0)
-                If DataGridAwd.SelectedRows(0).Cells(0).Value = ReferenziaPoland Then
-                    ' The PGA value sits inside a quoted filter literal; doubling each single
-                    ' quote keeps a quote in the value from ending the literal. Only the first
-                    ' result row is used.
-                    arrayInforReferenza = varAward.GetInfoPoloniaFromPGA(" pga1='" & Replace(ReferenziaPoland, "'", "''") & "'")(0).ToString.Split("|")
-                    pga = arrayInforReferenza(4)
-                    ReferenceItaly = "[" & arrayInforReferenza(1) & "] " & arrayInforReferenza(2)
-                    ReferenceVoivodato = "[" & arrayInforReferenza(0) & "] " & arrayInforReferenza(3)
-                    ReferenceEuaCC = arrayInforReferenza(8)
-                ElseIf DataGridAwd.SelectedRows(0).Cells(2).Value = ReferenziaPoland Then
-                    arrayInforReferenza = varAward.GetInfoPoloniaFromPGA(" pga2='" & Replace(ReferenziaPoland, "'", "''") & "'")(0).ToString.Split("|")
-                    pga = arrayInforReferenza(6)
-                    ReferenceItaly = "[" & arrayInforReferenza(1) & "] " & arrayInforReferenza(2)
-                    ReferenceVoivodato = "[" & arrayInforReferenza(0) & "] " & arrayInforReferenza(3)
-                    ReferenceEuaCC = arrayInforReferenza(8)
-                End If
-                FF.Dispose()
+                Try
+                    FF.LblHeader.Text = "Multi PGA Results for > " & nQso.CALLSIGN
+                    FF.LoadResultPgaDoppiaRiga(DataGridAwd.SelectedRows(0))
+                    FF.ShowDialog()
+                    ReferenziaPoland = FF.result.Split("|")(0)
+                    If DataGridAwd.SelectedRows(0).Cells(0).Value = ReferenziaPoland Then
+                        ' The PGA value sits inside a quoted filter literal; doubling each single
+                        ' quote keeps a quote in the value from ending the literal. Only the first
+                        ' result row is used.
+                        arrayInforReferenza = varAward.GetInfoPoloniaFromPGA(" pga1='" & Replace(ReferenziaPoland, "'", "''") & "'")(0).ToString.Split("|")
+                        pga = arrayInforReferenza(4)
+                        ReferenceItaly = "[" & arrayInforReferenza(1) & "] " & arrayInforReferenza(2)
+                        ReferenceVoivodato = "[" & arrayInforReferenza(0) & "] " & arrayInforReferenza(3)
+                        ReferenceEuaCC = arrayInforReferenza(8)
+                    ElseIf DataGridAwd.SelectedRows(0).Cells(2).Value = ReferenziaPoland Then
+                        arrayInforReferenza = varAward.GetInfoPoloniaFromPGA(" pga2='" & Replace(ReferenziaPoland, "'", "''") & "'")(0).ToString.Split("|")
+                        pga = arrayInforReferenza(6)
+                        ReferenceItaly = "[" & arrayInforReferenza(1) & "] " & arrayInforReferenza(2)
+                        ReferenceVoivodato = "[" & arrayInforReferenza(0) & "] " & arrayInforReferenza(3)
+                        ReferenceEuaCC = arrayInforReferenza(8)
+                    End If
+                Finally
+                    FF.Dispose()
+                End Try
             Else
                 ' No second PGA: cell 0 is used as pga1 directly.
                 ReferenziaPoland = DataGridAwd.SelectedRows(0).Cells(0).Value
@@ -288,7 +297,7 @@ Partial Public Class UCvariAwards
                     If uc.Type = CUSTOMERaward.WABP Then uc.TxtRefAW.Text = wabp
                     If uc.Type = CUSTOMERaward.EUCC Then
                         'formulazione riferimento EUCC
-                        eucc = "EUCC-BE-" & wabp.Substring(1, wabp.IndexOf("]") - 1)
+                        If wabp.IndexOf("]") > 0 Then eucc = "EUCC-BE-" & wabp.Substring(1, wabp.IndexOf("]") - 1)
                         uc.TxtRefAW.Text = eucc
                     End If
                 Next
@@ -416,9 +425,9 @@ Partial Public Class UCvariAwards
                     End If
                     If uc.Type = CUSTOMERaward.EUCC Then
                         ' The EUCC suffix is the county text before the first "-", trimmed: "XX -
-                        ' Name" gives "EUCC-RO-XX". A county without "-" makes Substring throw,
-                        ' ending the loop.
-                        ReferenceEUCC = "EUCC-RO-" & ReferenceRomaniaCodeZone.Substring(0, ReferenceRomaniaCodeZone.IndexOf("-")).Trim
+                        ' Name" gives "EUCC-RO-XX". A county without "-" leaves the EUCC
+                        ' reference empty.
+                        If ReferenceRomaniaCodeZone.IndexOf("-") >= 0 Then ReferenceEUCC = "EUCC-RO-" & ReferenceRomaniaCodeZone.Substring(0, ReferenceRomaniaCodeZone.IndexOf("-")).Trim
                         uc.TxtRefAW.Text = ReferenceEUCC
                     End If
                 Next
