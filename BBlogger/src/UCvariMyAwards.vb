@@ -9,11 +9,16 @@ Public Class UCvariMyAwards
 
     Dim nQso As ClassBBlogger.QSOLOG
     Dim varAward As String
+    Private GridRowFont As Font
+    Private GridHeadFont As Font
     Public Event upDateMyQso(arg As ClassBBlogger.QSOLOG)
 
     Public Sub ClearControl()
 
         LblInfoGridAwd.Text = String.Empty
+        Do While FlowAW.Controls.Count > 0
+            FlowAW.Controls(0).Dispose()
+        Loop
         FlowAW.Controls.Clear()
         DataGridAwd.DataSource = Nothing
         textSearchName.Text = String.Empty
@@ -47,6 +52,9 @@ Public Class UCvariMyAwards
 
         Try
 
+            Do While FlowAW.Controls.Count > 0
+                FlowAW.Controls(0).Dispose()
+            Loop
             FlowAW.Controls.Clear()
 
             Dim ControlAward As UCaward = Nothing
@@ -177,8 +185,14 @@ Public Class UCvariMyAwards
 
                 ' These settings replace designer values, such as the cell border style and column
                 ' resizing.
-                .RowsDefaultCellStyle.Font = New Font(BBL.MyFont, FontStyle.Regular)
-                .ColumnHeadersDefaultCellStyle.Font = New Font(BBL.MyFont, FontStyle.Bold)
+                Dim OldRowFont As Font = GridRowFont
+                Dim OldHeadFont As Font = GridHeadFont
+                GridRowFont = New Font(BBL.MyFont, FontStyle.Regular)
+                GridHeadFont = New Font(BBL.MyFont, FontStyle.Bold)
+                .RowsDefaultCellStyle.Font = GridRowFont
+                .ColumnHeadersDefaultCellStyle.Font = GridHeadFont
+                If OldRowFont IsNot Nothing Then OldRowFont.Dispose()
+                If OldHeadFont IsNot Nothing Then OldHeadFont.Dispose()
 
                 .ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.AutoSize
                 .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.DisplayedCells
@@ -230,6 +244,7 @@ Public Class UCvariMyAwards
             ' rows.
             LblInfoGridAwd.Text = AwdName & " (" & DataGridAwd.RowCount & ") ref."
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
         ' This sits outside the Try, so the cursor is restored even after an error.
         Me.Cursor = Cursors.Default
