@@ -301,6 +301,23 @@ Public Class AwardsTests
     End Sub
 
     <Fact>
+    Public Sub QsoAwardReferenceTakesATypedSpace()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Using u As New UCvariAwards()
+                    u.LoadControlAward(New ClassBBlogger.QSOLOG With {.ID = 3, .CODEDXCC = 248, .CALLSIGN = "I2BBB", .DATAUTC_ON = New DateTime(2024, 3, 4), .COMMENT = ""})
+                    Dim waip As UCaward = Parte(Of FlowLayoutPanel)(u, "FlowAW").Controls.OfType(Of UCaward)().First(Function(c) c.Type = ClassAward.CUSTOMERaward.WAIP)
+                    Dim box As TextBox = Parte(Of TextBox)(waip, "TxtRefAW")
+                    ' typed one key at a time at the caret
+                    For Each c As Char In "[RM] ROMA"
+                        box.SelectedText = c
+                    Next
+                    Assert.Equal("[RM] ROMA", box.Text)
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ItalianProvinceOfAZipIsTheOneValidOnTheQsoDate()
         ConIlLog(
             Sub(bbl, cartella)
