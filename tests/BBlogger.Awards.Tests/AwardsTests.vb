@@ -362,4 +362,17 @@ Public Class AwardsTests
                 End Using
             End Sub)
     End Sub
+
+    <Fact>
+    Public Sub EuraBonusTierJustBelowItsThresholdIsNotReached()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Using uc As New UCbonusAward()
+                    ' 145 of the 242 EURA references is 59.9 %: BASIC (50 %) is reached, BRONZE (60 %) is not
+                    uc.LoadBonus(ClassAward.tipoAward.EURA, New ClassAward.BandeOM With {.TotQslY = 145})
+                    Assert.StartsWith("BASIC Level Ok", Parte(Of Label)(uc, "LblBasic").Text)
+                    Assert.Equal("BRONZE : " & bbl.GetResource("String143"), Parte(Of Label)(uc, "LblBronze").Text)
+                End Using
+            End Sub)
+    End Sub
 End Class
