@@ -87,6 +87,20 @@ Public Class QsoTests
     End Sub
 
     <Fact>
+    Public Sub NewQsoOlderThanTheTopRowIsTheOneSelectedInTheLogView()
+        Using l As New LogAperto()
+            ' a QSO of tomorrow already in the log, so the new one sorts below it
+            Dim q As New ClassBBlogger.QSOLOG()
+            l.Bbl.ClearQSO(q, CType(Globale.GetField("VistaLogOM").GetValue(Nothing), ClassBBlogger.VISTALOG))
+            q.CALLSIGN = "F5ABC" : q.DATAUTC_ON = Now.AddDays(1) : q.DATAUTC_OFF = q.DATAUTC_ON
+            l.Bbl.WriteNewQso(q, False, False)
+            Chiama(l.Logger, "OpenDBLog")
+            l.Logga("DL1ABC").Close()
+            Assert.Equal({"DL1ABC"}, l.Griglia.SelectedRows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("CALLSIGN").Value)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub QsoDeletedFromTheLogViewLeavesLogAndGrid()
         Using l As New LogAperto()
             Dim chiamate = LoggaTre(l)
