@@ -43,6 +43,18 @@ Partial Public Class QsoTests
         Globale.GetField("VistaLogOM").SetValue(Nothing, l.Bbl.GetMyVistaData("TestLog"))
     End Sub
 
+    <Fact>
+    Public Sub OperatorDataSavedAgainKeepsTheStoredQrzLogPassword()
+        Using l As New LogAperto()
+            l.Bbl.ExecSqlParametri("UPDATE tabellauser SET STATE=?, ENZOPSW=? WHERE MYCALL=?", "ITALY", "qrzpass", "IK0TST")
+            Dim om As New FormOM
+            om.OMuser.MYCALL = "IK0TST"
+            om.Show()
+            Durante(Sub() Parte(Of Button)(om, "Btnsave").PerformClick())
+            Assert.Equal("qrzpass", CStr(l.Bbl.TabellaParametri("SELECT ENZOPSW FROM tabellauser WHERE MYCALL=?", "IK0TST").Rows(0)(0)))
+        End Using
+    End Sub
+
     ' The marks of the uploads in the QSO's eqsl row, as the "not sent" exports read them.
     Private Shared Function Segnati(ByVal l As LogAperto, ByVal callsign As String) As String()
         Return l.Bbl.TabellaParametri("SELECT eqsl.hrdnet, eqsl.enzolog, eqsl.clublog FROM mylog LEFT JOIN eqsl ON eqsl.eid=mylog.ID WHERE mylog.CALLSIGN=?", callsign).Rows(0).ItemArray.Select(Function(v) v.ToString()).ToArray()
