@@ -64,6 +64,8 @@ Partial Public Class ClassBBlogger
                             PrgAvanzamento.PB1.PerformStep()
                             ADifName = String.Empty
                             sql = ""
+                            DataQso = String.Empty
+                            OraQso = String.Empty
                             DatoIn = Nothing
                             ClearQSO(OneQso, VistaLogOM)
                             System.Windows.Forms.Application.DoEvents()
@@ -186,7 +188,7 @@ Partial Public Class ClassBBlogger
                             ADifName = "File reports in " & Application.StartupPath + "\FilesAdif\ImportedLotW"
                             RaiseEvent ProcessAdifImport(ADifName)
                             MsgBox(ADifName, MsgBoxStyle.Information)
-                            System.Diagnostics.Process.Start(NomeConfFile)
+                            If File.Exists(NomeConfFile) Then System.Diagnostics.Process.Start(NomeConfFile) Else System.Diagnostics.Process.Start(NomeErrFile)
                         End If
                     End If
                 Else
@@ -197,8 +199,9 @@ Partial Public Class ClassBBlogger
                 MsgBox(GetResource("MsgNoValidAdif") & " ARRL LoTW", MsgBoxStyle.Exclamation)
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
-        ' Any exception ends the import through the empty Catch with no message, and the return
+        ' Any exception ends the import with a message, and the return
         ' value then stays 0.
         If Not PrgAvanzamento Is Nothing Then PrgAvanzamento.Dispose()
         Return NumNewConferme
@@ -229,7 +232,7 @@ Partial Public Class ClassBBlogger
                 ContenutoAdif = ContenutoAdif.Substring(ContenutoAdif.IndexOf("<EOH>") + 5)
                 'ricava lista qso
                 Dim Listaqso() As String = ContenutoAdif.Split(New String() {"<EOR>"}, StringSplitOptions.RemoveEmptyEntries) 'Separa ogni QSO
-                ' CShort throws above 32767 entries, and the Catch ends the import silently.
+                ' CShort throws above 32767 entries, and the Catch ends the import with a message.
                 NumEntry = CShort(GetNumAdi(Listaqso))
                 If NumEntry > 0 Then
                     If MsgBox(GetResource("Msgfilecontiene") & " : " & NumEntry & " granted LoTW" & ControlChars.NewLine & GetResource("Msg3importadif"), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -255,7 +258,7 @@ Partial Public Class ClassBBlogger
                                         If ADifName.Length = 8 Then DataQso = ADifName
                                         ' Noon is a placeholder time. Only the date part is
                                         ' compared when matching granted credits.
-                                        OneQso.DATAUTC_ON = New DateTime(CInt(DataQso.Substring(0, 4)), CInt(DataQso.Substring(4, 2)), CInt(DataQso.Substring(6, 2)), 12, 0, 0)
+                                        If ADifName.Length = 8 Then OneQso.DATAUTC_ON = New DateTime(CInt(DataQso.Substring(0, 4)), CInt(DataQso.Substring(4, 2)), CInt(DataQso.Substring(6, 2)), 12, 0, 0)
                                     End If
                                     'solo banda in valore standard ARI
                                     If DatoIn(k).StartsWith("BAND:") Then OneQso.BANDA = GetInfoTagAdif(DatoIn(k)).ToLower()
@@ -297,6 +300,7 @@ Partial Public Class ClassBBlogger
                         PrgAvanzamento.Close()
                         RaiseEvent ProcessAdifImport("")
                         ADifName = GetResource("Str_RefConfermate") & " : " & NumNewEntry & " new granted LoTW"
+                        NumNewConferme = NumNewEntry
                         RaiseEvent ProcessAdifImport(ADifName)
                         MsgBox(ADifName, MsgBoxStyle.Information)
                         Dim NomeErrFile As String = Application.StartupPath + "\FilesAdif\ImportedLotW\" & ErrFileName
@@ -306,7 +310,7 @@ Partial Public Class ClassBBlogger
                             ADifName = "File reports in " & Application.StartupPath + "\FilesAdif\ImportedLotW"
                             RaiseEvent ProcessAdifImport(ADifName)
                             MsgBox(ADifName, MsgBoxStyle.Information)
-                            System.Diagnostics.Process.Start(NomeConfFile)
+                            If File.Exists(NomeConfFile) Then System.Diagnostics.Process.Start(NomeConfFile) Else System.Diagnostics.Process.Start(NomeErrFile)
                         End If
                     End If
                 Else
@@ -317,6 +321,7 @@ Partial Public Class ClassBBlogger
                 MsgBox(GetResource("MsgNoValidAdif") & " ARRL LoTW", MsgBoxStyle.Exclamation)
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
         If Not PrgAvanzamento Is Nothing Then PrgAvanzamento.Dispose()
         Return NumNewConferme
