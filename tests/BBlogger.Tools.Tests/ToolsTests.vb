@@ -60,6 +60,20 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub HiddenColumnMovedUpInFormLogColumnsStaysHidden()
+        Using p As New Programma()
+            Ini("ColumnsDefault") = "CALLSIGN(1),BANDA(1),QTH(0)"
+            Durante(Sub() Call New FormLogColumns().ShowDialog(), "FormLogColumns", Sub(f)
+                                                                                  Dim c = Parte(Of CheckedListBox)(f, "CheckColumns")
+                                                                                  c.SelectedIndex = c.Items.IndexOf("QTH")
+                                                                                  Parte(Of Button)(f, "BtnUp").PerformClick()
+                                                                                  Parte(Of Button)(f, "BtnOk").PerformClick()
+                                                                              End Sub)
+            Assert.StartsWith("CALLSIGN(1),QTH(0),BANDA(1),", Ini("ColumnsDefault"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FilteredLogTakesTheQsosOfTheSourceLogThatMatchTheFilter()
         Using p As New Programma()
             p.Qso("TestLog", "DL1ABC", "20m", "GERMANY", #2024-03-01 10:00#)
