@@ -49,4 +49,20 @@ Public Class AdifSlipsTests
             Assert.Equal(IO.File.ReadAllLines(atteso).Where(Function(r) r.StartsWith("<")), IO.File.ReadAllLines(file).Where(Function(r) r.StartsWith("<")))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub LotwReportRecordWithoutDateConfirmsNoQso()
+        Using p As New Programma
+            Importa(p, "log.adi", "<ADIF_VER:5>3.1.0 <EOH>" & vbCrLf &
+                "<CALL:5>DL1AB <QSO_DATE:8>20230115 <TIME_ON:4>1230 <BAND:3>20m <MODE:3>SSB <EOR>" & vbCrLf &
+                "<CALL:5>F5XYZ <QSO_DATE:8>20230115 <TIME_ON:4>1235 <BAND:3>40m <MODE:2>CW <EOR>" & vbCrLf)
+            ' the report's second record has no date: it is not matched on the first record's date
+            Dim lotw = Path.Combine(p.Cartella, "FilesAdif", "lotwreport.adi")
+            File.WriteAllText(lotw, "ARRL Logbook of the World Status Report" & vbCrLf & "<PROGRAMID:4>LoTW" & vbCrLf & "<EOH>" & vbCrLf &
+                "<CALL:5>DL1AB <QSO_DATE:8>20230115 <TIME_ON:4>1230 <BAND:3>20M <MODE:3>SSB <QSL_RCVD:1>Y <EOR>" & vbCrLf &
+                "<CALL:5>F5XYZ <TIME_ON:4>1235 <BAND:3>40M <MODE:2>CW <QSL_RCVD:1>Y <EOR>" & vbCrLf)
+            p.BBL.ImportAdifLOTW(lotw)
+            Assert.Equal({"DL1AB"}, p.BBL.TabellaParametri("SELECT m.callsign FROM mylog m INNER JOIN eqsl e ON e.eid = m.id WHERE e.lotwqslr = ?", "Y").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString))
+        End Using
+    End Sub
 End Class
