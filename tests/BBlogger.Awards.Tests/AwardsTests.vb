@@ -286,6 +286,25 @@ Public Class AwardsTests
     End Sub
 
     <Fact>
+    Public Sub ReferenceFileOfACustomAwardNamedWithASpaceIsFoundUnderTheAwardsName()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Dim lista As String = Path.Combine(cartella, "lakes.txt")
+                File.WriteAllText(lista, "REF;DESCRIPTION" & vbCrLf & "L-01;Lake Garda" & vbCrLf)
+                Using t As Timer = RispondiSi()
+                    Using f As New FormLog With {.isNewAward = True}
+                        f.Show()
+                        Parte(Of TextBox)(f, "TextMyAWDname").Text = "MY LAKES"
+                        Parte(Of Button)(f, "BtnSaveMyaward").PerformClick()
+                        ' the text file that the award's Load File button reads
+                        GetType(FormLog).GetMethod("GetReferenceTxt", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {lista})
+                    End Using
+                End Using
+                Assert.Equal("Lake Garda", bbl.GetDescriptionMyAward("MY_LAKES", "L-01"))
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub QsoAwardPanelListsTheReferencesOfTheAward()
         ConIlLog(
             Sub(bbl, cartella)
