@@ -261,6 +261,39 @@ Public Class AwardsTests
     End Sub
 
     <Fact>
+    Public Sub CustomAwardChangeCallMovesTheCreditToThePickedQso()
+        ConIlLog(
+            Sub(bbl, cartella)
+                ' P-01 credited on DL1ABC's QSO, and worked again with I2BBB
+                bbl.ExecSqlParametri("UPDATE LogMYAWARDS SET AWD_GRANT=? WHERE IDQSO=?", "A", 1)
+                Riga(Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb"), "LogMYAWARDS", "IDQSO,AWD_NAME,AWD_REF,AWD_GRANT,LOGNAME", 3, "MY_PARKS", "P-01", "", "MAINLOG")
+                Using f As New FormGestioneMyAward()
+                    f.Show()
+                    Application.DoEvents()
+                    Parte(Of ToolStripButton)(f, "BtnCalcola").PerformClick()
+                    Dim u As UCgriglia = Parte(Of UCgriglia)(f, "gAW")
+                    Dim g As DataGridView = Parte(Of DataGridView)(u, "GridAward")
+                    g.CurrentCell = g.Rows.Cast(Of DataGridViewRow)().First(Function(r) r.Cells("ref").Value = "P-01").Cells("callsign")
+                    ' Change call, picking I2BBB's QSO in the list of stations
+                    Using t As New Timer With {.Interval = 200}
+                        AddHandler t.Tick, Sub()
+                                               For Each r As FormResult In Application.OpenForms.OfType(Of FormResult)().ToList()
+                                                   r.result = "3|I2BBB"
+                                                   r.Close()
+                                               Next
+                                           End Sub
+                        t.Start()
+                        GetType(UCgriglia).GetMethod("MenuCambiaCall_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(u, New Object() {Nothing, EventArgs.Empty})
+                    End Using
+                    Assert.Equal("I2BBB", g.CurrentCell.Value)
+                End Using
+                Dim credito = Function(id As Integer) bbl.TabellaParametri("SELECT AWD_GRANT FROM LogMYAWARDS WHERE IDQSO=? AND AWD_NAME=?", id, "MY_PARKS").Rows(0)(0).ToString()
+                Assert.Equal("A", credito(3))
+                Assert.Equal("N", credito(1))
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub NewCustomAwardIsSavedAndOpensForEditing()
         ConIlLog(
             Sub(bbl, cartella)
