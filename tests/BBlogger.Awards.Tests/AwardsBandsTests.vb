@@ -55,6 +55,32 @@ Partial Public Class AwardsTests
     End Sub
 
     <Fact>
+    Public Sub DxccChangeCallOnA9cmContactMovesTheCredit()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Dim dblog As String = Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb")
+                ' two confirmed 9 cm QSOs with Germany, the first one credited
+                For Each c As String In {"DL2AA", "DL3BB"}
+                    Riga(dblog, "mylog", Qso, "I1TEST", "MAINLOG", c, New DateTime(2024, 2, 1, 10, 0, 0), "9cm", "SSB", 230, "FEDERAL REPUBLIC OF GERMANY", "N", "Y", 14, 28, "EU", "DL2", 0, "", "")
+                Next
+                Dim id = Function(c As String) CInt(bbl.TabellaParametri("SELECT id FROM mylog WHERE callsign=?", c).Rows(0)(0))
+                Riga(dblog, "AWDTABLE", "aIDQSO,aDXCC", id("DL2AA"), "A")
+                Using f As FormGestioneAward = Calcolato(0, "DXCC_MIXED", "OptOnlyQsl")
+                    Dim u As UCgriglia = Parte(Of UCgriglia)(f, "gAW")
+                    Dim g As DataGridView = Parte(Of DataGridView)(u, "GridAward")
+                    g.CurrentCell = g.Rows.Cast(Of DataGridViewRow)().First(Function(r) r.Cells("CODEDXCC").Value & "" = "230").Cells("_9CM")
+                    Assert.Equal("DL2AA", g.CurrentCell.Value)
+                    CambiaCall(u, id("DL3BB") & "|DL3BB")
+                    Assert.Equal("DL3BB", g.CurrentCell.Value)
+                    Assert.Equal(id("DL3BB"), CInt(g.CurrentRow.Cells("ID900").Value))
+                End Using
+                Dim credito = Function(c As String) bbl.TabellaParametri("SELECT aDXCC FROM AWDTABLE WHERE aIDQSO=?", id(c)).Rows(0)(0).ToString()
+                Assert.Equal("P", credito("DL3BB"))
+                Assert.Equal("N", credito("DL2AA"))
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AwardsCountCreditAndListTheQsosOfEveryBand()
         ConIlLog(
             Sub(bbl, cartella)

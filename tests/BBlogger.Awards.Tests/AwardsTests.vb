@@ -95,6 +95,20 @@ Public Class AwardsTests
         Return t
     End Function
 
+    ' The award grid's Change call, picking the QSO given (its "id|call" row) in the list of stations as soon as it shows.
+    Private Shared Sub CambiaCall(ByVal u As UCgriglia, ByVal scelta As String)
+        Using t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   For Each r As FormResult In Application.OpenForms.OfType(Of FormResult)().ToList()
+                                       r.result = scelta
+                                       r.Close()
+                                   Next
+                               End Sub
+            t.Start()
+            GetType(UCgriglia).GetMethod("MenuCambiaCall_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(u, New Object() {Nothing, EventArgs.Empty})
+        End Using
+    End Sub
+
     ' The texts of the totals panel of the Awards Manager after a calculation.
     Private Shared Function Totali(ByVal f As FormGestioneAward) As List(Of String)
         Return Parte(Of FlowLayoutPanel)(f, "FlowAward").Controls.OfType(Of UCinfoaward)().Select(Function(u) Parte(Of Label)(u, "Lbl").Text.Trim()).ToList()
@@ -275,16 +289,7 @@ Public Class AwardsTests
                     Dim g As DataGridView = Parte(Of DataGridView)(u, "GridAward")
                     g.CurrentCell = g.Rows.Cast(Of DataGridViewRow)().First(Function(r) r.Cells("ref").Value = "P-01").Cells("callsign")
                     ' Change call, picking I2BBB's QSO in the list of stations
-                    Using t As New Timer With {.Interval = 200}
-                        AddHandler t.Tick, Sub()
-                                               For Each r As FormResult In Application.OpenForms.OfType(Of FormResult)().ToList()
-                                                   r.result = "3|I2BBB"
-                                                   r.Close()
-                                               Next
-                                           End Sub
-                        t.Start()
-                        GetType(UCgriglia).GetMethod("MenuCambiaCall_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(u, New Object() {Nothing, EventArgs.Empty})
-                    End Using
+                    CambiaCall(u, "3|I2BBB")
                     Assert.Equal("I2BBB", g.CurrentCell.Value)
                 End Using
                 Dim credito = Function(id As Integer) bbl.TabellaParametri("SELECT AWD_GRANT FROM LogMYAWARDS WHERE IDQSO=? AND AWD_NAME=?", id, "MY_PARKS").Rows(0)(0).ToString()
