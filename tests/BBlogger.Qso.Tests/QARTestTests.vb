@@ -40,4 +40,47 @@ Partial Public Class QsoTests
             Assert.Equal("CW", CStr(b40.Rows(0)("MODO")))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub StartOnAPortInUseLeavesTheInterfaceStopped()
+        ' another program already holds the port, sharing it with none (Mono's own sockets share)
+        Using l As New LogAperto(), f As New FormQARTest(), altro As New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp) With {.ExclusiveAddressUse = True}
+            altro.Bind(New IPEndPoint(IPAddress.Any, 0))
+            f.Show()
+            Parte(Of TextBox)(f, "txtPort").Text = CType(altro.LocalEndPoint, IPEndPoint).Port.ToString()
+            Dim avvio = Parte(Of Button)(f, "btnStart")
+            Dim testo = avvio.Text
+            avvio.PerformClick()
+            Assert.Equal(testo, avvio.Text)
+            Assert.True(Parte(Of TextBox)(f, "txtPort").Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FullLoadAfterAFailedStartBuffersTheDatagrams()
+        Using l As New LogAperto(), f As New FormQARTest()
+            f.Show()
+            ' Start on a port that another program holds, then a full load on a free port
+            Using altro As New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp) With {.ExclusiveAddressUse = True}
+                altro.Bind(New IPEndPoint(IPAddress.Any, 0))
+                Parte(Of TextBox)(f, "txtPort").Text = CType(altro.LocalEndPoint, IPEndPoint).Port.ToString()
+                Parte(Of Button)(f, "btnStart").PerformClick()
+            End Using
+            Dim porta As Integer
+            Using u As New UdpClient(0)
+                porta = CType(u.Client.LocalEndPoint, IPEndPoint).Port
+            End Using
+            Parte(Of TextBox)(f, "txtPort").Text = porta.ToString()
+            Dim tutto = Parte(Of Button)(f, "btnCaricaTutto")
+            tutto.PerformClick()
+            Using u As New UdpClient()
+                Dim b = Encoding.UTF8.GetBytes("<contactinfo><contestname>TEST</contestname><timestamp>2024-05-01 10:00:00</timestamp><band>14</band><txfreq>1420000</txfreq><mode>USB</mode><call>DL1ABC</call><snt>59</snt><rcv>59</rcv><exch1>001</exch1><exch2></exch2><exch3></exch3><Operator></Operator></contactinfo>")
+                u.Send(b, b.Length, "127.0.0.1", porta)
+            End Using
+            Attendi(Function() False, 3)
+            tutto.PerformClick()
+            Dim griglia = Parte(Of DataGridView)(f, "grdView1")
+            Assert.Contains(griglia.Rows.Cast(Of DataGridViewRow)(), Function(r) CStr(r.Cells("Callsign").Value) = "DL1ABC")
+        End Using
+    End Sub
 End Class
