@@ -43,4 +43,19 @@ Partial Public Class PrintTests
         Assert.Equal("""AO-91""", riga(Array.IndexOf(intestazione, "SATNAME")))
         Assert.Equal("""ABC-123""", riga(Array.IndexOf(intestazione, "GIOTA")))
     End Sub
+
+    <Fact>
+    Public Sub LogInCsvOfADateRangeWithoutQsosWritesTheHeaderOnly()
+        Risponditore.Start()
+        Using f As New FormPrinting()
+            f.Show()
+            Parte(Of CheckBox)(f, "FiltroDate").Checked = True
+            Parte(Of DateTimePicker)(f, "MinDate").Value = New Date(2020, 1, 1)
+            Parte(Of DateTimePicker)(f, "MaxDate").Value = New Date(2020, 1, 2)
+            Parte(Of Button)(f, "btnLogInCsv").PerformClick()
+        End Using
+        Dim righe As String() = File.ReadAllLines(Path.Combine(cartella, "FilesLog", "TESTLOG.csv"))
+        Assert.Single(righe)
+        Assert.StartsWith("DATE-On", righe(0))
+    End Sub
 End Class
