@@ -249,4 +249,18 @@ Public Class PrintTests
         Assert.Contains("F5XYZ", testo)
         Assert.Equal(2, testo.Split(New String() {"DL1ABC"}, StringSplitOptions.None).Length - 1)
     End Sub
+
+    <Fact>
+    Public Sub StationLogbookOnALandscapeSheetIsShownInThePreview()
+        Risponditore.Start()
+        Using f As New FormPrinting()
+            f.Show()
+            ' 297 mm wide and 210 mm high: wider than A4 but not as high
+            Parte(Of NumericUpDown)(f, "SheetWidth").Value = 297
+            Parte(Of NumericUpDown)(f, "SheetHeight").Value = 210
+            Parte(Of Button)(f, "BtnBookStation").PerformClick()
+        End Using
+        ' the printer dialog answered, the logbook reaches the preview
+        Assert.NotNull(anteprima)
+    End Sub
 End Class
