@@ -93,7 +93,7 @@ Partial Public Class UCcluster
                 Dim Seg() As String = tm.Split(";")
                 If Seg.Length >= 11 Then
                     For I As Int16 = 0 To 19
-                        GridSeekcalls.Rows(I).Cells(0).Value = Seg(I)
+                        GridSeekcalls.Rows(I).Cells(0).Value = If(I < Seg.Length, Seg(I), "")
                     Next I
                 Else
                     For I As Int16 = 0 To 19
@@ -112,7 +112,7 @@ Partial Public Class UCcluster
                 Dim segmen() As String = Tmo.Split(";")
                 If segmen.Length >= 11 Then
                     For S As Int16 = 0 To 19
-                        GridSeekcomment.Rows(S).Cells(0).Value = segmen(S)
+                        GridSeekcomment.Rows(S).Cells(0).Value = If(S < segmen.Length, segmen(S), "")
                     Next S
                 Else
                     For S As Int16 = 0 To 19
