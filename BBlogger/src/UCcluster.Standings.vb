@@ -133,6 +133,7 @@ Partial Public Class UCcluster
                 InvioComandi(ChallengeResponse)
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
     End Sub
@@ -316,8 +317,8 @@ Partial Public Class UCcluster
             Me.GridBands.Rows.Clear()
             cnt = 0
             For Each RW As DataGridViewRow In Me.Gridspot.Rows
-                If RW.Cells("colband").Value.ToString = varTextBand And
-                    RW.Cells("colband").Value.ToString <> "" And varTextBand <> "" Then
+                If Convert.ToString(RW.Cells("colband").Value) = varTextBand And
+                    Convert.ToString(RW.Cells("colband").Value) <> "" And varTextBand <> "" Then
 
                     Dim nrr As DataGridViewRow = RW.Clone
                     With Me.GridBands
