@@ -34,7 +34,7 @@ Partial Public Class UCcluster
                     If IO.File.Exists(szAudioFile) Then My.Computer.Audio.Play(szAudioFile, AudioPlayMode.WaitToComplete)
 
                 End If
-                For Each Annuncio As String In ListAnnunci
+                For Each Annuncio As String In ListAnnunci.ToArray()
                     If CheckSpeech.Checked Then
                         For i As Int16 = 0 To Annuncio.Length - 1
                             ' "/" cannot appear in a Windows file name, so it maps to slash.wav.
@@ -199,7 +199,8 @@ Partial Public Class UCcluster
 
     ''' <summary>
     ''' One reply can hold several lines separated by CR. A line is kept only if it has at least
-    ''' five fields and the first field has a numeric value above zero, so text lines are dropped.
+    ''' six fields (seven with the private marker "p") and the first field has a numeric value above
+    ''' zero, so text lines are dropped.
     ''' </summary>
     Private Sub Reception_DIR(ByVal szInfo As String)
         Try
@@ -676,6 +677,7 @@ Partial Public Class UCcluster
 
     Private Sub Lbltalknew_Click(sender As System.Object, e As System.EventArgs) Handles Lbltalknew.Click
         TimerTalk.Stop()
+        tempoTalk = 0
         Lbltalknew.Visible = False
         Lbltalknew.Text = ""
     End Sub
@@ -695,6 +697,7 @@ Partial Public Class UCcluster
     ''' </summary>
     Private Sub TextTalkmsg_TextChanged(sender As Object, e As System.EventArgs) Handles TextTalkmsg.TextChanged
         TimerTalk.Stop()
+        tempoTalk = 0
         Lbltalknew.Visible = False
         Lbltalknew.Text = ""
     End Sub
@@ -744,6 +747,7 @@ Partial Public Class UCcluster
     ''' </summary>
     Private Function CheckForNewOneWpx(parWpx As String, FreqOrBand As String) As NewOne
         Dim oNewOne As NewOne = Nothing
+        Dim reader As OleDbDataReader = Nothing
         Try
             If parWpx Is Nothing Or FreqOrBand Is Nothing Then Return Nothing
             Dim WhereClause As String = String.Empty
@@ -757,7 +761,6 @@ Partial Public Class UCcluster
                 szBand = BBL.FreqToBand(CSng(Val(FreqOrBand)))
             End If
 
-            Dim reader As OleDbDataReader = Nothing
             WhereClause = "SELECT BANDA FROM mylog WHERE wpx=" & CTsql(parWpx) & " AND"
             WhereClause &= " MYCALL=" & CTsql(VistaLogOM.MYCALL) & " AND"
             WhereClause &= " LOGNAME = " & CTsql(VistaLogOM.LOGNAME)
@@ -784,6 +787,8 @@ Partial Public Class UCcluster
 
         Catch ex As Exception
 
+        Finally
+            If reader IsNot Nothing Then reader.Close()
         End Try
         Return oNewOne
     End Function

@@ -42,6 +42,7 @@ Partial Public Class UCcluster
 
     Private Function CheckForNewOneWaz(ByVal parWaz As String, ByVal FreqOrBand As String) As ClassBBlogger.NewOne
         Dim rNewOne As New ClassBBlogger.NewOne
+        Dim oReadermywazcluster As OleDbDataReader = Nothing
         Try
             ' Missing input returns Nothing rather than an empty result. A zone that is not
             ' numeric is rejected here because it is placed unquoted into the SQL text.
@@ -59,7 +60,6 @@ Partial Public Class UCcluster
                 band = BBL.FreqToBand(Val(FreqOrBand))
             End If
 
-            Dim oReadermywazcluster As OleDbDataReader = Nothing
             sSql = "SELECT BANDA FROM mylog WHERE waz=" & parWaz & " AND"
             sSql &= " MYCALL=" & CTsql(VistaLogOM.MYCALL) & " AND"
             sSql &= " LOGNAME = " & CTsql(VistaLogOM.LOGNAME)
@@ -89,6 +89,8 @@ Partial Public Class UCcluster
             End If
         Catch ex As Exception
 
+        Finally
+            If oReadermywazcluster IsNot Nothing Then oReadermywazcluster.Close()
         End Try
         ' When the zone is already worked on this band, or an error was swallowed, the result
         ' comes back with no message set.
@@ -97,6 +99,7 @@ Partial Public Class UCcluster
 
     Private Function CheckForNewOneDXCC(ByVal Pardxcc As ClassDXCC.DXCC, ByVal FreqOrBand As String) As ClassBBlogger.NewOne
         Dim rNewOne As New ClassBBlogger.NewOne
+        Dim oReadermydxcccluster As OleDbDataReader = Nothing
         Try
             ' A CODEDXCC of 0 is treated as no country, and Nothing is returned.
             If Pardxcc.CODEDXCC = 0 Or FreqOrBand Is Nothing Then Return Nothing
@@ -109,7 +112,6 @@ Partial Public Class UCcluster
                 band = BBL.FreqToBand(Val(FreqOrBand))
             End If
 
-            Dim oReadermydxcccluster As OleDbDataReader = Nothing
             sSql = "SELECT BANDA FROM mylog"
             sSql &= " WHERE codeDXCC =" & Pardxcc.CODEDXCC & " And "
 
@@ -145,12 +147,15 @@ Partial Public Class UCcluster
 
         Catch ex As Exception
 
+        Finally
+            If oReadermydxcccluster IsNot Nothing Then oReadermydxcccluster.Close()
         End Try
         Return rNewOne
     End Function
 
     Private Function CheckForDXCCnotConfirmed(ByVal Pardxcc As ClassDXCC.DXCC, ByVal FreqOrBand As String) As ClassBBlogger.NewOne
         Dim rNewConfirmed As New ClassBBlogger.NewOne
+        Dim oReaderdxccnotconfirmedcluster As OleDbDataReader = Nothing
         Try
             If Pardxcc.CODEDXCC = 0 Or FreqOrBand Is Nothing Then Return Nothing
 
@@ -166,7 +171,6 @@ Partial Public Class UCcluster
                 band = BBL.FreqToBand(Val(FreqOrBand))
             End If
 
-            Dim oReaderdxccnotconfirmedcluster As OleDbDataReader = Nothing
             sSql = "SELECT "
             sSql &= " mylog.QSLR,eqsl.lotwqslr,mylog.datautc"
             sSql &= " FROM mylog left join eqsl on eqsl.eid=mylog.id"
@@ -207,6 +211,8 @@ Partial Public Class UCcluster
             End If
         Catch ex As Exception
 
+        Finally
+            If oReaderdxccnotconfirmedcluster IsNot Nothing Then oReaderdxccnotconfirmedcluster.Close()
         End Try
         Return rNewConfirmed
     End Function
