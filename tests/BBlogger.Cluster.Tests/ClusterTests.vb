@@ -118,6 +118,28 @@ Public Class ClusterTests
     End Sub
 
     <Fact>
+    Public Sub UpAndDownStepThroughTheCommandsSent()
+        Connesso(Sub(cluster, server)
+                     Dim riga = Parte(Of RichTextBox)(cluster, "TextClusterTX")
+                     Dim tasto = Sub(k As Keys) cluster.GetType().GetMethod("TextClusterTX_KeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(cluster, New Object() {riga, New KeyEventArgs(k)})
+                     For Each comando In {"WHO", "UPTIME", "TIME"}
+                         riga.Text = comando
+                         tasto(Keys.Enter)
+                     Next
+                     Assert.True(Attendi(Function() server.Received.Contains("TIME")))
+                     ' Up goes back from the newest command, Down forward again
+                     tasto(Keys.Up)
+                     Assert.Equal("TIME", riga.Text)
+                     tasto(Keys.Up)
+                     Assert.Equal("UPTIME", riga.Text)
+                     tasto(Keys.Up)
+                     Assert.Equal("WHO", riga.Text)
+                     tasto(Keys.Down)
+                     Assert.Equal("UPTIME", riga.Text)
+                 End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DisconnectSaysByeAndClosesTheLink()
         Connesso(Sub(cluster, server)
                      Parte(Of ToolStripButton)(cluster, "BtnDisconnect").PerformClick()
