@@ -56,6 +56,27 @@ Public Class TerminalTests
     End Sub
 
     <Fact>
+    Public Sub MacroOpenedAndSavedAgainKeepsItsText()
+        Using t As New Terminale()
+            Dim macro1 = t.Parte(Of ToolStripButton)("Macro1")
+            Dim salva = Sub(testo As String)
+                            Terminale.Durante(Sub() Terminale.Chiama(t.Term, "Macro1MouseDown", macro1, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0)),
+                                              "FormMacro",
+                                              Sub(f)
+                                                  If testo IsNot Nothing Then Terminale.Parte(Of TextBox)(f, "TextMacro").Text = testo
+                                                  Terminale.Parte(Of Button)(f, "BtnOk").PerformClick()
+                                              End Sub)
+                        End Sub
+            salva("CQ de <MYCALL>")
+            Dim salvato = t.Ini("MACRO1", "TEXT")
+            ' opened and saved unchanged, twice: the stored text stays as it was
+            salva(Nothing)
+            salva(Nothing)
+            Assert.Equal(salvato, t.Ini("MACRO1", "TEXT"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub F12LogsTheQsoOfTheTerminalFields()
         Using t As New Terminale()
             t.Parte(Of ComboBox)("CmbMode").Text = "PSK31"
