@@ -55,6 +55,24 @@ Public Class QsoTests
     End Sub
 
     <Fact>
+    Public Sub FrequencyTypedHighInAnotherBandIsKeptWhenTheBandFollowsIt()
+        Using l As New LogAperto()
+            Dim q As New ClassBBlogger.QSOLOG()
+            l.Bbl.ClearQSO(q, CType(Globale.GetField("VistaLogOM").GetValue(Nothing), ClassBBlogger.VISTALOG))
+            q.CALLSIGN = "DL1ABC"
+            l.Logger.NewQso(q, False)
+            Dim f = Application.OpenForms("FormQSO")
+            Parte(Of ComboBox)(f, "CmbBanda").Text = "20m"
+            ' 29.6 MHz is in 10 m, whose default frequency starts with 28
+            Parte(Of TextBox)(f, "TextFreq").Text = "29.6000"
+            Chiama(f, "TextFreq_Leave", f, EventArgs.Empty)
+            Assert.Equal("10m", Parte(Of ComboBox)(f, "CmbBanda").Text)
+            Assert.Equal("29.6000", Parte(Of TextBox)(f, "TextFreq").Text)
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FastQsoGoesThroughItsBufferIntoTheLog()
         Using l As New LogAperto()
             Dim f As New FormQSOFast()
