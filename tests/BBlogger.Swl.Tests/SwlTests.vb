@@ -37,6 +37,27 @@ Public Class SwlTests
     End Sub
 
     <Fact>
+    Public Sub StationHeardJustBeforeMidnightEndsOnTheNextDay()
+        Using l As New LogSwl()
+            l.Apri()
+            Dim q As New ClassBBlogger.QSOLOG()
+            l.Bbl.ClearQSO(q, CType(Globale.GetField("VistaLogOM").GetValue(Nothing), ClassBBlogger.VISTALOG))
+            q.CALLSIGN = "DL1ABC"
+            l.Logger.NewQso(q, False)
+            Dim f = Application.OpenForms("FormSwl")
+            ' the clock stopped by hand and the start set to 23:59:30; the end follows a minute later
+            Parte(Of Button)(f, "BtnDate").PerformClick()
+            Parte(Of DateTimePicker)(f, "DatePicker").Value = New Date(2024, 3, 9)
+            Parte(Of DateTimePicker)(f, "TimePicker").Value = New Date(2024, 3, 9, 23, 59, 30)
+            Parte(Of TextBox)(f, "TextCall2").Text = "OE1XYZ"
+            Parte(Of Button)(f, "BtnSave").PerformClick()
+            Dim r = l.Ascolti("DL1ABC").Rows(0)
+            Assert.Equal(New Date(2024, 3, 9, 23, 59, 30), CDate(r("DATAUTC")))
+            Assert.Equal(New Date(2024, 3, 10, 0, 0, 30), CDate(r("DATAUTCOFF")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub StationHeardSelectedInTheLogViewIsEditedAndSaved()
         Using l As New LogSwl()
             l.Apri()
