@@ -64,6 +64,7 @@ Partial Public Class FormLogger
 
             For i As Integer = 0 To GridLog.RowCount - 1
                 If GridLog.Rows(i).Cells("dxcc").Value.ToString.StartsWith(e.KeyCode.ToString) Then
+                    GridLog.ClearSelection()
                     GridLog.Rows(i).Selected = True
                     ' This scrolls the match into view at column index 2.
                     GridLog.FirstDisplayedCell = GridLog.Item(2, i)
@@ -80,6 +81,7 @@ Partial Public Class FormLogger
     ''' destroyed, not on a cancellable close.
     ''' </summary>
     Private Sub FormLogger_HandleDestroyed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.HandleDestroyed
+        If Me.RecreatingHandle Then Exit Sub
         SalvaLogColumnsWidth()
         BBL.CloseDBLog()
     End Sub
@@ -134,6 +136,7 @@ Partial Public Class FormLogger
             coleQslr = False
             colQslr = False
             colQsls = False
+            colLotW = False
 
             ModoColumn = Val(LeggeFileIniBBLogger("MainConfiguration", "ModeColumns"))
             ' A missing or zero setting falls back to 10, which is

@@ -159,7 +159,7 @@ Partial Public Class FormQSO
             Dim Banda As String = ""
             ' ParFreq is in Hz, and dividing by 1,000,000 gives MHz, e.g. 14074000 becomes 14.074
             ' and is shown as "14.0740".
-            Dim Freq As Single = CSng(ParFreq / 1000000)
+            Dim Freq As Double = ParFreq / 1000000
             If Freq > 0 Then
                 ' Format follows the current culture, so a comma decimal separator is turned back
                 ' into a dot.
@@ -196,7 +196,7 @@ Partial Public Class FormQSO
             spotRCV = True
             TextCall.Text = ParQSO.CALLSIGN  'aggiorna la call 
             If ParQSO.MODO <> "" Then
-                If CShort(Me.CmbModo.FindString(ParQSO.MODO)) = -1 Then
+                If CShort(Me.CmbModo.FindStringExact(ParQSO.MODO)) = -1 Then
                     CmbModo.Items.Add(ParQSO.MODO)
                     CmbModo.Text = ParQSO.MODO
                 Else
@@ -205,7 +205,7 @@ Partial Public Class FormQSO
             End If
 
             If ParQSO.BANDA <> "" Then
-                If CShort(Me.CmbBanda.FindString(ParQSO.BANDA)) = -1 Then
+                If CShort(Me.CmbBanda.FindStringExact(ParQSO.BANDA)) = -1 Then
                     CmbBanda.Items.Add(ParQSO.BANDA)
                     CmbBanda.Text = ParQSO.BANDA
                 Else
@@ -622,6 +622,7 @@ Partial Public Class FormQSO
                 btnUDP1.BackColor = btnSP.BackColor
                 btnUDP1.Enabled = False
             Else
+                btnUDP1.Enabled = True
                 aux = LeggeFileIniBBLogger("MainConfiguration", "QSOUDP1")
                 If aux = "1" Then
                     qsoudp(0).InvioAttivo = True
@@ -638,6 +639,7 @@ Partial Public Class FormQSO
                 btnUDP2.BackColor = btnSP.BackColor
                 btnUDP2.Enabled = False
             Else
+                btnUDP2.Enabled = True
                 aux = LeggeFileIniBBLogger("MainConfiguration", "QSOUDP2")
                 If aux = "1" Then
                     qsoudp(1).InvioAttivo = True
@@ -654,6 +656,7 @@ Partial Public Class FormQSO
                 btnUDP3.BackColor = btnSP.BackColor
                 btnUDP3.Enabled = False
             Else
+                btnUDP3.Enabled = True
                 aux = LeggeFileIniBBLogger("MainConfiguration", "QSOUDP3")
                 If aux = "1" Then
                     qsoudp(2).InvioAttivo = True

@@ -57,9 +57,10 @@ Partial Public Class FormQSOFast
             q.MyLocator = TxtMyLocator.Text.Trim
             q.CALLSIGN = TextCall.Text.Trim
             ' Both times take the date from DatePicker. Only the time of day comes from each time
-            ' picker.
+            ' picker; an end time earlier than the start time is moved to the next day.
             q.DATAUTC_ON = New Date(DatePicker.Value.Year, DatePicker.Value.Month, DatePicker.Value.Day, TimePicker.Value.Hour, TimePicker.Value.Minute, TimePicker.Value.Second)
             q.DATAUTC_OFF = New Date(DatePicker.Value.Year, DatePicker.Value.Month, DatePicker.Value.Day, TimePicker2.Value.Hour, TimePicker2.Value.Minute, TimePicker2.Value.Second)
+            If q.DATAUTC_OFF < q.DATAUTC_ON Then q.DATAUTC_OFF = q.DATAUTC_OFF.AddDays(1)
             q.MODO = CmbModo.Text
             q.BANDA = CmbBanda.Text
             q.QTH = TextQth.Text.Trim
@@ -231,7 +232,7 @@ Partial Public Class FormQSOFast
             Exit Sub
         End If
         Try
-            Dim id As Integer = Convert.ToInt32(grdView1.SelectedRows(0).Cells("ID").Value)
+            Dim id As Integer = Convert.ToInt32(e.Row.Cells("ID").Value)
             CancellaRecord(id)
             LoadGrid()
         Catch
@@ -292,26 +293,23 @@ Partial Public Class FormQSOFast
             ' it is never picked again, so marking a row is what stops it from being retried on
             ' every pass.
             Dim sql As String = String.Format("Select TOP 1 *  FROM {0} WHERE TRIM(RISULTATO)='' OR RISULTATO IS NULL ORDER BY DATAORA", tableName)
-            Dim objcmd1 As OleDbCommand
-            objcmd1 = New OleDbCommand(sql, objconDB)
-            Dim objDReader As OleDbDataReader
-            objDReader = objcmd1.ExecuteReader()
-            ' Cleared before reading so that an empty table yields an empty string rather than the
-            ' previous row.
-            rowContent = ""
-            If objDReader.Read() Then
+            Using objcmd1 As New OleDbCommand(sql, objconDB), objDReader As OleDbDataReader = objcmd1.ExecuteReader()
+                ' Cleared before reading so that an empty table yields an empty string rather than
+                ' the previous row.
+                rowContent = ""
+                If objDReader.Read() Then
 
-                Dim rowitem As String
-                ' Join all the columns of the row
-                Dim i As Integer
-                For i = 0 To objDReader.FieldCount - 1
-                    rowitem = objDReader(i).ToString
-                    ' Values are trimmed and joined with " | ", the separator ElaboraQSO splits
-                    ' on.
-                    rowContent = rowContent & rowitem.Trim & " | "
-                Next i
-            End If
-            objDReader.Close()
+                    Dim rowitem As String
+                    ' Join all the columns of the row
+                    Dim i As Integer
+                    For i = 0 To objDReader.FieldCount - 1
+                        rowitem = objDReader(i).ToString
+                        ' Values are trimmed and joined with " | ", the separator ElaboraQSO splits
+                        ' on.
+                        rowContent = rowContent & rowitem.Trim & " | "
+                    Next i
+                End If
+            End Using
 
         Catch ex As Exception
 
@@ -432,7 +430,9 @@ Partial Public Class FormQSOFast
                 If Not AwardResult.Contains("MULTI") Then
                     AwardResult = "CHECK REF"
                 End If
-                SegnaRecordBad(idRec, CStr(AwardResult))
+                If flagSalva Then
+                    SegnaRecordBad(idRec, CStr(AwardResult))
+                End If
                 flagSalva = False
             End If
             ' Only acts when the lookup changed the locator and the typed one has at least four

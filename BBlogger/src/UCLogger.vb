@@ -51,6 +51,7 @@ Partial Public Class UCLogger
     ''' Widths are read from the grid, so they are saved before the database is closed.
     ''' </summary>
     Private Sub UCLogger_HandleDestroyed(sender As Object, e As EventArgs) Handles Me.HandleDestroyed
+        If Me.RecreatingHandle Then Exit Sub
         SalvaLogColumnsWidth()
 
         BBL.CloseDBLog()
@@ -98,6 +99,7 @@ Partial Public Class UCLogger
                 ' keys give names like "D1", so they find no match. A null cell value throws and
                 ' ends the search silently.
                 If GridLog.Rows(i).Cells("dxcc").Value.ToString.StartsWith(e.KeyCode.ToString) Then
+                    GridLog.ClearSelection()
                     GridLog.Rows(i).Selected = True
                     GridLog.FirstDisplayedCell = GridLog(2, i)
                     Exit For

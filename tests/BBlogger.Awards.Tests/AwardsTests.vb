@@ -95,6 +95,20 @@ Public Class AwardsTests
         Return t
     End Function
 
+    ' The award grid's Change call, picking the QSO given (its "id|call" row) in the list of stations as soon as it shows.
+    Private Shared Sub CambiaCall(ByVal u As UCgriglia, ByVal scelta As String)
+        Using t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   For Each r As FormResult In Application.OpenForms.OfType(Of FormResult)().ToList()
+                                       r.result = scelta
+                                       r.Close()
+                                   Next
+                               End Sub
+            t.Start()
+            GetType(UCgriglia).GetMethod("MenuCambiaCall_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(u, New Object() {Nothing, EventArgs.Empty})
+        End Using
+    End Sub
+
     ' The texts of the totals panel of the Awards Manager after a calculation.
     Private Shared Function Totali(ByVal f As FormGestioneAward) As List(Of String)
         Return Parte(Of FlowLayoutPanel)(f, "FlowAward").Controls.OfType(Of UCinfoaward)().Select(Function(u) Parte(Of Label)(u, "Lbl").Text.Trim()).ToList()
@@ -261,6 +275,30 @@ Public Class AwardsTests
     End Sub
 
     <Fact>
+    Public Sub CustomAwardChangeCallMovesTheCreditToThePickedQso()
+        ConIlLog(
+            Sub(bbl, cartella)
+                ' P-01 credited on DL1ABC's QSO, and worked again with I2BBB
+                bbl.ExecSqlParametri("UPDATE LogMYAWARDS SET AWD_GRANT=? WHERE IDQSO=?", "A", 1)
+                Riga(Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb"), "LogMYAWARDS", "IDQSO,AWD_NAME,AWD_REF,AWD_GRANT,LOGNAME", 3, "MY_PARKS", "P-01", "", "MAINLOG")
+                Using f As New FormGestioneMyAward()
+                    f.Show()
+                    Application.DoEvents()
+                    Parte(Of ToolStripButton)(f, "BtnCalcola").PerformClick()
+                    Dim u As UCgriglia = Parte(Of UCgriglia)(f, "gAW")
+                    Dim g As DataGridView = Parte(Of DataGridView)(u, "GridAward")
+                    g.CurrentCell = g.Rows.Cast(Of DataGridViewRow)().First(Function(r) r.Cells("ref").Value = "P-01").Cells("callsign")
+                    ' Change call, picking I2BBB's QSO in the list of stations
+                    CambiaCall(u, "3|I2BBB")
+                    Assert.Equal("I2BBB", g.CurrentCell.Value)
+                End Using
+                Dim credito = Function(id As Integer) bbl.TabellaParametri("SELECT AWD_GRANT FROM LogMYAWARDS WHERE IDQSO=? AND AWD_NAME=?", id, "MY_PARKS").Rows(0)(0).ToString()
+                Assert.Equal("A", credito(3))
+                Assert.Equal("N", credito(1))
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub NewCustomAwardIsSavedAndOpensForEditing()
         ConIlLog(
             Sub(bbl, cartella)
@@ -286,6 +324,25 @@ Public Class AwardsTests
     End Sub
 
     <Fact>
+    Public Sub ReferenceFileOfACustomAwardNamedWithASpaceIsFoundUnderTheAwardsName()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Dim lista As String = Path.Combine(cartella, "lakes.txt")
+                File.WriteAllText(lista, "REF;DESCRIPTION" & vbCrLf & "L-01;Lake Garda" & vbCrLf)
+                Using t As Timer = RispondiSi()
+                    Using f As New FormLog With {.isNewAward = True}
+                        f.Show()
+                        Parte(Of TextBox)(f, "TextMyAWDname").Text = "MY LAKES"
+                        Parte(Of Button)(f, "BtnSaveMyaward").PerformClick()
+                        ' the text file that the award's Load File button reads
+                        GetType(FormLog).GetMethod("GetReferenceTxt", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {lista})
+                    End Using
+                End Using
+                Assert.Equal("Lake Garda", bbl.GetDescriptionMyAward("MY_LAKES", "L-01"))
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub QsoAwardPanelListsTheReferencesOfTheAward()
         ConIlLog(
             Sub(bbl, cartella)
@@ -296,6 +353,23 @@ Public Class AwardsTests
                     Dim g As DataGridView = Parte(Of DataGridView)(u, "DataGridAwd")
                     Assert.Equal(2, g.RowCount)
                     Assert.Equal("AB001", g.Rows(0).Cells(0).Value)
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub QsoAwardReferenceTakesATypedSpace()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Using u As New UCvariAwards()
+                    u.LoadControlAward(New ClassBBlogger.QSOLOG With {.ID = 3, .CODEDXCC = 248, .CALLSIGN = "I2BBB", .DATAUTC_ON = New DateTime(2024, 3, 4), .COMMENT = ""})
+                    Dim waip As UCaward = Parte(Of FlowLayoutPanel)(u, "FlowAW").Controls.OfType(Of UCaward)().First(Function(c) c.Type = ClassAward.CUSTOMERaward.WAIP)
+                    Dim box As TextBox = Parte(Of TextBox)(waip, "TxtRefAW")
+                    ' typed one key at a time at the caret
+                    For Each c As Char In "[RM] ROMA"
+                        box.SelectedText = c
+                    Next
+                    Assert.Equal("[RM] ROMA", box.Text)
                 End Using
             End Sub)
     End Sub
@@ -342,6 +416,19 @@ Public Class AwardsTests
                         Parte(Of ToolStripButton)(f, "BtnSetAllCredits").PerformClick()
                     End Using
                     Assert.Contains(bbl.GetResource("Str_accreditate") & " : 1", Totali(f))
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EuraBonusTierJustBelowItsThresholdIsNotReached()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Using uc As New UCbonusAward()
+                    ' 145 of the 242 EURA references is 59.9 %: BASIC (50 %) is reached, BRONZE (60 %) is not
+                    uc.LoadBonus(ClassAward.tipoAward.EURA, New ClassAward.BandeOM With {.TotQslY = 145})
+                    Assert.StartsWith("BASIC Level Ok", Parte(Of Label)(uc, "LblBasic").Text)
+                    Assert.Equal("BRONZE : " & bbl.GetResource("String143"), Parte(Of Label)(uc, "LblBronze").Text)
                 End Using
             End Sub)
     End Sub

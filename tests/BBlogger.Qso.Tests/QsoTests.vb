@@ -55,6 +55,24 @@ Public Class QsoTests
     End Sub
 
     <Fact>
+    Public Sub FrequencyTypedHighInAnotherBandIsKeptWhenTheBandFollowsIt()
+        Using l As New LogAperto()
+            Dim q As New ClassBBlogger.QSOLOG()
+            l.Bbl.ClearQSO(q, CType(Globale.GetField("VistaLogOM").GetValue(Nothing), ClassBBlogger.VISTALOG))
+            q.CALLSIGN = "DL1ABC"
+            l.Logger.NewQso(q, False)
+            Dim f = Application.OpenForms("FormQSO")
+            Parte(Of ComboBox)(f, "CmbBanda").Text = "20m"
+            ' 29.6 MHz is in 10 m, whose default frequency starts with 28
+            Parte(Of TextBox)(f, "TextFreq").Text = "29.6000"
+            Chiama(f, "TextFreq_Leave", f, EventArgs.Empty)
+            Assert.Equal("10m", Parte(Of ComboBox)(f, "CmbBanda").Text)
+            Assert.Equal("29.6000", Parte(Of TextBox)(f, "TextFreq").Text)
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FastQsoGoesThroughItsBufferIntoTheLog()
         Using l As New LogAperto()
             Dim f As New FormQSOFast()
@@ -83,6 +101,20 @@ Public Class QsoTests
             Parte(Of Button)(f, "BtnSave").PerformClick()
             Assert.Equal("HANS", CStr(l.Qso("OE1XYZ").Rows(0)("NAMEOM")))
             Assert.Equal("HANS", CStr(l.Griglia.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("ID").Value) = id).Cells("NAMEOM").Value))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NewQsoOlderThanTheTopRowIsTheOneSelectedInTheLogView()
+        Using l As New LogAperto()
+            ' a QSO of tomorrow already in the log, so the new one sorts below it
+            Dim q As New ClassBBlogger.QSOLOG()
+            l.Bbl.ClearQSO(q, CType(Globale.GetField("VistaLogOM").GetValue(Nothing), ClassBBlogger.VISTALOG))
+            q.CALLSIGN = "F5ABC" : q.DATAUTC_ON = Now.AddDays(1) : q.DATAUTC_OFF = q.DATAUTC_ON
+            l.Bbl.WriteNewQso(q, False, False)
+            Chiama(l.Logger, "OpenDBLog")
+            l.Logga("DL1ABC").Close()
+            Assert.Equal({"DL1ABC"}, l.Griglia.SelectedRows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("CALLSIGN").Value)))
         End Using
     End Sub
 
