@@ -308,8 +308,10 @@ Public Class FormBase
     Private Sub FormBBtermClose()
         MenuBBTerm.Checked = False
         If Terminale IsNot Nothing Then
-            Terminale.Dispose()
+            ' Cleared first: disposing destroys the tab's handle, which calls this again.
+            Dim t As UCbbterm = Terminale
             Terminale = Nothing
+            t.Dispose()
         End If
     End Sub
 
