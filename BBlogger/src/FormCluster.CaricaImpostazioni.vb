@@ -9,7 +9,7 @@ Imports System.IO.Ports
 Imports System.Timers
 
 Partial Public Class FormCluster
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
 
     Private Sub FormCluster_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)

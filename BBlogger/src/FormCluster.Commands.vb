@@ -1,5 +1,5 @@
 Partial Public Class FormCluster
-	Inherits UiExtender.Docking.DockContent
+	Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
 	Dim TimerAnnunci As System.Timers.Timer
 

@@ -5,7 +5,7 @@ Imports System.Drawing.Color
 #End Region
 
 Partial Public Class FormCluster
-  Inherits UiExtender.Docking.DockContent
+  Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
 #Region "DIR"
   ''' <summary>

@@ -3,7 +3,7 @@ Imports BBlogger
 
 Imports System.IO
 Imports System.IO.Ports
-Imports UiExtender.Docking
+Imports WeifenLuo.WinFormsUI.Docking
 Imports System.Drawing.Drawing2D
 Imports System.Net.Sockets
 Imports System.Drawing

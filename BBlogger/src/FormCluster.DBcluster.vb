@@ -8,7 +8,7 @@ Imports BBlogger.dxClusterClass
 Imports BBlogger.ClassDataModes.KenwoodCat
 
 Partial Public Class FormCluster
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
     Dim ObjConDBLog As OleDbConnection
 

@@ -6,7 +6,7 @@ Imports System.Net.Mime
 Imports System.Threading
 
 Partial Public Class FormCluster
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
     Dim oTcpClient As Socket
     Public Connesso As Boolean

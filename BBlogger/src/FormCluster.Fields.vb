@@ -9,7 +9,7 @@ Imports System.Net.Mail
 Namespace Global.BBlogger
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class FormCluster
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
     'Richiesto da Progettazione Windows Form
     Private components As System.ComponentModel.IContainer

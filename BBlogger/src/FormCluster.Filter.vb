@@ -1,4 +1,4 @@
-Imports UiExtender.Docking
+Imports WeifenLuo.WinFormsUI.Docking
 Imports BBLSoundblaster
 Imports AxMMVARILib
 Imports System.Net.Sockets

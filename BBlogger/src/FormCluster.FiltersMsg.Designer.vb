@@ -1,5 +1,5 @@
 Partial Class FormCluster
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
     Friend WithEvents CmbComSpeed As System.Windows.Forms.ComboBox
     Friend WithEvents Label4 As System.Windows.Forms.Label

@@ -7,7 +7,7 @@ Imports System.Data.OleDb
 Imports BBlogger.ClassBBlogger
 
 Partial Public Class FormCluster
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
     Private Sub ToolDIROWN_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolDIROWN.Click
         Try

@@ -1,5 +1,5 @@
 Partial Class FormCluster
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
     Friend WithEvents ToolStrip2 As System.Windows.Forms.ToolStrip
     Friend WithEvents BtnConnect As System.Windows.Forms.ToolStripButton

@@ -1,5 +1,5 @@
 Partial Class FormCluster
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
     Friend WithEvents ListTalkRcv As System.Windows.Forms.ListBox
     Friend WithEvents TabCallinfo As System.Windows.Forms.TabPage

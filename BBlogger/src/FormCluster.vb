@@ -11,7 +11,7 @@ Imports BBlogger.FormGrid
 #End Region
 
 Partial Public Class FormCluster
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
     ' Fields moved here from FormCluster.Fields.vb (left out of the build: it repeats this class)
     Private components As System.ComponentModel.IContainer
     Private nText As String

@@ -2,7 +2,7 @@ Imports BBlogger
 Namespace Global.BBlogger
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FormLogger
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
 
     Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip

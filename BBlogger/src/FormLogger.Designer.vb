@@ -1,5 +1,5 @@
 Partial Class FormLogger
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
     Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
     Friend WithEvents BtnNewQso As System.Windows.Forms.ToolStripButton

@@ -1,7 +1,7 @@
 Imports BBlogger
 Namespace Global.BBlogger
 Partial Class FormLogger
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
     'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
     <System.Diagnostics.DebuggerNonUserCode()> _

@@ -6,7 +6,7 @@ Imports BBlogger.ModuleGlobal
 Imports System.Data.OleDb
 
 Partial Public Class FormLogger
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
 #Region "Menu Contestuali LogBook"
     ''' <summary>

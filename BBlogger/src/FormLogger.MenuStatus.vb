@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices
 
 Namespace Global.BBlogger
 Partial Public Class FormLogger
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
     Public Delegate Sub LogStartedEventHandler()
 

@@ -3,7 +3,7 @@ Imports System.ComponentModel
 
 Namespace Global.BBlogger
 Partial Public Class FormLogger
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
     ''' <summary>
     ''' Builds the new row by matching each grid column's name, so it works with whatever column

@@ -1,7 +1,7 @@
 Imports BBlogger
 Namespace Global.BBlogger
 Partial Public Class FormLogger
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
     Dim ModoColumn As Short
 

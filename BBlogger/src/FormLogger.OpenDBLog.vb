@@ -1,7 +1,7 @@
 Imports BBlogger.ClassBBlogger
 
 Partial Public Class FormLogger
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
     Public Sub OpenLoggerImageQsl()
         Try

@@ -1,5 +1,5 @@
 Partial Class FormTerm
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
     Friend WithEvents mnuPopup As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents mnuSetNotch As System.Windows.Forms.ToolStripMenuItem

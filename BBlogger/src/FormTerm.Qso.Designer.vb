@@ -1,5 +1,5 @@
 Partial Class FormTerm
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
     Friend WithEvents Macro19 As System.Windows.Forms.ToolStripButton
     Friend WithEvents Macro20 As System.Windows.Forms.ToolStripButton

@@ -1,5 +1,5 @@
 Imports System.Threading
-Imports UiExtender.Docking
+Imports WeifenLuo.WinFormsUI.Docking
 
 Partial Public Class FormTerm
     Inherits DockContent

@@ -1,12 +1,12 @@
 Imports BBlogger.ClassBBlogger
 Imports AxMMVARILib
-Imports UiExtender.Docking
+Imports WeifenLuo.WinFormsUI.Docking
 Imports System.Runtime.InteropServices
 Imports Microsoft.Win32
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class FormTerm
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
     Dim isMacro As Boolean 'serve a dire al form principale se la connessione parte da macro, deve saltare al compilamento del  form secondario.
     Dim fqOffset As Integer

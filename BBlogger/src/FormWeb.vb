@@ -1,4 +1,4 @@
-Imports UiExtender.Docking
+Imports WeifenLuo.WinFormsUI.Docking
 
 Public Class FormWeb
     Inherits DockContent

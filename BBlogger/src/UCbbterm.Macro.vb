@@ -1,7 +1,7 @@
 Imports System.Linq
 
 Imports BBLSoundblaster
-Imports UiExtender.Docking
+Imports WeifenLuo.WinFormsUI.Docking
 
 Imports System.Media
 Imports System.Runtime.InteropServices

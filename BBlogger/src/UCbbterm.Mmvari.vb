@@ -1,5 +1,5 @@
 Imports AxMMVARILib
-Imports UiExtender.Docking
+Imports WeifenLuo.WinFormsUI.Docking
 Imports System.IO
 Imports BBTerm
 Imports System.Data.Odbc
