@@ -13,97 +13,97 @@ Partial Public Class ClassBBlogger
     ''' </summary>
     Public Function FrequencyToMode(ByVal frequency As Single, ByVal exact As Boolean) As String
 
-        Dim Temp As String = ""
+        Dim modo As String = ""
         Dim fr As Single = frequency
         If fr >= 0.135F AndAlso fr <= 0.138F Then
-            Temp = "CW"
+            modo = "CW"
         ElseIf fr >= 1.8F AndAlso fr <= 1.838F Then
-            Temp = "CW"
+            modo = "CW"
         ElseIf fr >= 1.839F AndAlso fr <= 1.842F Then
-            Temp = "RTTY"
+            modo = "RTTY"
         ElseIf fr >= 1.843F AndAlso fr <= 2.0F Then
-            If exact Then Temp = "LSB" Else Temp = "SSB"
+            If exact Then modo = "LSB" Else modo = "SSB"
         ElseIf fr >= 3.5F AndAlso fr <= 3.58F Then
-            Temp = "CW"
+            modo = "CW"
         ElseIf fr >= 3.59F AndAlso fr <= 3.62F Then
-            Temp = "RTTY"
+            modo = "RTTY"
         ElseIf fr >= 3.63F AndAlso fr <= 3.85F Then
-            If exact Then Temp = "LSB" Else Temp = "SSB"
+            If exact Then modo = "LSB" Else modo = "SSB"
         ElseIf fr >= 5.325F AndAlso fr <= 5.425F Then
-            If exact Then Temp = "USB" Else Temp = "SSB"
+            If exact Then modo = "USB" Else modo = "SSB"
         ElseIf fr >= 7.0F AndAlso fr <= 7.039F Then
-            Temp = "CW"
+            modo = "CW"
         ElseIf fr >= 7.04F AndAlso fr <= 7.059F Then
-            Temp = "RTTY"
+            modo = "RTTY"
         ElseIf fr >= 7.06F AndAlso fr <= 7.3F Then
-            If exact Then Temp = "LSB" Else Temp = "SSB"
+            If exact Then modo = "LSB" Else modo = "SSB"
         ElseIf fr >= 10.1F AndAlso fr <= 10.15F Then
-            Temp = "CW"
+            modo = "CW"
         ElseIf fr >= 14.0F AndAlso fr <= 14.069F Then
-            Temp = "CW"
+            modo = "CW"
         ElseIf fr >= 14.07F AndAlso fr <= 14.08F Then
-            Temp = "PSK31"
+            modo = "PSK31"
         ElseIf fr >= 14.08F AndAlso fr <= 14.111F Then
-            Temp = "RTTY"
+            modo = "RTTY"
         ElseIf fr >= 14.112F AndAlso fr <= 14.35F Then
-            If exact Then Temp = "USB" Else Temp = "SSB"
+            If exact Then modo = "USB" Else modo = "SSB"
         ElseIf fr >= 18.06F AndAlso fr <= 18.095F Then
-            Temp = "CW"
+            modo = "CW"
         ElseIf fr >= 18.096F AndAlso fr <= 18.1029F Then
-            Temp = "PSK31"
+            modo = "PSK31"
         ElseIf fr >= 18.103F AndAlso fr <= 18.1109F Then
-            Temp = "RTTY"
+            modo = "RTTY"
         ElseIf fr >= 18.111F AndAlso fr <= 18.168F Then
-            If exact Then Temp = "USB" Else Temp = "SSB"
+            If exact Then modo = "USB" Else modo = "SSB"
         ElseIf fr >= 21.0F AndAlso fr <= 21.069F Then
-            Temp = "CW"
+            modo = "CW"
         ElseIf fr >= 21.07F AndAlso fr <= 21.079F Then
-            Temp = "PSK31"
+            modo = "PSK31"
         ElseIf fr >= 21.08F AndAlso fr <= 21.148F Then
-            Temp = "RTTY"
+            modo = "RTTY"
         ElseIf fr >= 21.149F AndAlso fr <= 21.45F Then
-            If exact Then Temp = "USB" Else Temp = "SSB"
+            If exact Then modo = "USB" Else modo = "SSB"
         ElseIf fr >= 24.89F AndAlso fr <= 24.9149F Then
-            Temp = "CW"
+            modo = "CW"
         ElseIf fr >= 24.915F AndAlso fr <= 24.9199F Then
-            Temp = "RTTY"
+            modo = "RTTY"
         ElseIf fr >= 24.92F AndAlso fr <= 24.9209F Then
-            Temp = "PSK31"
+            modo = "PSK31"
         ElseIf fr >= 24.931F AndAlso fr <= 24.99F Then
-            If exact Then Temp = "USB" Else Temp = "SSB"
+            If exact Then modo = "USB" Else modo = "SSB"
         ElseIf fr >= 28.0F AndAlso fr <= 28.079F Then
-            Temp = "CW"
+            modo = "CW"
         ElseIf fr >= 28.08F AndAlso fr <= 28.119F Then
-            Temp = "RTTY"
+            modo = "RTTY"
         ElseIf fr >= 28.12F AndAlso fr <= 28.15F Then
-            Temp = "PSK31"
+            modo = "PSK31"
         ElseIf fr >= 28.151F AndAlso fr <= 29.5F Then
-            If exact Then Temp = "USB" Else Temp = "SSB"
+            If exact Then modo = "USB" Else modo = "SSB"
         ElseIf fr >= 29.501F AndAlso fr <= 30.0F Then
-            Temp = "FM"
+            modo = "FM"
         ElseIf fr >= 50.0F AndAlso fr <= 50.109F Then
-            Temp = "CW"
+            modo = "CW"
         ElseIf fr >= 50.11F AndAlso fr <= 50.2F Then
-            If exact Then Temp = "USB" Else Temp = "SSB"
+            If exact Then modo = "USB" Else modo = "SSB"
         ElseIf fr >= 50.201F AndAlso fr <= 51.0F Then
-            Temp = "PSK31"
+            modo = "PSK31"
         ElseIf fr >= 144.0F AndAlso fr <= 144.299F Then
-            Temp = "CW"
+            modo = "CW"
         ElseIf fr >= 144.3F AndAlso fr <= 144.4F Then
-            If exact Then Temp = "USB" Else Temp = "SSB"
+            If exact Then modo = "USB" Else modo = "SSB"
         ElseIf fr >= 144.401F AndAlso fr <= 144.9F Then
-            Temp = "PKT"
+            modo = "PKT"
         ElseIf fr >= 145.0F AndAlso fr <= 146.0F Then
-            Temp = "FM"
+            modo = "FM"
         ElseIf fr >= 432.0F AndAlso fr <= 432.399F Then
-            Temp = "CW"
+            modo = "CW"
         ElseIf fr >= 432.4F AndAlso fr <= 438.0F Then
-            Temp = "FM"
+            modo = "FM"
         Else
-            Temp = "CW"
+            modo = "CW"
         End If
 
-        Return Temp
+        Return modo
 
     End Function
 
