@@ -242,7 +242,7 @@ Partial Public Class ClassBBlogger
         Dim strSql As String = ""
         Try
             objTabella = New DataTable
-            Dim obj As Object
+            Dim objVersione As Object
             strSql = "select top 1 * from VersioneDB"
             objTabella = GetDataForStoricQSO(strSql)
             If objTabella Is Nothing Then
@@ -250,17 +250,17 @@ Partial Public Class ClassBBlogger
                 UpLoadTabellaVersioneDB()
             Else
                 If objTabella.Rows.Count > 0 Then
-                    obj = objTabella.Rows(0)("Versione")
-                    If obj IsNot DBNull.Value Then strDbVersion = obj
+                    objVersione = objTabella.Rows(0)("Versione")
+                    If objVersione IsNot DBNull.Value Then strDbVersion = objVersione
                     objTabella.Dispose()
                 End If
             End If
             Dim pathVersion = Path.Combine(Path.GetDirectoryName(
                 System.Windows.Forms.Application.ExecutablePath), "VersioneDB")
             If File.Exists(pathVersion) Then
-                Dim tmp() As String = File.ReadAllLines(pathVersion)
-                If tmp.Length > 0 Then
-                    strVersion = tmp(0)
+                Dim righeVersione() As String = File.ReadAllLines(pathVersion)
+                If righeVersione.Length > 0 Then
+                    strVersion = righeVersione(0)
                 End If
             End If
 
