@@ -672,7 +672,7 @@ Partial Public Class FormCluster
             Dim infodx As String() = Nothing
             Dim referer As String() = Nothing
             Dim referdx As String = ""
-            Dim temp As System.Windows.Forms.ListViewItem = Nothing
+            Dim itemDir As System.Windows.Forms.ListViewItem = Nothing
 
             info = szInfo
 
@@ -689,18 +689,18 @@ Partial Public Class FormCluster
                     ' Val reads the leading number. Headers and lines starting with 0 or text give
                     ' 0 and are skipped.
                     If Val(referer(0)) > 0 Then
-                        temp = New System.Windows.Forms.ListViewItem
+                        itemDir = New System.Windows.Forms.ListViewItem
                         ' The number is shown in Val's form, so "007" appears as "7".
-                        temp.Text = Val(referer(0))
-                        temp.Tag = Val(referer(0))
+                        itemDir.Text = Val(referer(0))
+                        itemDir.Tag = Val(referer(0))
                         ' A "p" second token shifts every field right by one. The "p" itself is
                         ' not shown.
                         If referer(1) = "p" Then
-                            temp.SubItems.Add(referer(2))
-                            temp.SubItems.Add(referer(3))
-                            temp.SubItems.Add(referer(4))
-                            temp.SubItems.Add(referer(5))
-                            temp.SubItems.Add(referer(6))
+                            itemDir.SubItems.Add(referer(2))
+                            itemDir.SubItems.Add(referer(3))
+                            itemDir.SubItems.Add(referer(4))
+                            itemDir.SubItems.Add(referer(5))
+                            itemDir.SubItems.Add(referer(6))
                             Dim k As Integer
                             For k = 7 To referer.Length - 1
                                 ' All remaining tokens are joined into the last column, with a
@@ -708,18 +708,18 @@ Partial Public Class FormCluster
                                 referdx = referdx & referer(k) & " "
                             Next
                         Else
-                            temp.SubItems.Add(referer(1))
-                            temp.SubItems.Add(referer(2))
-                            temp.SubItems.Add(referer(3))
-                            temp.SubItems.Add(referer(4))
-                            temp.SubItems.Add(referer(5))
+                            itemDir.SubItems.Add(referer(1))
+                            itemDir.SubItems.Add(referer(2))
+                            itemDir.SubItems.Add(referer(3))
+                            itemDir.SubItems.Add(referer(4))
+                            itemDir.SubItems.Add(referer(5))
                             Dim k As Integer
                             For k = 6 To referer.Length - 1
                                 referdx = referdx & referer(k) & " "
                             Next
                         End If
-                        temp.SubItems.Add(referdx)
-                        Me.ListDIR.Items.Add(temp)
+                        itemDir.SubItems.Add(referdx)
+                        Me.ListDIR.Items.Add(itemDir)
                     End If
                 End If
             Next
