@@ -405,14 +405,14 @@ Partial Public Class FormCluster
       ntestRadio = True
       If RS232.IsOpen Then
         Dim ListCmd As String() = TxtListCmd.Text.Split(ControlChars.Lf)
-        Dim temp As DateTime = Now
+        Dim fineAttesa As DateTime = Now
         ' Every line is sent, empty ones too, which go out as a bare carriage return. Each send is
         ' followed by about 200 ms of waiting that keeps pumping messages, so replies can reach
         ' TxtMonitor in between.
         For i As Integer = 0 To ListCmd.Length - 1
-          temp = Now.AddMilliseconds(200.0)
+          fineAttesa = Now.AddMilliseconds(200.0)
           SendRS232(ListCmd(i))
-          While Now <= temp
+          While Now <= fineAttesa
             Application.DoEvents()
           End While
         Next
