@@ -68,7 +68,7 @@ Partial Public Class ClassAward
                     Dim k As Byte
                     For k = 0 To 9
                         If ParQso.WPX.Contains(k) Then
-                            Dim KKK As String = k.ToString
+                            Dim cifraWpx As String = k.ToString
                             Exit For
                         End If
                     Next k
