@@ -14,7 +14,7 @@ Partial Public Class ClassAward
 
         Try
             K = OpenConnToDBAward("EUROPE")
-            If K <> 0 Then Return ObjDT
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Return ObjDT
             Dim mySql As String = "SELECT DISTINCT WABP as [WABP Reference],PROVINCE,"
             mySql = mySql & "REGNAME AS REGION FROM BELGIUM ORDER BY WABP asc"
             Me.FillNewDatSet(mySql, ObjDT)
@@ -39,14 +39,14 @@ Partial Public Class ClassAward
         Try
             Dim K As Integer
             K = OpenConnToDBAward("europe")
-            If K <> 0 Then Return msgFunzione
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Return msgFunzione
             Dim mySql As String = "SELECT * FROM belgium"
             Dim intCap As Integer = 0
             Dim I As Integer = 0
             Dim VC As Integer = Val(ParCap)
             Dim DR As OleDbDataReader = Nothing
             K = OpenReaderOnDBAward(mySql, DR)
-            If K = 0 Then
+            If K = ClassBBlogger.SqlState.ExecSqlOK Then
                 If DR.HasRows = True Then
                     While DR.Read() = True
                         intCap = Val(DR.Item("from_zip"))
@@ -82,7 +82,7 @@ Partial Public Class ClassAward
         Try
             Dim K As Integer
             K = OpenConnToDBAward("europe")
-            If K <> 0 Then Return msgFunzione
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Return msgFunzione
             Dim mySql As String = ""
             If ParEucc <> "" Then
                 ' Single quotes are doubled so the value stays inside the SQL string literal.
@@ -95,7 +95,7 @@ Partial Public Class ClassAward
 
             Dim DR As OleDbDataReader = Nothing
             K = OpenReaderOnDBAward(mySql, DR)
-            If K = 0 Then
+            If K = ClassBBlogger.SqlState.ExecSqlOK Then
                 If DR.HasRows = True Then
                     While DR.Read() = True
                         msgFunzione = "[" & DR.Item("wabp") & "] " & DR.Item("PROVINCE")
@@ -113,7 +113,7 @@ Partial Public Class ClassAward
 
         Try
             K = OpenConnToDBAward("SUDAMERICA")
-            If K <> 0 Then Return ObjDT
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Return ObjDT
             Dim mySql As String = "SELECT distinct subdivision,LOCATOR as WWL FROM brazil ORDER BY subdivision asc"
             Me.FillNewDatSet(mySql, ObjDT)
             If ObjDT IsNot Nothing Then
@@ -133,7 +133,7 @@ Partial Public Class ClassAward
 
         Try
             K = OpenConnToDBAward("europe")
-            If K <> 0 Then Return ObjDT
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Return ObjDT
             Dim mySql As String = ""
             mySql = "SELECT DISTINCT WABCODE AS [WAB SQUARE],gbplace as PLACE,regname as [REGION],"
             ' ParCodedxcc is an Integer, so it goes into the SQL unquoted.
@@ -160,7 +160,7 @@ Partial Public Class ClassAward
             K = OpenConnToDBAward("LoTW")
             ' On a failed connection objDt is left as the caller passed it. On an exception it is
             ' set to Nothing.
-            If K <> 0 Then Exit Sub
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Exit Sub
             Dim mySql As String = ""
             mySql = "select DISTINCT callsign from wabholders " & ParSerie
             If ParSerie = "" Then
@@ -195,7 +195,7 @@ Partial Public Class ClassAward
         Try
             Dim K As Integer
             K = OpenConnToDBAward("LoTW")
-            If K <> 0 Then Exit Function
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Exit Function
             Dim DR As OleDbDataReader = Nothing
             Dim mySql As String = ""
             ' ParSerie follows the same rule as in GetDataTableBOOKS: empty, or a clause that
@@ -207,7 +207,7 @@ Partial Public Class ClassAward
                 mySql = mySql & " and callsign=" & ModuleGlobal.CTsql(ParCall)
             End If
             K = OpenReaderOnDBAward(mySql, DR)
-            If K = 0 Then
+            If K = ClassBBlogger.SqlState.ExecSqlOK Then
                 If DR.HasRows = True Then
                     While DR.Read() = True
                         If IsDBNull(DR.Item("dateval")) = False Then
@@ -236,7 +236,7 @@ Partial Public Class ClassAward
         Try
             Dim K As Integer
             K = OpenConnToDBAward("europe")
-            If K <> 0 Then Exit Sub
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Exit Sub
             Dim mySql As String = ""
             mySql = "select gbplace,code,wabcode from britannia"
             mySql = mySql & " where island='*'"
@@ -262,11 +262,11 @@ Partial Public Class ClassAward
         Try
             Dim K As Integer
             K = OpenConnToDBAward("europe")
-            If K <> 0 Then Return List
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Return List
             Dim mySql As String = "SELECT * FROM britannia where wabcode=" & CTsql(ParWABsq) & ""
             Dim DR As OleDbDataReader = Nothing
             K = OpenReaderOnDBAward(mySql, DR)
-            If K = 0 Then
+            If K = ClassBBlogger.SqlState.ExecSqlOK Then
                 If DR.HasRows = True Then
                     While DR.Read() = True
                         List.Add((DR.Item("EURA") & "").ToString.Trim())
@@ -295,7 +295,7 @@ Partial Public Class ClassAward
 
         Try
             K = OpenConnToDBAward("europe")
-            If K <> 0 Then Return ObjDT
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Return ObjDT
             Dim mySql As String = ""
             If ParCodedxcc = 245 Then
                 mySql = "SELECT DISTINCT EURA,EUCC,eicounty as COUNTY,regname as [REGION]"
@@ -326,7 +326,7 @@ Partial Public Class ClassAward
 
         Try
             K = OpenConnToDBAward("europe")
-            If K <> 0 Then Return ObjDT
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Return ObjDT
             Dim mySql As String = ""
             If ParCodedxcc = 245 Then
                 mySql = "SELECT DISTINCT EUCC,EURA,eicounty as COUNTY,regname as [REGION]"
@@ -354,7 +354,7 @@ Partial Public Class ClassAward
 
         Try
             K = OpenConnToDBAward("europe")
-            If K <> 0 Then Return ObjDT
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Return ObjDT
             Dim mySql As String = ""
             mySql = "SELECT DISTINCT EURA,EUCC,regname as [REGION]"
             mySql = mySql & " FROM bulgaria ORDER BY eura asc"
@@ -378,14 +378,14 @@ Partial Public Class ClassAward
 
             Dim K As Integer
             K = OpenConnToDBAward("europe")
-            If K <> 0 Then Exit Sub
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Exit Sub
             Dim mySql As String = "SELECT * FROM bulgaria"
             Dim intCap As Integer = 0
             Dim I As Integer = 0
             Dim VC As Integer = Val(ParCap)
             Dim DR As OleDbDataReader = Nothing
             K = OpenReaderOnDBAward(mySql, DR)
-            If K = 0 Then
+            If K = ClassBBlogger.SqlState.ExecSqlOK Then
                 If DR.HasRows = True Then
                     While DR.Read() = True
                         intCap = Val(DR.Item("from_zip"))
@@ -412,7 +412,7 @@ Partial Public Class ClassAward
 
         Try
             K = OpenConnToDBAward("NORDAMERICA")
-            If K <> 0 Then Return ObjDT
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Return ObjDT
             Dim mySql As String = "SELECT DISTINCT cisa_ref as [CISA Reference],island_name as Island"
             mySql = mySql & " FROM cisa where code=" & Parcode & " ORDER BY cisa_ref asc"
             Me.FillNewDatSet(mySql, ObjDT)
@@ -430,7 +430,7 @@ Partial Public Class ClassAward
 
         Try
             K = OpenConnToDBAward("NORDAMERICA")
-            If K <> 0 Then Return ObjDT
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Return ObjDT
             Dim mySql As String = "SELECT DISTINCT PROVINCIES"
             mySql = mySql & " FROM canada ORDER BY provincies asc"
             Me.FillNewDatSet(mySql, ObjDT)
@@ -455,7 +455,7 @@ Partial Public Class ClassAward
         Try
             Dim K As Integer
             K = OpenConnToDBAward("NORDAMERICA")
-            If K <> 0 Then Exit Function
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Exit Function
             Dim mySql As String = ""
             Dim KarRef As String = ""
             'KARREF:  nome della provincia canadese
@@ -477,7 +477,7 @@ Partial Public Class ClassAward
 
             Dim DR As OleDbDataReader = Nothing
             K = OpenReaderOnDBAward(mySql, DR)
-            If K = 0 Then
+            If K = ClassBBlogger.SqlState.ExecSqlOK Then
                 If DR.HasRows = True Then
                     While DR.Read() = True
                         GetProvinceOfCanadaOnRef = DR.Item("provincies").ToString.Trim
@@ -497,7 +497,7 @@ Partial Public Class ClassAward
 
         Try
             K = OpenConnToDBAward("CCC")
-            If K <> 0 Then Return ObjDT
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Return ObjDT
             Dim mySql As String = "SELECT distinct CALLAREA,CONT AS CONTINENT FROM ccc"
             If ParcodeDxcc > 0 Then
                 mySql = mySql & " where code=" & ParcodeDxcc & " ORDER BY callarea asc"
@@ -523,12 +523,12 @@ Partial Public Class ClassAward
         Try
             Dim K As Integer
             K = OpenConnToDBAward("CCC")
-            If K <> 0 Then Exit Function
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Exit Function
             Dim DR As OleDbDataReader = Nothing
             Dim mySql As String = String.Empty
             mySql = "SELECT callarea FROM CCC where code=" & ParDxccCode & " and prefix='" & Replace(ParPrefix, "'", "''") & "'"
             K = OpenReaderOnDBAward(mySql, DR)
-            If K = 0 Then
+            If K = ClassBBlogger.SqlState.ExecSqlOK Then
                 If DR.HasRows = True Then
                     'Legge i prefissi e carica i codici calarea associato
                     While DR.Read() = True
@@ -540,7 +540,7 @@ Partial Public Class ClassAward
                 'Non lo trova col prefisso
                 mySql = "SELECT callarea FROM CCC where code=" & ParDxccCode
                 K = OpenReaderOnDBAward(mySql, DR)
-                If K = 0 Then
+                If K = ClassBBlogger.SqlState.ExecSqlOK Then
                     If DR.HasRows = True Then
                         'Legge i prefissi e carica i codici calarea associato
                         While DR.Read() = True
@@ -569,7 +569,7 @@ Partial Public Class ClassAward
         Try
             Dim K As Integer
             K = OpenConnToDBAward("CCC")
-            If K <> 0 Then Exit Function
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Exit Function
             Dim DR As OleDbDataReader = Nothing
             Dim mySql As String = String.Empty
             Dim AdifDate As Boolean = False
@@ -579,7 +579,7 @@ Partial Public Class ClassAward
             mySql = "SELECT callarea,code,cont,prefix,validbefore,validafter"
             mySql = mySql & " FROM CCC where code=" & ParDxccCode
             K = OpenReaderOnDBAward(mySql, DR)
-            If K = 0 Then
+            If K = ClassBBlogger.SqlState.ExecSqlOK Then
                 If DR.HasRows = True Then
                     'Legge i prefissi e carica i codici calarea associato
                     While DR.Read() = True
@@ -634,7 +634,7 @@ Partial Public Class ClassAward
 
         Try
             K = OpenConnToDBAward("EUROPE")
-            If K <> 0 Then Return ObjDT
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Return ObjDT
             Dim mySql As String = ""
             If ParCodeDxcc = 0 And ParWpx = "" Then
                 'recupera tutti i paesi come titoli di riga
@@ -667,7 +667,7 @@ Partial Public Class ClassAward
 
         Try
             K = OpenConnToDBAward("SUDAMERICA")
-            If K <> 0 Then Return ObjDT
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Return ObjDT
             Dim mySql As String = "SELECT distinct subdivision,DXCC FROM CHILE ORDER BY subdivision asc"
             Me.FillNewDatSet(mySql, ObjDT)
             If ObjDT IsNot Nothing Then
@@ -691,7 +691,7 @@ Partial Public Class ClassAward
         Try
             Dim K As Integer
             K = OpenConnToDBAward("mia")
-            If K <> 0 Then Return arrEquivEuccEura
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Return arrEquivEuccEura
             Dim mySql As String = "SELECT * FROM cyprus"
             Dim fromzip As Integer = 0
             Dim tozip As Integer = 0
@@ -701,7 +701,7 @@ Partial Public Class ClassAward
             Dim VC As Integer = Val(ParCap)
             Dim DR As OleDbDataReader = Nothing
             K = OpenReaderOnDBAward(mySql, DR)
-            If K = 0 Then
+            If K = ClassBBlogger.SqlState.ExecSqlOK Then
                 If DR.HasRows = True Then
                     While DR.Read() = True
                         ' A zip holding a hyphen after its first character loses the character at
@@ -749,7 +749,7 @@ Partial Public Class ClassAward
 
         Try
             K = OpenConnToDBAward("mia")
-            If K <> 0 Then Return ObjDT
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Return ObjDT
             Dim mySql As String = ""
             If IsEUCC Then
                 mySql = "SELECT DISTINCT EUCC,EURA,eucc_name as Description,regname as [REGION]"
@@ -775,7 +775,7 @@ Partial Public Class ClassAward
 
         Try
             K = OpenConnToDBAward("CCC")
-            If K <> 0 Then Return ObjDT
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Return ObjDT
             Dim mySql As String = "SELECT DISTINCT REF,NAME AS CASTLE,WCA,COUNTY"
             mySql = mySql & " FROM 9A_COTA ORDER BY REF ASC"
             Me.FillNewDatSet(mySql, ObjDT)
@@ -795,7 +795,7 @@ Partial Public Class ClassAward
 
         Try
             K = OpenConnToDBAward("europe")
-            If K <> 0 Then Return ObjDT
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Return ObjDT
             Dim mySql As String = "SELECT DISTINCT COUNTY as [9A COUNTY],EURA"
             mySql = mySql & " FROM cca ORDER BY COUNTY ASC"
             Me.FillNewDatSet(mySql, ObjDT)
@@ -816,14 +816,14 @@ Partial Public Class ClassAward
 
             Dim K As Integer
             K = OpenConnToDBAward("europe")
-            If K <> 0 Then Exit Sub
+            If K <> ClassBBlogger.SqlState.ExecSqlOK Then Exit Sub
             Dim mySql As String = "SELECT * FROM cca"
             Dim intCap As Integer = 0
             Dim I As Integer = 0
             Dim VC As Integer = Val(ParCap)
             Dim DR As OleDbDataReader = Nothing
             K = OpenReaderOnDBAward(mySql, DR)
-            If K = 0 Then
+            If K = ClassBBlogger.SqlState.ExecSqlOK Then
                 If DR.HasRows = True Then
                     While DR.Read() = True
                         intCap = Val(DR.Item("from_zip"))
