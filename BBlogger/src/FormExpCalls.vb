@@ -17,7 +17,7 @@ Public Class FormExpCalls
             sql = "select distinct callsign from mylog where instr(callsign,'/')=0 order by callsign asc"
             Dim rs As OleDbDataReader = Nothing
             Dim result As Short = BBL.OpenReaderOnDataBase(sql, rs)
-            If result = 0 Then
+            If result = ClassBBlogger.SqlState.ExecSqlOK Then
                 If rs.HasRows Then
                     Do While rs.Read()
                         strCallsAllLog.Add(rs("callsign"))
