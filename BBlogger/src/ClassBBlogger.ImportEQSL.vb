@@ -401,7 +401,7 @@ Partial Public Class ClassBBlogger
                                                         ' contact is then counted once below, however many
                                                         ' of its log ids received an image.
                                                         Dim n_img As Int16 = GetImagesEqsl(mtemp, IdQso)
-                                                        If n_img = 0 Then
+                                                        If n_img = SqlState.ExecSqlOK Then
                                                             FlagImporImage = True
                                                         End If
                                                     ElseIf mtemp = "!" Then
