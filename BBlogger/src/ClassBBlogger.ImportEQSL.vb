@@ -400,8 +400,8 @@ Partial Public Class ClassBBlogger
                                                         ' A zero result counts as a downloaded card. The
                                                         ' contact is then counted once below, however many
                                                         ' of its log ids received an image.
-                                                        Dim n_img As Int16 = GetImagesEqsl(mtemp, IdQso)
-                                                        If n_img = SqlState.ExecSqlOK Then
+                                                        Dim statoImmagine As Int16 = GetImagesEqsl(mtemp, IdQso)
+                                                        If statoImmagine = SqlState.ExecSqlOK Then
                                                             FlagImporImage = True
                                                         End If
                                                     ElseIf mtemp = "!" Then
