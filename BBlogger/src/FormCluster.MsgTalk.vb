@@ -333,8 +333,7 @@ Partial Public Class FormCluster
         Try
             ' Lines containing "SH/" are the echo of the command itself and are skipped.
             If szInfo = "" Or szInfo.Contains("SH/") Then Exit Sub
-            Dim Stringa As String = szInfo
-            TextInfoCallSeek.Text += Stringa
+            TextInfoCallSeek.Text += szInfo
             Dim found As String = ""
             Dim localstring As String = CurrentNodePacket.UsrLogin & " de " & CurrentNodePacket.Name
             ' The prompt "login de node" marks the end of the reply. Text from its first
