@@ -58,8 +58,8 @@ Public NotInheritable Class FormAvvio
             ' Any answer other than Yes ends the program. If the role cannot be read, the
             ' exception is swallowed and startup continues.
             If principal.IsInRole(System.Security.Principal.WindowsBuiltInRole.Administrator) Then
-                Dim a = MsgBox("BBLogger has been started with administrative privileges." & vbNewLine & vbNewLine & "This is not recommended as it could compromise the security of your system and the functionality of the program itself." & vbNewLine & vbNewLine & "Proceed anyway?", MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation)
-                If a <> MsgBoxResult.Yes Then
+                Dim risposta = MsgBox("BBLogger has been started with administrative privileges." & vbNewLine & vbNewLine & "This is not recommended as it could compromise the security of your system and the functionality of the program itself." & vbNewLine & vbNewLine & "Proceed anyway?", MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation)
+                If risposta <> MsgBoxResult.Yes Then
                     End
                 End If
             End If
