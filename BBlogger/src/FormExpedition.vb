@@ -375,9 +375,9 @@ Public Class FormExpedition
             End If
             PictFlag.Refresh()
             LblbearingShort.Visible = True
-            Dim bearing2 As ClassGeo.DIST_AZIMUTH = BBL.LocatorToBearingShort(nDxcc.LOCATOR, "")
-            LblbearingShort.Text = "QRB > " & bearing2.Dist & " km - Short : " & bearing2.ShortAz & "° " & "Long : " & bearing2.LongAz & "°"
-            bearing2 = Nothing
+            Dim bearing As ClassGeo.DIST_AZIMUTH = BBL.LocatorToBearingShort(nDxcc.LOCATOR, "")
+            LblbearingShort.Text = "QRB > " & bearing.Dist & " km - Short : " & bearing.ShortAz & "° " & "Long : " & bearing.LongAz & "°"
+            bearing = Nothing
         Catch ex As Exception
 
         End Try
@@ -608,10 +608,10 @@ Public Class FormExpedition
     End Sub
     Private Sub Label28_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label28.Click
         If TextLOC.Text.Length >= 4 Then
-            Dim bearing2 As ClassGeo.DIST_AZIMUTH = BBL.LocatorToBearingShort(TextLOC.Text, "")
-            LblbearingShort.Text = "AZIMUTH - Short : " & bearing2.ShortAz & "° " & "Long : " & bearing2.LongAz & "°"
-            Textqrb.Text = bearing2.Dist
-            bearing2 = Nothing
+            Dim bearing As ClassGeo.DIST_AZIMUTH = BBL.LocatorToBearingShort(TextLOC.Text, "")
+            LblbearingShort.Text = "AZIMUTH - Short : " & bearing.ShortAz & "° " & "Long : " & bearing.LongAz & "°"
+            Textqrb.Text = bearing.Dist
+            bearing = Nothing
             If LblbearingShort.Text <> "" Then
                 LblbearingShort.Visible = True
             Else
@@ -698,10 +698,10 @@ Public Class FormExpedition
         ' that LogInDB parses.
         If TextLOC.Text.Length >= 4 Then
 
-            Dim bearing2 As ClassGeo.DIST_AZIMUTH = BBL.LocatorToBearingShort(TextLOC.Text, TxtMyLocator.Text)
-            LblbearingShort.Text = "AZIMUTH - Short : " & bearing2.ShortAz & "° " & "Long : " & bearing2.LongAz & "°"
-            Textqrb.Text = bearing2.Dist
-            bearing2 = Nothing
+            Dim bearing As ClassGeo.DIST_AZIMUTH = BBL.LocatorToBearingShort(TextLOC.Text, TxtMyLocator.Text)
+            LblbearingShort.Text = "AZIMUTH - Short : " & bearing.ShortAz & "° " & "Long : " & bearing.LongAz & "°"
+            Textqrb.Text = bearing.Dist
+            bearing = Nothing
 
             If LblbearingShort.Text <> "" Then
                 LblbearingShort.Visible = True
