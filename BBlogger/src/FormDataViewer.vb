@@ -68,7 +68,7 @@ Public Class FormDataViewer
       GridDB.Visible = False
       GridDB.DataSource = Nothing
       Me.Cursor = Cursors.WaitCursor
-      Dim x As String = String.Empty
+      Dim dbName As String = String.Empty
       ' Lets the hidden grid and the wait cursor paint before the fill blocks the UI thread.
       Application.DoEvents()
       ' Same teardown as CmbDatabase_SelectedIndexChanged. Keep the two in step when either
@@ -84,7 +84,7 @@ Public Class FormDataViewer
       End If
 
       ' Every list needs a case here and one in QueryDatabase. A member missing from this Select
-      ' leaves x as String.Empty.
+      ' leaves dbName as String.Empty.
       Select Case Mydb
         Case ClassAward.DatabaseAward.BELGIAN_CASTLES,
           ClassAward.DatabaseAward.BRITISH_CASTLES,
@@ -115,7 +115,7 @@ Public Class FormDataViewer
           ClassAward.DatabaseAward.SWISS_ABBEYS,
           ClassAward.DatabaseAward.SWISS_CASTLES,
           ClassAward.DatabaseAward.SWISS_LAKES
-          x = "EUROPE"
+          dbName = "EUROPE"
         Case ClassAward.DatabaseAward.CROATIAN_ISLANDS,
           ClassAward.DatabaseAward.DIPLOMA_DAS_ILHAS_PORTUGUESAS,
           ClassAward.DatabaseAward.DIPLOME_ILES_FRANCAISES_OUTREMER,
@@ -123,11 +123,11 @@ Public Class FormDataViewer
           ClassAward.DatabaseAward.MEDITERRANEAN_ISLANDS,
           ClassAward.DatabaseAward.PORTUGUESE_ISLANDS_PLAQUE,
           ClassAward.DatabaseAward.SP_ISLANDS_AWARDS_POLAND
-          x = "MIA"
+          dbName = "MIA"
         Case ClassAward.DatabaseAward.ITALIAN_ABBEYS
-          x = "ABBEYS"
+          dbName = "ABBEYS"
         Case ClassAward.DatabaseAward.ITALIAN_CASTLES
-          x = "DCI"
+          dbName = "DCI"
         Case ClassAward.DatabaseAward.DIPLOMA_ITALIANO_ARCHEOLOGICO,
           ClassAward.DatabaseAward.DIPLOMA_VESTIGIA_ROMANE,
           ClassAward.DatabaseAward.ITALIAN_ARI_SECTIONS,
@@ -135,42 +135,42 @@ Public Class FormDataViewer
           ClassAward.DatabaseAward.ITALIAN_LAKES,
           ClassAward.DatabaseAward.ITALIAN_MUNICIPALITIES,
           ClassAward.DatabaseAward.VOLCANIC_ENVIRONMENTS_AWARD
-          x = "ITALY"
+          dbName = "ITALY"
         Case ClassAward.DatabaseAward.IOTA_ISLANDS
-          x = "IOTA"
+          dbName = "IOTA"
         Case ClassAward.DatabaseAward.LIGHTHOUSES
-          x = "LIGHTHOUSES"
+          dbName = "LIGHTHOUSES"
         Case ClassAward.DatabaseAward.EPC_USERS, ClassAward.DatabaseAward.LOTW_USERS
-          x = "LoTW"
+          dbName = "LoTW"
         Case ClassAward.DatabaseAward.CANADIAN_ISLANDS,
           ClassAward.DatabaseAward.US_ISLANDS
-          x = "NORDAMERICA"
+          dbName = "NORDAMERICA"
         Case ClassAward.DatabaseAward.RUSSIAN_CASTLES,
           ClassAward.DatabaseAward.RUSSIAN_ROBINSON_AWARD
-          x = "RUSSIA"
+          dbName = "RUSSIA"
         Case ClassAward.DatabaseAward.COMMONWEALTH_CENTURY_CLUB,
           ClassAward.DatabaseAward.ITALIAN__FLORA_FAUNA,
           ClassAward.DatabaseAward.SUMMITS_ON_THE_AIR,
           ClassAward.DatabaseAward.WORLD_WIDE_FLORA_FAUNA,
           ClassAward.DatabaseAward.WORLD_VOLCANOES_AWARD
-          x = "CCC"
+          dbName = "CCC"
         Case ClassAward.DatabaseAward.HOLYLAND_AREA
-          x = "ASIA"
+          dbName = "ASIA"
         Case ClassAward.DatabaseAward.JAPAN_CENTURY_CITIES,
           ClassAward.DatabaseAward.JAPAN_CENTURY_GUNS,
           ClassAward.DatabaseAward.JAPAN_ISLAND_AWARD
-          x = "JAPAN"
+          dbName = "JAPAN"
         Case ClassAward.DatabaseAward.WORLD_LIGHTHOUSE_ON_AIR
-          x = "LIGHTHOUSES"
+          dbName = "LIGHTHOUSES"
         Case ClassAward.DatabaseAward.CASTLES_IN_THE_WORLD
-          x = "CCC"
+          dbName = "CCC"
         Case ClassAward.DatabaseAward.DIPLOMA_ERMITAS_ESPANOLAS, ClassAward.DatabaseAward.WORLD_HERITAGE_SITES
-          x = "ASIA"
+          dbName = "ASIA"
       End Select
 
       ' Only a result of 0 loads anything. Any other result leaves the grid hidden and the find
       ' button disabled.
-      If newdb.OpenConnToDBAward(x) = ClassBBlogger.SqlState.ExecSqlOK Then
+      If newdb.OpenConnToDBAward(dbName) = ClassBBlogger.SqlState.ExecSqlOK Then
         Dim ds As DataSet = New DataSet
         MyBindingSource = New BindingSource
         ' QueryDatabase also sets which find items are visible, so calling it here keeps the menu
@@ -603,9 +603,9 @@ Public Class FormDataViewer
   ''' </summary>
   Private Sub LocalizzaRicerca(item As String)
     MyBindingSource.DataSource = dv
-    Dim x As Integer = MyBindingSource.Find("ref", item)
-    If x >= 0 Then
-      MyBindingSource.Position = x
+    Dim foundIndex As Integer = MyBindingSource.Find("ref", item)
+    If foundIndex >= 0 Then
+      MyBindingSource.Position = foundIndex
     Else
       MsgBox(BBL.GetResource("StringNoFound"), MsgBoxStyle.Exclamation)
     End If
