@@ -186,11 +186,11 @@ Partial Public Class FormGestioneAward
             ' These three enum ranges are never offered the direct-download credit. Every other
             ' award asks the user.
             Select Case MyAward
-                ' Ranges are inclusive and compare the underlying enum values, so renumbering
-                ' tipoAward changes which awards skip the question.
-                Case CType(30, ClassAward.tipoAward) To CType(36, ClassAward.tipoAward),
-                     CType(62, ClassAward.tipoAward) To CType(68, ClassAward.tipoAward),
-                     CType(75, ClassAward.tipoAward) To CType(81, ClassAward.tipoAward)
+                ' Ranges are inclusive and compare the underlying enum values, so a member
+                ' inserted inside one of them also skips the question.
+                Case ClassAward.tipoAward.DXCC_STATUS To ClassAward.tipoAward.DXCC_DIAMOND_CHALLENGE,
+                     ClassAward.tipoAward.STATISTICS_BAND To ClassAward.tipoAward.TOP_FIELDS_SQUARES,
+                     ClassAward.tipoAward.WAB_SQ To ClassAward.tipoAward.WAB_DX
                     creditoDirectDownload = False
                 Case Else
                     If MsgBox(BBL.GetResource("String144"), vbYesNo) = vbYes Then
