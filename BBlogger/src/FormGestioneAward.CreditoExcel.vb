@@ -70,7 +70,7 @@ Partial Public Class FormGestioneAward
                         ' Keeps the form responsive during the scan of every grid row and column.
                         Application.DoEvents()
                         For c As Integer = 0 To row2.Cells.Count - 1
-                            fieldname = row2.Cells(c).OwningColumn.Name.ToString.ToUpper
+                            fieldname = row2.Cells(c).OwningColumn.Name.ToUpper
                             ' Only columns named ID... or BANDA... hold contact ids.
                             If fieldname.StartsWith("ID") Or fieldname.StartsWith("BANDA") Then
                                 ' For this award the entry's own Tag is the id. Whenever the Tag

@@ -60,7 +60,7 @@ Partial Public Class FormGestioneAward
                         ' for every list item.
                         Application.DoEvents()
                         For myi As Integer = 0 To row.Cells.Count - 1
-                            terra = row.Cells(myi).OwningColumn.Name.ToString.ToUpper
+                            terra = row.Cells(myi).OwningColumn.Name.ToUpper
                             ' Only columns whose name starts with ID or BANDA are read as holding
                             ' a QSO id.
                             If terra.StartsWith("ID") Or terra.StartsWith("BANDA") Then

@@ -175,7 +175,7 @@ Public Class FormPrinting
                                 Case "BANDA"
                                     sw2.WriteLine("<td bgcolor=#7FFFD4>BAND</td>")
                                 Case Else
-                                    sw2.WriteLine("<td bgcolor=#7FFFD4>" & dt.Columns(n).ColumnName.ToString & "</td>")
+                                    sw2.WriteLine("<td bgcolor=#7FFFD4>" & dt.Columns(n).ColumnName & "</td>")
                             End Select
                         Next
                         sw2.WriteLine("</tr>")
@@ -502,7 +502,7 @@ Public Class FormPrinting
                                 xlApp.Worksheets(1).cells(col, riga).Value = "PWR"
                                 bandaRiga = ConvertExcelColumn((riga))
                             Case Else
-                                xlApp.Worksheets(1).cells(col, riga).Value = dt.Columns(j).ColumnName.ToString.Replace(",", ".")
+                                xlApp.Worksheets(1).cells(col, riga).Value = dt.Columns(j).ColumnName.Replace(",", ".")
 
                         End Select
                         riga = riga + 1
@@ -671,7 +671,7 @@ Public Class FormPrinting
                                 oCell.cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
                             Case Else
                                 oCell = document2.getCellByPosition(riga, col)
-                                oCell.SetString(dt.Columns(j).ColumnName.ToString.Replace(",", "."))
+                                oCell.SetString(dt.Columns(j).ColumnName.Replace(",", "."))
                                 oCell.cellbackcolor = Color.LightGray.ToArgb() And &HFFFFFF
                         End Select
                         riga = riga + 1
