@@ -134,20 +134,20 @@ Public Class FormFilter
 
             TextValue.Select()
          Case "TabLogLog"
-            Dim obj As Hashtable
-            obj = BBL.GetAllLogName
+            Dim LogNames As Hashtable
+            LogNames = BBL.GetAllLogName
             ' With no logs there is nothing to merge, so the dialog closes.
-            If obj.Count = 0 Then
+            If LogNames.Count = 0 Then
                Me.Close()
                Exit Sub
             End If
-            For Each Item As DictionaryEntry In obj
+            For Each Item As DictionaryEntry In LogNames
                CmbLogSource.Items.Add(Item.Value)
                CmbLogDest.Items.Add(Item.Value)
             Next
             CmbLogSource.SelectedIndex = 0
             CmbLogDest.SelectedIndex = 0
-            obj = Nothing
+            LogNames = Nothing
             ' Source and destination must differ, so merging needs at least two logs.
             If CmbLogSource.Items.Count > 1 Then
                BtnLogLog.Enabled = True
@@ -295,7 +295,7 @@ Public Class FormFilter
 
 
    Private Sub BtnBufferOk_Click(sender As System.Object, e As System.EventArgs) Handles BtnBufferOk.Click
-      Dim Test As String = ""
+      Dim Filtro As String = ""
       ' The case numbers follow the order of the items added to CmbBufferField. QSLr (index 4) has
       ' no case and leaves the condition empty.
       Select Case CmbBufferField.SelectedIndex
@@ -306,16 +306,16 @@ Public Class FormFilter
             DataMax = New DateTime(MaxDate2.Value.Year, MaxDate2.Value.Month, MaxDate2.Value.Day, 23, 59, 59)
             ' Each condition starts with " AND " because it is appended to an existing WHERE
             ' clause.
-            Test = " AND mylog.datautc BETWEEN " & DTsql(DataMin) & " AND " & DTsql(DataMax) & ""
+            Filtro = " AND mylog.datautc BETWEEN " & DTsql(DataMin) & " AND " & DTsql(DataMax) & ""
          Case 1
-            Test = " AND mylog.dxcc=" & CTsql(CmbDxcc2.Text)
+            Filtro = " AND mylog.dxcc=" & CTsql(CmbDxcc2.Text)
          Case 2
-            Test = " AND BURO=" & CTsql(CmbBuro.Text)
+            Filtro = " AND BURO=" & CTsql(CmbBuro.Text)
          Case 3
             ' Both sides are uppercased, so the match ignores case.
-            Test = " AND instr(ucase(mylog.comment)," & CTsql(TextBuffer.Text.ToUpper) & ")"
+            Filtro = " AND instr(ucase(mylog.comment)," & CTsql(TextBuffer.Text.ToUpper) & ")"
       End Select
-      VarBuffer = Test
+      VarBuffer = Filtro
       Me.Close()
    End Sub
 
