@@ -425,15 +425,15 @@ Partial Public Class FormLogger
             GetMySelectedID(MySelectedQso)
             ' A decimal comma becomes a dot, e.g. "14,205" is stored and shown as "14.205". The
             ' grid shows the converted text, not arg.
-            Dim tmp As String = arg.Replace(",", ".")
+            Dim NewFreq As String = arg.Replace(",", ".")
 
             For Each IdQso As Integer In MySelectedQso
-                MySql = "UPDATE mylog SET freq='" & Replace(tmp, "'", "''") & "' WHERE ID = " & IdQso
+                MySql = "UPDATE mylog SET freq='" & Replace(NewFreq, "'", "''") & "' WHERE ID = " & IdQso
                 If BBL.ExecSqlOnDBLog(MySql) <> ClassBBlogger.SqlState.ExecSqlOK Then Continue For
                 For Each rg As DataGridViewRow In Me.GridLog.Rows
                     If rg.Cells(0).Value = IdQso Then
                         Try
-                            rg.Cells("freq").Value = tmp
+                            rg.Cells("freq").Value = NewFreq
                         Catch ex As Exception
 
                         End Try
