@@ -204,7 +204,7 @@ Partial Public Class FormGestioneMyAward
         End Try
     End Sub
 
-    Private Sub FormGestioneAward_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FormGestioneMyAward_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim daw As DictionaryEntry
         Dim textModeCW(), textModeSSB(), nomeBand As String
         Dim s1, s2, s3 As DataTable
