@@ -25,7 +25,7 @@ Partial Public Class FormGestioneAward
         OpzioniCalendari()
     End Sub
 
-    Private Sub GroupProp_Click1(sender As Object, e As EventArgs) Handles GroupProp.Click
+    Private Sub GroupProp_Click(sender As Object, e As EventArgs) Handles GroupProp.Click
         ' A click toggles every propagation item together; a second click undoes the first.
         selProp = Not selProp
 

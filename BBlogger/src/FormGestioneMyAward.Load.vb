@@ -87,7 +87,7 @@ Partial Public Class FormGestioneMyAward
             CheckeBand.SetItemChecked(i, selBande)
         Next i
     End Sub
-    Private Sub GroupProp_Click1(sender As Object, e As EventArgs) Handles GroupProp.Click
+    Private Sub GroupProp_Click(sender As Object, e As EventArgs) Handles GroupProp.Click
         Dim i As Short
         selProp = Not selProp
         For i = 0 To CheckProp.Items.Count - 1
