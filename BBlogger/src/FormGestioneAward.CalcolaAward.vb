@@ -364,7 +364,7 @@ Partial Public Class FormGestioneAward
 
     End Sub
 
-    Private Sub BtnResetAwd_Click(sender As Object, e As EventArgs) Handles BtnResetCredit.Click
+    Private Sub BtnResetCredit_Click(sender As Object, e As EventArgs) Handles BtnResetCredit.Click
 
         ' The resource text contains the word "DXCC", which is replaced by the award shown in the
         ' combo so one message serves every award.

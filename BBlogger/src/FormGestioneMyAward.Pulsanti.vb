@@ -17,7 +17,7 @@ Partial Public Class FormGestioneMyAward
     End Sub
 
 
-    Private Sub BtnResetAwd_Click(sender As Object, e As EventArgs) Handles BtnResetCredit.Click
+    Private Sub BtnResetCredit_Click(sender As Object, e As EventArgs) Handles BtnResetCredit.Click
         Dim Textmsg As String = ModuleGlobal.BBL.GetResource("String125")
         ' The reset text names the selected award by replacing every "DXCC" in the resource string
         ' with the combo box text. String.Replace is case-sensitive, and if the resource holds no
