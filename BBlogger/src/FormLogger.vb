@@ -139,9 +139,8 @@ Partial Public Class FormLogger
             colLotW = False
 
             ModoColumn = Val(LeggeFileIniBBLogger("MainConfiguration", "ModeColumns"))
-            ' A missing or zero setting falls back to 10, which is
-            ' DataGridViewAutoSizeColumnsMode.DisplayedCells.
-            If ModoColumn = 0 Then ModoColumn = 10
+            ' A missing or zero setting falls back to DataGridViewAutoSizeColumnsMode.DisplayedCells.
+            If ModoColumn = 0 Then ModoColumn = DataGridViewAutoSizeColumnsMode.DisplayedCells
 
             Dim nomefonts As String = String.Empty
             Dim strgGridFonts() As String = Nothing
@@ -214,9 +213,8 @@ Partial Public Class FormLogger
 
                 Try
 
-                    ' 1 is DataGridViewAutoSizeColumnsMode.None. Saved widths are applied only
-                    ' when the columns are not auto-sized.
-                    If ModoColumn = 1 Then
+                    ' Saved widths are applied only when the columns are not auto-sized.
+                    If ModoColumn = DataGridViewAutoSizeColumnsMode.None Then
                         newWidth = LeggeFileIniBBLogger("MainConfiguration", "WidthColumns").ToString
                         Dim ArrWidth() As String = newWidth.Split(";"c)
                         If ArrWidth.Length > 0 Then
