@@ -215,7 +215,7 @@ Partial Public Class FormLogger
 
                     ' Saved widths are applied only when the columns are not auto-sized.
                     If ModoColumn = DataGridViewAutoSizeColumnsMode.None Then
-                        newWidth = LeggeFileIniBBLogger("MainConfiguration", "WidthColumns").ToString
+                        newWidth = LeggeFileIniBBLogger("MainConfiguration", "WidthColumns")
                         Dim ArrWidth() As String = newWidth.Split(";"c)
                         If ArrWidth.Length > 0 Then
                             ' The saved string ends with ";", so Split leaves an empty last
