@@ -46,7 +46,7 @@ Partial Public Class FormGestioneAward
                 CmbAward.Items.Add("DXCC_RTTY")
                 CmbAward.Items.Add("DXCC_SAT")
                 CmbAward.Items.Add("DXCC_STATUS")
-                ' The Diamond Challenge entry is only offered when TIPOLOG is 0.
+                ' The Diamond Challenge entry is only offered when TIPOLOG is HUNTER.
                 If VistaLogOM.TIPOLOG = TipoLOG.HUNTER Then
                     CmbAward.Items.Add("DXCC_DIAMOND_CHALLENGE")
 
