@@ -553,7 +553,7 @@ Public Class FormQARTest
             Dim okSalva As Boolean = True
             Dim dataOraUTC As Date
             Dim dataOraUTCFine As Date
-            Dim resCmd As Integer
+            Dim idRec As Integer
             Dim call_ As Object = ""
             Dim contestn As Object = ""
             Dim snt As Object = ""
@@ -575,10 +575,10 @@ Public Class FormQARTest
             ' operator, 13 my locator, 14 ID. A value that itself contains " | " shifts every
             ' later index, so that column list and these indices must change together.
             qsoAr = qso.Split({splitChar}, StringSplitOptions.None)
-            ' An ID that does not parse leaves resCmd at 0, which passes this check; only a
+            ' An ID that does not parse leaves idRec at 0, which passes this check; only a
             ' negative ID stops processing here.
-            Integer.TryParse(qsoAr(14), resCmd)
-            If resCmd < 0 Then
+            Integer.TryParse(qsoAr(14), idRec)
+            If idRec < 0 Then
                 flagElabora = False
                 Exit Sub
             End If
@@ -599,7 +599,7 @@ Public Class FormQARTest
             If qsoAr(6) = "LSB" Or qsoAr(6) = "USB" Then modo = "SSB"
             banda = ConvertiBanda(qsoAr(7))
             If banda = String.Empty Then
-                SegnaRecordBad(resCmd, "BAND ERROR")
+                SegnaRecordBad(idRec, "BAND ERROR")
                 ScriviMsgThreadOut(dataOraUTC & " -> " & call_ & " : " & BBL.GetResource("QARTestNoSalvato"))
                 flagElabora = False
                 Exit Sub
@@ -653,7 +653,7 @@ Public Class FormQARTest
             Dim strRit As String
             strRit = TextCallDxcc(call_, dataOraUTC)
             If Not String.IsNullOrWhiteSpace(strRit) Then
-                SegnaRecordBad(resCmd, "ERROR: " & strRit)
+                SegnaRecordBad(idRec, "ERROR: " & strRit)
                 ' "NO DXCC" abandons the QSO without writing it. "MULTI DXCC", "DXCC DELETED" or
                 ' an exception message still lets it be written, with the row kept for checking.
                 If strRit = "NO DXCC" Then
@@ -711,7 +711,7 @@ Public Class FormQARTest
             newQso.Operatore = operat
             strRit = CheckDoubleQso(call_, modo, banda, nDxcc.CODEDXCC, dataOraUTC)
             If Not String.IsNullOrWhiteSpace(strRit) Then
-                SegnaRecordBad(resCmd, "ERROR: " & strRit)
+                SegnaRecordBad(idRec, "ERROR: " & strRit)
                 If strRit = "DUPE" Then
                     ScriviMsgThreadOut(dataOraUTC & " -> " & call_ & " : " & BBL.GetResource("QARTestNoSalvato"))
                     flagElabora = False
@@ -728,7 +728,7 @@ Public Class FormQARTest
             If Not String.IsNullOrWhiteSpace(strRit) Then
                 ' awards non validi
                 If Not strRit.Contains("MULTI") Then strRit = "CHECK REF"
-                SegnaRecordBad(resCmd, strRit)
+                SegnaRecordBad(idRec, strRit)
                 okSalva = False
             End If
 
@@ -768,7 +768,7 @@ Public Class FormQARTest
                         Else
                             ' An eQSL failure leaves the QSO in the log but keeps the buffered row
                             ' marked for checking.
-                            SegnaRecordBad(resCmd, "eQSL NOT SEND")
+                            SegnaRecordBad(idRec, "eQSL NOT SEND")
                             okSalva = False
                         End If
 
@@ -776,21 +776,21 @@ Public Class FormQARTest
                     ' The buffered row is deleted only when every check and the eQSL upload
                     ' succeeded. Any row marked by SegnaRecordBad stays in the buffer for the
                     ' operator to review, even though the QSO may already be written to the log.
-                    If okSalva Then CancellaRecord(resCmd)
+                    If okSalva Then CancellaRecord(idRec)
                     ScriviMsgThreadOut("")
                 Else
-                    SegnaRecordBad(resCmd, "ERROR: " & BBL.GetResource("QARTestErrWrite"))
+                    SegnaRecordBad(idRec, "ERROR: " & BBL.GetResource("QARTestErrWrite"))
                     ScriviMsgThreadOut(dataOraUTC & " -> " & call_ & " : " & BBL.GetResource("QARTestNoSalvato"))
                     okSalva = False
                 End If
                 If okSalva = True Then
-                    CancellaRecord(resCmd)
+                    CancellaRecord(idRec)
 
                 End If
                 flagElabora = False
                 ScriviMsgThreadOut("")
             Else
-                SegnaRecordBad(resCmd, "ERROR: " & BBL.GetResource("QARTestErrWrite"))
+                SegnaRecordBad(idRec, "ERROR: " & BBL.GetResource("QARTestErrWrite"))
                 ScriviMsgThreadOut(dataOraUTC & " -> " & call_ & " : " & BBL.GetResource("QARTestNoSalvato"))
                 flagElabora = False
             End If
