@@ -137,14 +137,14 @@ Public Class FormQslCustom
             Me.Close()
             Exit Sub
         End If
-        Dim num As Object
-        For Each num In AllLog
-            Dim dic2 As DictionaryEntry = CType(num, DictionaryEntry)
+        Dim logItem As Object
+        For Each logItem In AllLog
+            Dim logEntry As DictionaryEntry = CType(logItem, DictionaryEntry)
             ' Only the current log starts checked.
-            If dic2.Value = VistaLogOM.LOGNAME Then
-                CheckLog.Items.Add(dic2.Value, True)
+            If logEntry.Value = VistaLogOM.LOGNAME Then
+                CheckLog.Items.Add(logEntry.Value, True)
             Else
-                CheckLog.Items.Add(dic2.Value)
+                CheckLog.Items.Add(logEntry.Value)
             End If
         Next
         AllLog = Nothing
