@@ -363,11 +363,11 @@ Public Class FormRicerche
                 Exit Sub
             End If
 
-            For Each dictionaryEntryVariable2 As DictionaryEntry In dictionaryLogName
-                If dictionaryEntryVariable2.Value = (VistaLogOM.LOGNAME) Then
-                    CheckLog.Items.Add(dictionaryEntryVariable2.Value, True)
+            For Each logEntry As DictionaryEntry In dictionaryLogName
+                If logEntry.Value = (VistaLogOM.LOGNAME) Then
+                    CheckLog.Items.Add(logEntry.Value, True)
                 Else
-                    CheckLog.Items.Add(dictionaryEntryVariable2.Value)
+                    CheckLog.Items.Add(logEntry.Value)
                 End If
             Next
 
