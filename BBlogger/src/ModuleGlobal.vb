@@ -571,7 +571,7 @@ Module ModuleGlobal
 
             Dim BBLFilesDatabasePath As String = ModuleGlobal.LeggeFileIniBBLogger("MainConfiguration", "MainDBPath")
             If String.IsNullOrWhiteSpace(BBLFilesDatabasePath) Then
-                BBLFilesDatabasePath = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath).ToString, "FilesDatabase")
+                BBLFilesDatabasePath = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "FilesDatabase")
             End If
 
             Dim BBLFolder As String = New DirectoryInfo(Directory.GetParent(Directory.GetParent(BBLFilesDatabasePath).ToString).ToString).Name
