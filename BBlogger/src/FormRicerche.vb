@@ -569,7 +569,7 @@ Public Class FormRicerche
                 'setta la grandezza della colonne se modo 1
                 If LeggeFileIniBBLogger("MainConfiguration", "SearchWidthColumns") <> "" And ModoColumn = 1 Then
                     .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
-                    Dim SavedWidth As String() = LeggeFileIniBBLogger("MainConfiguration", "SearchWidthColumns").ToString().Split(New Char() {";"c})
+                    Dim SavedWidth As String() = LeggeFileIniBBLogger("MainConfiguration", "SearchWidthColumns").Split(New Char() {";"c})
                     For K As Short = 0 To SavedWidth.Length - 2
                         .Columns(K).Width = SavedWidth(K)
                     Next
