@@ -461,8 +461,7 @@ Public Class FormRicerche
                 sql = sql + " AND (" & WHERE_LOG.Substring(0, WHERE_LOG.Length - 2).Trim & ")"
             End If
 
-            Dim I1 = CmbFind.SelectedIndex
-            If I1 = 0 Then
+            If CmbFind.SelectedIndex = 0 Then
                 sql = sql & " order by callsign asc"
             Else
                 sql = sql & " order by datautc desc"
