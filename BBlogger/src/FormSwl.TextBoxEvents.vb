@@ -501,8 +501,8 @@ Partial Public Class FormSwl
         If TextCall.Text <> "" Then
             Try
                 Cursor = Cursors.WaitCursor
-                Dim stringider As String = BBL.GetOwnCallforCallbook(TextCall.Text)
-                Process.Start("https://www.hamqth.com/" & stringider)
+                Dim callSearch As String = BBL.GetOwnCallforCallbook(TextCall.Text)
+                Process.Start("https://www.hamqth.com/" & callSearch)
             Catch ex As Exception
             End Try
             Cursor = Cursors.Default
@@ -513,14 +513,14 @@ Partial Public Class FormSwl
         If TextCall.Text <> "" Then
             Try
                 Cursor = Cursors.WaitCursor
-                Dim variabile As String = BBL.GetOwnCallforCallbook(TextCall.Text)
-                Dim variab As String = ""
-                variab = LeggeFileIniBBLogger("MainConfiguration", "LinkToQRZ")
-                If variab = "" Then
-                    variab = "https://www.qrz.com/db/"
-                    ScriviFileIniBBlogger("MainConfiguration", "LinkToQRZ", variab)
+                Dim callSearch As String = BBL.GetOwnCallforCallbook(TextCall.Text)
+                Dim qrzLink As String = ""
+                qrzLink = LeggeFileIniBBLogger("MainConfiguration", "LinkToQRZ")
+                If qrzLink = "" Then
+                    qrzLink = "https://www.qrz.com/db/"
+                    ScriviFileIniBBlogger("MainConfiguration", "LinkToQRZ", qrzLink)
                 End If
-                Process.Start(variab & variabile)
+                Process.Start(qrzLink & callSearch)
             Catch ex As Exception
             End Try
             Cursor = Cursors.Default
