@@ -270,8 +270,7 @@ Partial Public Class FormQSO
             End If
             If FStatusCALL IsNot Nothing Then FStatusCALL.Close()
             If FStatusDXCC IsNot Nothing Then FStatusDXCC.Close()
-            Dim tempMsgEqsl As String = TextMsgEqsl.Text
-            ScriviFileIniBBlogger("MainConfiguration", "EqslMessage", tempMsgEqsl)
+            ScriviFileIniBBlogger("MainConfiguration", "EqslMessage", TextMsgEqsl.Text)
         Catch ex As Exception
 
         End Try
