@@ -349,9 +349,9 @@ Partial Public Class FormQSOFast
         ' FAVORITEBANDS holds one ";"-separated True/False flag per OMBand value, in enum order.
         ' The last element is skipped because the string ends with a separator.
         If VistaLogOM.FAVORITEBANDS.Length >= 1 Then
-            Dim e As String() = VistaLogOM.FAVORITEBANDS.Split(";")
-            For intc = 0 To e.Length - 2
-                If e(intc) = True Then
+            Dim BandArray As String() = VistaLogOM.FAVORITEBANDS.Split(";")
+            For intc = 0 To BandArray.Length - 2
+                If BandArray(intc) = True Then
                     myEnumBand = CType(intc, ClassBBlogger.OMBand)
                     ' Underscores in enum names are removed for display.
                     CmbBanda.Items.Add(myEnumBand.ToString.Replace("_", ""))
@@ -371,10 +371,10 @@ Partial Public Class FormQSOFast
         End If
 
         If VistaLogOM.FAVORITEMODES.Length >= 1 Then
-            Dim e As String() = VistaLogOM.FAVORITEMODES.Split(";")
+            Dim ModeArray As String() = VistaLogOM.FAVORITEMODES.Split(";")
 
-            For intc = 0 To e.Length - 2
-                If e(intc) = True Then
+            For intc = 0 To ModeArray.Length - 2
+                If ModeArray(intc) = True Then
                     myEnumMode = CType(intc, ClassBBlogger.OMMode)
                     CmbModo.Items.Add(myEnumMode.ToString)
                 End If
