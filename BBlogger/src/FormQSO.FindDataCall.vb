@@ -155,7 +155,7 @@ Partial Public Class FormQSO
                                     TxtItu.Text = temp.ITU
 
                                     ' Takes the two characters after the first one; a WAS value
-                                    ' shorter than 3 characters throws, and the Catch at 197 only
+                                    ' shorter than 3 characters throws, and the outer Catch only
                                     ' logs it, skipping the flag and award steps.
                                     Dim state As String = temp.REF_AWD.WAS.Substring(1, 2)
                                     LblTimeDx.Text = "Local Station Time : " & aw.GetTIMEZONEUSA(nDxcc.CODEDXCC, state)
@@ -194,11 +194,11 @@ Partial Public Class FormQSO
                         'aggiorna tutte le etichette con i nuovi dati 
                         AggiornaAwards(temp)
 
-                        ' The flag is cleared at 162 and only reloaded for a known country.
+                        ' The flag is cleared above and only reloaded for a known country.
                         If nDxcc.CODEDXCC > 0 Then
                             PictFlag.Image = BBL.LoadFlagCountry("_" & nDxcc.CODEDXCC)
                         End If
-                        ' Makes the label visible in every case, overriding the False set at 137,
+                        ' Makes the label visible in every case, overriding the False set above,
                         ' including for 291 without a WAS reference.
                         LblTimeDx.Visible = True
 
@@ -431,7 +431,7 @@ Partial Public Class FormQSO
             .ITU_ZONE = ParDxcc.ITU_ZONE
             .ID_PREF = ParDxcc.ID_PREF
             .CODEDXCC = ParDxcc.CODEDXCC
-            ' Any DELETED text containing "Deleted" becomes the "*" marker checked at 428.
+            ' Any DELETED text containing "Deleted" becomes the "*" marker checked below.
             If ParDxcc.DELETED.Contains("Deleted") = True Then
                 .DELETED = "*"
             Else
@@ -494,8 +494,8 @@ Partial Public Class FormQSO
             ' applied to new QSOs only.
             If potenza <> "" And IDqso = 0 Then POWER.Value = Val(potenza)
 
-            ' An edited QSO with both reports filled keeps them and skips the duplicate check at
-            ' 507.
+            ' An edited QSO with both reports filled keeps them and skips the duplicate check
+            ' at the end.
             If CmbRstr.Text <> "" And CmbRsts.Text <> "" And IDqso > 0 Then
                 Exit Sub
             End If
