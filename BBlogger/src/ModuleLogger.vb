@@ -1,6 +1,5 @@
 ''' <summary>
-''' The program's error log (the other version's logger module is not among the files): each line
-''' goes with its time to BBlogger.log in the program folder.
+''' The program's error log: each line goes with its time to BBlogger.log in the program folder.
 ''' </summary>
 Public Module Log
     Public Sub WriteToLog(ByVal text As String)
