@@ -49,7 +49,7 @@ Public Class FormStoricoQso
             LabelTipo.Text = BBL.GetResource("String181")
 
             'recupera tipo di raicerca
-            Dim loc, Dim_ As Integer
+            Dim xLoc, yLoc As Integer
             Dim str As String = LeggeFileIniBBLogger("MainConfiguration", "StatusCallType")
             Dim stlocation As String() '(max 2 str)
             Dim stdimension As String() '(max 2 str)
@@ -74,9 +74,9 @@ Public Class FormStoricoQso
 
             ''recupera posizione 
             If stlocation.Length = 2 Then
-                loc = CType(stlocation(0), Integer)
-                Dim_ = CType(stlocation(1), Integer)
-                Me.Location = New Point(loc, Dim_)
+                xLoc = CType(stlocation(0), Integer)
+                yLoc = CType(stlocation(1), Integer)
+                Me.Location = New Point(xLoc, yLoc)
             End If
 
             '' recupera dimensione
