@@ -264,7 +264,7 @@ Partial Public Class FormSwl
 
             TextCall2.Select()
             If Not correct Then
-                MsgBox(BBL.GetResource("WsjtxVerificaQSO"), CType(262144, MsgBoxStyle), BBL.GetResource("WsjtxAttenzione"))
+                MsgBox(BBL.GetResource("WsjtxVerificaQSO"), MsgBoxStyle.MsgBoxSetForeground, BBL.GetResource("WsjtxAttenzione"))
             End If
             ' letta is cleared so the next poll does not apply this record again.
             wsjtxClass.letta = 0
