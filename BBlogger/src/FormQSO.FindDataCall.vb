@@ -97,7 +97,7 @@ Partial Public Class FormQSO
         Try
             If TextCall.Modified = True Then
 
-                Dim temp As New ClassBBlogger.QSOLOG
+                Dim objQso As New ClassBBlogger.QSOLOG
                 TextCall.Modified = False
                 If TextCall.Text <> String.Empty Then
                     Me.Cursor = Cursors.WaitCursor
@@ -117,47 +117,47 @@ Partial Public Class FormQSO
                     'inizializza la struttura
                     editQso.CODEDXCC = nDxcc.CODEDXCC
 
-                    'trova l'indicazione dxcc e popola la struttura temp
+                    'trova l'indicazione dxcc e popola la struttura objQso
                     If TextCallDxcc() = True Then
 
                         'carica le informazioni del qso in corso
-                        LoadQsoLocal(temp)
+                        LoadQsoLocal(objQso)
 
                         CheckDoubleQso()
 
                         'trova i riferimenti della call (premendo il tasto prenderà i dati da qrz e/o hamqth)
-                        aw.GetAllReferenceOfThisCall(temp, True, Nothing, OptionQrz, OptHamQth, UsaQRZ, UsaHamQth)
+                        aw.GetAllReferenceOfThisCall(objQso, True, Nothing, OptionQrz, OptHamQth, UsaQRZ, UsaHamQth)
 
                         CheckForUserLotwEqsl()
 
-                        TextQth.Text = temp.QTH
-                        TextNameOM.Text = temp.NAMEOM
+                        TextQth.Text = objQso.QTH
+                        TextNameOM.Text = objQso.NAMEOM
                         ' When the lookup gives no locator, the country's locator is used.
-                        If temp.LOCATOR <> "" Then
-                            TextLOC.Text = temp.LOCATOR
+                        If objQso.LOCATOR <> "" Then
+                            TextLOC.Text = objQso.LOCATOR
                         Else
                             TextLOC.Text = nDxcc.LOCATOR
                         End If
 
-                        TxtIota.Text = temp.IOTA_REF
+                        TxtIota.Text = objQso.IOTA_REF
 
                         LblTimeDx.Visible = False
 
                         Select Case nDxcc.CODEDXCC
                             Case 6, 110
-                                TxtCQ.Text = temp.WAZ
-                                TxtItu.Text = temp.ITU
+                                TxtCQ.Text = objQso.WAZ
+                                TxtItu.Text = objQso.ITU
                                 LblTimeDx.Text = "Local Station Time : " & nDxcc.TIMEDX
                                 LblTimeDx.Visible = True
                             Case 291
-                                If temp.REF_AWD.WAS <> "" Then
-                                    TxtCQ.Text = temp.WAZ
-                                    TxtItu.Text = temp.ITU
+                                If objQso.REF_AWD.WAS <> "" Then
+                                    TxtCQ.Text = objQso.WAZ
+                                    TxtItu.Text = objQso.ITU
 
                                     ' Takes the two characters after the first one; a WAS value
                                     ' shorter than 3 characters throws, and the outer Catch only
                                     ' logs it, skipping the flag and award steps.
-                                    Dim state As String = temp.REF_AWD.WAS.Substring(1, 2)
+                                    Dim state As String = objQso.REF_AWD.WAS.Substring(1, 2)
                                     LblTimeDx.Text = "Local Station Time : " & aw.GetTIMEZONEUSA(nDxcc.CODEDXCC, state)
 
                                     LblTimeDx.Visible = True
@@ -170,29 +170,29 @@ Partial Public Class FormQSO
 
 
                         PictFlag.Image = Nothing
-                        If IDqso = 0 Or editQso.CODEDXCC <> temp.CODEDXCC Then
+                        If IDqso = 0 Or editQso.CODEDXCC <> objQso.CODEDXCC Then
                             varAwards.ClearControl()
-                            varAwards.LoadControlAward(temp)
+                            varAwards.LoadControlAward(objQso)
 
                             varMyAwards.ClearControl()
-                            varMyAwards.LoadControlAward(temp)
+                            varMyAwards.LoadControlAward(objQso)
 
                         End If
 
 
                         ' AndAlso binds tighter than Or, so this reads: new QSO, or changed
                         ' country, or (no vintage text and a 2012 date).
-                        If IDqso = 0 Or editQso.CODEDXCC <> temp.CODEDXCC Or TextVintage.Text = "" AndAlso DatePicker.Value.Year = 2012 Then
+                        If IDqso = 0 Or editQso.CODEDXCC <> objQso.CODEDXCC Or TextVintage.Text = "" AndAlso DatePicker.Value.Year = 2012 Then
                             'se è primario il qso allora cerca eventuali callsign differenti 
                             QsoVintage()
                         End If
 
                         'assegna il referente automaticamente 
-                        varAwards.AssignAutoReferenceFound(temp)
-                        varMyAwards.AssignAutoReferenceFound(temp)
+                        varAwards.AssignAutoReferenceFound(objQso)
+                        varMyAwards.AssignAutoReferenceFound(objQso)
 
                         'aggiorna tutte le etichette con i nuovi dati 
-                        AggiornaAwards(temp)
+                        AggiornaAwards(objQso)
 
                         ' The flag is cleared above and only reloaded for a known country.
                         If nDxcc.CODEDXCC > 0 Then
