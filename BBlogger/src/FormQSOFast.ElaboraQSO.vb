@@ -328,7 +328,7 @@ Partial Public Class FormQSOFast
             Dim call1 As Object = ""
             Dim nameom As Object = ""
             Dim qth As Object = ""
-            Dim AwardResult As Object
+            Dim strRit As Object
             Dim logonline As Boolean = False
 
             Dim np As String = " | "
@@ -354,16 +354,16 @@ Partial Public Class FormQSOFast
             Dim q As New ClassBBlogger.QSOLOG
             ClearQSO(q, ModuleGlobal.VistaLogOM)
 
-            AwardResult = TextCallDxcc(CStr(call1), dataon)
-            If Not String.IsNullOrWhiteSpace(CStr(AwardResult)) Then
+            strRit = TextCallDxcc(CStr(call1), dataon)
+            If Not String.IsNullOrWhiteSpace(CStr(strRit)) Then
                 ' A failed country lookup is marked on the row. Only "NO DXCC" stops here. Any
                 ' other result still saves the contact but keeps the pending row so the marked
                 ' error stays visible.
-                SegnaRecordBad(idRec, "ERROR: " + AwardResult)
+                SegnaRecordBad(idRec, "ERROR: " + strRit)
 
 
                 ' SCRIVI RISULTATO
-                If AwardResult = "NO DXCC" Then
+                If strRit = "NO DXCC" Then
                     ScriviMsgThreadOut(dataon & " -> " & call1 & " : " & BBL.GetResource("QARTestNoSalvato"))
                     flagElabora = False
                     Exit Sub
@@ -411,10 +411,10 @@ Partial Public Class FormQSOFast
 
             ' The dupe check runs after the country lookup because it needs the DXCC code. Only
             ' "DUPE" aborts, and any other result behaves like a non-fatal country result.
-            AwardResult = CheckDoubleQsoTh(CStr(call1), q.MODO, q.BANDA, nDxcc.CODEDXCC, dataon)
-            If Not String.IsNullOrWhiteSpace(CStr(AwardResult)) Then
-                SegnaRecordBad(idRec, "ERROR: " + AwardResult)
-                If AwardResult = "DUPE" Then
+            strRit = CheckDoubleQsoTh(CStr(call1), q.MODO, q.BANDA, nDxcc.CODEDXCC, dataon)
+            If Not String.IsNullOrWhiteSpace(CStr(strRit)) Then
+                SegnaRecordBad(idRec, "ERROR: " + strRit)
+                If strRit = "DUPE" Then
                     ScriviMsgThreadOut(dataon & " -> " & call1 & " : " & BBL.GetResource("QARTestNoSalvato"))
                     flagElabora = False
                     Exit Sub
@@ -423,15 +423,15 @@ Partial Public Class FormQSOFast
                 End If
 
             End If
-            AwardResult = AW.GetAllReferenceOfThisCall(q, False, Nothing, False, False, ModuleGlobal.UsaQRZ, ModuleGlobal.UsaHamQth)
-            If Not String.IsNullOrWhiteSpace(CStr(AwardResult)) Then
+            strRit = AW.GetAllReferenceOfThisCall(q, False, Nothing, False, False, ModuleGlobal.UsaQRZ, ModuleGlobal.UsaHamQth)
+            If Not String.IsNullOrWhiteSpace(CStr(strRit)) Then
                 ' Reference results other than MULTI are shown only as "CHECK REF". Either way,
                 ' the contact is still written and the pending row is kept.
-                If Not AwardResult.Contains("MULTI") Then
-                    AwardResult = "CHECK REF"
+                If Not strRit.Contains("MULTI") Then
+                    strRit = "CHECK REF"
                 End If
                 If flagSalva Then
-                    SegnaRecordBad(idRec, CStr(AwardResult))
+                    SegnaRecordBad(idRec, CStr(strRit))
                 End If
                 flagSalva = False
             End If
@@ -473,8 +473,8 @@ Partial Public Class FormQSOFast
                         InviaQsoClubLog(q)
                     End If
                     If VistaLogOM.EQSLPSW <> "" And VistaLogOM.EQSLUSER <> "" And VistaLogOM.UsaEQSLLOG = "Y" Then
-                        AwardResult = LeggeFileIniBBlogger("MainConfiguration", "EqslMessage")
-                        If ClassWeb.InvioDatiEQSL(q, CStr(AwardResult), False) = invioRet.INVIATO Then
+                        strRit = LeggeFileIniBBlogger("MainConfiguration", "EqslMessage")
+                        If ClassWeb.InvioDatiEQSL(q, CStr(strRit), False) = invioRet.INVIATO Then
                             q.eQsls = "Y"
                             q.ClubLogQslr = "N"
                             BBL.Aggiornamento_EQSL_LOTW(True, True, q.ID, "Y", "N", "", "", False, q.ClubLogQslr, #1/1/1900#, #1/1/1900#, True)
