@@ -186,18 +186,15 @@ Partial Public Class FormQSOFast
                 nDxcc = lstDxcc(0)
                 If nDxcc.CODEDXCC = 0 Then
                     ScriviMsgThreadOut(callsign + " -> " + BBL.GetResource("String7"))
-                    ritorno = "NO DXCC"
-                    Return ritorno
+                    Return "NO DXCC"
                 Else
                     If lstDxcc.Count > 1 Then
-                        ritorno = "MULTI DXCC"
-                        Return ritorno
+                        Return "MULTI DXCC"
                     End If
                 End If
             Else
                 ScriviMsgThreadOut(callsign + " -> " + BBL.GetResource("String7"))
-                ritorno = "NO DXCC"
-                Return ritorno
+                Return "NO DXCC"
             End If
 
             'setta i valori Dxcc
