@@ -7,13 +7,13 @@ Partial Public Class FormQSOFast
     Private Sub LoadSat()
 
         Try
-            Dim fileReader As String
-            fileReader = Application.StartupPath & "\Satlist.txt"
-            If IO.File.Exists(fileReader) Then
+            Dim _pathSat As String
+            _pathSat = Application.StartupPath & "\Satlist.txt"
+            If IO.File.Exists(_pathSat) Then
                 ' The leading blank entry allows "no satellite". A missing file leaves the list
                 ' untouched, and read errors are swallowed.
                 CmbSat.Items.Add("")
-                Dim objReader As StreamReader = File.OpenText(fileReader)
+                Dim objReader As StreamReader = File.OpenText(_pathSat)
 
                 Do While objReader.Peek() >= 0
                     CmbSat.Items.Add(objReader.ReadLine)
