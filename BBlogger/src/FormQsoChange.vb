@@ -205,16 +205,16 @@ Public Class FormQsoChange
     Sub settacalendarioqsls()
 
         Dim FontQsls1900 As New Font("Tahoma", 1, FontStyle.Strikeout)
-        Dim Font1 As New Font("Tahoma", 8, FontStyle.Bold)
+        Dim fontShow As New Font("Tahoma", 8, FontStyle.Bold)
         If CmbQslS.Text = "Y" Or CmbQslS.Text = "D" Or CmbQslS.Text = "O" Then
             DataQsls.Enabled = True
             OptDatQsls.Enabled = True
-            DataQsls.Font = Font1
+            DataQsls.Font = fontShow
             FontQsls1900.Dispose()
         Else
             DataQsls.Enabled = False
             DataQsls.Font = FontQsls1900
-            Font1.Dispose()
+            fontShow.Dispose()
             OptDatQsls.Enabled = False
             OptDatQsls.Font = New Font(OptDatQsls.Font, FontStyle.Regular)
             OptDatQsls.BackColor = Color.White
@@ -240,16 +240,16 @@ Public Class FormQsoChange
     Sub settacalendarioqslr()
 
         Dim FontQslr1900 As New Font("Tahoma", 1, FontStyle.Strikeout)
-        Dim Font1 As New Font("Tahoma", 8, FontStyle.Bold)
+        Dim fontShow As New Font("Tahoma", 8, FontStyle.Bold)
         If CmbQslR.Text = "Y" Or CmbQslR.Text = "D" Then
             DataQslr.Enabled = True
             OptDatQslr.Enabled = True
-            DataQslr.Font = Font1
+            DataQslr.Font = fontShow
             FontQslr1900.Dispose()
         Else
             DataQslr.Enabled = False
             DataQslr.Font = FontQslr1900
-            Font1.Dispose()
+            fontShow.Dispose()
             OptDatQslr.Enabled = False
             OptDatQslr.Font = New Font(OptDatQslr.Font, FontStyle.Regular)
             OptDatQslr.BackColor = Color.White
