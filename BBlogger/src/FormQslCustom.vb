@@ -606,48 +606,48 @@ Public Class FormQslCustom
                 XmlAttrib.Value = NEtHeight.Value
                 XmlElem.Attributes.Append(XmlAttrib)
                 xmlqsl.AppendChild(XmlElem)
-                For Each Ggg As Object In qslTemplate.PanelQsl.Controls()
-                    Select Case Ggg.GetType.ToString
+                For Each Controllo As Object In qslTemplate.PanelQsl.Controls()
+                    Select Case Controllo.GetType.ToString
                         Case "System.Windows.Forms.Label", "System.Windows.Forms.RichTextBox"
-                            XmlElem = Doc.CreateElement(Ggg.Name)
+                            XmlElem = Doc.CreateElement(Controllo.Name)
                             XmlAttrib = Doc.CreateAttribute("LocationX")
-                            XmlAttrib.Value = Ggg.Location.X
+                            XmlAttrib.Value = Controllo.Location.X
                             XmlElem.Attributes.Append(XmlAttrib)
                             XmlAttrib = Doc.CreateAttribute("LocationY")
-                            XmlAttrib.Value = Ggg.Location.Y
+                            XmlAttrib.Value = Controllo.Location.Y
                             XmlElem.Attributes.Append(XmlAttrib)
                             XmlAttrib = Doc.CreateAttribute("Text")
-                            XmlAttrib.Value = Ggg.Text
+                            XmlAttrib.Value = Controllo.Text
                             XmlElem.Attributes.Append(XmlAttrib)
                             XmlAttrib = Doc.CreateAttribute("FontName")
-                            XmlAttrib.Value = Ggg.Font.Name
+                            XmlAttrib.Value = Controllo.Font.Name
                             XmlElem.Attributes.Append(XmlAttrib)
                             XmlAttrib = Doc.CreateAttribute("FontSize")
-                            XmlAttrib.Value = Ggg.Font.Size
+                            XmlAttrib.Value = Controllo.Font.Size
                             XmlElem.Attributes.Append(XmlAttrib)
                             XmlAttrib = Doc.CreateAttribute("FontStyle")
-                            XmlAttrib.Value = Ggg.Font.Style
+                            XmlAttrib.Value = Controllo.Font.Style
                             XmlElem.Attributes.Append(XmlAttrib)
                             XmlAttrib = Doc.CreateAttribute("ForeColor")
                             ' ToArgb returns a signed Integer, so opaque colours are negative.
                             ' OpenTemplateOM reads the value back with Val.
-                            XmlAttrib.Value = Ggg.ForeColor.toargb
+                            XmlAttrib.Value = Controllo.ForeColor.toargb
                             XmlElem.Attributes.Append(XmlAttrib)
                             XmlAttrib = Doc.CreateAttribute("SizeHeight")
-                            XmlAttrib.Value = Ggg.Size.Height
+                            XmlAttrib.Value = Controllo.Size.Height
                             XmlElem.Attributes.Append(XmlAttrib)
                             XmlAttrib = Doc.CreateAttribute("SizeWidth")
-                            XmlAttrib.Value = Ggg.Size.Width
+                            XmlAttrib.Value = Controllo.Size.Width
                             XmlElem.Attributes.Append(XmlAttrib)
                             xmlqsl.AppendChild(XmlElem)
                         Case "System.Windows.Forms.PictureBox"
                             ' This PictureBox is only a holder for the values being written and is
                             ' disposed once its element is done.
                             Dim pctBx As New PictureBox
-                            pctBx.Name = Ggg.Name
-                            pctBx.Location = Ggg.Location
-                            pctBx.ImageLocation = Ggg.ImageLocation
-                            pctBx.Size = Ggg.Size
+                            pctBx.Name = Controllo.Name
+                            pctBx.Location = Controllo.Location
+                            pctBx.ImageLocation = Controllo.ImageLocation
+                            pctBx.Size = Controllo.Size
                             XmlElem = Doc.CreateElement(pctBx.Name)
                             XmlAttrib = Doc.CreateAttribute("LocationX")
                             XmlAttrib.Value = pctBx.Location.X
