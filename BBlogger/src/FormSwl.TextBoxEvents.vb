@@ -414,7 +414,6 @@ Partial Public Class FormSwl
 
     Private Sub Textqrb_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Textqrb.KeyPress
         ' solo Numeri
-        Dim ks As Char = e.KeyChar.ToString
         If Char.IsDigit(e.KeyChar) = False And e.KeyChar <> vbBack Then e.Handled = True
     End Sub
 
