@@ -171,7 +171,6 @@ Public Class FormStatusDxcc
         ' past 29 add nothing. An empty setting falls back to six HF bands.
         If VistaLogOM.FAVORITEBANDS.Length >= 1 Then
           Dim AppBand() As String = VistaLogOM.FAVORITEBANDS.Split(";")
-          Dim configuredDevices As New ArrayList
 
           For i = 0 To CType(AppBand.Length - 1, Short)
             If AppBand(i) = "1" Then
