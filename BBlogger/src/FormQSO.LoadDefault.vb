@@ -409,7 +409,6 @@ Partial Public Class FormQSO
     End Sub
 
     Private Sub Textqrb_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles Textqrb.KeyPress
-        Dim KCar As String = e.KeyChar.ToString
         ' Only digits and backspace (Chr(8)) are accepted.
         If Not Char.IsDigit(e.KeyChar) And e.KeyChar <> Chr(8) Then e.Handled = True
     End Sub
