@@ -177,10 +177,10 @@ Public Class FormQsoChange
         Me.CmbProp.SelectedIndex = 0
 
         ' The sent list also has "O", matching the extra item CmbQslS holds in the designer.
-        Dim stringa1 As String = "Y= qsl via Bureau" & Chr(13) & Chr(10) & "D= qsl direct" & Chr(13) & Chr(10)
-        stringa1 &= "N= qsl not received" & Chr(13) & Chr(10) & "I= qsl rejected/invalid"
-        Dim stringa2 As String = "Y= qsl via Bureau" & Chr(13) & Chr(10) & "D= qsl direct" & Chr(13) & Chr(10)
-        stringa2 &= "I= qsl not to send" & Chr(13) & Chr(10) & "N= qsl not yet sent" & Chr(13) & Chr(10) & "O= OQRS On-line QSL Request"
+        Dim stringa1 As String = "Y= qsl via Bureau" & vbCrLf & "D= qsl direct" & vbCrLf
+        stringa1 &= "N= qsl not received" & vbCrLf & "I= qsl rejected/invalid"
+        Dim stringa2 As String = "Y= qsl via Bureau" & vbCrLf & "D= qsl direct" & vbCrLf
+        stringa2 &= "I= qsl not to send" & vbCrLf & "N= qsl not yet sent" & vbCrLf & "O= OQRS On-line QSL Request"
         ToolTip1.SetToolTip(CmbQslS, stringa2)
         ToolTip1.SetToolTip(CmbQslR, stringa1)
 
