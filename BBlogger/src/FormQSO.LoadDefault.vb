@@ -409,8 +409,8 @@ Partial Public Class FormQSO
     End Sub
 
     Private Sub Textqrb_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles Textqrb.KeyPress
-        ' Only digits and backspace (Chr(8)) are accepted.
-        If Not Char.IsDigit(e.KeyChar) And e.KeyChar <> Chr(8) Then e.Handled = True
+        ' Only digits and backspace are accepted.
+        If Not Char.IsDigit(e.KeyChar) And e.KeyChar <> vbBack Then e.Handled = True
     End Sub
 
     Private Sub BtnSpot_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnSpot.Click
