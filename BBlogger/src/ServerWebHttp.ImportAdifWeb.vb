@@ -35,9 +35,9 @@ Partial Public Class ServerWebHttp
             Dim SATtemp As String = String.Empty
             Dim rec As New ClassBBlogger.QSOLOG
             Dim adifDllCallback As New ClassAward
-            Dim DateQsoOff As String = String.Empty
+            Dim timeOff As String = String.Empty
             Dim dayOn As String = String.Empty
-            Dim dayOff As String = String.Empty
+            Dim timeOn As String = String.Empty
             Dim SubMode As String = String.Empty
             Dim TheyAreSwl As Boolean = False
             Dim listaqrz As New List(Of ClassDXCC.DXCC)
@@ -144,8 +144,8 @@ Partial Public Class ServerWebHttp
                 ' and in the lines that follow.
                 BBL.ClearQSO(rec, ParLog)
                 dayOn = String.Empty
-                dayOff = String.Empty
-                DateQsoOff = String.Empty
+                timeOn = String.Empty
+                timeOff = String.Empty
                 SATtemp = String.Empty
                 statoSte = String.Empty
                 ' Records with fewer than five tags are ignored, including the whitespace left
@@ -183,9 +183,9 @@ Partial Public Class ServerWebHttp
                                 If ErrMsgTemp.Length < 6 Then
                                     ErrMsgTemp &= New [String]("0"c, 6 - ErrMsgTemp.Length)
                                 End If
-                                ' dayOff receives the start time; it is joined with dayOn when
+                                ' timeOn receives the start time; it is joined with dayOn when
                                 ' DATAUTC_ON is built.
-                                dayOff = ErrMsgTemp
+                                timeOn = ErrMsgTemp
                             End If
                         End If
                         If SplAdif(ixAdif).StartsWith("TIME_OFF:") Then
@@ -201,7 +201,7 @@ Partial Public Class ServerWebHttp
                                 If ErrMsgTemp.Length < 6 Then
                                     ErrMsgTemp &= New [String]("0"c, 6 - ErrMsgTemp.Length)
                                 End If
-                                DateQsoOff = ErrMsgTemp
+                                timeOff = ErrMsgTemp
                             End If
                         End If
                         If SplAdif(ixAdif).StartsWith("MODE:") Then rec.MODO = BBL.TraslateModeImport(BBL.GetInfoTagAdif(SplAdif(ixAdif)))
@@ -414,15 +414,15 @@ Partial Public Class ServerWebHttp
                         ' A record needs both an 8-digit QSO_DATE and a usable TIME_ON, otherwise
                         ' it is reported and skipped. Non-digits or an impossible date such as
                         ' month 13 throw into the Catch below.
-                        If dayOn.Length = 8 And dayOff.Length = 6 Then
+                        If dayOn.Length = 8 And timeOn.Length = 6 Then
                             Try
-                                rec.DATAUTC_ON = New Date(CInt(dayOn.Substring(0, 4)), CInt(dayOn.Substring(4, 2)), CInt(dayOn.Substring(6, 2)), CInt(dayOff.Substring(0, 2)), CInt(dayOff.Substring(2, 2)), CInt(dayOff.Substring(4, 2)))
-                                If DateQsoOff.Length = 6 Then
+                                rec.DATAUTC_ON = New Date(CInt(dayOn.Substring(0, 4)), CInt(dayOn.Substring(4, 2)), CInt(dayOn.Substring(6, 2)), CInt(timeOn.Substring(0, 2)), CInt(timeOn.Substring(2, 2)), CInt(timeOn.Substring(4, 2)))
+                                If timeOff.Length = 6 Then
                                     ' The end time always uses the start date. If it falls
                                     ' earlier, as when the contact crosses midnight, it becomes
                                     ' start + 1 minute: ON 235800 with OFF 000500 gives OFF
                                     ' 23:59:00.
-                                    rec.DATAUTC_OFF = New Date(CInt(dayOn.Substring(0, 4)), CInt(dayOn.Substring(4, 2)), CInt(dayOn.Substring(6, 2)), CInt(DateQsoOff.Substring(0, 2)), CInt(DateQsoOff.Substring(2, 2)), CInt(DateQsoOff.Substring(4, 2)))
+                                    rec.DATAUTC_OFF = New Date(CInt(dayOn.Substring(0, 4)), CInt(dayOn.Substring(4, 2)), CInt(dayOn.Substring(6, 2)), CInt(timeOff.Substring(0, 2)), CInt(timeOff.Substring(2, 2)), CInt(timeOff.Substring(4, 2)))
                                     If DateDiff(DateInterval.Minute, rec.DATAUTC_ON, rec.DATAUTC_OFF) < 0 Then rec.DATAUTC_OFF = rec.DATAUTC_ON.AddMinutes(1)
                                 Else
                                     ' Without TIME_OFF the end is start + 1 minute.
