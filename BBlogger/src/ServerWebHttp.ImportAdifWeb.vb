@@ -31,8 +31,8 @@ Partial Public Class ServerWebHttp
             Dim SqlRes As ClassBBlogger.SqlState = ClassBBlogger.SqlState.ExecSqlOK
             Dim dxccrec As ClassDXCC.DXCC
             Dim numQso As Integer = 0
-            Dim statoSte As String = String.Empty
-            Dim SATtemp As String = String.Empty
+            Dim qslRcvdVia As String = String.Empty
+            Dim qslSentVia As String = String.Empty
             Dim rec As New ClassBBlogger.QSOLOG
             Dim adifDllCallback As New ClassAward
             Dim timeOff As String = String.Empty
@@ -146,8 +146,8 @@ Partial Public Class ServerWebHttp
                 dayOn = String.Empty
                 timeOn = String.Empty
                 timeOff = String.Empty
-                SATtemp = String.Empty
-                statoSte = String.Empty
+                qslSentVia = String.Empty
+                qslRcvdVia = String.Empty
                 ' Records with fewer than five tags are ignored, including the whitespace left
                 ' after the last <EOR>.
                 If SplAdif.Length > 4 Then
@@ -248,8 +248,8 @@ Partial Public Class ServerWebHttp
                                     rec.QSLr = "N"
                             End Select
                         End If
-                        If SplAdif(ixAdif).StartsWith("QSL_RCVD_VIA:") Then statoSte = BBL.GetInfoTagAdif(SplAdif(ixAdif))
-                        If SplAdif(ixAdif).StartsWith("QSL_SENT_VIA:") Then SATtemp = BBL.GetInfoTagAdif(SplAdif(ixAdif))
+                        If SplAdif(ixAdif).StartsWith("QSL_RCVD_VIA:") Then qslRcvdVia = BBL.GetInfoTagAdif(SplAdif(ixAdif))
+                        If SplAdif(ixAdif).StartsWith("QSL_SENT_VIA:") Then qslSentVia = BBL.GetInfoTagAdif(SplAdif(ixAdif))
                         If SplAdif(ixAdif).StartsWith("QSL_VIA:") Then
                             rec.QSL_MANAGER = BBL.GetInfoTagAdif(SplAdif(ixAdif))
                             ' Values longer than 20 characters are cut to 20.
@@ -378,8 +378,8 @@ Partial Public Class ServerWebHttp
                         ' The VIA fields can appear before or after QSL_RCVD/QSL_SENT in a record,
                         ' so they are applied only after all tags are read. They change nothing
                         ' unless the card is already marked Y, and "M" leaves the record as it is.
-                        If statoSte <> "" And rec.QSLr = "Y" Then
-                            Select Case statoSte
+                        If qslRcvdVia <> "" And rec.QSLr = "Y" Then
+                            Select Case qslRcvdVia
                                 Case "B"
 
                                     rec.QSLr = "Y"
@@ -392,8 +392,8 @@ Partial Public Class ServerWebHttp
 
                             End Select
                         End If
-                        If SATtemp <> "" And rec.QSLs = "Y" Then
-                            Select Case SATtemp
+                        If qslSentVia <> "" And rec.QSLs = "Y" Then
+                            Select Case qslSentVia
                                 Case "B"
 
                                     rec.QSLs = "Y"
