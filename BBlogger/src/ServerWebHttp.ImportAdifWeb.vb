@@ -34,7 +34,7 @@ Partial Public Class ServerWebHttp
             Dim qslRcvdVia As String = String.Empty
             Dim qslSentVia As String = String.Empty
             Dim rec As New ClassBBlogger.QSOLOG
-            Dim adifDllCallback As New ClassAward
+            Dim awardLookup As New ClassAward
             Dim timeOff As String = String.Empty
             Dim dayOn As String = String.Empty
             Dim timeOn As String = String.Empty
@@ -533,7 +533,7 @@ Partial Public Class ServerWebHttp
                             ' running otherwise. A non-empty return only adds a message: the
                             ' record is still written below, because the write does not test
                             ' ImportQsoQsl.
-                            If (ParAggiornaDaCallbook Or ParForzaAggDaCallbook) And ((Not ParSkipDupe) Or (ParSkipDupe And Not SkipDuped)) AndAlso Not String.IsNullOrWhiteSpace(adifDllCallback.GetAllReferenceOfThisCall(rec, Not ParCheckDxcc, Nothing, False, False, UsaQRZ, UsaHamQth)) Then
+                            If (ParAggiornaDaCallbook Or ParForzaAggDaCallbook) And ((Not ParSkipDupe) Or (ParSkipDupe And Not SkipDuped)) AndAlso Not String.IsNullOrWhiteSpace(awardLookup.GetAllReferenceOfThisCall(rec, Not ParCheckDxcc, Nothing, False, False, UsaQRZ, UsaHamQth)) Then
 
                                 ErrMsgTemp = "QSO imported but references need to be checked = " & rec.CALLSIGN & " " & rec.DATAUTC_ON
                                 ErrorMessages.Add(ErrMsgTemp)
@@ -587,7 +587,7 @@ Partial Public Class ServerWebHttp
                 dxccrec = New ClassDXCC.DXCC
                 ErrMsgTemp = String.Empty
             Next
-            adifDllCallback = Nothing
+            awardLookup = Nothing
 
             dxccrec = New ClassDXCC.DXCC
             objread.Close()
