@@ -40,7 +40,7 @@ Partial Public Class ServerWebHttp
             Dim timeOn As String = String.Empty
             Dim SubMode As String = String.Empty
             Dim TheyAreSwl As Boolean = False
-            Dim listaqrz As New List(Of ClassDXCC.DXCC)
+            Dim dxccMatches As New List(Of ClassDXCC.DXCC)
 
             'File ADI lettura
             Dim objread As StreamReader
@@ -447,7 +447,7 @@ Partial Public Class ServerWebHttp
                         Continue For
                     End Try
                     ErrMsgTemp = ""
-                    listaqrz.Clear()
+                    dxccMatches.Clear()
                     ' A record with a callsign and a valid date but no mode or band is dropped
                     ' without any message. Only an empty callsign is reported.
                     If rec.CALLSIGN <> "" And ImportQsoQsl And rec.MODO <> "" And rec.BANDA <> "" Then
@@ -463,26 +463,26 @@ Partial Public Class ServerWebHttp
                         rec.WPX = BBL.GetOwnCallForDxccWpx(rec.CALLSIGN).HisWPX
 
                         If rec.CODEDXCC = 0 Then
-                            listaqrz = BBL.ObjDxcc.GetDXCC_Info(rec.CALLSIGN, rec.DATAUTC_ON.Date)
+                            dxccMatches = BBL.ObjDxcc.GetDXCC_Info(rec.CALLSIGN, rec.DATAUTC_ON.Date)
                         Else
-                            listaqrz = BBL.ObjDxcc.GetDXCC_Diretto("", rec.DATAUTC_ON.Date, "", rec.CODEDXCC)
+                            dxccMatches = BBL.ObjDxcc.GetDXCC_Diretto("", rec.DATAUTC_ON.Date, "", rec.CODEDXCC)
                             ' When the given DXCC code matches nothing, the lookup falls back to
                             ' the callsign.
-                            If listaqrz.Count = 0 Then listaqrz = BBL.ObjDxcc.GetDXCC_Info(rec.CALLSIGN, rec.DATAUTC_ON.Date)
+                            If dxccMatches.Count = 0 Then dxccMatches = BBL.ObjDxcc.GetDXCC_Info(rec.CALLSIGN, rec.DATAUTC_ON.Date)
                         End If
                         ' When the lookup is ambiguous and ParCheckDxcc is set, the record is
                         ' reported and not written. Otherwise the first match is used silently.
-                        If listaqrz.Count > 1 Then
+                        If dxccMatches.Count > 1 Then
                             If ParCheckDxcc Then
-                                dxccrec = listaqrz(0)
+                                dxccrec = dxccMatches(0)
                                 ErrMsgTemp = "Country DXCC ambiguous Call = " & rec.CALLSIGN & " " & rec.DATAUTC_ON
                                 ErrorMessages.Add(ErrMsgTemp)
                                 ImportQsoQsl = False
                             Else
-                                dxccrec = listaqrz(0)
+                                dxccrec = dxccMatches(0)
                             End If
-                        ElseIf listaqrz.Count = 1 Then
-                            dxccrec = listaqrz(0)
+                        ElseIf dxccMatches.Count = 1 Then
+                            dxccrec = dxccMatches(0)
                         End If
                         ' With no match, dxccrec stays the fresh instance created above, and the
                         ' Else branch reports an invalid callsign. A rejected ambiguous record has
