@@ -24,20 +24,20 @@ Partial Public Class ServerWebHttp
             'Richiesta logo bblogger
             Dim requestPath As String = request.Url.AbsolutePath.ToLower()
             If requestPath.EndsWith("/bblogger-logo.png") Then
-                Dim logoPath = LeggiRisorsaEmbeddedBytes("BBlogger.bblogger-logo.png")
-                If logoPath IsNot Nothing Then
+                Dim logoBytes = LeggiRisorsaEmbeddedBytes("BBlogger.bblogger-logo.png")
+                If logoBytes IsNot Nothing Then
                     response.ContentType = "image/png"
-                    WriteResponseBytes(response, logoPath, "image/png")
+                    WriteResponseBytes(response, logoBytes, "image/png")
                 Else
                     response.StatusCode = 404
                     WriteResponse(response, "Image not found", "text/plain")
                 End If
                 Return
             ElseIf requestPath.EndsWith("/favicon.ico") Then
-                Dim iconPath = LeggiRisorsaEmbeddedBytes("BBlogger.favicon.ico")
-                If iconPath IsNot Nothing Then
+                Dim iconBytes = LeggiRisorsaEmbeddedBytes("BBlogger.favicon.ico")
+                If iconBytes IsNot Nothing Then
                     response.ContentType = "image/x-icon"
-                    WriteResponseBytes(response, iconPath, "image/x-icon")
+                    WriteResponseBytes(response, iconBytes, "image/x-icon")
                 Else
                     response.StatusCode = 404
                     WriteResponse(response, "", "text/plain")
