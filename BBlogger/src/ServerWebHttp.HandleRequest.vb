@@ -313,10 +313,8 @@ Partial Public Class ServerWebHttp
 #Region "Autenticazione Login Challenge Hash"
                 Case "/login"
                     ' Login, GET: generate random challenge e clientId
-                    Dim g1 As Guid = Guid.NewGuid()
-                    Dim clientId = g1.ToString()
-                    g1 = Guid.NewGuid()
-                    Dim challenge = g1.ToString("N")
+                    Dim clientId = Guid.NewGuid().ToString()
+                    Dim challenge = Guid.NewGuid().ToString("N")
                     SyncLock challengeDictionary
                         challengeDictionary(clientId) = challenge
                     End SyncLock
@@ -355,8 +353,7 @@ Partial Public Class ServerWebHttp
                         'Verifica se l'hash fornito dal client corrisponde a quello calcolato qua con la stessa password in ram aggiungendo anche la challenge appena usata.
                         Dim serverHash = Sha256Hex(challenge & AuthPassword)
                         If clientHash = serverHash Then
-                            Dim sessionGuid As Guid = Guid.NewGuid()
-                            Dim token = sessionGuid.ToString()
+                            Dim token = Guid.NewGuid().ToString()
                             SyncLock validSessions
                                 validSessions.Add(token)
                             End SyncLock
