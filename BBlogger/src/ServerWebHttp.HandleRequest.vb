@@ -954,7 +954,7 @@ Partial Public Class ServerWebHttp
                         Dim rawValue As String = value.ToString()
                         Dim qsoId As Integer
                         'verifico valore vuoto e se riesco a passare QSOID a integer, poi guardo nomi campi possibili e cerco di salvare.
-                        If Integer.TryParse(qsoIdStr.ToString, qsoId) And rawValue <> "-" And Not String.IsNullOrWhiteSpace(rawValue) Then
+                        If Integer.TryParse(qsoIdStr, qsoId) And rawValue <> "-" And Not String.IsNullOrWhiteSpace(rawValue) Then
                             Select Case fieldName.ToLower()
                                 Case "qsls"
                                     resultsFinal = "QSL Sent"
