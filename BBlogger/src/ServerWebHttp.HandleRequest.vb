@@ -405,7 +405,7 @@ Partial Public Class ServerWebHttp
                                 'Estrae i dati dal Database
                                 Dim q As ClassBBlogger.QSOLOG = ModuleGlobal.BBL.GetDataQSo(qsoId, 0)
                                 'scrive il qso in una forma da poter trasmettere il json
-                                Dim qsoObj = QsoToDictionary((q))
+                                Dim qsoObj = QsoToDictionary(q)
                                 Dim json = JsonConvert.SerializeObject(qsoObj)
                                 WriteResponse(response, json, "application/json")
                             Else
@@ -733,7 +733,7 @@ Partial Public Class ServerWebHttp
                             If Integer.TryParse(qsoId, qsoIdInt) Then
                                 Dim q As ClassBBlogger.QSOLOG = BBL.GetDataQSo(qsoIdInt, 0)
                                 'scrive il qso in una forma da poter trasmettere il json
-                                Dim qsoObj = QsoToDictionary((q))
+                                Dim qsoObj = QsoToDictionary(q)
                                 ' Get QSL email note from INI file
                                 Try
                                     Dim qslNote As String = ModuleGlobal.LeggeFileIniBBLogger("QSLEmail", "BodyNotes")
