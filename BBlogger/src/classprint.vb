@@ -285,13 +285,13 @@ Public Class ClassPrint
     End Sub
 
     ''' <summary>
-    ''' CellLeft holds the vertical position and CellTop the horizontal one. Positions are fixed
-    ''' page units, not margins; only the page-break test and the signature line use MarginBounds.
+    ''' Positions are fixed page units, not margins; only the page-break test and the signature
+    ''' line use MarginBounds.
     ''' </summary>
     Private Shared Sub PrintDocLog_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocLog.PrintPage
         Dim CellWidth, ColumnCount As Integer
-        Dim CellLeft As Integer = 20 'valore iniziale per il Top
-        Dim CellTop As Integer = 50   'valore iniziale per il Left
+        Dim CellTop As Integer = 20 'valore iniziale per il Top
+        Dim CellLeft As Integer = 50   'valore iniziale per il Left
         Dim StringaPagina As String = ""
         Try
             If PageNo = 1 Then 'only header of page 1
@@ -307,9 +307,9 @@ Public Class ClassPrint
                     HeaderHeight = stringSize.Height + 11
 
                     'set the column location and width of the column to be printed
-                    ColumnLefts.Add(CellTop)
+                    ColumnLefts.Add(CellLeft)
                     ColumnWidths.Add(CellWidth)
-                    CellTop += CellWidth
+                    CellLeft += CellWidth
                 Next
             End If
 
@@ -321,7 +321,7 @@ Public Class ClassPrint
                     End If
 
                     CellHeight = .Height
-                    If CellLeft + CellHeight >= e.MarginBounds.Height + 110 Then
+                    If CellTop + CellHeight >= e.MarginBounds.Height + 110 Then
                         StringaPagina = "Sign : ....................."
                         e.Graphics.DrawString(StringaPagina, New Font(dgv.Font, FontStyle.Bold), Brushes.Black, e.MarginBounds.Left + (e.MarginBounds.Width - e.Graphics.MeasureString(StringaPagina, dgv.Font, e.MarginBounds.Width).Width) - 50, e.MarginBounds.Top + e.MarginBounds.Height + 40)
                         NewPage = True
@@ -335,29 +335,29 @@ Public Class ClassPrint
                             ' The title goes at (50, 20) and the page number at x 1000 on the same
                             ' line. + binds tighter than &, so PageNo + PaginaLog is summed before
                             ' being appended.
-                            CellLeft = 20 'valore iniziale per il Top
-                            CellTop = 50   'valore iniziale per il Left
+                            CellTop = 20 'valore iniziale per il Top
+                            CellLeft = 50   'valore iniziale per il Left
                             ColumnCount = 0
 
                             ' Draw Log Header
-                            e.Graphics.DrawString(PrintTitle, New Font(dgv.Font, FontStyle.Bold), Brushes.Black, CellTop, CellLeft)
+                            e.Graphics.DrawString(PrintTitle, New Font(dgv.Font, FontStyle.Bold), Brushes.Black, CellLeft, CellTop)
                             ' TITOLO
                             ' la data viene sostituita dalla pagina progressiva
                             StringaPagina = "Page n° : " & PageNo + PaginaLog
-                            e.Graphics.DrawString(StringaPagina, New Font(dgv.Font, FontStyle.Bold), Brushes.Black, 1000, CellLeft)
+                            e.Graphics.DrawString(StringaPagina, New Font(dgv.Font, FontStyle.Bold), Brushes.Black, 1000, CellTop)
                             'Draw Columns
-                            CellLeft = 50 ' diviene più basso...prestare sempre attenzione anche al setFooter ...
+                            CellTop = 50 ' diviene più basso...prestare sempre attenzione anche al setFooter ...
                             ' The header row sits at y 50, and rows continue HeaderHeight below
                             ' it.
                             For Each GridCol As DataGridViewColumn In dgv.Columns
-                                e.Graphics.FillRectangle(New SolidBrush(Drawing.Color.White), New Rectangle(ColumnLefts(ColumnCount), CellLeft, ColumnWidths(ColumnCount), HeaderHeight))
-                                e.Graphics.DrawRectangle(Pens.Gray, New Rectangle(ColumnLefts(ColumnCount), CellLeft, ColumnWidths(ColumnCount), HeaderHeight))
-                                e.Graphics.DrawString(GridCol.HeaderText, New Font(dgv.Font, FontStyle.Bold), New SolidBrush(GridCol.InheritedStyle.ForeColor), New RectangleF(ColumnLefts(ColumnCount), CellLeft, ColumnWidths(ColumnCount), HeaderHeight), StrFormat)
+                                e.Graphics.FillRectangle(New SolidBrush(Drawing.Color.White), New Rectangle(ColumnLefts(ColumnCount), CellTop, ColumnWidths(ColumnCount), HeaderHeight))
+                                e.Graphics.DrawRectangle(Pens.Gray, New Rectangle(ColumnLefts(ColumnCount), CellTop, ColumnWidths(ColumnCount), HeaderHeight))
+                                e.Graphics.DrawString(GridCol.HeaderText, New Font(dgv.Font, FontStyle.Bold), New SolidBrush(GridCol.InheritedStyle.ForeColor), New RectangleF(ColumnLefts(ColumnCount), CellTop, ColumnWidths(ColumnCount), HeaderHeight), StrFormat)
                                 ColumnCount += 1
                             Next
 
                             NewPage = False
-                            CellLeft += HeaderHeight
+                            CellTop += HeaderHeight
                         End If
 
                         ColumnCount = 0
@@ -374,14 +374,14 @@ Public Class ClassPrint
                                 PrintTextRow = Cel.Value.ToString.Trim
                             End If
 
-                            e.Graphics.DrawString(PrintTextRow, Cel.InheritedStyle.Font, New SolidBrush(Cel.InheritedStyle.ForeColor), New RectangleF(ColumnLefts(ColumnCount), CellLeft, ColumnWidths(ColumnCount), CellHeight), StrFormat)
+                            e.Graphics.DrawString(PrintTextRow, Cel.InheritedStyle.Font, New SolidBrush(Cel.InheritedStyle.ForeColor), New RectangleF(ColumnLefts(ColumnCount), CellTop, ColumnWidths(ColumnCount), CellHeight), StrFormat)
 
                             'Drawing Cells Borders 
-                            e.Graphics.DrawRectangle(Pens.LightGray, New Rectangle(ColumnLefts(ColumnCount), CellLeft, ColumnWidths(ColumnCount), CellHeight))
+                            e.Graphics.DrawRectangle(Pens.LightGray, New Rectangle(ColumnLefts(ColumnCount), CellTop, ColumnWidths(ColumnCount), CellHeight))
                             ColumnCount += 1
                         Next
 
-                        CellLeft += CellHeight
+                        CellTop += CellHeight
                         RowPos += 1
 
                         If PageNo = 1 Then RowsPerPage += 1
