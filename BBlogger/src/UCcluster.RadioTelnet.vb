@@ -562,24 +562,24 @@ jump1:
                     ' to GridLogSpot. Other node types need all filters to pass and a DXCC match.
                     If CurrentNodePacket.typeN <> "CW_SKIMMER" Then
                         If FiltroBanda(Val(Frequenza)) And FiltroModo(Val(Frequenza)) Then
-                            Dim dx0 As List(Of ClassDXCC.DXCC) = BBL.ObjDxcc.GetDXCC_Info(call_, Now.Date)
-                            If dx0.Count > 0 Then
+                            Dim dxccFound As List(Of ClassDXCC.DXCC) = BBL.ObjDxcc.GetDXCC_Info(call_, Now.Date)
+                            If dxccFound.Count > 0 Then
                                 If FiltroWac(spo) Then
                                     sfreq(0) = Frequenza
                                     sfreq(1) = call_
                                     sfreq(2) = Nota
                                     sfreq(3) = Zulu
                                     sfreq(4) = spo
-                                    sfreq(5) = dx0.Item(0).COUNTRY
+                                    sfreq(5) = dxccFound.Item(0).COUNTRY
                                     LabelSpot.Text = call_
-                                    LblCountry.Text = "DXCC  :   " & dx0.Item(0).COUNTRY
+                                    LblCountry.Text = "DXCC  :   " & dxccFound.Item(0).COUNTRY
                                     LblFREQ.Text = "Freq. :   " & Frequenza & " Mhz"
                                     LblNote.Text = "Note  : " & Nota
                                     LblUTC.Text = "UTC   :   " & Zulu
-                                    Dim res2 As ClassGeo.DIST_AZIMUTH = BBL.LocatorToBearingShort(dx0.Item(0).LOCATOR, "")
-                                    LblbearingShort.Text = "QRB > " & CStr(res2.Dist) & " km - Short : " & CStr(res2.ShortAz) & "° Long : " & CStr(res2.LongAz) & "°"
-                                    sfreq(6) = res2.ShortAz & "°"
-                                    sfreq(7) = res2.LongAz & "°"
+                                    Dim bearing As ClassGeo.DIST_AZIMUTH = BBL.LocatorToBearingShort(dxccFound.Item(0).LOCATOR, "")
+                                    LblbearingShort.Text = "QRB > " & CStr(bearing.Dist) & " km - Short : " & CStr(bearing.ShortAz) & "° Long : " & CStr(bearing.LongAz) & "°"
+                                    sfreq(6) = bearing.ShortAz & "°"
+                                    sfreq(7) = bearing.LongAz & "°"
                                     sfreq(8) = FreqToBandShow(Val(Frequenza))
                                     ' The new row's index is the count read before Rows.Add.
                                     Dim cRow As Integer = GridLogSpot.RowCount
@@ -587,40 +587,40 @@ jump1:
                                         .Rows.Add()
                                         .Rows(cRow).Cells("coldate").Value = Now
                                         .Rows(cRow).Cells("colfreq").Value = Frequenza
-                                        .Rows(cRow).Cells("coldxcc").Value = dx0.Item(0).CODEDXCC.ToString
+                                        .Rows(cRow).Cells("coldxcc").Value = dxccFound.Item(0).CODEDXCC.ToString
                                         .Rows(cRow).Cells("colprefix").Value = call_
-                                        UpdateStandings(dx0.Item(0).CODEDXCC, Frequenza)
-                                        UpdateGridSpot(sfreq, dx0.Item(0), "DX de" & tmp(it))
+                                        UpdateStandings(dxccFound.Item(0).CODEDXCC, Frequenza)
+                                        UpdateGridSpot(sfreq, dxccFound.Item(0), "DX de" & tmp(it))
                                     End With
-                                    res2 = Nothing
+                                    bearing = Nothing
                                 End If
-                                dx0 = Nothing
+                                dxccFound = Nothing
                             End If
                         End If
                     Else
-                        Dim dx0 As List(Of ClassDXCC.DXCC) = BBL.ObjDxcc.GetDXCC_Info(call_, Now.Date)
-                        If dx0.Count > 0 Then
+                        Dim dxccFound As List(Of ClassDXCC.DXCC) = BBL.ObjDxcc.GetDXCC_Info(call_, Now.Date)
+                        If dxccFound.Count > 0 Then
                             sfreq(0) = Frequenza
                             sfreq(1) = call_
                             sfreq(2) = Nota
                             sfreq(3) = Zulu
                             sfreq(4) = spo
-                            sfreq(5) = dx0.Item(0).COUNTRY
+                            sfreq(5) = dxccFound.Item(0).COUNTRY
                             LabelSpot.Text = call_
-                            LblCountry.Text = "DXCC  :   " & dx0.Item(0).COUNTRY
+                            LblCountry.Text = "DXCC  :   " & dxccFound.Item(0).COUNTRY
                             LblFREQ.Text = "Freq. :   " & Frequenza & " Mhz"
                             LblNote.Text = "Note  :   " & Nota
                             LblUTC.Text = "UTC   :   " & Zulu
-                            Dim res2 As ClassGeo.DIST_AZIMUTH = BBL.LocatorToBearingShort(dx0.Item(0).LOCATOR, "")
-                            LblbearingShort.Text = "QRB > " & CStr(res2.Dist) & " km - Short : " & CStr(res2.ShortAz) & "° Long : " & CStr(res2.LongAz) & "°"
-                            sfreq(6) = res2.ShortAz & "°"
-                            sfreq(7) = res2.LongAz & "°"
+                            Dim bearing As ClassGeo.DIST_AZIMUTH = BBL.LocatorToBearingShort(dxccFound.Item(0).LOCATOR, "")
+                            LblbearingShort.Text = "QRB > " & CStr(bearing.Dist) & " km - Short : " & CStr(bearing.ShortAz) & "° Long : " & CStr(bearing.LongAz) & "°"
+                            sfreq(6) = bearing.ShortAz & "°"
+                            sfreq(7) = bearing.LongAz & "°"
                             sfreq(8) = FreqToBandShow(Val(Frequenza))
-                            res2 = Nothing
-                            UpdateStandings(dx0.Item(0).CODEDXCC, Frequenza)
-                            UpdateGridSpot(sfreq, dx0.Item(0), "DX de" & tmp(it))
+                            bearing = Nothing
+                            UpdateStandings(dxccFound.Item(0).CODEDXCC, Frequenza)
+                            UpdateGridSpot(sfreq, dxccFound.Item(0), "DX de" & tmp(it))
                         End If
-                        dx0 = Nothing
+                        dxccFound = Nothing
                     End If
 
                 End If
