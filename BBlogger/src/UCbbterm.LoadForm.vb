@@ -531,14 +531,14 @@ Partial Public Class UCbbterm
     Private Sub Load_MMVARI_Setting()
         Try
             Dim pttline As Byte
-            Dim tt1 As String = "", tt2 As String = ""
+            Dim pttPort As String = ""
             ' An empty or missing entry reads as 0, so the port is treated as not always open and
             ' the settings after this line are still applied.
             ComAlwaysOpen = CShort(Val(LeggeFileIniBBTerm("MainConfiguration", "ComPortOpen")))
             If ComAlwaysOpen = 1 Then
-                tt1 = LeggeFileIniBBTerm("MainConfiguration", "Comport")
-                If tt1 <> "" Then
-                    MMVARI.strPTTPort = tt1
+                pttPort = LeggeFileIniBBTerm("MainConfiguration", "Comport")
+                If pttPort <> "" Then
+                    MMVARI.strPTTPort = pttPort
                 End If
             Else
                 MMVARI.strPTTPort = "NONE"
