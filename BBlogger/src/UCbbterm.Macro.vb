@@ -349,13 +349,13 @@ Partial Public Class UCbbterm
     Private Sub MenuCall_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuCall.Click
         Try
             If Rxwindow.SelectionLength > 0 Then
-                Dim call1 As String = Rxwindow.SelectedText.Trim
-                UserBBTerm.CALLSIGN = call1
-                TextCALL.Text = call1
+                Dim selectedCall As String = Rxwindow.SelectedText.Trim
+                UserBBTerm.CALLSIGN = selectedCall
+                TextCALL.Text = selectedCall
 
                 Dim MyQso As New ClassBBlogger.QSOLOG
                 BBL.ClearQSO(MyQso, VistaLogOM)
-                MyQso.CALLSIGN = call1
+                MyQso.CALLSIGN = selectedCall
                 MyQso.COMMENT = TextCOMMENT.Text
                 MyQso.BANDA = CmbBand.Text
                 ' Any mode whose name contains RTTY is reported as plain "RTTY" in the spot.
