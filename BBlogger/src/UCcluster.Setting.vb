@@ -161,12 +161,12 @@ Partial Public Class UCcluster
             FlowBands.Refresh()
             ' The saved band is matched against button text. If that band is no longer checked, no
             ' button is highlighted and varTextBand keeps its earlier value.
-            Dim Test1 As String = LeggeFileIniBBLogger("ClusterConfiguration", "LastBandShow")
+            Dim lastBandShown As String = LeggeFileIniBBLogger("ClusterConfiguration", "LastBandShow")
             ' Handlers are attached only here, after all buttons exist, so each button gets
             ' exactly one per rebuild.
             For Each aButton As Button In FlowBands.Controls
                 AddHandler aButton.Click, AddressOf ButtonBandsClick
-                If Test1 = aButton.Text Then
+                If lastBandShown = aButton.Text Then
                     aButton.Font = New Font("Tahoma", 8, System.Drawing.FontStyle.Bold)
                     aButton.ForeColor = Color.Red
                     varTextBand = aButton.Text
