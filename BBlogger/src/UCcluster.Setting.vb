@@ -441,16 +441,16 @@ Partial Public Class UCcluster
         F.Dispose()
         GetAllPacketNode()
 
-        Dim F1 As New FormWaiting
-        F1.Show()
+        Dim waitForm As New FormWaiting
+        waitForm.Show()
         ' There are five one-second sleeps, about 5 s in total. DoEvents keeps the window and the
         ' waiting form painting between them.
         For I As Integer = 1 To 5
             Application.DoEvents()
             Threading.Thread.Sleep(1000)
         Next
-        F1.Close()
-        F1.Dispose()
+        waitForm.Close()
+        waitForm.Dispose()
         GetAllPacketNode()
     End Sub
 
