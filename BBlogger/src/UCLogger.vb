@@ -229,7 +229,7 @@ Partial Public Class UCLogger
                     ' Saved widths are applied only in mode 1 (AutoSizeColumnsMode None), because
                     ' any other auto-size mode recalculates the widths itself.
                     If ModoColumn = 1 Then
-                        Dim larghezze() As String = LeggeFileIniBBLogger("MainConfiguration", "WidthColumns").ToString.Split(";"c)
+                        Dim larghezze() As String = LeggeFileIniBBLogger("MainConfiguration", "WidthColumns").Split(";"c)
                         If larghezze.Length > 0 Then
 
                             ' The saved string always ends with ";", so Split returns one trailing

@@ -24,7 +24,7 @@ Partial Class UCcluster
                 .ColumnHeadersDefaultCellStyle.Font = New Font(.Font, FontStyle.Bold)
 
                 'controllo i width
-                Dim swidth As String = LeggeFileIniBBLogger("MainConfiguration", "ClusterWidthColumns").ToString
+                Dim swidth As String = LeggeFileIniBBLogger("MainConfiguration", "ClusterWidthColumns")
                 Dim vetswidth() As String = swidth.Split(CChar(";"))
                 ' The last piece of the split is never applied. With a trailing ';' it is the
                 ' empty piece, e.g. "80;120;" gives "80","120","" and sets columns 0 and 1 only.
@@ -77,7 +77,7 @@ Partial Class UCcluster
                 .ColumnHeadersDefaultCellStyle.Font = New Font(.Font, FontStyle.Bold)
 
                 'controllo i width
-                Dim swidth As String = LeggeFileIniBBLogger("MainConfiguration", "ClusterWidthColumns").ToString
+                Dim swidth As String = LeggeFileIniBBLogger("MainConfiguration", "ClusterWidthColumns")
                 Dim vetswidth() As String = swidth.Split(CChar(";"))
                 For i As Short = 0 To vetswidth.Length - 2
                     .Columns(i).Width = CType(vetswidth(i), Integer)

@@ -89,7 +89,7 @@ Partial Public Class UCcluster
                 GridSeekcalls.RowCount = 20
                 ' SalvaConfig writes one entry per grid row, each followed by ";", so 20 rows come
                 ' back as 21 segments, the last one empty.
-                Dim tm As String = LeggeFileIniBBLogger("ClusterConfiguration", "Seekcallsigns").ToString
+                Dim tm As String = LeggeFileIniBBLogger("ClusterConfiguration", "Seekcallsigns")
                 Dim Seg() As String = tm.Split(";")
                 If Seg.Length >= 11 Then
                     For I As Int16 = 0 To 19
@@ -108,7 +108,7 @@ Partial Public Class UCcluster
             Try
                 ' The comment list uses the same 20-row layout as the callsign list.
                 GridSeekcomment.RowCount = 20
-                Dim Tmo As String = LeggeFileIniBBLogger("ClusterConfiguration", "Seekcomment").ToString
+                Dim Tmo As String = LeggeFileIniBBLogger("ClusterConfiguration", "Seekcomment")
                 Dim segmen() As String = Tmo.Split(";")
                 If segmen.Length >= 11 Then
                     For S As Int16 = 0 To 19
