@@ -199,7 +199,7 @@ Partial Public Class UCcluster
                                 Case "FM"
                                     Me.LblFM.BackColor = Color.Cyan
                                 Case Else
-                                    If Modo.StartsWith("PSK") OrElse Modo.ToString.StartsWith("QPSK") Then
+                                    If Modo.StartsWith("PSK") OrElse Modo.StartsWith("QPSK") Then
                                         Me.LBLdIGI.BackColor = Color.Cyan
                                     Else
                                         If Modo.StartsWith("JT") Then
@@ -230,7 +230,7 @@ Partial Public Class UCcluster
                                 Case "FM"
                                     If (Me.LblFM.BackColor = Color.White Or Me.LblFM.BackColor = Color.Red) Then Me.LblFM.BackColor = Color.Lime
                                 Case Else
-                                    If Modo.StartsWith("PSK") OrElse Modo.ToString.StartsWith("QPSK") Then
+                                    If Modo.StartsWith("PSK") OrElse Modo.StartsWith("QPSK") Then
                                         If (Me.LBLdIGI.BackColor = Color.White Or Me.LBLdIGI.BackColor = Color.Red) Then Me.LBLdIGI.BackColor = Color.Lime
                                     Else
                                         If Modo.StartsWith("JT") Then
@@ -259,7 +259,7 @@ Partial Public Class UCcluster
                                 Case "FM"
                                     If (Me.LblFM.BackColor = Color.White Or Me.LblFM.BackColor = Color.Red) Then Me.LblFM.BackColor = Color.Yellow
                                 Case Else
-                                    If Modo.StartsWith("PSK") OrElse Modo.ToString.StartsWith("QPSK") Then
+                                    If Modo.StartsWith("PSK") OrElse Modo.StartsWith("QPSK") Then
                                         If (Me.LBLdIGI.BackColor = Color.White Or Me.LBLdIGI.BackColor = Color.Red) Then Me.LBLdIGI.BackColor = Color.Yellow
                                     Else
                                         If Modo.StartsWith("JT") Then
@@ -288,7 +288,7 @@ Partial Public Class UCcluster
                                 Case "FM"
                                     If Me.LblFM.BackColor = Color.White Then Me.LblFM.BackColor = Color.Red
                                 Case Else
-                                    If Modo.StartsWith("PSK") OrElse Modo.ToString.StartsWith("QPSK") Then
+                                    If Modo.StartsWith("PSK") OrElse Modo.StartsWith("QPSK") Then
                                         If Me.LBLdIGI.BackColor = Color.White Then Me.LBLdIGI.BackColor = Color.Red
                                     Else
                                         If Modo.StartsWith("JT") Then
