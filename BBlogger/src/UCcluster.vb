@@ -2,7 +2,6 @@ Imports System.IO
 
 Partial Public Class UCcluster
     Inherits System.Windows.Forms.UserControl
-    ' Fields moved here from UCcluster.Fields.vb (left out of the build: it repeats this class)
     Private components As System.ComponentModel.IContainer
     Private oTcpClient As System.Net.Sockets.Socket
     Private nText As String
