@@ -203,11 +203,11 @@ Partial Public Class UCLogger
 
             ' Cell 0 must hold the record ID. With no row selected, SelectedRows(0) throws and the
             ' click does nothing.
-            Dim gg As Integer = GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells(0).Value
+            Dim qsoID As Integer = GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells(0).Value
 
             ' The store is updated before the grid, so if this call throws the grid cell keeps its
             ' old value.
-            BBL.UpdateQslRSent(gg, "Y")
+            BBL.UpdateQslRSent(qsoID, "Y")
 
             GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells("QSLs").Value = "Y"
         Catch ex As Exception
@@ -223,10 +223,10 @@ Partial Public Class UCLogger
     Private Sub SetDToQslS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetDToQslS.Click
         Try
 
-            Dim gg As Integer = GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells(0).Value
+            Dim qsoID As Integer = GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells(0).Value
 
 
-            BBL.UpdateQslRSent(gg, "D")
+            BBL.UpdateQslRSent(qsoID, "D")
 
             GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells("QSLs").Value = "D"
         Catch ex As Exception
@@ -242,10 +242,10 @@ Partial Public Class UCLogger
     Private Sub SetIToQslS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetIToQslS.Click
         Try
 
-            Dim gg As Integer = GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells(0).Value
+            Dim qsoID As Integer = GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells(0).Value
 
 
-            BBL.UpdateQslRSent(gg, "I")
+            BBL.UpdateQslRSent(qsoID, "I")
 
             GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells("QSLs").Value = "I"
         Catch ex As Exception
@@ -261,9 +261,9 @@ Partial Public Class UCLogger
     Private Sub SetOToQslS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetOToQslS.Click
         Try
 
-            Dim gg As Integer = GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells(0).Value
+            Dim qsoID As Integer = GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells(0).Value
 
-            BBL.UpdateQslRSent(gg, "O")
+            BBL.UpdateQslRSent(qsoID, "O")
 
             GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells("QSLs").Value = "O"
         Catch ex As Exception
@@ -279,9 +279,9 @@ Partial Public Class UCLogger
     Private Sub SetYToQslR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetYToQslR.Click
         Try
 
-            Dim gg As Integer = GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells(0).Value
+            Dim qsoID As Integer = GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells(0).Value
 
-            BBL.UpdateQslRx(gg, "Y")
+            BBL.UpdateQslRx(qsoID, "Y")
 
             GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells("QSLr").Value = "Y"
 
@@ -295,10 +295,10 @@ Partial Public Class UCLogger
     Private Sub SetDToQslR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetDToQslR.Click
         Try
 
-            Dim gg As Integer = GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells(0).Value
+            Dim qsoID As Integer = GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells(0).Value
 
 
-            BBL.UpdateQslRx(gg, "D")
+            BBL.UpdateQslRx(qsoID, "D")
 
             GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells("QSLr").Value = "D"
 
@@ -312,9 +312,9 @@ Partial Public Class UCLogger
     Private Sub SetIToQslR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetIToQslR.Click
         Try
 
-            Dim gg As Integer = GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells(0).Value
+            Dim qsoID As Integer = GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells(0).Value
 
-            BBL.UpdateQslRx(gg, "I")
+            BBL.UpdateQslRx(qsoID, "I")
 
             GridLog.Rows.Item(GridLog.SelectedRows(0).Index).Cells("QSLr").Value = "I"
 
