@@ -211,8 +211,7 @@ Partial Public Class UCbbterm
             LoadFontRxwindow()
             LoadComboBand()
             Load_MMVARI_Setting()
-            Dim pp As String = BBL.GetResource("String156") & " Rx buffer in file txt"
-            ToolTip1.SetToolTip(CheckSaverx, pp)
+            ToolTip1.SetToolTip(CheckSaverx, BBL.GetResource("String156") & " Rx buffer in file txt")
             CentraFrequenza()
             OffsetFq.Value = 0
             Rxwindow.Select()
