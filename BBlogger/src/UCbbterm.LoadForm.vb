@@ -215,12 +215,12 @@ Partial Public Class UCbbterm
             CentraFrequenza()
             OffsetFq.Value = 0
             Rxwindow.Select()
-            Dim tt As String = "Y= qsl via Bureau" & vbCrLf
-            tt += "D= qsl direct" & vbCrLf
-            tt += "I= qsl not to send" & vbCrLf
-            tt += "N= qsl not yet sent" & vbCrLf
-            tt += "O= OQRS On-line QSL Request"
-            ToolTip1.SetToolTip(CmbQslS, tt)
+            Dim qslSentTip As String = "Y= qsl via Bureau" & vbCrLf
+            qslSentTip += "D= qsl direct" & vbCrLf
+            qslSentTip += "I= qsl not to send" & vbCrLf
+            qslSentTip += "N= qsl not yet sent" & vbCrLf
+            qslSentTip += "O= OQRS On-line QSL Request"
+            ToolTip1.SetToolTip(CmbQslS, qslSentTip)
 
             ListaCanali = New List(Of FormSubChannel)
             BtnWT.Enabled = False
