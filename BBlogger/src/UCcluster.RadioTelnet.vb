@@ -440,11 +440,11 @@ Partial Public Class UCcluster
                             ' bracketed text goes before "DX de ...:" as the spotter, word 1 is
                             ' the frequency and word 2 the callsign. The text between word 4 and
                             ' "<" is the note, and word 4 goes last so it is found as the time.
-                            spotter = str(0).ToString
-                            szF = str(1).ToString
-                            pNote = str(3).ToString
-                            pMode = str(4).ToString
-                            pUTC = str(5).ToString
+                            spotter = str(0)
+                            szF = str(1)
+                            pNote = str(3)
+                            pMode = str(4)
+                            pUTC = str(5)
                             pbuffer = "DX de " & pUTC.Trim & ": "
                             ' Pads so the next field ends at column 24. For example a 7-char field
                             ' pads the prefix to 17. PadRight never truncates a longer prefix.
