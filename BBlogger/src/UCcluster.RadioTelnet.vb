@@ -424,27 +424,27 @@ Partial Public Class UCcluster
                             DIni = True
                         ElseIf linea.EndsWith(">") And DIni = True Then
                             Dim words As MatchCollection = Regex.Matches(linea, "\S+")
-                            Dim str As New List(Of String)
+                            Dim fields As New List(Of String)
                             ' A line with fewer than four words throws here. The Catch then ends
                             ' the whole pass, so sFileP is not deleted.
                             For i As Integer = 0 To 3
-                                str.Add(words(i).Value.Trim)
+                                fields.Add(words(i).Value.Trim)
                             Next
                             Dim ini As Integer = linea.IndexOf("<"c)
-                            Dim ist As Integer = linea.IndexOf(str(3)) + str(3).Length
+                            Dim ist As Integer = linea.IndexOf(fields(3)) + fields(3).Length
                             Dim mid As String = linea.Substring(ist, ini - ist).Trim
-                            str.Add(mid)
+                            fields.Add(mid)
                             Dim last As String = Regex.Match(linea, "<(\S+)>").Groups(1).Value.Trim
-                            str.Add(last)
+                            fields.Add(last)
                             ' The fields are placed so that ElaborazioneSpot reads them back. The
                             ' bracketed text goes before "DX de ...:" as the spotter, word 1 is
                             ' the frequency and word 2 the callsign. The text between word 4 and
                             ' "<" is the note, and word 4 goes last so it is found as the time.
-                            spotter = str(0)
-                            szF = str(1)
-                            pNote = str(3)
-                            pMode = str(4)
-                            pUTC = str(5)
+                            spotter = fields(0)
+                            szF = fields(1)
+                            pNote = fields(3)
+                            pMode = fields(4)
+                            pUTC = fields(5)
                             pbuffer = "DX de " & pUTC.Trim & ": "
                             ' Pads so the next field ends at column 24. For example a 7-char field
                             ' pads the prefix to 17. PadRight never truncates a longer prefix.
