@@ -615,7 +615,7 @@ Partial Public Class UCcluster
 
     Private Sub BtnUpdateCmd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnUpdateCmd.Click
 
-        Dim str As String = ""
+        Dim entry As String = ""
         Dim index As Short = 1
 
         Try
@@ -624,12 +624,12 @@ Partial Public Class UCcluster
             Do
                 ' Cells holding Nothing concatenate as empty text, so a blank row is saved as
                 ' "|;;".
-                str = DgCmd.Rows(index - 1).Cells(1).Value & "|"
-                str &= DgCmd.Rows(index - 1).Cells(2).Value & ";"
-                str &= DgCmd.Rows(index - 1).Cells(3).Value & ";"
-                str &= DgCmd.Rows(index - 1).Cells(4).Value
+                entry = DgCmd.Rows(index - 1).Cells(1).Value & "|"
+                entry &= DgCmd.Rows(index - 1).Cells(2).Value & ";"
+                entry &= DgCmd.Rows(index - 1).Cells(3).Value & ";"
+                entry &= DgCmd.Rows(index - 1).Cells(4).Value
 
-                ScriviFileIniBBlogger("ClusterCommands", "BTN" & index, str)
+                ScriviFileIniBBlogger("ClusterCommands", "BTN" & index, entry)
                 index += 1
             Loop Until index > 20
 
