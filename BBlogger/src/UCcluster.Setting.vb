@@ -281,18 +281,18 @@ Partial Public Class UCcluster
             ' as "1;0;1;...;". Every flag ends with ";".
             ScriviFileIniBBlogger("ClusterConfiguration", "AutoClearNumber", numAutoClear)
             'BAND FILTER
-            Dim tmp As String = String.Empty
+            Dim filterFlags As String = String.Empty
 
             For I As Int16 = 0 To CheckBandFilter.Items.Count - 1
-                tmp &= IIf(CheckBandFilter.GetItemChecked(I) = True, "1", "0") & ";"
+                filterFlags &= IIf(CheckBandFilter.GetItemChecked(I) = True, "1", "0") & ";"
             Next
             For I As Int16 = 0 To CheckWacFilter.Items.Count - 1
-                tmp &= IIf(CheckWacFilter.GetItemChecked(I) = True, "1", "0") & ";"
+                filterFlags &= IIf(CheckWacFilter.GetItemChecked(I) = True, "1", "0") & ";"
             Next
             For I As Int16 = 0 To CheckModeFilter.Items.Count - 1
-                tmp &= IIf(CheckModeFilter.GetItemChecked(I) = True, "1", "0") & ";"
+                filterFlags &= IIf(CheckModeFilter.GetItemChecked(I) = True, "1", "0") & ";"
             Next
-            ScriviFileIniBBlogger("ClusterConfiguration", "LastFilterUsed", tmp)
+            ScriviFileIniBBlogger("ClusterConfiguration", "LastFilterUsed", filterFlags)
 
             ' If neither option is checked, Radioenable keeps its previous value.
             If OptRadio.Checked = True Then
