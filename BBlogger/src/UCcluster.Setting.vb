@@ -316,18 +316,18 @@ Partial Public Class UCcluster
             ScriviFileIniBBlogger("MainConfiguration", "SplitterCluster", SplitContainer1.SplitterDistance)
 
             'salva larghezza colonne
-            Dim tmx As String = String.Empty
+            Dim columnWidths As String = String.Empty
             ' Widths are written in column index order with a trailing ";", for example
             ' "50;80;120;".
             For I As Int16 = 0 To Gridspot.ColumnCount - 1
-                tmx &= Gridspot.Columns(I).Width & ";"
+                columnWidths &= Gridspot.Columns(I).Width & ";"
             Next
-            ScriviFileIniBBlogger("MainConfiguration", "ClusterWidthColumns", tmx)
-            tmx = ""
+            ScriviFileIniBBlogger("MainConfiguration", "ClusterWidthColumns", columnWidths)
+            columnWidths = ""
             For I As Integer = 0 To ListDIR.Columns.Count - 1
-                tmx &= ListDIR.Columns(I).Width & ";"
+                columnWidths &= ListDIR.Columns(I).Width & ";"
             Next
-            ScriviFileIniBBlogger("ClusterConfiguration", "ClusterListDir", tmx)
+            ScriviFileIniBBlogger("ClusterConfiguration", "ClusterListDir", columnWidths)
         Catch ex As Exception
 
         End Try
