@@ -9,8 +9,8 @@ Partial Public Class UCcluster
         Try
             ' The saved value is one "1"/"0" flag per item, separated by ";", in the order bands,
             ' continents, modes, matching what SalvaConfig writes.
-            Dim tmp As String = LeggeFileIniBBLogger("ClusterConfiguration", "LastFilterUsed")
-            Dim App() As String = tmp.Split(";")
+            Dim filterFlags As String = LeggeFileIniBBLogger("ClusterConfiguration", "LastFilterUsed")
+            Dim App() As String = filterFlags.Split(";")
 
             ' Items 0 to 29 are bands, 30 to 36 continents and 37 to 40 modes, so reordering or
             ' adding list items shifts every later flag.
