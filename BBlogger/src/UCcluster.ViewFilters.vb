@@ -193,8 +193,7 @@ Partial Public Class UCcluster
             ' Writes one file per local calendar day, named by yyyyMMdd, and opens and closes it
             ' on every line. Any I/O failure loses that line silently.
             Using w As IO.StreamWriter = IO.File.AppendText(logPath & "\LogCluster_" & Now.ToString("yyyyMMdd") & ".txt")
-                Dim logg As String = Partext
-                w.WriteLine(logg)
+                w.WriteLine(Partext)
                 w.Flush()
                 w.Close()
             End Using
