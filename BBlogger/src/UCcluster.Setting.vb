@@ -89,8 +89,7 @@ Partial Public Class UCcluster
                 GridSeekcalls.RowCount = 20
                 ' SalvaConfig writes one entry per grid row, each followed by ";", so 20 rows come
                 ' back as 21 segments, the last one empty.
-                Dim tm As String = LeggeFileIniBBLogger("ClusterConfiguration", "Seekcallsigns")
-                Dim Seg() As String = tm.Split(";")
+                Dim Seg() As String = LeggeFileIniBBLogger("ClusterConfiguration", "Seekcallsigns").Split(";")
                 If Seg.Length >= 11 Then
                     For I As Int16 = 0 To 19
                         GridSeekcalls.Rows(I).Cells(0).Value = If(I < Seg.Length, Seg(I), "")
@@ -108,8 +107,7 @@ Partial Public Class UCcluster
             Try
                 ' The comment list uses the same 20-row layout as the callsign list.
                 GridSeekcomment.RowCount = 20
-                Dim Tmo As String = LeggeFileIniBBLogger("ClusterConfiguration", "Seekcomment")
-                Dim segmen() As String = Tmo.Split(";")
+                Dim segmen() As String = LeggeFileIniBBLogger("ClusterConfiguration", "Seekcomment").Split(";")
                 If segmen.Length >= 11 Then
                     For S As Int16 = 0 To 19
                         GridSeekcomment.Rows(S).Cells(0).Value = If(S < segmen.Length, segmen(S), "")
