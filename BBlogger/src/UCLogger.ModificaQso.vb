@@ -73,16 +73,13 @@ Partial Public Class UCLogger
     ''' stay in the list. While FormQsoChange is open the IDs kept when MenuGridLog2 opened count.
     ''' </summary>
     Private Sub GetMySelectedID(ByRef ParArray As ArrayList)
-        Dim TmpQsoId As Integer
         If Application.OpenForms.OfType(Of FormQsoChange).Any() Then
             ParArray.AddRange(IdMenu)
             Exit Sub
         End If
         Try
-            TmpQsoId = 0
             For Each r As DataGridViewRow In GridLog.SelectedRows
-                TmpQsoId = CInt(r.Cells(0).Value)
-                ParArray.Add(TmpQsoId)
+                ParArray.Add(CInt(r.Cells(0).Value))
 
             Next
         Catch ex As Exception
