@@ -106,14 +106,14 @@ Partial Public Class UCvariAwards
             If nQso.EURA = "?" Then
                 ' The lookup uses both callsign and contact date, so it can return several DXCC
                 ' entries. Only the one whose CODEDXCC matches the contact is used.
-                Dim dTmp As List(Of ClassDXCC.DXCC) = BBL.ObjDxcc.GetDXCC_Info(nQso.CALLSIGN, nQso.DATAUTC_ON)
-                For xN = 0 To dTmp.Count - 1
-                    If dTmp.Item(xN).CODEDXCC = nQso.CODEDXCC Then
+                Dim dxccFound As List(Of ClassDXCC.DXCC) = BBL.ObjDxcc.GetDXCC_Info(nQso.CALLSIGN, nQso.DATAUTC_ON)
+                For xN = 0 To dxccFound.Count - 1
+                    If dxccFound.Item(xN).CODEDXCC = nQso.CODEDXCC Then
                         ' Only a value containing "-" is accepted as a reference. The first
                         ' matching entry wins. If none matches, or the list is empty, the
                         ' reference stays unresolved.
-                        If dTmp.Item(xN).EURA.Contains("-") = True Then
-                            nQso.REF_AWD.EURA = dTmp.Item(xN).EURA
+                        If dxccFound.Item(xN).EURA.Contains("-") = True Then
+                            nQso.REF_AWD.EURA = dxccFound.Item(xN).EURA
                             ' Leaving here is safe only because this is the last step of the
                             ' method. Any code added after the EURA block would be skipped once a
                             ' reference is found.
