@@ -387,9 +387,9 @@ Partial Public Class UCLogger
         Dim sigla As String
         Try
             Try
-                For Each uu As Form In Application.OpenForms
+                For Each openForm As Form In Application.OpenForms
                     ' Any open status window is closed first, so only one is shown at a time.
-                    If uu.Name = "FormStatusDxcc" Then uu.Close()
+                    If openForm.Name = "FormStatusDxcc" Then openForm.Close()
                 Next
             Catch ex As Exception
             End Try
@@ -411,9 +411,9 @@ Partial Public Class UCLogger
         Dim nomeBase As String
         Try
             Try
-                For Each uu As Form In Application.OpenForms
+                For Each openForm As Form In Application.OpenForms
                     ' Any open history window is closed first, so only one is shown at a time.
-                    If uu.Name = "FormStoricoQso" Then uu.Close()
+                    If openForm.Name = "FormStoricoQso" Then openForm.Close()
                 Next
             Catch ex As Exception
             End Try
