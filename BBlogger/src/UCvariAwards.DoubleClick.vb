@@ -202,9 +202,9 @@ Partial Public Class UCvariAwards
                                                 ' read, so it needs at least four fields. For
                                                 ' example, "A|B|C|D" gives "[A] D". Fewer fields
                                                 ' throw when indexed.
-                                                Dim strTemp As String() = arPgaInfo.Item(0).ToString().Split("|")
-                                                If strTemp.Length > 0 Then
-                                                    ucc.TxtRefAW.Text = "[" & strTemp(0) & "] " & strTemp(3)
+                                                Dim pgaFields As String() = arPgaInfo.Item(0).ToString().Split("|")
+                                                If pgaFields.Length > 0 Then
+                                                    ucc.TxtRefAW.Text = "[" & pgaFields(0) & "] " & pgaFields(3)
                                                     Exit For
                                                 End If
                                             End If
@@ -455,14 +455,14 @@ Partial Public Class UCvariAwards
                                     If arPgaInfo.Count > 0 Then
                                         ' With a record "A|B|C|D", POLSKA gets "[A] D" and
                                         ' SP_POWIAT gets "[B] C". All four fields are needed.
-                                        Dim strTemp As String() = arPgaInfo.Item(0).ToString().Split("|")
-                                        If strTemp.Length > 0 Then
+                                        Dim pgaFields As String() = arPgaInfo.Item(0).ToString().Split("|")
+                                        If pgaFields.Length > 0 Then
                                             For Each ucc As UCaward In FlowAW.Controls
                                                 If ucc.Type = ClassAward.CUSTOMERaward.POLSKA Then
-                                                    ucc.TxtRefAW.Text = "[" & strTemp(0) & "] " & strTemp(3)
+                                                    ucc.TxtRefAW.Text = "[" & pgaFields(0) & "] " & pgaFields(3)
                                                 End If
                                                 If ucc.Type = ClassAward.CUSTOMERaward.SP_POWIAT Then
-                                                    ucc.TxtRefAW.Text = "[" & strTemp(1) & "] " & strTemp(2)
+                                                    ucc.TxtRefAW.Text = "[" & pgaFields(1) & "] " & pgaFields(2)
                                                 End If
                                             Next
                                         End If
