@@ -1155,8 +1155,7 @@ Partial Public Class ServerWebHttp
                         keys.Add(item.Replace("_", ""))
                     Next
 
-                    Dim m = JsonConvert.SerializeObject(keys)
-                    WriteResponse(response, m, "application/json")
+                    WriteResponse(response, JsonConvert.SerializeObject(keys), "application/json")
 
 
                 Case "/satnames"
@@ -1172,8 +1171,7 @@ Partial Public Class ServerWebHttp
                         keyssat.Add(item.Replace("_", ""))
                     Next
 
-                    Dim m = JsonConvert.SerializeObject(keyssat)
-                    WriteResponse(response, m, "application/json")
+                    WriteResponse(response, JsonConvert.SerializeObject(keyssat), "application/json")
 
 
                 Case "/userdefaults"
