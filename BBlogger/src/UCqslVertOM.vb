@@ -229,27 +229,27 @@ Public Class UCqslVertOM
     Private Sub MenuFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuFont.Click
         Try
 
-            Dim x As MyChar
+            Dim newChar As MyChar
 
             ' The grid is recognised by its exact type name, so a DataGridView subclass takes the
             ' Else branch.
             If obj.GetType().ToString = "System.Windows.Forms.DataGridView" Then
                 ' _TableQso is the field behind the WithEvents property TableQso, so both name the
                 ' same grid.
-                x = ChangeFont(TableQso.RowsDefaultCellStyle.Font, _TableQso.RowsDefaultCellStyle.ForeColor, False)
+                newChar = ChangeFont(TableQso.RowsDefaultCellStyle.Font, _TableQso.RowsDefaultCellStyle.ForeColor, False)
                 ' controllo se nel font dialog premo ok o annulla
-                If x.Carattere IsNot Nothing Then
+                If newChar.Carattere IsNot Nothing Then
                     '----------> Assegno ora il nuovo font alle righe del datagridview
-                    TableQso.RowsDefaultCellStyle.Font = x.Carattere
-                    TableQso.RowsDefaultCellStyle.ForeColor = x.Colore
+                    TableQso.RowsDefaultCellStyle.Font = newChar.Carattere
+                    TableQso.RowsDefaultCellStyle.ForeColor = newChar.Colore
                     ' The headers take a bold copy of the chosen row font, so they stay apart from
                     ' the rows.
-                    TableQso.ColumnHeadersDefaultCellStyle.Font = New Font(x.Carattere, FontStyle.Bold)
+                    TableQso.ColumnHeadersDefaultCellStyle.Font = New Font(newChar.Carattere, FontStyle.Bold)
                 End If
             Else
-                x = ChangeFont(obj.Font, obj.ForeColor, True)
-                obj.Font = x.Carattere
-                obj.ForeColor = x.Colore
+                newChar = ChangeFont(obj.Font, obj.ForeColor, True)
+                obj.Font = newChar.Carattere
+                obj.ForeColor = newChar.Colore
             End If
 
         Catch ex As Exception
