@@ -317,9 +317,9 @@ Public Class UCqslVertOM
     Private Sub MenuTestoH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuTestoH.Click
         Try
             ' InputBox returns an empty string on Cancel, and then the header is kept.
-            Dim y As String = InputBox(BBL.GetResource("String27"), "", "")
+            Dim noteHeader As String = InputBox(BBL.GetResource("String27"), "", "")
             ' The column is looked up by the name set in the designer.
-            If y <> String.Empty Then TableQso.Columns("colnote").HeaderText = y
+            If noteHeader <> String.Empty Then TableQso.Columns("colnote").HeaderText = noteHeader
         Catch ex As Exception
         End Try
 
