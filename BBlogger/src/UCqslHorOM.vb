@@ -285,11 +285,11 @@ Public Class UCqslHorOM
         Try
             ' Errors in the handlers below are swallowed, so a failed change leaves the item as it
             ' was.
-            Dim res As String = InputBox(BBL.GetResource("String27"))     ' Inserisci Testo
+            Dim noteHeader As String = InputBox(BBL.GetResource("String27"))     ' Inserisci Testo
 
             ' The name lookup ignores case, so this finds ColNote. Cancelling InputBox returns an
             ' empty string, which blanks the header.
-            TableQso.Columns("colnote").HeaderText = res
+            TableQso.Columns("colnote").HeaderText = noteHeader
         Catch ex As Exception
         End Try
     End Sub

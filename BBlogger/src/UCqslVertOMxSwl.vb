@@ -222,9 +222,9 @@ Public Class UCqslVertOMxSwl
         Try
             ' InputBox returns an empty string on cancel, so an empty answer keeps the header. The
             ' column stays hidden unless made visible elsewhere.
-            Dim str As String = InputBox(BBL.GetResource("String27"))
-            If str = String.Empty Then Return
-            TableQso.Columns("colnote").HeaderText = str
+            Dim noteHeader As String = InputBox(BBL.GetResource("String27"))
+            If noteHeader = String.Empty Then Return
+            TableQso.Columns("colnote").HeaderText = noteHeader
         Catch ex As Exception
 
         End Try
