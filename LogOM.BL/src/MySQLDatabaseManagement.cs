@@ -1384,7 +1384,7 @@ namespace LogOM.BL
                     {
                         while (reader.Read())
                         {
-                            string s = reader.GetString(0).ToString();
+                            string s = reader.GetString(0);
                             if (!result.Contains(s))
                             {
                                 result.Add(s);

@@ -1603,7 +1603,7 @@ namespace LogOM.BL
             qso.AIndex = dr.GetInt32(p++);
             qso.AntAz = dr.GetInt32(p++);
             qso.AntEl = dr.GetInt32(p++);
-            qso.AntPath = dr.GetString(p++).ToString();
+            qso.AntPath = dr.GetString(p++);
             qso.ArrlSect = dr.GetString(p++);
             qso.ArrlCheck = dr.GetString(p++);
             qso.TheClass = dr.GetString(p++);
@@ -2109,7 +2109,7 @@ namespace LogOM.BL
                     {
                         while (dr.Read())
                         {
-                            string field = dr.GetString(0).ToString();
+                            string field = dr.GetString(0);
                             // List.Contains makes this loop quadratic in the number of rows, but
                             // it keeps the original order.
                             if (!resultList.Contains(field))
