@@ -258,17 +258,17 @@ namespace LogOM.BL
             {
 
                 // Strip out just the result body
-                string n = eqslResponse.Substring(eqslResponse.IndexOf("<BODY>"), eqslResponse.IndexOf("</BODY>") - eqslResponse.IndexOf("<BODY>"));
-                n = n.Replace("<BODY>", string.Empty).Replace("<p>", string.Empty).Replace("<BR>", string.Empty).Trim();
+                string body = eqslResponse.Substring(eqslResponse.IndexOf("<BODY>"), eqslResponse.IndexOf("</BODY>") - eqslResponse.IndexOf("<BODY>"));
+                body = body.Replace("<BODY>", string.Empty).Replace("<p>", string.Empty).Replace("<BR>", string.Empty).Trim();
            
                 // Cycle result
-                string[] nn = n.Split(new string[] {"\n"}, StringSplitOptions.RemoveEmptyEntries);
+                string[] bodyLines = body.Split(new string[] {"\n"}, StringSplitOptions.RemoveEmptyEntries);
 
                 // Becomes false as soon as any ERROR line appears. It blocks the save for the
                 // whole reply, even when another line accepted the QSO.
-                bool b = true;
+                bool noErrors = true;
                 List<string> outputLines = new List<string>();
-                foreach (string output in nn)
+                foreach (string output in bodyLines)
                 {
                     try
                     {
@@ -348,7 +348,7 @@ namespace LogOM.BL
                         {
                             LogWriter.Write(_output.Replace("ERROR".Trim(), string.Empty).Trim(), LogWriter.Log4OmLogLevel.Debug);
                             outputLines.Add("ERROR: " + _output.Replace("ERROR".Trim(), string.Empty).Trim());
-                            b = false;
+                            noErrors = false;
                         }
                     }
                     catch (Exception ex)
@@ -361,7 +361,7 @@ namespace LogOM.BL
                 // line was seen. Otherwise the changes stay on the object in memory.
                 if (qso.Dirty)
                 {
-                    if (b)
+                    if (noErrors)
                     {
                         DatabaseManagement.CurrentDatabase.SaveQso(qso);
                     }
