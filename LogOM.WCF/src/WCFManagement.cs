@@ -23,7 +23,7 @@ namespace LogOM.WCF
 
         #region Fields
         internal static ServiceHost serviceHost = null;
-        private static Uri _BaseAddress1 = null;
+        private static Uri _BaseAddress = null;
         #endregion
 
         #region Private Methods - Event Handlers
@@ -92,14 +92,14 @@ namespace LogOM.WCF
                         LogWriter.Write(ResourceWCF.IDS__DEBUG__LAUNCH_BASIC + path, LogWriter.Log4OmLogLevel.Debug);
                         // Example: with Address localhost, Port 8000 and ServiceName RadioInfo,
                         // the result has the form the comment above shows.
-                        _BaseAddress1 = new Uri(path);
+                        _BaseAddress = new Uri(path);
                     }
                     else
                     {
                         // TCP
                         path = ResourceWCF.IDS_WCF__BASE_TCP + Storage.Storage.TheUserConfiguration.WcfConfiguration.Address + ":" + Storage.Storage.TheUserConfiguration.WcfConfiguration.Port.ToString() + ResourceWCF.IDS_WCF__BASE__SUFFIX + Storage.Storage.TheUserConfiguration.WcfConfiguration.ServiceName;
                         LogWriter.Write(ResourceWCF.IDS__DEBUG__LAUNCH_BASIC + path, LogWriter.Log4OmLogLevel.Debug);
-                        _BaseAddress1 = new Uri(path);
+                        _BaseAddress = new Uri(path);
                     }
                 }
                 else
@@ -109,19 +109,19 @@ namespace LogOM.WCF
                         // BaseURI: HTTP path with the service name at the end, e.g., http://localhost:8000/RadioInfo
                         path = ResourceWCF.IDS_WCF__BASE + path;
                         LogWriter.Write(ResourceWCF.IDS__DEBUG__LAUNCH_BASIC + path, LogWriter.Log4OmLogLevel.Debug);
-                        _BaseAddress1 = new Uri(path);
+                        _BaseAddress = new Uri(path);
                     }
                     else
                     {
                         // TCP
                         path = ResourceWCF.IDS_WCF__BASE_TCP + path;
                         LogWriter.Write(ResourceWCF.IDS__DEBUG__LAUNCH_BASIC + path, LogWriter.Log4OmLogLevel.Debug);
-                        _BaseAddress1 = new Uri(path);
+                        _BaseAddress = new Uri(path);
                     }
                 }
 
                 // Check for empty URI
-                if (String.IsNullOrEmpty(_BaseAddress1.ToString()))
+                if (String.IsNullOrEmpty(_BaseAddress.ToString()))
                 {
                     // Uri.ToString of an absolute URI is never empty, so this exception cannot
                     // follow a successful constructor; a malformed path makes new Uri throw
@@ -136,7 +136,7 @@ namespace LogOM.WCF
                     // A host is built only when none exists or the last one reached Closed, so
                     // calling RunServices while a host is Opened, Opening or Faulted does nothing
                     // and gives no notice.
-                    serviceHost = new ServiceHost(typeof(LogOM.WCF.WCFService), _BaseAddress1);
+                    serviceHost = new ServiceHost(typeof(LogOM.WCF.WCFService), _BaseAddress);
 
                     // attach WCF service events for bubbling
                     global::LogOM.WCF.WCFService.OpenEditFormEvent -= new EventHandler<CustomEventArgs>(WCFManagement_OpenEditFormEvent);
@@ -200,12 +200,12 @@ namespace LogOM.WCF
 
                         if (Storage.Storage.TheUserConfiguration.WcfConfiguration.UseTCP == false)
                         {
-                            serviceHost.AddServiceEndpoint(typeof(IWCFService), new WSHttpBinding(ResourceWCF.IDS_WCF__BINDING), _BaseAddress1);
+                            serviceHost.AddServiceEndpoint(typeof(IWCFService), new WSHttpBinding(ResourceWCF.IDS_WCF__BINDING), _BaseAddress);
                         }
                         else
                         {
                             // For TCP
-                            serviceHost.AddServiceEndpoint(typeof(IWCFService), new NetTcpBinding(ResourceWCF.IDS_WCF__BINDING), _BaseAddress1);
+                            serviceHost.AddServiceEndpoint(typeof(IWCFService), new NetTcpBinding(ResourceWCF.IDS_WCF__BINDING), _BaseAddress);
                         }
 
                         // Open must come after every behavior and endpoint is added, because the
