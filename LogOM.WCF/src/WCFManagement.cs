@@ -149,11 +149,11 @@ namespace LogOM.WCF
 
                     // These handlers go on the new host before Open, so the Opening and Opened
                     // events of this same start reach WCFConnectionEvent.
-                    serviceHost.Closed += new EventHandler(_Host1_Closed);
-                    serviceHost.Closing += new EventHandler(_Host1_Closing);
-                    serviceHost.Faulted += new EventHandler(_Host1_Faulted);
-                    serviceHost.Opening += new EventHandler(_Host1_Opening);
-                    serviceHost.Opened += new EventHandler(_Host1_Opened);
+                    serviceHost.Closed += new EventHandler(serviceHost_Closed);
+                    serviceHost.Closing += new EventHandler(serviceHost_Closing);
+                    serviceHost.Faulted += new EventHandler(serviceHost_Faulted);
+                    serviceHost.Opening += new EventHandler(serviceHost_Opening);
+                    serviceHost.Opened += new EventHandler(serviceHost_Opened);
 
                     // Enable metadata publishing.
                     // The ServiceMetadataBehavior must be added to the collection 
@@ -303,7 +303,7 @@ namespace LogOM.WCF
         /// The host lifecycle handlers each log the new state and pass it to WCFConnectionEvent
         /// together with a matching message.
         /// </summary>
-        private static void _Host1_Closed(object sender, EventArgs e)
+        private static void serviceHost_Closed(object sender, EventArgs e)
         {
             LogWriter.Write(CommunicationState.Closed.ToString(), LogWriter.Log4OmLogLevel.Info);
             if (WCFManagement.WCFConnectionEvent != null)
@@ -311,7 +311,7 @@ namespace LogOM.WCF
                 WCFManagement.WCFConnectionEvent(CommunicationState.Closed.ToString(), ResourceWCF.IDS__CONN__CLOSED);
             }
         }
-        private static void _Host1_Closing(object sender, EventArgs e)
+        private static void serviceHost_Closing(object sender, EventArgs e)
         {
             LogWriter.Write(CommunicationState.Closing.ToString(), LogWriter.Log4OmLogLevel.Info);
             if (WCFManagement.WCFConnectionEvent != null)
@@ -319,7 +319,7 @@ namespace LogOM.WCF
                 WCFManagement.WCFConnectionEvent(CommunicationState.Closing.ToString(), ResourceWCF.IDS__CONN__CLOSING);
             }
         }
-        private static void _Host1_Faulted(object sender, EventArgs e)
+        private static void serviceHost_Faulted(object sender, EventArgs e)
         {
             LogWriter.Write(CommunicationState.Faulted.ToString(), LogWriter.Log4OmLogLevel.Info);
             if (WCFManagement.WCFConnectionEvent != null)
@@ -327,7 +327,7 @@ namespace LogOM.WCF
                 WCFManagement.WCFConnectionEvent(CommunicationState.Faulted.ToString(), ResourceWCF.IDS__CONN__FAULTED);
             }
         }
-        private static void _Host1_Opened(object sender, EventArgs e)
+        private static void serviceHost_Opened(object sender, EventArgs e)
         {
             LogWriter.Write(CommunicationState.Opened.ToString(), LogWriter.Log4OmLogLevel.Info);
             if (WCFManagement.WCFConnectionEvent != null)
@@ -335,7 +335,7 @@ namespace LogOM.WCF
                 WCFManagement.WCFConnectionEvent(CommunicationState.Opened.ToString(), ResourceWCF.IDS__CONN__OPENED);
             }
         }
-        private static void _Host1_Opening(object sender, EventArgs e)
+        private static void serviceHost_Opening(object sender, EventArgs e)
         {
             LogWriter.Write(CommunicationState.Opening.ToString(), LogWriter.Log4OmLogLevel.Info);
             if (WCFManagement.WCFConnectionEvent != null)
