@@ -283,12 +283,12 @@ namespace LogOM.BL
         /// <summary>
         /// Row cells are set by index, so the table must have at least three columns.
         /// </summary>
-        private static void createTableRow(pdfTable table, string str1, string str2, string str3)
+        private static void createTableRow(pdfTable table, string section, string setting, string value)
         {
             pdfTableRow row = table.createRow();
-            row[0].columnValue = str1;
-            row[1].columnValue = str2;
-            row[2].columnValue = str3;
+            row[0].columnValue = section;
+            row[1].columnValue = setting;
+            row[2].columnValue = value;
             table.addRow(row);
         }
 
