@@ -322,8 +322,8 @@ namespace LogOM.BL
                             if (match.Success)
                             {
                                 LogWriter.Write($"SendSingleQso - Extra fields accepted.", LogWriter.Log4OmLogLevel.Debug);
-                                int extraFieldsSent = int.Parse(match.Groups["Sent"].Value.ToString());
-                                int extraFieldsAccepted = int.Parse(match.Groups["Accepted"].Value.ToString());
+                                int extraFieldsSent = int.Parse(match.Groups["Sent"].Value);
+                                int extraFieldsAccepted = int.Parse(match.Groups["Accepted"].Value);
                             }
                             else
                             {

@@ -654,9 +654,9 @@ namespace LogOM.BL
                     string fullCallsign;
                     string callsignSuffix;
                     string callsignPrefix;
-                    fullCallsign = match1.Groups["CALLSIGN"].Value.ToString().Replace("/", string.Empty);
-                    callsignSuffix = match1.Groups["CALLSIGNSUFFIX"].Value.ToString().Replace("/", string.Empty);
-                    callsignPrefix = match1.Groups["CALLSIGNPREFIX"].Value.ToString().Replace("/", string.Empty);
+                    fullCallsign = match1.Groups["CALLSIGN"].Value.Replace("/", string.Empty);
+                    callsignSuffix = match1.Groups["CALLSIGNSUFFIX"].Value.Replace("/", string.Empty);
+                    callsignPrefix = match1.Groups["CALLSIGNPREFIX"].Value.Replace("/", string.Empty);
                     prefix = string.Empty;
                     callsign = fullCallsign;
                     if (callsignSuffix.Length > 0)
