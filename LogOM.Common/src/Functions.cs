@@ -847,9 +847,9 @@ namespace LogOM.Common
                 if (m.Success)
                 {
                     // Slashes are removed from each group so prefix and suffix come back bare.
-                    string callsign1 = m.Groups["callsign1"].Value.ToString().Replace("/", string.Empty);
-                    string prefix1 = m.Groups["prefix1"].Value.ToString().Replace("/", string.Empty);
-                    string suffix1 = m.Groups["suffix1"].Value.ToString().Replace("/", string.Empty);
+                    string callsign1 = m.Groups["callsign1"].Value.Replace("/", string.Empty);
+                    string prefix1 = m.Groups["prefix1"].Value.Replace("/", string.Empty);
+                    string suffix1 = m.Groups["suffix1"].Value.Replace("/", string.Empty);
 
                     prefix = string.Empty;
                     callsign = callsign1;
