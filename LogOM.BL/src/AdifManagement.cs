@@ -2347,18 +2347,18 @@ namespace LogOM.BL
                 }
 
                 string stringTemp = Awards.Trim().ToUpper();
-                List<string> a = stringTemp.Split(';').ToList();
-                List<string> b = new List<string>();
+                List<string> splitCodes = stringTemp.Split(';').ToList();
+                List<string> awardCodes = new List<string>();
 
-                foreach (var item in a)
+                foreach (var item in splitCodes)
                 {
                     if (!string.IsNullOrEmpty(item))
                     {
-                        b.Add(item);
+                        awardCodes.Add(item);
                     }
                 }
 
-                return b;
+                return awardCodes;
             }
             catch
             {
