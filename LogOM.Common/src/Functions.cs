@@ -209,8 +209,8 @@ namespace LogOM.Common
                 // Only the two forms are accepted: two field letters A–R plus two digits,
                 // optionally followed by two subsquare letters A–X. Eight-character locators fail.
                 // For example, "JN45" and "JN45ab" match, but "JN45ab12" does not.
-                Regex objNaPfad = new Regex(@"^[a-rA-R]{2}\d{2}[a-xA-X]{2}$" + @"|^[a-rA-R]{2}\d{2}$", RegexOptions.IgnoreCase | RegexOptions.Compiled | RegexOptions.Singleline);
-                Match m = objNaPfad.Match(locator.ToUpper());
+                Regex locatorRegex = new Regex(@"^[a-rA-R]{2}\d{2}[a-xA-X]{2}$" + @"|^[a-rA-R]{2}\d{2}$", RegexOptions.IgnoreCase | RegexOptions.Compiled | RegexOptions.Singleline);
+                Match m = locatorRegex.Match(locator.ToUpper());
                 return m.Success ? true : false;
             }
             catch
@@ -840,9 +840,9 @@ namespace LogOM.Common
                 // normalise callsign
                 tempCallsign = NormalizeCallsign(tempCallsign);
 
-                Regex objNaPfad = new Regex(Constants.StandardCallsignRegexPattern1 + Constants.StandardCallsignRegexPattern2 + Constants.StandardCallsignRegexPattern3, RegexOptions.IgnoreCase | RegexOptions.Compiled | RegexOptions.Singleline | RegexOptions.CultureInvariant);
+                Regex callsignRegex = new Regex(Constants.StandardCallsignRegexPattern1 + Constants.StandardCallsignRegexPattern2 + Constants.StandardCallsignRegexPattern3, RegexOptions.IgnoreCase | RegexOptions.Compiled | RegexOptions.Singleline | RegexOptions.CultureInvariant);
 
-                Match m = objNaPfad.Match(tempCallsign);
+                Match m = callsignRegex.Match(tempCallsign);
 
                 if (m.Success)
                 {
