@@ -40,7 +40,7 @@ namespace LogOM.BL
         public static int SelectedRig = 1;
         private static BackgroundWorker worker;
         private static int _SerialDelay;
-        private static int _AdviseCookie1;
+        private static int _AdviseCookie;
         private static IConnectionPoint m_ConnectionPoint;
 
         /// <summary>
@@ -113,7 +113,7 @@ namespace LogOM.BL
                 _ConnectionPointContainer.FindConnectionPoint(ref _EventGuid, out m_ConnectionPoint);
 
                 //Let the connection point advise on our event sink implementation
-                m_ConnectionPoint.Advise(_Sink, out _AdviseCookie1);
+                m_ConnectionPoint.Advise(_Sink, out _AdviseCookie);
 
                 // Init sleep 150 ms
                 Thread.Sleep(150);
@@ -362,7 +362,7 @@ namespace LogOM.BL
                 LogWriter.Write("Stopping OmniRig", LogWriter.Log4OmLogLevel.Info);
                 LogWriter.Write("OmniRig unadvise events", LogWriter.Log4OmLogLevel.Info);
                 if (m_ConnectionPoint != null)
-                    m_ConnectionPoint.Unadvise(_AdviseCookie1);
+                    m_ConnectionPoint.Unadvise(_AdviseCookie);
                 Rig1 = null;
                 Rig2 = null;
                 OmniRigEngine = null;
