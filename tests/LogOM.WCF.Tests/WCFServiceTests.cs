@@ -11,7 +11,7 @@ namespace LogOM.WCF.Tests
     public class WCFServiceTests
     {
         // RunServices hosts the service at the configured address (127.0.0.1, a free port) with the
-        // binding of the host's config (security None, see 002's app.config); a client on this
+        // binding of the host's config (security None, see LogOM.WCF's app.config); a client on this
         // machine calls ConnectionTest and AddQSO, and the host gets the contact.
         [Fact]
         public void ClientCallsConnectionTestAndAddQso()
