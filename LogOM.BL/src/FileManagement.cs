@@ -2477,34 +2477,34 @@ namespace LogOM.BL
                         summit.RegionName = lineSplitString[2].Trim();
                         summit.SummitName = lineSplitString[3].Trim();
 
-                        int intTemp = 0;
-                        if (int.TryParse(lineSplitString[4].Trim(), out intTemp))
+                        int altitude = 0;
+                        if (int.TryParse(lineSplitString[4].Trim(), out altitude))
                         {
-                            summit.Altitude = intTemp;
+                            summit.Altitude = altitude;
                         }
 
-                        decimal decimalTemp = 0;
-                        if (decimal.TryParse(lineSplitString[6].Trim().Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator), out decimalTemp))
+                        decimal longitude = 0;
+                        if (decimal.TryParse(lineSplitString[6].Trim().Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator), out longitude))
                         {
-                            summit.Longitude = decimalTemp;
+                            summit.Longitude = longitude;
                         }
 
-                        decimal decimalTemp1 = 0;
-                        if (decimal.TryParse(lineSplitString[7].Trim().Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator), out decimalTemp1))
+                        decimal latitude = 0;
+                        if (decimal.TryParse(lineSplitString[7].Trim().Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator), out latitude))
                         {
-                            summit.Latitude = decimalTemp1;
+                            summit.Latitude = latitude;
                         }
 
-                        decimal decimalTemp2 = 0;
-                        if (decimal.TryParse(lineSplitString[10].Trim().Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator), out decimalTemp2))
+                        decimal points = 0;
+                        if (decimal.TryParse(lineSplitString[10].Trim().Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator), out points))
                         {
-                            summit.Points = decimalTemp2;
+                            summit.Points = points;
                         }
 
-                        decimal decimalTemp3 = 0;
-                        if (decimal.TryParse(lineSplitString[11].Trim().Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator), out decimalTemp3))
+                        decimal bonusPoints = 0;
+                        if (decimal.TryParse(lineSplitString[11].Trim().Replace(".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator), out bonusPoints))
                         {
-                            summit.BonusPoints = decimalTemp3;
+                            summit.BonusPoints = bonusPoints;
                         }
 
                         DateTime dateTime = DateTime.MinValue;
