@@ -717,15 +717,15 @@ namespace LogOM.BL
         /// <returns></returns>
         private string AddHeaderElement(string header, List<string> element)
         {
-            string temp;
+            string elementValue;
             try
             {
                 // List items are joined with ';' and any tag characters are removed. The tag is
                 // written even when the list is empty, with length 0.
-                temp = Functions.ListToString(element, ';');
-                temp = temp.Trim().Replace(Constants.ADIFV_SEP_CHAR, string.Empty).Replace(Constants.ADIF_SEP_CHAR_CLOSE, string.Empty);
-                return Constants.ADIFV_SEP_TAG + header.ToUpper().Trim() + Constants.ADIFV_SEPARATOR + temp.Length.ToString() +
-                       Constants.ADIF_SEP_CHAR_CLOSE + temp + Constants.ADIFV_RECORD_SEPARATOR;
+                elementValue = Functions.ListToString(element, ';');
+                elementValue = elementValue.Trim().Replace(Constants.ADIFV_SEP_CHAR, string.Empty).Replace(Constants.ADIF_SEP_CHAR_CLOSE, string.Empty);
+                return Constants.ADIFV_SEP_TAG + header.ToUpper().Trim() + Constants.ADIFV_SEPARATOR + elementValue.Length.ToString() +
+                       Constants.ADIF_SEP_CHAR_CLOSE + elementValue + Constants.ADIFV_RECORD_SEPARATOR;
             }
             catch
             {
