@@ -828,7 +828,7 @@ namespace LogOM.BL
         /// <returns></returns>
         private string AddHeaderCreditSubmitted(string header, string element)
         {
-            List<string> temp;
+            List<string> awardCodes;
             Award award;
             try
             {
@@ -839,19 +839,19 @@ namespace LogOM.BL
 
                 string etrimmed = element.Trim().ToUpper();
                 List<string> awards = etrimmed.Split(',').ToList();
-                temp = new List<string>();
+                awardCodes = new List<string>();
 
                 foreach (var currentAward in awards)
                 {
                     award = Storage.Storage.AwardsList.GetByAwardCode(currentAward);
-                    if ((award.Valid) && (!temp.Contains(award.AwardCode.ToUpper().Trim())))
+                    if ((award.Valid) && (!awardCodes.Contains(award.AwardCode.ToUpper().Trim())))
                     {
-                        temp.Add(award.AwardCode.ToUpper().Trim());
+                        awardCodes.Add(award.AwardCode.ToUpper().Trim());
                     }
                 }
 
                 element = string.Empty;
-                foreach (string tempAward in temp)
+                foreach (string tempAward in awardCodes)
                 {
                     if (element.Length > 0)
                     {
