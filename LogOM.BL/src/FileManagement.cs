@@ -2292,7 +2292,7 @@ namespace LogOM.BL
             StreamReader sr = null;
             try
             {
-                Dictionary<string, string> tempList = new Dictionary<string, string>();
+                Dictionary<string, string> entries = new Dictionary<string, string>();
                 LogWriter.Write("FileManagement:LoadTextFileAsDictionary - " + fileName, LogWriter.Log4OmLogLevel.DEBUG);
                 if (!File.Exists(fileName))
                 {
@@ -2309,12 +2309,12 @@ namespace LogOM.BL
                     splitString = currentLine.Split(splitChar);
                     if (splitString.Length == 2)
                     {
-                        tempList.Add(splitString[0], splitString[1]);
+                        entries.Add(splitString[0], splitString[1]);
                     }
                 }
 
                 LogWriter.Write("FileManagement:LoadTextFileAsDictionary completed", LogWriter.Log4OmLogLevel.DEBUG);
-                return tempList;
+                return entries;
             }
             catch (Exception ex)
             {
@@ -2330,14 +2330,14 @@ namespace LogOM.BL
             }
         }
 
-        public void WriteTextFileFromDictionary(string fileName, char splitChar, Dictionary<string, string> tempList)
+        public void WriteTextFileFromDictionary(string fileName, char splitChar, Dictionary<string, string> entries)
         {
             try
             {
                 LogWriter.Write("FileManagement:WriteTextFileFromDictionary - " + fileName, LogWriter.Log4OmLogLevel.DEBUG);
                 using (StreamWriter sw = new StreamWriter(fileName))
                 {
-                    foreach (KeyValuePair<string, string> line in tempList)
+                    foreach (KeyValuePair<string, string> line in entries)
                     {
                         sw.WriteLine(line.Key + splitChar + line.Value);
                     }
