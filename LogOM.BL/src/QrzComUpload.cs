@@ -60,10 +60,10 @@ namespace LogOM.BL
 
                        
                         // Only the ADIF record is URL-encoded; the key and URL are used as given.
-                        string url2 = urlApi + @"?key=" + key + @"&cmd=" + "UPLOAD" + @"&adif=" + HttpUtility.UrlEncode(adifRecord);
+                        string requestUrl = urlApi + @"?key=" + key + @"&cmd=" + "UPLOAD" + @"&adif=" + HttpUtility.UrlEncode(adifRecord);
 
                         
-                        HttpWebRequest request = (HttpWebRequest)WebRequest.Create (url2);
+                        HttpWebRequest request = (HttpWebRequest)WebRequest.Create (requestUrl);
 
                         HttpWebResponse response = (HttpWebResponse)request.GetResponse();
                         
