@@ -245,17 +245,17 @@ namespace LogOM.BL
             }
         }
 
-        public Image MergeImage(Image image, Image image2)
+        public Image MergeImage(Image image, Image overlayImage)
         {
             try
             {
                 var mergeImage = new Bitmap(image);
 
-                var clusterImage = RedrawImage(image2, image.Size);
+                var resizedOverlay = RedrawImage(overlayImage, image.Size);
 
                 using (Graphics imageGraphics = Graphics.FromImage(mergeImage))
                 {
-                    imageGraphics.DrawImage(clusterImage, 0, 0);
+                    imageGraphics.DrawImage(resizedOverlay, 0, 0);
                 }
                 return mergeImage;
             }
