@@ -160,7 +160,7 @@ namespace LogOM.BL
                 {
                     if (!string.IsNullOrEmpty(line.Replace(((char)(13)).ToString(), string.Empty).Replace(((char)(10)).ToString(), string.Empty).Trim()))
                     {
-                        string msgToDisplay = line.ToString().Replace(((char)(13)).ToString(), string.Empty).Replace(((char)(10)).ToString(), string.Empty).Trim();
+                        string msgToDisplay = line.Replace(((char)(13)).ToString(), string.Empty).Replace(((char)(10)).ToString(), string.Empty).Trim();
                         if (ClusterRowEvent != null) ClusterRowEvent(msgToDisplay);
                     }
                 }
@@ -239,7 +239,7 @@ namespace LogOM.BL
                     {
                         if (!string.IsNullOrEmpty(line.Replace(((char)(13)).ToString(), string.Empty).Replace(((char)(10)).ToString(), string.Empty).Trim()))
                         {
-                            string msgToDisplay = line.ToString().Replace(((char)(13)).ToString(), string.Empty).Replace(((char)(10)).ToString(), string.Empty).Trim();
+                            string msgToDisplay = line.Replace(((char)(13)).ToString(), string.Empty).Replace(((char)(10)).ToString(), string.Empty).Trim();
                             if (ClusterRowEvent != null) ClusterRowEvent(msgToDisplay);
                         }
                     }
