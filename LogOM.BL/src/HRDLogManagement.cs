@@ -628,9 +628,9 @@ namespace LogOM.BL
             }
 
             string BandName = string.Empty;
-            BandPlanEmissionTypeEnum emissionType = 0;
+            BandPlanEmissionTypeEnum emissionType = BandPlanEmissionTypeEnum.UNDEFINED;
             BandPlanModulationTypeEnum modulationType;
-            modulationType = 0;
+            modulationType = BandPlanModulationTypeEnum.UNDEFINED;
             // A frequency outside the band plan presumably leaves the band empty and the emission
             // type 0. The default branch below then marks everything unworked.
             LogOM.Storage.Storage.TheBandPlan.GetBandFullInfo(newItem.Frequency, out BandName, out modulationType, out emissionType);
