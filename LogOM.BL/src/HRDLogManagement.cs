@@ -736,11 +736,11 @@ namespace LogOM.BL
                   newItem.Locator = MaidenheadLocator.LatLongToLocator(MaidenheadLocator.ObtainCoordinatesFromCountry(LogOM.Storage.Storage.TheCountries.GetByCountryName(newItem.Country)));
                 }
 
-                double TempBear = MaidenheadLocator.Azimuth(LogOM.Storage.Storage.TheUserConfiguration.My_gridsquare, newItem.Locator);
+                double azimuth = MaidenheadLocator.Azimuth(LogOM.Storage.Storage.TheUserConfiguration.My_gridsquare, newItem.Locator);
                 // The integer casts truncate, so 45.9° becomes 45. The long path comes from the
                 // short-path azimuth.
-                newItem.BearingShortPath = (int)TempBear;
-                newItem.BearingLongPath = (int)MaidenheadLocator.ReverseAzimuth(TempBear);
+                newItem.BearingShortPath = (int)azimuth;
+                newItem.BearingLongPath = (int)MaidenheadLocator.ReverseAzimuth(azimuth);
               }
               catch
               {
