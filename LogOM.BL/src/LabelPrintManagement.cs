@@ -160,9 +160,9 @@ namespace LogOM.BL
                                 }
 
                                 // Column offsets below are percentages of 95% of the label width.
-                                // For example, a 200-point label gives a5 = 190, so Time starts at
+                                // For example, a 200-point label gives columnsWidth = 190, so Time starts at
                                 // 57 points and RST at 152 points.
-                                var a5 = (int) (labelWidth*0.95);
+                                var columnsWidth = (int) (labelWidth*0.95);
 
                                 currentPage.addText(
                                     ls.TheQSODataList[0].StationCallsign + " running QSL Manager Software Log4OM",
@@ -210,39 +210,39 @@ namespace LogOM.BL
                                                         predefinedFont.csHelvetica, baseFontSize);
                                     if (j == 0)
                                     {
-                                        currentPage.addText("Time", (posx + (int) (a5/100d*30d)),
+                                        currentPage.addText("Time", (posx + (int) (columnsWidth/100d*30d)),
                                                             (posy - (baseFontSize*4) - (j*baseFontSize)),
                                                             predefinedFont.csHelvetica, baseFontSize);
                                     }
                                     currentPage.addText(
                                         Functions.ConvertTimeShort(ls.TheQSODataList[j].TimeOn) + rrTxt,
-                                        (posx + (int) (a5/100d*30d)), (posy - (baseFontSize*5) - (j*baseFontSize)),
+                                        (posx + (int) (columnsWidth/100d*30d)), (posy - (baseFontSize*5) - (j*baseFontSize)),
                                         predefinedFont.csHelvetica, baseFontSize);
                                     if (j == 0)
                                     {
-                                        currentPage.addText("Band", (posx + (int) (a5/100d*45d)),
+                                        currentPage.addText("Band", (posx + (int) (columnsWidth/100d*45d)),
                                                             (posy - (baseFontSize*4) - (j*5)),
                                                             predefinedFont.csHelvetica, baseFontSize);
                                     }
-                                    currentPage.addText(ls.TheQSODataList[j].Band, (posx + (int) (a5/100d*45d)),
+                                    currentPage.addText(ls.TheQSODataList[j].Band, (posx + (int) (columnsWidth/100d*45d)),
                                                         (posy - (baseFontSize*5) - (j*baseFontSize)),
                                                         predefinedFont.csHelvetica, baseFontSize);
                                     if (j == 0)
                                     {
-                                        currentPage.addText("Mode", (posx + (int) (a5/100d*60d)),
+                                        currentPage.addText("Mode", (posx + (int) (columnsWidth/100d*60d)),
                                                             (posy - (baseFontSize*4) - (j*5)),
                                                             predefinedFont.csHelvetica, baseFontSize);
                                     }
-                                    currentPage.addText(ls.TheQSODataList[j].Mode, (posx + (int) (a5/100d*60d)),
+                                    currentPage.addText(ls.TheQSODataList[j].Mode, (posx + (int) (columnsWidth/100d*60d)),
                                                         (posy - (baseFontSize*5) - (j*baseFontSize)),
                                                         predefinedFont.csHelvetica, baseFontSize);
                                     if (j == 0)
                                     {
-                                        currentPage.addText("RST", (posx + (int) (a5/100d*80d)),
+                                        currentPage.addText("RST", (posx + (int) (columnsWidth/100d*80d)),
                                                             (posy - (baseFontSize*4) - (j*5)),
                                                             predefinedFont.csHelvetica, baseFontSize);
                                     }
-                                    currentPage.addText(ls.TheQSODataList[j].RstSent, (posx + (int) (a5/100d*80d)),
+                                    currentPage.addText(ls.TheQSODataList[j].RstSent, (posx + (int) (columnsWidth/100d*80d)),
                                                         (posy - (baseFontSize*5) - (j*baseFontSize)),
                                                         predefinedFont.csHelvetica, baseFontSize);
                                 }
@@ -626,9 +626,9 @@ namespace LogOM.BL
                         }
 
                         // Here the columns use integer tenths of 95% of the width, with no
-                        // percentages. For example, a5 = 190 gives 19*3 = 57 for Time and 19*9 =
+                        // percentages. For example, columnsWidth = 190 gives 19*3 = 57 for Time and 19*9 =
                         // 171 for RST.
-                        var a5 = (int)(labelWidth * 0.95);
+                        var columnsWidth = (int)(labelWidth * 0.95);
                         // Placeholder offsets are fixed point values that do not depend on a font
                         // size, so the sample shows where the text starts, not how many lines fit.
                         currentPage.addText("my", (posx + 10), (posy - 10), predefinedFont.csHelvetica, 4);
@@ -653,14 +653,14 @@ namespace LogOM.BL
 
                         currentPage.addText("Date", (posx + 10), (posy - 20), predefinedFont.csHelvetica, 4);
                         currentPage.addText("dd/mm/yyyy", (posx + 10), (posy - 25), predefinedFont.csHelvetica, 4);
-                        currentPage.addText("Time", (posx + (a5 / 10 * 3)), (posy - 20), predefinedFont.csHelvetica, 4);
-                        currentPage.addText("hh:mm", (posx + (a5 / 10 * 3)), (posy - 25), predefinedFont.csHelvetica, 4);
-                        currentPage.addText("Band", (posx + (a5 / 10 * 5)), (posy - 20), predefinedFont.csHelvetica, 4);
-                        currentPage.addText("value", (posx + (a5 / 10 * 5)), (posy - 25), predefinedFont.csHelvetica, 4);
-                        currentPage.addText("Mode", (posx + (a5 / 10 * 7)), (posy - 20), predefinedFont.csHelvetica, 4);
-                        currentPage.addText("value", (posx + (a5 / 10 * 7)), (posy - 25), predefinedFont.csHelvetica, 4);
-                        currentPage.addText("RST", (posx + (a5 / 10 * 9)), (posy - 20), predefinedFont.csHelvetica, 4);
-                        currentPage.addText("value", (posx + (a5 / 10 * 9)), (posy - 25), predefinedFont.csHelvetica, 4);
+                        currentPage.addText("Time", (posx + (columnsWidth / 10 * 3)), (posy - 20), predefinedFont.csHelvetica, 4);
+                        currentPage.addText("hh:mm", (posx + (columnsWidth / 10 * 3)), (posy - 25), predefinedFont.csHelvetica, 4);
+                        currentPage.addText("Band", (posx + (columnsWidth / 10 * 5)), (posy - 20), predefinedFont.csHelvetica, 4);
+                        currentPage.addText("value", (posx + (columnsWidth / 10 * 5)), (posy - 25), predefinedFont.csHelvetica, 4);
+                        currentPage.addText("Mode", (posx + (columnsWidth / 10 * 7)), (posy - 20), predefinedFont.csHelvetica, 4);
+                        currentPage.addText("value", (posx + (columnsWidth / 10 * 7)), (posy - 25), predefinedFont.csHelvetica, 4);
+                        currentPage.addText("RST", (posx + (columnsWidth / 10 * 9)), (posy - 20), predefinedFont.csHelvetica, 4);
+                        currentPage.addText("value", (posx + (columnsWidth / 10 * 9)), (posy - 25), predefinedFont.csHelvetica, 4);
                         currentPage.addText("To QSL Bureau or Last Route", (posx + 10), (posy - 45), predefinedFont.csHelvetica, 5);
                         currentPage.addText("Country: "+ "Countryname or address", (posx + 10), (posy - 55), predefinedFont.csHelvetica, 5);
                         currentPage.addText("QSL Please", (posx + 10), (posy - 65), predefinedFont.csHelvetica, 5);
