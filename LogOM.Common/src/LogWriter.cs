@@ -138,8 +138,8 @@ namespace LogOM.Common
                 t.Layout = "${longdate}${message:withexception=true}";
                 // The rule accepts everything from Trace up; filtering is done by CurrentLogLevel
                 // in Write, not by NLog.
-                LoggingRule r2 = new LoggingRule("*", LogLevel.Trace, t);
-                config.LoggingRules.Add(r2);
+                LoggingRule rule = new LoggingRule("*", LogLevel.Trace, t);
+                config.LoggingRules.Add(rule);
                 LogManager.Configuration = config;
                 logger = LogManager.GetLogger("LogWriter");
 
