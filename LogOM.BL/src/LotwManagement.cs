@@ -832,8 +832,8 @@ namespace LogOM.BL
                                     // trailing "\r\n", before splitting into lines. Output shorter
                                     // than two characters makes Substring throw, and the catch
                                     // sends the raw text instead.
-                                    string[] Message = Regex.Split(ERD.Substring(0, ERD.Length - 2), "\r\n");
-                                    foreach (string stemp in Message)
+                                    string[] messageLines = Regex.Split(ERD.Substring(0, ERD.Length - 2), "\r\n");
+                                    foreach (string stemp in messageLines)
                                     {
                                         SendMessageEvent.Invoke(stemp);
                                     }
