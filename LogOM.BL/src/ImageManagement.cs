@@ -998,8 +998,6 @@ namespace LogOM.BL
                     return originalImage;
                 }
 
-                var changed = originalImage;
-
                 // The clone is edited, so the caller's image keeps its original alpha.
                 var processedImage = (Bitmap)originalImage.Clone();
 
@@ -1045,9 +1043,8 @@ namespace LogOM.BL
                 Marshal.Copy(bmpBytes, 0, scan0, bytes);
 
                 processedImage.UnlockBits(bmpData);
-                changed = processedImage;
 
-                return changed;
+                return processedImage;
             }
             catch (Exception exp)
             {
