@@ -130,11 +130,11 @@ namespace LogOM.BL
             if (!Storage.Storage.Connected)
                 return new Log();
 
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
-                adapter.Open();
+                connection = new SQLiteConnection(GetConnString());
+                connection.Open();
 
                 bool first = false;
                 string paramString = string.Empty;
@@ -188,7 +188,7 @@ namespace LogOM.BL
 
                 Log log = new Log();
 
-                using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                 {
                     cmd.CommandType = CommandType.Text;
 
@@ -255,9 +255,9 @@ namespace LogOM.BL
             }
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
         }
 
@@ -290,11 +290,11 @@ namespace LogOM.BL
             if (!Storage.Storage.Connected)
                 return new Log();
 
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
-                adapter.Open();
+                connection = new SQLiteConnection(GetConnString());
+                connection.Open();
 
                 bool first = false;
                 string paramString = string.Empty;
@@ -331,7 +331,7 @@ namespace LogOM.BL
 
                 Log log = new Log();
 
-                using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                 {
                     cmd.CommandType = CommandType.Text;
 
@@ -414,9 +414,9 @@ namespace LogOM.BL
             }
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
         }
 
@@ -432,11 +432,11 @@ namespace LogOM.BL
             if (!Storage.Storage.Connected)
                 return new QSO();
 
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
-                adapter.Open();
+                connection = new SQLiteConnection(GetConnString());
+                connection.Open();
 
                 string query = "SELECT " + GetFieldsForQuery() + " WHERE call = @call AND qso_date = @qso_date AND time_on = @time_on AND mode = @mode AND band = @band";
 
@@ -446,7 +446,7 @@ namespace LogOM.BL
                 QSO qso = new QSO();
                 qso.IsError = true;
 
-                using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                 {
                     cmd.Parameters.AddWithValue("@call", call);
                     cmd.Parameters.AddWithValue("@qso_date", date);
@@ -485,9 +485,9 @@ namespace LogOM.BL
             }
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
         }
 
@@ -500,12 +500,12 @@ namespace LogOM.BL
             if (!Storage.Storage.Connected)
                 return new QSO();
 
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
 
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
-                adapter.Open();
+                connection = new SQLiteConnection(GetConnString());
+                connection.Open();
 
                 string query = "SELECT " + GetFieldsForQuery() + " WHERE ID = @qso_Id";
 
@@ -514,7 +514,7 @@ namespace LogOM.BL
 
                 QSO qso = new QSO();
 
-                using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                 {
                     cmd.Parameters.AddWithValue("@qso_Id", QsoId);
 
@@ -536,9 +536,9 @@ namespace LogOM.BL
             }
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
         }
 
@@ -550,11 +550,11 @@ namespace LogOM.BL
             if (!Storage.Storage.Connected) 
                 return 0;
 
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
-                adapter.Open();
+                connection = new SQLiteConnection(GetConnString());
+                connection.Open();
 
                 string query = "SELECT COUNT(*) as tot from Log";
 
@@ -563,7 +563,7 @@ namespace LogOM.BL
 
                 int i = 0;
 
-                using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                 {
                     using (SQLiteDataReader dr = cmd.ExecuteReader())
                     {
@@ -583,9 +583,9 @@ namespace LogOM.BL
             }
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
         }
 
@@ -601,12 +601,12 @@ namespace LogOM.BL
             if (!Storage.Storage.Connected) 
                 return false;
  
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
 
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
-                adapter.Open();
+                connection = new SQLiteConnection(GetConnString());
+                connection.Open();
 
                 string query = "SELECT VALUE FROM config where id = 'DATABASE_VERSION'";
 
@@ -617,7 +617,7 @@ namespace LogOM.BL
                 // matches "0", so the method reports that an upgrade is required.
                 string actualDb = "0";
 
-                using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                 {
                     using (SQLiteDataReader dr = cmd.ExecuteReader())
                     {
@@ -639,17 +639,17 @@ namespace LogOM.BL
                 if (actualDb == "2007000")
                 {
                     query = "DELETE FROM config WHERE id = 'DATABASE_VERSION'";
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                     {
                         int i = cmd.ExecuteNonQuery();
 
                         if (i >= 0)
                         {
                             query = "INSERT INTO config(ID, VALUE, DESCRIPTION) VALUES ('DATABASE_VERSION', '2007001', 'DATABASE VERSION')";
-                            using (SQLiteCommand insertCmd = new SQLiteCommand(query, adapter))
+                            using (SQLiteCommand insertCmd = new SQLiteCommand(query, connection))
                                 insertCmd.ExecuteNonQuery();
 
-                            using (SQLiteCommand updateCmd = new SQLiteCommand("UPDATE config SET value = '2007002' WHERE id = 'DATABASE_VERSION'", adapter))
+                            using (SQLiteCommand updateCmd = new SQLiteCommand("UPDATE config SET value = '2007002' WHERE id = 'DATABASE_VERSION'", connection))
                             {
                                 i = updateCmd.ExecuteNonQuery();
 
@@ -676,14 +676,14 @@ namespace LogOM.BL
                     query += ");";
 
                     int i = 0;
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     // The version moves to "2008000" only if the statement above reported zero
                     // affected rows.
                     if (i == 0)
                     {
-                        using (SQLiteCommand cmd = new SQLiteCommand("UPDATE config SET value = '2008000' WHERE id = 'DATABASE_VERSION'", adapter))
+                        using (SQLiteCommand cmd = new SQLiteCommand("UPDATE config SET value = '2008000' WHERE id = 'DATABASE_VERSION'", connection))
                         {
                             i = cmd.ExecuteNonQuery();
 
@@ -700,46 +700,46 @@ namespace LogOM.BL
                     int i = 0;
 
                     query = ResourceStrings2.LoadString(-1311025503);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311026848);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311026912);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311026719);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311026783);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311027093);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311027149);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311026968);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311027026);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     // ExecuteNonQuery does not return a negative count here, so this check passes
                     // whenever no exception was thrown.
                     if (i >= 0)
                     {
-                        using (SQLiteCommand cmd = new SQLiteCommand(ResourceStrings2.LoadString(-1311026410), adapter))
+                        using (SQLiteCommand cmd = new SQLiteCommand(ResourceStrings2.LoadString(-1311026410), connection))
                         {
                             i = cmd.ExecuteNonQuery();
 
@@ -759,18 +759,18 @@ namespace LogOM.BL
                     int i = 0;
 
                     query = ResourceStrings2.LoadString(-1311026232);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311026288);
                     // The counts are summed here only for the >= 0 check. The total's size has no
                     // meaning.
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i += cmd.ExecuteNonQuery();
 
                     if (i >= 0)
                     {
-                        using (SQLiteCommand cmd = new SQLiteCommand(ResourceStrings2.LoadString(-1311026621), adapter))
+                        using (SQLiteCommand cmd = new SQLiteCommand(ResourceStrings2.LoadString(-1311026621), connection))
                         {
                             i = cmd.ExecuteNonQuery();
 
@@ -785,91 +785,91 @@ namespace LogOM.BL
                     int i = 0;
 
                     query = ResourceStrings2.LoadString(-1311026635);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311026495);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311026541);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311023782);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311023841);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311023656);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311023717);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311024090);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311023885);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311023950);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311023245);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311023302);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311023111);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311023228);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311023535);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311023388);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311023429);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311024777);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311024842);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311024704);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311024758);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311025080);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i = cmd.ExecuteNonQuery();
 
                     // A single statement is split across many resource fragments. Their order is
@@ -896,20 +896,20 @@ namespace LogOM.BL
                     query += ResourceStrings2.LoadString(-1311024446);
                     query += ResourceStrings2.LoadString(-1311024417);
                     query += ResourceStrings2.LoadString(-1311024460);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i += cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311024497);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i += cmd.ExecuteNonQuery();
 
                     query = ResourceStrings2.LoadString(-1311070891);
-                    using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                         i += cmd.ExecuteNonQuery();
 
                     if (i >= 0)
                     {
-                        using (SQLiteCommand cmd = new SQLiteCommand(ResourceStrings2.LoadString(-1311070749), adapter))
+                        using (SQLiteCommand cmd = new SQLiteCommand(ResourceStrings2.LoadString(-1311070749), connection))
                         {
                             i = cmd.ExecuteNonQuery();
 
@@ -937,9 +937,9 @@ namespace LogOM.BL
             }
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
         }
 
@@ -961,13 +961,13 @@ namespace LogOM.BL
                 return 0;
             }
 
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
             SQLiteTransaction transaction = null;
 
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
-                adapter.Open();
+                connection = new SQLiteConnection(GetConnString());
+                connection.Open();
 
                 string insertQuery = GetInsertQuery();
                 string editQuery = GetUpdateQuery();
@@ -975,7 +975,7 @@ namespace LogOM.BL
 
                 // The three queries are built once and reused for every QSO. All writes share this
                 // transaction and connection.
-                using (SQLiteTransaction ts = transaction = adapter.BeginTransaction())
+                using (SQLiteTransaction ts = transaction = connection.BeginTransaction())
                 {
                     int i = 0;
                     int output = 0;
@@ -993,13 +993,13 @@ namespace LogOM.BL
                                 switch (qso.Action)
                                 {
                                     case QsoAction.insert:
-                                        output += InsertMergeQso(qso, insertQuery, transaction, adapter);
+                                        output += InsertMergeQso(qso, insertQuery, transaction, connection);
                                         break;
                                     case QsoAction.update:
-                                        output += InsertMergeQso(qso, editQuery, transaction, adapter);
+                                        output += InsertMergeQso(qso, editQuery, transaction, connection);
                                         break;
                                     case QsoAction.delete:
-                                        output += DeleteMergeQso(qso, deleteQuery, transaction, adapter);
+                                        output += DeleteMergeQso(qso, deleteQuery, transaction, connection);
                                         break;
                                     default:
                                         // A dirty QSO with any other Action is marked clean
@@ -1061,9 +1061,9 @@ namespace LogOM.BL
             }
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
         }
 
@@ -1072,11 +1072,11 @@ namespace LogOM.BL
          /// returns 1 and marks the QSO clean on success. On failure it reports the error through
          /// OnWorkedEvent, returns 0, and leaves Dirty and Action unchanged.
          /// </summary>
-         private int InsertMergeQso(QSO qso, string query, SQLiteTransaction transaction, SQLiteConnection adapter)
+         private int InsertMergeQso(QSO qso, string query, SQLiteTransaction transaction, SQLiteConnection connection)
          {
              try
              {
-                using (SQLiteCommand cmd = new SQLiteCommand(query, adapter, transaction))
+                using (SQLiteCommand cmd = new SQLiteCommand(query, connection, transaction))
                 {
                     cmd.CommandType = CommandType.Text;
 
@@ -1177,12 +1177,12 @@ namespace LogOM.BL
 
             string sbwhere;
 
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
 
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
-                adapter.Open();
+                connection = new SQLiteConnection(GetConnString());
+                connection.Open();
 
 
                 int i = 0;
@@ -1218,7 +1218,7 @@ namespace LogOM.BL
 
                     try
                     {
-                        using (SQLiteCommand cmd = new SQLiteCommand(sbwhere, adapter))
+                        using (SQLiteCommand cmd = new SQLiteCommand(sbwhere, connection))
                         {
                             cmd.CommandType = CommandType.Text;
 
@@ -1256,9 +1256,9 @@ namespace LogOM.BL
             }
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
         }
 
@@ -1272,15 +1272,15 @@ namespace LogOM.BL
             if (!Storage.Storage.Connected)
                 throw new Exception(Storage.Storage.TheResourceStrings.GetString("strDatabaseNotOpen"));
 
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
             SQLiteTransaction transaction = null;
 
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
-                adapter.Open();
+                connection = new SQLiteConnection(GetConnString());
+                connection.Open();
 
-                using (SQLiteTransaction ts = transaction = adapter.BeginTransaction())
+                using (SQLiteTransaction ts = transaction = connection.BeginTransaction())
                 {
                     int i = 0;
                     int output = 0;
@@ -1297,7 +1297,7 @@ namespace LogOM.BL
                             // InsertMergeQso already raises OnWorkedEvent(1) on success, so each
                             // successful QSO raises the event twice and a failed one raises it
                             // once.
-                            output += InsertMergeQso(qso, GetMergeQuery(qso), transaction, adapter);
+                            output += InsertMergeQso(qso, GetMergeQuery(qso), transaction, connection);
                             OnWorkedEvent(1, string.Empty);
 
                         }
@@ -1334,9 +1334,9 @@ namespace LogOM.BL
             }
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
         }
 
@@ -1355,11 +1355,11 @@ namespace LogOM.BL
 
             string sbwhere;
 
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
-                adapter.Open();
+                connection = new SQLiteConnection(GetConnString());
+                connection.Open();
 
                 sbwhere = "UPDATE LOG SET ";
                 bool first = false;
@@ -1380,7 +1380,7 @@ namespace LogOM.BL
 
                 try
                 {
-                    using (SQLiteCommand cmd = new SQLiteCommand(sbwhere, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(sbwhere, connection))
                     {
                         cmd.CommandType = CommandType.Text;
 
@@ -1414,9 +1414,9 @@ namespace LogOM.BL
             }
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
 
             return false;
@@ -1437,11 +1437,11 @@ namespace LogOM.BL
 
             string sbwhere;
 
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
-                adapter.Open();
+                connection = new SQLiteConnection(GetConnString());
+                connection.Open();
 
                 sbwhere = "UPDATE LOG SET ";
 
@@ -1485,7 +1485,7 @@ namespace LogOM.BL
 
                 try
                 {
-                    using (SQLiteCommand cmd = new SQLiteCommand(sbwhere, adapter))
+                    using (SQLiteCommand cmd = new SQLiteCommand(sbwhere, connection))
                     {
                         cmd.CommandType = CommandType.Text;
 
@@ -1533,9 +1533,9 @@ namespace LogOM.BL
             }
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
 
             return false;
@@ -1550,14 +1550,14 @@ namespace LogOM.BL
             if (!Storage.Storage.Connected)
                 throw new Exception(ResourceStrings2.LoadString(-1311032953));
 
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
 
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
+                connection = new SQLiteConnection(GetConnString());
 
-                adapter.Open();
-                using (SQLiteCommand cmd = new SQLiteCommand(GetDeleteQuery(), adapter))
+                connection.Open();
+                using (SQLiteCommand cmd = new SQLiteCommand(GetDeleteQuery(), connection))
                 {
                     if (Storage.Storage.SQLDebugMode)
                     {
@@ -1579,9 +1579,9 @@ namespace LogOM.BL
             }
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
         }
 
@@ -1758,15 +1758,15 @@ namespace LogOM.BL
         /// </summary>
         private void InsertQso(QSO qso, string query)
         {
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
-                adapter.Open();
+                connection = new SQLiteConnection(GetConnString());
+                connection.Open();
 
                 int i = 0;
 
-                using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                 {
                     if (Storage.Storage.SQLDebugMode)
                         LogWriter.Write(query, LogWriter.Log4OmLogLevel.Debug);
@@ -1810,9 +1810,9 @@ namespace LogOM.BL
             }
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
         }
 
@@ -1996,11 +1996,11 @@ namespace LogOM.BL
         /// Deletes one QSO on the caller's transaction. It returns 1 and marks the QSO clean on
         /// success, or logs the error and returns 0 on failure.
         /// </summary>
-        private int DeleteMergeQso(QSO qso, string query, SQLiteTransaction transaction, SQLiteConnection adapter)
+        private int DeleteMergeQso(QSO qso, string query, SQLiteTransaction transaction, SQLiteConnection connection)
         {
             try
             {
-                using (SQLiteCommand cmd = new SQLiteCommand(query, adapter, transaction))
+                using (SQLiteCommand cmd = new SQLiteCommand(query, connection, transaction))
                 {
                     if (Storage.Storage.SQLDebugMode)
                     {
@@ -2047,17 +2047,17 @@ namespace LogOM.BL
             if (!Storage.Storage.Connected)
                 return ResourceStrings2.LoadString(-1311033334);
 
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
 
             if (Storage.Storage.SQLDebugMode)
                 LogWriter.Write(query, LogWriter.Log4OmLogLevel.Debug);
 
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
-                adapter.Open();
+                connection = new SQLiteConnection(GetConnString());
+                connection.Open();
 
-                using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                 {
                     return cmd.ExecuteNonQuery().ToString();
                 }
@@ -2074,9 +2074,9 @@ namespace LogOM.BL
             }
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
         }
 
@@ -2089,12 +2089,12 @@ namespace LogOM.BL
             if (!Storage.Storage.Connected)
                 return new List<string>();
 
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
 
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
-                adapter.Open();
+                connection = new SQLiteConnection(GetConnString());
+                connection.Open();
 
                 if (Storage.Storage.SQLDebugMode)
                     LogWriter.Write(query, LogWriter.Log4OmLogLevel.Debug);
@@ -2103,7 +2103,7 @@ namespace LogOM.BL
 
                 List<string> resultList = new List<string>();
 
-                using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                 {
                     using (SQLiteDataReader dr = cmd.ExecuteReader()) 
                     {
@@ -2130,9 +2130,9 @@ namespace LogOM.BL
             }
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
         }
 
@@ -2166,12 +2166,12 @@ namespace LogOM.BL
             if (!Storage.Storage.Connected)
                 return new HrdLog();
 
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
 
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
-                adapter.Open();
+                connection = new SQLiteConnection(GetConnString());
+                connection.Open();
 
                 bool first = false;
 
@@ -2203,7 +2203,7 @@ namespace LogOM.BL
 
                 HrdLog log = new HrdLog();
 
-                using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                 {
                     cmd.CommandType = CommandType.Text;
 
@@ -2260,9 +2260,9 @@ namespace LogOM.BL
             }
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
         }
 
@@ -2283,12 +2283,12 @@ namespace LogOM.BL
                 return;
             }
 
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
 
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
-                adapter.Open();
+                connection = new SQLiteConnection(GetConnString());
+                connection.Open();
 
                 string query = string.Empty;
 
@@ -2303,7 +2303,7 @@ namespace LogOM.BL
 
                 int rec = 0;
 
-                using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                 {
                     cmd.CommandType = CommandType.Text;
 
@@ -2341,9 +2341,9 @@ namespace LogOM.BL
 
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
         }
 
@@ -2371,11 +2371,11 @@ namespace LogOM.BL
             if (!Storage.Storage.Connected)
                 return new CountryStatistics(Storage.Storage.TheCountries);
 
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
-                adapter.Open();
+                connection = new SQLiteConnection(GetConnString());
+                connection.Open();
 
                 CountryStatistics cs = new CountryStatistics(Storage.Storage.TheCountries);
 
@@ -2403,7 +2403,7 @@ namespace LogOM.BL
                 if (Storage.Storage.SQLDebugMode)
                     LogWriter.Write(query, LogWriter.Log4OmLogLevel.Debug);
 
-                using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                 {
                     using (SQLiteDataReader dr = cmd.ExecuteReader())
                     {
@@ -2428,9 +2428,9 @@ namespace LogOM.BL
             }
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
         }
 
@@ -2443,11 +2443,11 @@ namespace LogOM.BL
             if (!Storage.Storage.Connected)
                 return new IotaStatistics(Storage.Storage.TheIotaDatabase);
 
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
-                adapter.Open();
+                connection = new SQLiteConnection(GetConnString());
+                connection.Open();
 
                 IotaStatistics cs = new IotaStatistics(Storage.Storage.TheIotaDatabase);
 
@@ -2471,7 +2471,7 @@ namespace LogOM.BL
                 if (Storage.Storage.SQLDebugMode)
                     LogWriter.Write(query, LogWriter.Log4OmLogLevel.Debug);
 
-                using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                 {
                     using (SQLiteDataReader dr = cmd.ExecuteReader())
                     {
@@ -2494,9 +2494,9 @@ namespace LogOM.BL
             }
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
         }
 
@@ -2510,11 +2510,11 @@ namespace LogOM.BL
             if (!Storage.Storage.Connected)
                 return new SotaStatistics(Storage.Storage.TheSotaDatabase);
 
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
-                adapter.Open();
+                connection = new SQLiteConnection(GetConnString());
+                connection.Open();
 
                 SotaStatistics cs = new SotaStatistics(Storage.Storage.TheSotaDatabase);
 
@@ -2543,7 +2543,7 @@ namespace LogOM.BL
                 if (Storage.Storage.SQLDebugMode)
                     LogWriter.Write(query, LogWriter.Log4OmLogLevel.Debug);
 
-                using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                 {
                     using (SQLiteDataReader dr = cmd.ExecuteReader())
                     {
@@ -2565,9 +2565,9 @@ namespace LogOM.BL
             }
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
         }
 
@@ -2581,11 +2581,11 @@ namespace LogOM.BL
             if (!Storage.Storage.Connected)
                 return new LocatorEntities();
 
-            SQLiteConnection adapter = null;
+            SQLiteConnection connection = null;
             try
             {
-                adapter = new SQLiteConnection(GetConnString());
-                adapter.Open();
+                connection = new SQLiteConnection(GetConnString());
+                connection.Open();
 
                 LocatorEntities loc = new LocatorEntities();
 
@@ -2594,7 +2594,7 @@ namespace LogOM.BL
                 if (Storage.Storage.SQLDebugMode)
                     LogWriter.Write(query, LogWriter.Log4OmLogLevel.Debug);
 
-                using (SQLiteCommand cmd = new SQLiteCommand(query, adapter))
+                using (SQLiteCommand cmd = new SQLiteCommand(query, connection))
                 {
                     using (SQLiteDataReader dr = cmd.ExecuteReader())
                     {
@@ -2648,9 +2648,9 @@ namespace LogOM.BL
             }
             finally
             {
-                if (adapter != null)
-                    if (adapter.State == System.Data.ConnectionState.Open)
-                        adapter.Close();
+                if (connection != null)
+                    if (connection.State == System.Data.ConnectionState.Open)
+                        connection.Close();
             }
         }
 
