@@ -258,10 +258,10 @@ namespace LogOM.BE
                 case "V":
 
                     // Adjust received status
-                    ReceivedStatusEnum received1 = ReceivedStatusEnum.Verified;
-                    if (received1 < status.QslRcvdStatus)
+                    ReceivedStatusEnum verified = ReceivedStatusEnum.Verified;
+                    if (verified < status.QslRcvdStatus)
                     {
-                        status.QslRcvdStatus = received1;
+                        status.QslRcvdStatus = verified;
                     }
 
                     break;
@@ -269,19 +269,19 @@ namespace LogOM.BE
                 case "Y":
 
                     // Adjust received status
-                    ReceivedStatusEnum received2 = ReceivedStatusEnum.Confirmed;
+                    ReceivedStatusEnum confirmed = ReceivedStatusEnum.Confirmed;
 
                     // Upload as XQSLSENT
                     if (qslSubmissionStatus == SubmissionStatusEnum.Submitted)
                     {
                         // A confirmed paper QSL whose submission status is Submitted is recorded
                         // as Submitted instead of Confirmed.
-                        received2 = ReceivedStatusEnum.Submitted;
+                        confirmed = ReceivedStatusEnum.Submitted;
                     }
 
-                    if (received2 < status.QslRcvdStatus)
+                    if (confirmed < status.QslRcvdStatus)
                     {
-                        status.QslRcvdStatus = received2;
+                        status.QslRcvdStatus = confirmed;
                     }
 
                     break;
@@ -289,10 +289,10 @@ namespace LogOM.BE
                 case "R":
 
                     // Adjust received status
-                    ReceivedStatusEnum received3 = ReceivedStatusEnum.Requested;
-                    if (received3 < status.QslRcvdStatus)
+                    ReceivedStatusEnum requested = ReceivedStatusEnum.Requested;
+                    if (requested < status.QslRcvdStatus)
                     {
-                        status.QslRcvdStatus = received3;
+                        status.QslRcvdStatus = requested;
                     }
                     break;
 
@@ -302,10 +302,10 @@ namespace LogOM.BE
                 case "":
 
                     // Adjust received status
-                    ReceivedStatusEnum received4 = ReceivedStatusEnum.Worked;
-                    if (received4 < status.QslRcvdStatus)
+                    ReceivedStatusEnum worked = ReceivedStatusEnum.Worked;
+                    if (worked < status.QslRcvdStatus)
                     {
-                        status.QslRcvdStatus = received4;
+                        status.QslRcvdStatus = worked;
                     }
 
                     break;
@@ -313,10 +313,10 @@ namespace LogOM.BE
                 case "I":
 
                     // Adjust received status
-                    ReceivedStatusEnum received5 = ReceivedStatusEnum.Invalid;
-                    if (received5 < status.QslRcvdStatus)
+                    ReceivedStatusEnum invalid = ReceivedStatusEnum.Invalid;
+                    if (invalid < status.QslRcvdStatus)
                     {
-                        status.QslRcvdStatus = received5;
+                        status.QslRcvdStatus = invalid;
                     }
 
                     break;
@@ -328,10 +328,10 @@ namespace LogOM.BE
                 case "V":
 
                     // Adjust received status
-                    ReceivedStatusEnum eqslReceived1 = ReceivedStatusEnum.Verified;
-                    if (eqslReceived1 < status.EqslRcvdStatus)
+                    ReceivedStatusEnum verified = ReceivedStatusEnum.Verified;
+                    if (verified < status.EqslRcvdStatus)
                     {
-                        status.EqslRcvdStatus = eqslReceived1;
+                        status.EqslRcvdStatus = verified;
                     }
 
                     break;
@@ -339,10 +339,10 @@ namespace LogOM.BE
                 case "Y":
 
                     // Adjust received status
-                    ReceivedStatusEnum eqslReceived2 = ReceivedStatusEnum.Confirmed;
-                    if (eqslReceived2 < status.EqslRcvdStatus)
+                    ReceivedStatusEnum confirmed = ReceivedStatusEnum.Confirmed;
+                    if (confirmed < status.EqslRcvdStatus)
                     {
-                        status.EqslRcvdStatus = eqslReceived2;
+                        status.EqslRcvdStatus = confirmed;
                     }
 
                     break;
@@ -350,10 +350,10 @@ namespace LogOM.BE
                 case "R":
 
                     // Adjust received status
-                    ReceivedStatusEnum eqslReceived3 = ReceivedStatusEnum.Requested;
-                    if (eqslReceived3 < status.EqslRcvdStatus)
+                    ReceivedStatusEnum requested = ReceivedStatusEnum.Requested;
+                    if (requested < status.EqslRcvdStatus)
                     {
-                        status.EqslRcvdStatus = eqslReceived3;
+                        status.EqslRcvdStatus = requested;
                     }
 
                     break;
@@ -362,10 +362,10 @@ namespace LogOM.BE
                 case "":
 
                     // Adjust received status
-                    ReceivedStatusEnum eqslReceived4 = ReceivedStatusEnum.Worked;
-                    if (eqslReceived4 < status.EqslRcvdStatus)
+                    ReceivedStatusEnum worked = ReceivedStatusEnum.Worked;
+                    if (worked < status.EqslRcvdStatus)
                     {
-                        status.EqslRcvdStatus = eqslReceived4;
+                        status.EqslRcvdStatus = worked;
                     }
 
                     break;
@@ -373,10 +373,10 @@ namespace LogOM.BE
                 case "I":
 
                     // Adjust received status
-                    ReceivedStatusEnum eqslReceived5 = ReceivedStatusEnum.Invalid;
-                    if (eqslReceived5 < status.EqslRcvdStatus)
+                    ReceivedStatusEnum invalid = ReceivedStatusEnum.Invalid;
+                    if (invalid < status.EqslRcvdStatus)
                     {
-                        status.EqslRcvdStatus = eqslReceived5;
+                        status.EqslRcvdStatus = invalid;
                     }
 
                     break;
@@ -388,10 +388,10 @@ namespace LogOM.BE
                 case "V":
 
                     // Adjust received status
-                    ReceivedStatusEnum lotwReceived1 = ReceivedStatusEnum.Verified;
-                    if (lotwReceived1 < status.LotwRcvdStatus)
+                    ReceivedStatusEnum verified = ReceivedStatusEnum.Verified;
+                    if (verified < status.LotwRcvdStatus)
                     {
-                        status.LotwRcvdStatus = lotwReceived1;
+                        status.LotwRcvdStatus = verified;
                     }
 
                     break;
@@ -399,10 +399,10 @@ namespace LogOM.BE
                 case "Y":
 
                     // Adjust received status
-                    ReceivedStatusEnum lotwReceived2 = ReceivedStatusEnum.Verified;
-                    if (lotwReceived2 < status.LotwRcvdStatus)
+                    ReceivedStatusEnum lotwConfirmed = ReceivedStatusEnum.Verified;
+                    if (lotwConfirmed < status.LotwRcvdStatus)
                     {
-                        status.LotwRcvdStatus = lotwReceived2;
+                        status.LotwRcvdStatus = lotwConfirmed;
                     }
 
                     break;
@@ -410,10 +410,10 @@ namespace LogOM.BE
                 case "R":
 
                     // Adjust received status
-                    ReceivedStatusEnum lotwReceived3 = ReceivedStatusEnum.Requested;
-                    if (lotwReceived3 < status.LotwRcvdStatus)
+                    ReceivedStatusEnum requested = ReceivedStatusEnum.Requested;
+                    if (requested < status.LotwRcvdStatus)
                     {
-                        status.LotwRcvdStatus = lotwReceived3;
+                        status.LotwRcvdStatus = requested;
                     }
 
                     break;
@@ -422,20 +422,20 @@ namespace LogOM.BE
                 case "":
 
                     // Adjust received status
-                    ReceivedStatusEnum lotwReceived4 = ReceivedStatusEnum.Worked;
-                    if (lotwReceived4 < status.LotwRcvdStatus)
+                    ReceivedStatusEnum worked = ReceivedStatusEnum.Worked;
+                    if (worked < status.LotwRcvdStatus)
                     {
-                        status.LotwRcvdStatus = lotwReceived4;
+                        status.LotwRcvdStatus = worked;
                     }
                     break;
 
                 case "I":
 
                     // Adjust received status
-                    ReceivedStatusEnum lotwReceived5 = ReceivedStatusEnum.Invalid;
-                    if (lotwReceived5 < status.LotwRcvdStatus)
+                    ReceivedStatusEnum invalid = ReceivedStatusEnum.Invalid;
+                    if (invalid < status.LotwRcvdStatus)
                     {
-                        status.LotwRcvdStatus = lotwReceived5;
+                        status.LotwRcvdStatus = invalid;
                     }
 
                     break;
@@ -447,10 +447,10 @@ namespace LogOM.BE
                 case "Y":
 
                     // Adjust sent status
-                    SentStatusEnum sent1 = SentStatusEnum.Sent;
-                    if (sent1 < status.QslSentStatus)
+                    SentStatusEnum sent = SentStatusEnum.Sent;
+                    if (sent < status.QslSentStatus)
                     {
-                        status.QslSentStatus = sent1;
+                        status.QslSentStatus = sent;
                     }
 
                     break;
@@ -458,10 +458,10 @@ namespace LogOM.BE
                 case "Q":
 
                     // Adjust sent status
-                    SentStatusEnum sent2 = SentStatusEnum.Queued;
-                    if (sent2 < status.QslSentStatus)
+                    SentStatusEnum queued = SentStatusEnum.Queued;
+                    if (queued < status.QslSentStatus)
                     {
-                        status.QslSentStatus = sent2;
+                        status.QslSentStatus = queued;
                     }
 
                     break;
@@ -469,10 +469,10 @@ namespace LogOM.BE
                 case "R":
 
                     // Adjust sent status
-                    SentStatusEnum sent3 = SentStatusEnum.Requested;
-                    if (sent3 < status.QslSentStatus)
+                    SentStatusEnum requested = SentStatusEnum.Requested;
+                    if (requested < status.QslSentStatus)
                     {
-                        status.QslSentStatus = sent3;
+                        status.QslSentStatus = requested;
                     }
 
                     break;
@@ -480,10 +480,10 @@ namespace LogOM.BE
                 case "N":
 
                     // Adjust sent status
-                    SentStatusEnum sent4 = SentStatusEnum.NotSent;
-                    if (sent4 < status.QslSentStatus)
+                    SentStatusEnum notSent = SentStatusEnum.NotSent;
+                    if (notSent < status.QslSentStatus)
                     {
-                        status.QslSentStatus = sent4;
+                        status.QslSentStatus = notSent;
                     }
 
                     break;
@@ -493,10 +493,10 @@ namespace LogOM.BE
                 default:
 
                     // Unknown status
-                    SentStatusEnum sent5 = SentStatusEnum.Undefined;
-                    if (sent5 < status.QslSentStatus)
+                    SentStatusEnum undefined = SentStatusEnum.Undefined;
+                    if (undefined < status.QslSentStatus)
                     {
-                        status.QslSentStatus = sent5;
+                        status.QslSentStatus = undefined;
                     }
 
                     break;
@@ -508,20 +508,20 @@ namespace LogOM.BE
                 case "Y":
 
                     // Adjust sent status
-                    SentStatusEnum eqslSent1 = SentStatusEnum.Sent;
-                    if (eqslSent1 < status.EqslSentStatus)
+                    SentStatusEnum sent = SentStatusEnum.Sent;
+                    if (sent < status.EqslSentStatus)
                     {
-                        status.EqslSentStatus = eqslSent1;
+                        status.EqslSentStatus = sent;
                     }
                     break;
 
                 case "Q":
 
                     // Adjust sent status
-                    SentStatusEnum eqslSent2 = SentStatusEnum.Queued;
-                    if (eqslSent2 < status.EqslSentStatus)
+                    SentStatusEnum queued = SentStatusEnum.Queued;
+                    if (queued < status.EqslSentStatus)
                     {
-                        status.EqslSentStatus = eqslSent2;
+                        status.EqslSentStatus = queued;
                     }
 
                     break;
@@ -529,10 +529,10 @@ namespace LogOM.BE
                 case "R":
 
                     // Adjust sent status
-                    SentStatusEnum eqslSent3 = SentStatusEnum.Requested;
-                    if (eqslSent3 < status.EqslSentStatus)
+                    SentStatusEnum requested = SentStatusEnum.Requested;
+                    if (requested < status.EqslSentStatus)
                     {
-                        status.EqslSentStatus = eqslSent3;
+                        status.EqslSentStatus = requested;
                     }
 
                     break;
@@ -540,10 +540,10 @@ namespace LogOM.BE
                 case "N":
 
                     // Adjust sent status
-                    SentStatusEnum eqslSent4 = SentStatusEnum.NotSent;
-                    if (eqslSent4 < status.EqslSentStatus)
+                    SentStatusEnum notSent = SentStatusEnum.NotSent;
+                    if (notSent < status.EqslSentStatus)
                     {
-                        status.EqslSentStatus = eqslSent4;
+                        status.EqslSentStatus = notSent;
                     }
 
                     break;
@@ -551,10 +551,10 @@ namespace LogOM.BE
                 default:
 
                     // Unknown status
-                    SentStatusEnum eqslSent5 = SentStatusEnum.Undefined;
-                    if (eqslSent5 < status.EqslSentStatus)
+                    SentStatusEnum undefined = SentStatusEnum.Undefined;
+                    if (undefined < status.EqslSentStatus)
                     {
-                        status.EqslSentStatus = eqslSent5;
+                        status.EqslSentStatus = undefined;
                     }
 
                     break;
@@ -566,50 +566,50 @@ namespace LogOM.BE
                 case "Y":
 
                     // Adjust sent status
-                    SentStatusEnum lotwSent1 = SentStatusEnum.Sent;
-                    if (lotwSent1 < status.LotwSentStatus)
+                    SentStatusEnum sent = SentStatusEnum.Sent;
+                    if (sent < status.LotwSentStatus)
                     {
-                        status.LotwSentStatus = lotwSent1;
+                        status.LotwSentStatus = sent;
                     }
                     break;
 
                 case "Q":
 
                     // Adjust sent status
-                    SentStatusEnum lotwSent2 = SentStatusEnum.Queued;
-                    if (lotwSent2 < status.LotwSentStatus)
+                    SentStatusEnum queued = SentStatusEnum.Queued;
+                    if (queued < status.LotwSentStatus)
                     {
-                        status.LotwSentStatus = lotwSent2;
+                        status.LotwSentStatus = queued;
                     }
                     break;
 
                 case "R":
 
                     // Adjust sent status
-                    SentStatusEnum lotwSent3 = SentStatusEnum.Requested;
-                    if (lotwSent3 < status.LotwSentStatus)
+                    SentStatusEnum requested = SentStatusEnum.Requested;
+                    if (requested < status.LotwSentStatus)
                     {
-                        status.LotwSentStatus = lotwSent3;
+                        status.LotwSentStatus = requested;
                     }
                     break;
 
                 case "N":
 
                     // Adjust sent status
-                    SentStatusEnum lotwSent4 = SentStatusEnum.NotSent;
-                    if (lotwSent4 < status.LotwSentStatus)
+                    SentStatusEnum notSent = SentStatusEnum.NotSent;
+                    if (notSent < status.LotwSentStatus)
                     {
-                        status.LotwSentStatus = lotwSent4;
+                        status.LotwSentStatus = notSent;
                     }
                     break; 
                     
                 default:
 
                     // Unknown status
-                    SentStatusEnum lotwSent5 = SentStatusEnum.Undefined;
-                    if (lotwSent5 < status.LotwSentStatus)
+                    SentStatusEnum undefined = SentStatusEnum.Undefined;
+                    if (undefined < status.LotwSentStatus)
                     {
-                        status.LotwSentStatus = lotwSent5;
+                        status.LotwSentStatus = undefined;
                     }
 
                     break;
