@@ -330,10 +330,10 @@ namespace LogOM.WinKeyer
                                 // One character is sent per pass and then removed from the front
                                 // of CWBuffer; characters whose code is 0 or less are dropped
                                 // without being sent.
-                                int tempvalue = CharToCode(Convert.ToChar(CWBuffer.Substring(0, 1)));
-                                if (tempvalue > 0)
+                                int charCode = CharToCode(Convert.ToChar(CWBuffer.Substring(0, 1)));
+                                if (charCode > 0)
                                 {
-                                    wk_char(Convert.ToByte(tempvalue));
+                                    wk_char(Convert.ToByte(charCode));
                                 }
                                 // CWBuffer is a shared static string that other code may replace
                                 // while this loop runs, so the length is checked again before each
@@ -692,10 +692,10 @@ namespace LogOM.WinKeyer
 
                     if (CWBuffer.Length > 0)
                     {
-                        int tempvalue = CharToCode(Convert.ToChar(CWBuffer.Substring(0, 1)));
-                        if (tempvalue > 0)
+                        int charCode = CharToCode(Convert.ToChar(CWBuffer.Substring(0, 1)));
+                        if (charCode > 0)
                         {
-                            wk_char(Convert.ToByte(tempvalue));
+                            wk_char(Convert.ToByte(charCode));
                         }
                         CWBuffer = CWBuffer.Substring(1);
                     }
@@ -738,31 +738,31 @@ namespace LogOM.WinKeyer
         private static int CharToCode(char a)
         {
             // this method converts a char to a code
-            int temp;
+            int code;
             byte[] twobyte;
             int retVal;
             try
             {
                 //convert the char to a code by Asc'ing it
-                temp = a;
+                code = a;
                 //WinKeyer does not handle ASCII chars > 128
-                if (temp >= 128)
+                if (code >= 128)
                 {
                     twobyte = new byte[2];
                     if (Encoding.Default.GetBytes(new char[] { a }, 0, 1, twobyte, 0) == 1)
                     {
                         // single byte - extended ASCII
-                        temp = twobyte[0];
+                        code = twobyte[0];
                     }
                     else //double byte
                     {
                         // For a two-byte encoding the first byte is shifted by 16, so the result
                         // is above 255 and Convert.ToByte in the callers throws; the send loop
                         // then logs the exception and stops.
-                        temp = (twobyte[0] << 16) | twobyte[1];
+                        code = (twobyte[0] << 16) | twobyte[1];
                     }
                 }
-                retVal = temp;
+                retVal = code;
             }
             catch (Exception ex)
             {
