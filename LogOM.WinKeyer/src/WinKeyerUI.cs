@@ -1387,7 +1387,7 @@ namespace LogOM.WinKeyer
                         break;
                     }
                     TextBox macroBox = (this.Controls.Find("button" + i, true)[0] as TextBox);
-                    macroBox.Text = allTexts[i-1].ToString().Trim().ToUpper();
+                    macroBox.Text = allTexts[i-1].Trim().ToUpper();
                 }
             }
             }
