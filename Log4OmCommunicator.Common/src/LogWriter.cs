@@ -95,8 +95,7 @@ namespace Log4OmCommunicator.Common
                 logFile.Layout = @"*${time} ${longdate} ${uppercase:${level}} ${message}";
                 // The rule matches only the logger name set on every event below, so events under
                 // any other name are not written to this file.
-                var rule1 = new LoggingRule("Log4OMCommunicator", LogLevel.Trace, logFile);
-                config.LoggingRules.Add(rule1);
+                config.LoggingRules.Add(new LoggingRule("Log4OMCommunicator", LogLevel.Trace, logFile));
                 LogManager.Configuration = config;
                 loggerObject = LogManager.GetLogger("Log4OMCommunicator");
 
