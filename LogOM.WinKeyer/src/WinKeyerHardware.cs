@@ -867,13 +867,13 @@ namespace LogOM.WinKeyer
 
         #region "WinKeyer-PTT-Leadtail"
         // this method sets winkeyer's ptt lead and tail time settings
-        public static void wk_ptt_leadtail(byte value1, byte value2)
+        public static void wk_ptt_leadtail(byte leadIn, byte tail)
         {
             try
             {
                 if (serialPort != null && serialPort.IsOpen)
                 {
-                WK_LeadIn = value1; WK_Tail = value2;
+                WK_LeadIn = leadIn; WK_Tail = tail;
                 serialPort.Write(new byte[] {4, WK_LeadIn, WK_Tail }, 0, 3);
                 }
             }
