@@ -87,9 +87,8 @@ namespace LogOM.BE
         {
             QueryParameter qp = new QueryParameter();
 
-            // The name is misleading: this flag means "at least one term has been written", and it
-            // controls the " OR " separators.
-            bool first = false;            
+            // Set once a term has been written; it controls the " OR " separators.
+            bool termWritten = false;            
 
             qp.Query = " AND (";
             if (digital)
@@ -100,11 +99,11 @@ namespace LogOM.BE
                     // empty strings and modes whose case differs, such as "ssb".
                     if (m != "SSB" && m != "USB" && m != "LSB" && m != "CW" && m != "CWR" && m != "AM" && m != "FM")
                     {
-                        if (first)
+                        if (termWritten)
                             qp.Query += " OR ";
 
                         qp.Query += "MODE='" + EscapeSql(m) + "'";
-                        first = true;
+                        termWritten = true;
 
                     }
                 }
@@ -112,21 +111,21 @@ namespace LogOM.BE
             
             if (phone)
             {
-                if(first)
+                if(termWritten)
                     qp.Query += " OR ";
                 qp.Query += "MODE ='SSB' OR MODE= 'USB' OR MODE= 'LSB' OR MODE= 'AM' OR MODE= 'FM'";
-                first = true;
+                termWritten = true;
             }
 
             if (cw)
             {
-                if (first)
+                if (termWritten)
                     qp.Query += " OR ";
                 qp.Query += "MODE='CW' OR MODE= 'CWR'";
             }
 
             // Digital alone with no digital mode in the list gets a term that matches nothing.
-            if (!first && !cw)
+            if (!termWritten && !cw)
                 qp.Query += "1=0";
 
             qp.Query += ")";
@@ -177,20 +176,20 @@ namespace LogOM.BE
             {
                 QueryParameter qp = new QueryParameter();
                 qp.Query = " AND (";
-                bool first = false;
+                bool termWritten = false;
                 foreach (string m in modes)
                 {
                     if (m != "SSB" && m != "USB" && m != "LSB" && m != "CW" && m != "CWR" && m != "AM" && m != "FM")
                     {
-                        if (first)
+                        if (termWritten)
                             qp.Query += " OR ";
 
                         qp.Query += "MODE='" + EscapeSql(m) + "'";
-                        first = true;
+                        termWritten = true;
 
                     }
                 }
-                if (!first)
+                if (!termWritten)
                     qp.Query += "1=0";
                 qp.Query += ")";
                 this.Add(qp);
