@@ -68,8 +68,7 @@ namespace Log4OmCommunicator.BL
         {
             try
             {
-                string s = String.Format("Error Code: {0}, Error Description: {1}", r.ErrorCode, r.ErrorDescription);
-                LogWriter.Write("GROWL ERROR: " + s, LogWriter.Log4OmLogLevel.Error);
+                LogWriter.Write("GROWL ERROR: " + String.Format("Error Code: {0}, Error Description: {1}", r.ErrorCode, r.ErrorDescription), LogWriter.Log4OmLogLevel.Error);
             }
             catch
             {
