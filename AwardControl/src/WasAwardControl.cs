@@ -205,18 +205,18 @@ namespace AwardControl
                 this.SubmissionDataGridView.Columns.Add("LogInfo", "LogInfo");
                 this.SubmissionDataGridView.Columns.Add("QslStatus", "QslStatus");
 
-                DataGridViewCheckBoxColumn c3 = new DataGridViewCheckBoxColumn();
-                c3.HeaderText = "Arrl Ack";
-                c3.Name = "Arrl Ack";
-                c3.AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells;
-                c3.FlatStyle = FlatStyle.Standard;
-                c3.ThreeState = false;
-                c3.CellTemplate = new DataGridViewCheckBoxCell();
-                c3.TrueValue = true;
-                c3.FalseValue = false;
-                c3.Tag = null;
-                c3.ReadOnly = false;
-                this.SubmissionDataGridView.Columns.Add(c3);
+                DataGridViewCheckBoxColumn arrlAckColumn = new DataGridViewCheckBoxColumn();
+                arrlAckColumn.HeaderText = "Arrl Ack";
+                arrlAckColumn.Name = "Arrl Ack";
+                arrlAckColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells;
+                arrlAckColumn.FlatStyle = FlatStyle.Standard;
+                arrlAckColumn.ThreeState = false;
+                arrlAckColumn.CellTemplate = new DataGridViewCheckBoxCell();
+                arrlAckColumn.TrueValue = true;
+                arrlAckColumn.FalseValue = false;
+                arrlAckColumn.Tag = null;
+                arrlAckColumn.ReadOnly = false;
+                this.SubmissionDataGridView.Columns.Add(arrlAckColumn);
                 this.SubmissionDataGridView.AutoResizeRows();
 
                 // qso list
@@ -480,18 +480,18 @@ namespace AwardControl
                 this.SubmissionDataGridView.Columns.Add("LogInfo", "LogInfo");
                 this.SubmissionDataGridView.Columns.Add("QslStatus", "QslStatus");
 
-                DataGridViewCheckBoxColumn c3 = new DataGridViewCheckBoxColumn();
-                c3.HeaderText = "Arrl Ack";
-                c3.Name = "Arrl Ack";
-                c3.AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells;
-                c3.FlatStyle = FlatStyle.Standard;
-                c3.ThreeState = false;
-                c3.CellTemplate = new DataGridViewCheckBoxCell();
-                c3.TrueValue = true;
-                c3.FalseValue = false;
-                c3.Tag = null;
-                c3.ReadOnly = false;
-                this.SubmissionDataGridView.Columns.Add(c3);
+                DataGridViewCheckBoxColumn arrlAckColumn = new DataGridViewCheckBoxColumn();
+                arrlAckColumn.HeaderText = "Arrl Ack";
+                arrlAckColumn.Name = "Arrl Ack";
+                arrlAckColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells;
+                arrlAckColumn.FlatStyle = FlatStyle.Standard;
+                arrlAckColumn.ThreeState = false;
+                arrlAckColumn.CellTemplate = new DataGridViewCheckBoxCell();
+                arrlAckColumn.TrueValue = true;
+                arrlAckColumn.FalseValue = false;
+                arrlAckColumn.Tag = null;
+                arrlAckColumn.ReadOnly = false;
+                this.SubmissionDataGridView.Columns.Add(arrlAckColumn);
                 this.SubmissionDataGridView.AutoResizeRows();
 
                 // qso list
@@ -726,18 +726,18 @@ namespace AwardControl
                 this.SubmissionDataGridView.Columns.Add("LogInfo", "LogInfo");
                 this.SubmissionDataGridView.Columns.Add("QslStatus", "QslStatus");
 
-                DataGridViewCheckBoxColumn c3 = new DataGridViewCheckBoxColumn();
-                c3.HeaderText = "Arrl Ack";
-                c3.Name = "Arrl Ack";
-                c3.AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells;
-                c3.FlatStyle = FlatStyle.Standard;
-                c3.ThreeState = false;
-                c3.CellTemplate = new DataGridViewCheckBoxCell();
-                c3.TrueValue = true;
-                c3.FalseValue = false;
-                c3.Tag = null;
-                c3.ReadOnly = false;
-                this.SubmissionDataGridView.Columns.Add(c3);
+                DataGridViewCheckBoxColumn arrlAckColumn = new DataGridViewCheckBoxColumn();
+                arrlAckColumn.HeaderText = "Arrl Ack";
+                arrlAckColumn.Name = "Arrl Ack";
+                arrlAckColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells;
+                arrlAckColumn.FlatStyle = FlatStyle.Standard;
+                arrlAckColumn.ThreeState = false;
+                arrlAckColumn.CellTemplate = new DataGridViewCheckBoxCell();
+                arrlAckColumn.TrueValue = true;
+                arrlAckColumn.FalseValue = false;
+                arrlAckColumn.Tag = null;
+                arrlAckColumn.ReadOnly = false;
+                this.SubmissionDataGridView.Columns.Add(arrlAckColumn);
                 this.SubmissionDataGridView.AutoResizeRows();
 
                 // qso list
@@ -968,18 +968,18 @@ namespace AwardControl
                 this.SubmissionDataGridView.Columns.Add("LogInfo", "LogInfo");
                 this.SubmissionDataGridView.Columns.Add("QslStatus", "QslStatus");
 
-                DataGridViewCheckBoxColumn c3 = new DataGridViewCheckBoxColumn();
-                c3.HeaderText = "Arrl Ack";
-                c3.Name = "Arrl Ack";
-                c3.AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells;
-                c3.FlatStyle = FlatStyle.Standard;
-                c3.ThreeState = false;
-                c3.CellTemplate = new DataGridViewCheckBoxCell();
-                c3.TrueValue = true;
-                c3.FalseValue = false;
-                c3.Tag = null;
-                c3.ReadOnly = false;
-                this.SubmissionDataGridView.Columns.Add(c3);
+                DataGridViewCheckBoxColumn arrlAckColumn = new DataGridViewCheckBoxColumn();
+                arrlAckColumn.HeaderText = "Arrl Ack";
+                arrlAckColumn.Name = "Arrl Ack";
+                arrlAckColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells;
+                arrlAckColumn.FlatStyle = FlatStyle.Standard;
+                arrlAckColumn.ThreeState = false;
+                arrlAckColumn.CellTemplate = new DataGridViewCheckBoxCell();
+                arrlAckColumn.TrueValue = true;
+                arrlAckColumn.FalseValue = false;
+                arrlAckColumn.Tag = null;
+                arrlAckColumn.ReadOnly = false;
+                this.SubmissionDataGridView.Columns.Add(arrlAckColumn);
                 this.SubmissionDataGridView.AutoResizeRows();
 
                 // qso list
@@ -1220,18 +1220,18 @@ namespace AwardControl
                 this.SubmissionDataGridView.Columns.Add("LogInfo", "LogInfo");
                 this.SubmissionDataGridView.Columns.Add("QslStatus", "QslStatus");
 
-                DataGridViewCheckBoxColumn c3 = new DataGridViewCheckBoxColumn();
-                c3.HeaderText = "Arrl Ack";
-                c3.Name = "Arrl Ack";
-                c3.AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells;
-                c3.FlatStyle = FlatStyle.Standard;
-                c3.ThreeState = false;
-                c3.CellTemplate = new DataGridViewCheckBoxCell();
-                c3.TrueValue = true;
-                c3.FalseValue = false;
-                c3.Tag = null;
-                c3.ReadOnly = false;
-                this.SubmissionDataGridView.Columns.Add(c3);
+                DataGridViewCheckBoxColumn arrlAckColumn = new DataGridViewCheckBoxColumn();
+                arrlAckColumn.HeaderText = "Arrl Ack";
+                arrlAckColumn.Name = "Arrl Ack";
+                arrlAckColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells;
+                arrlAckColumn.FlatStyle = FlatStyle.Standard;
+                arrlAckColumn.ThreeState = false;
+                arrlAckColumn.CellTemplate = new DataGridViewCheckBoxCell();
+                arrlAckColumn.TrueValue = true;
+                arrlAckColumn.FalseValue = false;
+                arrlAckColumn.Tag = null;
+                arrlAckColumn.ReadOnly = false;
+                this.SubmissionDataGridView.Columns.Add(arrlAckColumn);
 
                 this.SubmissionDataGridView.Columns.Add("Total", "Total");
                 this.SubmissionDataGridView.Columns["Total"].Width = 60;
@@ -1421,18 +1421,18 @@ namespace AwardControl
                 this.SubmissionDataGridView.Columns.Add("LogInfo", "LogInfo");
                 this.SubmissionDataGridView.Columns.Add("QslStatus", "QslStatus");
 
-                DataGridViewCheckBoxColumn c3 = new DataGridViewCheckBoxColumn();
-                c3.HeaderText = "Arrl Ack";
-                c3.Name = "Arrl Ack";
-                c3.AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells;
-                c3.FlatStyle = FlatStyle.Standard;
-                c3.ThreeState = false;
-                c3.CellTemplate = new DataGridViewCheckBoxCell();
-                c3.TrueValue = true;
-                c3.FalseValue = false;
-                c3.Tag = null;
-                c3.ReadOnly = false;
-                this.SubmissionDataGridView.Columns.Add(c3);
+                DataGridViewCheckBoxColumn arrlAckColumn = new DataGridViewCheckBoxColumn();
+                arrlAckColumn.HeaderText = "Arrl Ack";
+                arrlAckColumn.Name = "Arrl Ack";
+                arrlAckColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.DisplayedCells;
+                arrlAckColumn.FlatStyle = FlatStyle.Standard;
+                arrlAckColumn.ThreeState = false;
+                arrlAckColumn.CellTemplate = new DataGridViewCheckBoxCell();
+                arrlAckColumn.TrueValue = true;
+                arrlAckColumn.FalseValue = false;
+                arrlAckColumn.Tag = null;
+                arrlAckColumn.ReadOnly = false;
+                this.SubmissionDataGridView.Columns.Add(arrlAckColumn);
 
                 this.SubmissionDataGridView.AutoResizeRows();
 
