@@ -212,7 +212,7 @@ namespace AwardControl
                     }
                     // The offset of 1 keeps the checkbox column at display index 0, ahead of the
                     // configured columns. qsoId comes last, after Count + 1 columns.
-                    int num = 1;
+                    int displayOffset = 1;
                     DataGridViewCheckBoxColumn column = new DataGridViewCheckBoxColumn();
                     column.HeaderText = "^";
                     // The name CheckSubmitted is read by the submit loop and set by the row
@@ -234,7 +234,7 @@ namespace AwardControl
                         this.gridView.Columns.Add(configuration.ColumnId, configuration.ColumnName);
                         this.gridView.Columns[configuration.ColumnId].Visible = true;
                         this.gridView.Columns[configuration.ColumnId].HeaderText = configuration.ColumnName;
-                        this.gridView.Columns[configuration.ColumnId].DisplayIndex = configuration.Order + num;
+                        this.gridView.Columns[configuration.ColumnId].DisplayIndex = configuration.Order + displayOffset;
                         this.gridView.Columns[configuration.ColumnId].ReadOnly = true;
                         if (configuration.ColumnWidth > 0)
                         {
@@ -261,7 +261,7 @@ namespace AwardControl
                     }
                     this.gridView.Columns.Add("qsoId", "qsoId");
                     this.gridView.Columns["qsoId"].Visible = false;
-                    this.gridView.Columns["qsoId"].DisplayIndex = this.DgViewInitializedItems.Count + num;
+                    this.gridView.Columns["qsoId"].DisplayIndex = this.DgViewInitializedItems.Count + displayOffset;
                     // An empty ViewConfiguration Tag keeps every column Tag of the same type.
                     this.gridView.Columns["qsoId"].Tag = new ViewConfiguration();
                     this.gridView.AutoResizeRows();
