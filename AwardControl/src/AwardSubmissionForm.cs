@@ -657,7 +657,7 @@ namespace AwardControl
                 item.OrderType = "ASC";
                 sortBy.Add(item);
                 this.fullLog = new Log();
-                int num = 0;
+                int fieldIndex = 0;
                 // Parameters with an empty Query are renamed field0, field1, ... in order. This
                 // changes the caller's QueryParameters objects in place, since the same list is
                 // passed through.
@@ -665,7 +665,7 @@ namespace AwardControl
                 {
                     if (string.IsNullOrEmpty(parameter.Query))
                     {
-                        parameter.ParamName = "field" + num++;
+                        parameter.ParamName = "field" + fieldIndex++;
                     }
                 }
                 this.fullLog = DatabaseManagement.CurrentDatabase.GetLog(argument, sortBy);
