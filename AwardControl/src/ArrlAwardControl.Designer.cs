@@ -712,9 +712,9 @@ namespace AwardControl
                         tempLog.Add((QSO)r.Cells["gColQsoObject"].Tag);
                     }
 
-                    foreach (var t1 in tempLog)
+                    foreach (var tempQso in tempLog)
                     {
-                        UnSubmittedQso(t1);
+                        UnSubmittedQso(tempQso);
                     }
 
                     DatabaseManagement.CurrentDatabase.SaveLog(tempLog);
