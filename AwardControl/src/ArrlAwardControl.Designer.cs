@@ -873,12 +873,11 @@ namespace AwardControl
             // cbTp
             // 
             this.cbTp.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
-            var objectArray1 = new object[] {
+            this.cbTp.Items.AddRange(new object[] {
             resources.GetString("cbTp.Items"),
             resources.GetString("cbTp.Items1"),
             resources.GetString("cbTp.Items2"),
-            resources.GetString("cbTp.Items3")};
-            this.cbTp.Items.AddRange(objectArray1);
+            resources.GetString("cbTp.Items3")});
             this.cbTp.Name = "cbTp";
             resources.ApplyResources(this.cbTp, "cbTp");
             // 
