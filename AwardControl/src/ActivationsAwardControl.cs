@@ -153,11 +153,11 @@ namespace AwardControl {
 
                 // The dialog is modal and disposed on close, so its handler subscriptions go away
                 // with it.
-                using (FormShowQsl temp = new FormShowQsl(tempSearchParameters)) {
-                    temp.ContextMenuClickEvent += new FormShowQsl.ContextMenuClickHandler(OnContextMenuClickDispatcher);
-                    temp.ExportToAdifEvent += new FormShowQsl.ExportToAdifHandler(onExportToAdifDispatcher);
-                    temp.ExportToCSVEvent += new FormShowQsl.ExportToCSVHandler(onExportToCsvDispatcher);
-                    temp.ShowDialog();
+                using (FormShowQsl tempForm = new FormShowQsl(tempSearchParameters)) {
+                    tempForm.ContextMenuClickEvent += new FormShowQsl.ContextMenuClickHandler(OnContextMenuClickDispatcher);
+                    tempForm.ExportToAdifEvent += new FormShowQsl.ExportToAdifHandler(onExportToAdifDispatcher);
+                    tempForm.ExportToCSVEvent += new FormShowQsl.ExportToCSVHandler(onExportToCsvDispatcher);
+                    tempForm.ShowDialog();
                 }
             } catch (Exception ex) {
                 LogWriter.Write(ex);
