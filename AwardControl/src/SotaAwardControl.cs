@@ -704,18 +704,18 @@ namespace AwardControl
             {
                 try
                 {
-                    List<int> source = new List<int>();
+                    List<int> dxccList = new List<int>();
                     foreach (Summit summit in Storage.TheSotaDatabase)
                     {
-                        foreach (int num in summit.Dxcc)
+                        foreach (int dxcc in summit.Dxcc)
                         {
-                            if (!source.Contains(num))
+                            if (!dxccList.Contains(dxcc))
                             {
-                                source.Add(num);
+                                dxccList.Add(dxcc);
                             }
                         }
                     }
-                    this.dxccComboControl.CountriesList = Storage.TheCountries.GetFromDxccList(source);
+                    this.dxccComboControl.CountriesList = Storage.TheCountries.GetFromDxccList(dxccList);
                     this.cboWorkedType.SelectedIndex = 0;
                     this.dateTimePickerFrom.Value = DateTime.Now;
                     this.dateTimePickerFrom.Checked = false;
