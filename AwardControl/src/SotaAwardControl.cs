@@ -185,10 +185,10 @@ namespace AwardControl
         {
             try
             {
-                List<string> stringList = this.dxccComboControl.GetValues();
+                List<string> values = this.dxccComboControl.GetValues();
                 // With no country selected, clicks do nothing, matching the empty grid the views
                 // leave in that state.
-                if (stringList.Count != 0)
+                if (values.Count != 0)
                 {
                     if (((e.RowIndex != -1) && (e.ColumnIndex != -1)) && (e.Button == MouseButtons.Left))
                     {
@@ -226,7 +226,7 @@ namespace AwardControl
                             }
                             // The selected countries are added as an IN condition on the RSTSENT
                             // column.
-                            queryParameters.Add(new QueryParameter(Functions.ListToInQuery(stringList, "RSTSENT")));
+                            queryParameters.Add(new QueryParameter(Functions.ListToInQuery(values, "RSTSENT")));
                             FormShowQsl formShowQsl = new FormShowQsl(queryParameters);
                             try
                             {
@@ -278,7 +278,7 @@ namespace AwardControl
                                 TableColumn = "BANDDX"
                             };
                             queryParameters.Add(bandParameter);
-                            queryParameters.Add(new QueryParameter(Functions.ListToInQuery(stringList, "RSTSENT")));
+                            queryParameters.Add(new QueryParameter(Functions.ListToInQuery(values, "RSTSENT")));
                             FormShowSOTAQsl formShowSotaQsl = new FormShowSOTAQsl(queryParameters);
                             try
                             {
