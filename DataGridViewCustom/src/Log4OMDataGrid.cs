@@ -454,57 +454,57 @@ namespace DataGridViewCustom
                 switch (vc.ConfigType)
                 {
                     case ItemType.STRING:
-                        dataGridViewMain.Rows[e.RowIndex].Cells[e.ColumnIndex].Value = parameters[vc.ColumnId].ToString();
+                        dataGridViewMain.Rows[e.RowIndex].Cells[e.ColumnIndex].Value = parameters[vc.ColumnId];
                         break;
                     case ItemType.DATE:
                         DateTime dateOrg;
-                        if (DateTime.TryParse(Functions.ConvertDate(parameters[vc.ColumnId].ToString()), out dateOrg))
+                        if (DateTime.TryParse(Functions.ConvertDate(parameters[vc.ColumnId]), out dateOrg))
                         {
                             dataGridViewMain.Rows[e.RowIndex].Cells[e.ColumnIndex].Value = dateOrg;    
                         }
                         else
                         {
-                            dataGridViewMain.Rows[e.RowIndex].Cells[e.ColumnIndex].Value = Functions.ConvertDate(parameters[vc.ColumnId].ToString());
+                            dataGridViewMain.Rows[e.RowIndex].Cells[e.ColumnIndex].Value = Functions.ConvertDate(parameters[vc.ColumnId]);
                         }
                         break;
                     case ItemType.TIME:
                         DateTime dt;
-                        if (DateTime.TryParse(Functions.ConvertTime(parameters[vc.ColumnId].ToString()), out dt))
+                        if (DateTime.TryParse(Functions.ConvertTime(parameters[vc.ColumnId]), out dt))
                         {
                             dataGridViewMain.Rows[e.RowIndex].Cells[e.ColumnIndex].Value = dt;
                         }
                         else
                         {
-                            dataGridViewMain.Rows[e.RowIndex].Cells[e.ColumnIndex].Value = Functions.ConvertTime(parameters[vc.ColumnId].ToString());
+                            dataGridViewMain.Rows[e.RowIndex].Cells[e.ColumnIndex].Value = Functions.ConvertTime(parameters[vc.ColumnId]);
                         }
                         break;
                     case ItemType.NUMERIC:
                         int numeric;
-                        if (int.TryParse(parameters[vc.ColumnId].ToString(), out numeric))
+                        if (int.TryParse(parameters[vc.ColumnId], out numeric))
                         {
                             dataGridViewMain.Rows[e.RowIndex].Cells[e.ColumnIndex].Value = numeric;
                         }
                         else
                         {
-                            dataGridViewMain.Rows[e.RowIndex].Cells[e.ColumnIndex].Value = parameters[vc.ColumnId].ToString();
+                            dataGridViewMain.Rows[e.RowIndex].Cells[e.ColumnIndex].Value = parameters[vc.ColumnId];
                         }
                         break;
                     case ItemType.FLOAT:
                         decimal floatValueParsed;
-                        if (decimal.TryParse(parameters[vc.ColumnId].ToString(), out floatValueParsed))
+                        if (decimal.TryParse(parameters[vc.ColumnId], out floatValueParsed))
                         {
                             dataGridViewMain.Rows[e.RowIndex].Cells[e.ColumnIndex].Value = floatValueParsed;
                         }
                         else
                         {
-                            dataGridViewMain.Rows[e.RowIndex].Cells[e.ColumnIndex].Value = parameters[vc.ColumnId].ToString();
+                            dataGridViewMain.Rows[e.RowIndex].Cells[e.ColumnIndex].Value = parameters[vc.ColumnId];
                         }
                         break;
                     case ItemType.BOOLEAN:
-                        dataGridViewMain.Rows[e.RowIndex].Cells[e.ColumnIndex].Value = parameters[vc.ColumnId].ToString();
+                        dataGridViewMain.Rows[e.RowIndex].Cells[e.ColumnIndex].Value = parameters[vc.ColumnId];
                         break;
                     default:
-                        dataGridViewMain.Rows[e.RowIndex].Cells[e.ColumnIndex].Value = parameters[vc.ColumnId].ToString();
+                        dataGridViewMain.Rows[e.RowIndex].Cells[e.ColumnIndex].Value = parameters[vc.ColumnId];
                         break;
                 }
             }
