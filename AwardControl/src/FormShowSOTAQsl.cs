@@ -502,7 +502,7 @@ namespace AwardControl
             this.log4OMDataGrid.GridName = StringLookup.cc(-553678472);
             this.log4OMDataGrid.MaxItems = 5000;
             this.log4OMDataGrid.MultiSelect = true;
-            ((Control)this.log4OMDataGrid).Name = StringLookup.cc(-553678506);
+            this.log4OMDataGrid.Name = StringLookup.cc(-553678506);
             this.log4OMDataGrid.ReadOnlyGrid = true;
             this.log4OMDataGrid.ShowCheckbox = false;
             this.log4OMDataGrid.ShowClublog = false;
