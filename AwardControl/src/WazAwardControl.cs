@@ -1934,10 +1934,9 @@ namespace AwardControl
             // QSO is shown when several qualify.
             foreach (var item in dataBaseLog)
             {
-                int value = item.Cqz;
                 // The zone number is compared as text with the trimmed, upper-cased key, so key
                 // "5" matches Cqz 5. Band names must match exactly, for example "20M".
-                if ((value.ToString() == keyV.ToUpper().Trim()) && (item.Band == band))
+                if ((item.Cqz.ToString() == keyV.ToUpper().Trim()) && (item.Band == band))
                 {
                     foreach (var stat in statisticsList)
                     {
@@ -1968,8 +1967,7 @@ namespace AwardControl
             // and band.
             foreach (var item in dataBaseLog)
             {
-                int value = item.Cqz;
-                if ((value.ToString() == keyV.ToUpper().Trim()) && (item.Band == band))
+                if ((item.Cqz.ToString() == keyV.ToUpper().Trim()) && (item.Band == band))
                 {
                     foreach (var stat in statisticsList)
                     {
