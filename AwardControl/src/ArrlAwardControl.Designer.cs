@@ -349,7 +349,7 @@ namespace AwardControl
             {
                 try
                 {
-                    var tempString1 = string.Empty;
+                    var modeFiltered = string.Empty;
                     if (gridLog.Rows[e.RowIndex].Cells[e.ColumnIndex].Value == null || string.IsNullOrEmpty(gridLog.Rows[e.RowIndex].Cells[e.ColumnIndex].Value.ToString())) return;
                     var currentCell = ((DataGridView)s).Rows[e.RowIndex].Cells[e.ColumnIndex];
 
@@ -391,19 +391,19 @@ namespace AwardControl
                                 {
                                     case "PHONE":
                                         tempAwardParameter.AddPhoneSearch();
-                                        tempString1 = "Phone";
+                                        modeFiltered = "Phone";
                                         break;
                                     case "CW":
                                         tempAwardParameter.AddCWSearch();
-                                        tempString1 = "CW";
+                                        modeFiltered = "CW";
                                         break;
                                     case "DIGITAL":
                                         tempAwardParameter.AddDigitalSearch(Storage.TheModeList);
-                                        tempString1 = "Digital";
+                                        modeFiltered = "Digital";
                                         break;
                                 }
 
-                                var formAcceptedSubmissions = new SubmissionForm(tempAwardParameter, tempStatistics, tempString1, string.Empty);
+                                var formAcceptedSubmissions = new SubmissionForm(tempAwardParameter, tempStatistics, modeFiltered, string.Empty);
                                 formAcceptedSubmissions.ContextMenuClickEvent += ContextMenuClickLocal;
                                 formAcceptedSubmissions.ShowDialog();
                                 DatabaseManagement.CurrentDatabase.RecalculateStatistics();
@@ -422,15 +422,15 @@ namespace AwardControl
                                 {
                                     case "PHONE":
                                         tempAwardParameter.AddPhoneSearch();
-                                        tempString1 = "Phone";
+                                        modeFiltered = "Phone";
                                         break;
                                     case "CW":
                                         tempAwardParameter.AddCWSearch();
-                                        tempString1 = "CW";
+                                        modeFiltered = "CW";
                                         break;
                                     case "DIGITAL":
                                         tempAwardParameter.AddDigitalSearch(Storage.TheModeList);
-                                        tempString1 = "Digital";
+                                        modeFiltered = "Digital";
                                         break;
                                 }
 
