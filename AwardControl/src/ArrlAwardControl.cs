@@ -1982,11 +1982,11 @@ namespace AwardControl
                 if (tempQso1.Dxcc != dxcc) continue;
                 if (tempQso1.Band != band) continue;
 
-                foreach (var tempString1 in modeType)
+                foreach (var awardCode in modeType)
                 {
                     // Each award code in modeType is tested on its own. The band-wise chart passes
                     // all five codes, so credit under any of them marks the cell.
-                    if (!tempQso1.GetCreditGranted(tempString1))
+                    if (!tempQso1.GetCreditGranted(awardCode))
                     {
                         continue;
                     }
@@ -2013,9 +2013,9 @@ namespace AwardControl
                 if (tempQso1.Dxcc != dxcc) continue;
                 if (tempQso1.Band != band) continue;
 
-                foreach (var tempString1 in modeType)
+                foreach (var awardCode in modeType)
                 {
-                    if (!tempQso1.GetCreditSubmitted(tempString1))
+                    if (!tempQso1.GetCreditSubmitted(awardCode))
                     {
                         continue;
                     }
