@@ -1964,7 +1964,7 @@ namespace AwardControl
         /// strings ("Credit Granted", "Submitted", "R", "QSL Sent", "LoTW confirmed", "QSL Req"),
         /// so any change to these literals must be made in every loader too.
         /// </summary>
-        private void SetStatisticAndGetQsl(ReceivedStatusEnum lotwQslRcvd, Log tempLog1, Log tempLog2, bool alwaysShowModeType, string dxcc, string band, List<string> modeType, int rowIndex, out Color tempForeColor, out Color tempColor, out string tempString, out QSO tempQso)
+        private void SetStatisticAndGetQsl(ReceivedStatusEnum lotwQslRcvd, Log creditLog, Log qslSentLog, bool alwaysShowModeType, string dxcc, string band, List<string> modeType, int rowIndex, out Color tempForeColor, out Color tempColor, out string tempString, out QSO tempQso)
         {
             tempQso = null;
             tempForeColor = Color.Black;
@@ -1977,7 +1977,7 @@ namespace AwardControl
             // The first pass looks only for granted credit. A QSO that is granted for one code and
             // only submitted for another must show as granted, so submitted matches wait for the
             // second pass.
-            foreach (var tempQso1 in tempLog1)
+            foreach (var tempQso1 in creditLog)
             {
                 if (tempQso1.Dxcc != dxcc) continue;
                 if (tempQso1.Band != band) continue;
@@ -2008,7 +2008,7 @@ namespace AwardControl
             // The log is scanned a second time on purpose. Merging this into the loop above would
             // let a submitted QSO found first hide a granted QSO that comes later for the same
             // country and band.
-            foreach (var tempQso1 in tempLog1)
+            foreach (var tempQso1 in creditLog)
             {
                 if (tempQso1.Dxcc != dxcc) continue;
                 if (tempQso1.Band != band) continue;
@@ -2045,9 +2045,9 @@ namespace AwardControl
                         tempString = "QSL Sent";
                         if (alwaysShowModeType) mTotalQslSent++;
                         // The loop does not stop at the first match, so the last matching QSO in
-                        // tempLog2 is the one returned. If no QSO matches, tempQso stays null and
+                        // qslSentLog is the one returned. If no QSO matches, tempQso stays null and
                         // the row gets no QSO from this cell.
-                        foreach (var tempQso1 in tempLog2)
+                        foreach (var tempQso1 in qslSentLog)
                         {
                             if (tempQso1.Dxcc == dxcc && tempQso1.Band == band)
                             {
