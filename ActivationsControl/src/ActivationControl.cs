@@ -918,9 +918,9 @@ namespace ActivationsControl
 									if (item.Dxcc == this._dxcc || item.Dxcc <= 0)
 									{
 										// Check if comment exists on the list - Get first the Var, after that do the AND for the Number
-										string commentKey = string.Empty;
-										int commentValue = 0;
-										Match parserResult2 = null;
+										string referenceKey = string.Empty;
+										int referenceValue = 0;
+										Match referenceResult = null;
 
 										try
 										{
@@ -929,19 +929,19 @@ namespace ActivationsControl
 											// becomes "K1234" and parses to ("K", 1234). A code
 											// the pattern cannot parse is skipped and never
 											// matched.
-											parserResult2 = parser.Match(item.ActivationCode.ToUpper().Replace("-", string.Empty).Replace("/", string.Empty).Replace(".", string.Empty));
+											referenceResult = parser.Match(item.ActivationCode.ToUpper().Replace("-", string.Empty).Replace("/", string.Empty).Replace(".", string.Empty));
 
-											if (parserResult2.Success)
+											if (referenceResult.Success)
 											{
 												// Regular activation
-												if (parserResult2.Groups[1].ToString().Length > 0)
+												if (referenceResult.Groups[1].ToString().Length > 0)
 												{
-													commentKey = parserResult2.Groups[1].ToString().Trim();
+													referenceKey = referenceResult.Groups[1].ToString().Trim();
 												}
 
-												if (parserResult2.Groups[2].ToString().Length > 0)
+												if (referenceResult.Groups[2].ToString().Length > 0)
 												{
-													commentValue = int.Parse(parserResult2.Groups[2].ToString().Trim());
+													referenceValue = int.Parse(referenceResult.Groups[2].ToString().Trim());
 												}
 											}
 											else
@@ -957,15 +957,15 @@ namespace ActivationsControl
 
 										foreach (Tuple<string, int> parsedComment in comentsParsed)
 										{
-											if (parserResult2.Success)
+											if (referenceResult.Success)
 											{
 												// The second test removes the program code from the
 												// comment key. With program code "PARK" and a
 												// comment token "PARKK1234", the key "PARKK" becomes
 												// "K", which matches the reference "K-1234".
-												if (commentKey == parsedComment.Item1 || commentKey == parsedComment.Item1.Replace(item.ActivationProgramCode, string.Empty))
+												if (referenceKey == parsedComment.Item1 || referenceKey == parsedComment.Item1.Replace(item.ActivationProgramCode, string.Empty))
 												{
-													if (commentValue == parsedComment.Item2)
+													if (referenceValue == parsedComment.Item2)
 													{
 														foundReferences.Add((QsoActivation)item.Clone());
 														// The loop stops at the first matching comment, so
