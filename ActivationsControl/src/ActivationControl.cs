@@ -584,7 +584,7 @@ namespace ActivationsControl
 		/// </summary>
 		/// <param name="sender">Standard AF parameter.</param>
 		/// <param name="e">Standard AF parameter.</param>
-		private void IButtonAddAnotherSasEntryClick(object sender, EventArgs e)
+		private void IButtonAddActivationClick(object sender, EventArgs e)
 		{
 			try
 			{
@@ -1174,7 +1174,7 @@ namespace ActivationsControl
 			resources.ApplyResources(this._iButtonAddActivation, "iButtonAddActivation");
 			this._iButtonAddActivation.Name = "iButtonAddActivation";
 			this._iButtonAddActivation.UseVisualStyleBackColor = true;
-			this._iButtonAddActivation.Click += new System.EventHandler(this.IButtonAddAnotherSasEntryClick);
+			this._iButtonAddActivation.Click += new System.EventHandler(this.IButtonAddActivationClick);
 			// 
 			// Activations
 			// 
