@@ -463,8 +463,8 @@ Public Class ClassBBloggerUpd
     ''' Returns the whole downloaded text, or "" when the network is reported down or any step
     ''' fails.
     ''' </summary>
-    Public Function UploadInfo() As String
-        UploadInfo = ""
+    Public Function DownloadInfo() As String
+        DownloadInfo = ""
         Try
             If ReteDisponibile() Then
                 Dim contenuto As System.IO.Stream = Nothing
@@ -478,7 +478,7 @@ Public Class ClassBBloggerUpd
                     risultato = lettore.ReadToEnd()
                     contenuto.Close()
                     lettore.Close()
-                    UploadInfo = risultato
+                    DownloadInfo = risultato
                 Finally
                     If lettore IsNot Nothing Then lettore.Close()
                     If contenuto IsNot Nothing Then contenuto.Close()

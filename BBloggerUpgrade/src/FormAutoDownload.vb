@@ -192,7 +192,7 @@ Public Class FormAutoDownload
 
         If ReteDisponibile() Then
             Dim dataList, DataFile As String
-            dataList = BBLupgrade.UploadInfo()
+            dataList = BBLupgrade.DownloadInfo()
 
             Dim s As Int16
             Dim datalistArray() As String
