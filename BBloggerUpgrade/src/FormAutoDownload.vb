@@ -90,7 +90,7 @@ Public Class FormAutoDownload
 
                             If iDB > iAB Then
                                 df.IsUpgrade = True
-                                df.fileName = "File BBLogger <" & CLng(iDB) & "> " & BBLupgrade.GetResource("StringFileavl") & " : " & nomeFile
+                                df.fileName = "File BBLogger <" & iDB & "> " & BBLupgrade.GetResource("StringFileavl") & " : " & nomeFile
                             End If
                         Else
                             df.IsUpgrade = True
