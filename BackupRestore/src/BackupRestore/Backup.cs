@@ -317,7 +317,7 @@ namespace BackupRestore
             Close();
         }
 
-        private delegate void DisplayCountDelegate(string msg);
+        private delegate void DisplayMessageDelegate(string msg);
         /// <summary>
         /// Must run on the UI thread. Once flagFine is set, the label turns green and the bar is
         /// hidden.
@@ -404,7 +404,7 @@ namespace BackupRestore
                     if (sPathBB.Equals(sDestinazione, StringComparison.CurrentCultureIgnoreCase))
                     {
                         timer1.Stop();
-                        labelPath.Invoke(new DisplayCountDelegate(Visualizza), Localizza("Backup6"));
+                        labelPath.Invoke(new DisplayMessageDelegate(Visualizza), Localizza("Backup6"));
                         if (File.Exists(sPathEXE))
                             Process.Start(sPathEXE);
                         return;
@@ -417,12 +417,12 @@ namespace BackupRestore
                         break;
                     }
 
-                    labelPath.Invoke(new DisplayCountDelegate(Visualizza), Localizza("Backup13"));
+                    labelPath.Invoke(new DisplayMessageDelegate(Visualizza), Localizza("Backup13"));
                     Thread.Sleep(1000);
                 }
 
                 Thread.Sleep(1000);
-                labelPath.Invoke(new DisplayCountDelegate(Visualizza), Localizza("Backup14"));
+                labelPath.Invoke(new DisplayMessageDelegate(Visualizza), Localizza("Backup14"));
                 Thread.Sleep(500);
                 // These loose copies use File.Copy, which throws when a source file is missing, so
                 // optional settings files are copied only when they exist, as in the zip below.
@@ -525,7 +525,7 @@ namespace BackupRestore
                 {
                     if(Directory.Exists(sPathQSLImage))
                     {
-                        labelPath.Invoke(new DisplayCountDelegate(Visualizza), Localizza("Backup17"));
+                        labelPath.Invoke(new DisplayMessageDelegate(Visualizza), Localizza("Backup17"));
                         sPathFile = sPathQSLImage;
                         sNameFile = sDestinazione + "\\QslImage";
                         CopyFilesRecursively(sPathFile, sNameFile);
@@ -534,7 +534,7 @@ namespace BackupRestore
 
                 if (optOttimizzaDB.Checked)
                 {
-                    labelPath.Invoke(new DisplayCountDelegate(Visualizza), Localizza("Backup15"));
+                    labelPath.Invoke(new DisplayMessageDelegate(Visualizza), Localizza("Backup15"));
                     Thread.Sleep(500);
                     // The compacted copy is written to this path, so any file left here by an
                     // earlier run is deleted first.
@@ -596,7 +596,7 @@ namespace BackupRestore
 
                 timer1.Stop();
                 flagFine = true;
-                labelPath.Invoke(new DisplayCountDelegate(Visualizza), Localizza("Backup16"));
+                labelPath.Invoke(new DisplayMessageDelegate(Visualizza), Localizza("Backup16"));
                 flagChiudi = true;
 
                 // Application.Exit raises FormClosing, which restarts the main program. On the
@@ -613,7 +613,7 @@ namespace BackupRestore
                 // On failure the buttons come back so the user can retry. The calls go through
                 // Invoke because this code runs on the worker thread.
                 timer1.Stop();
-                labelPath.Invoke(new DisplayCountDelegate(Visualizza), "Error: " + ex.Message);
+                labelPath.Invoke(new DisplayMessageDelegate(Visualizza), "Error: " + ex.Message);
 
                 EnableDisableControls(btnCancel, true, true);
                 EnableDisableControls(btnStart, true, true);
