@@ -378,9 +378,9 @@ namespace ClusterViewControl
                     // Worked and confirmation flags are stored in check-box columns so each cell
                     // holds a bool. The colouring later reads them back with Boolean.Parse on the
                     // cell text.
-                    DataGridViewCheckBoxColumn cColumn1 = new DataGridViewCheckBoxColumn();
-                    cColumn1.Name = cWorked;
-                    dataGridView_ClusterList.Columns.Add(cColumn1);
+                    DataGridViewCheckBoxColumn workedColumn = new DataGridViewCheckBoxColumn();
+                    workedColumn.Name = cWorked;
+                    dataGridView_ClusterList.Columns.Add(workedColumn);
                     if (checkBox_LogVisualization.Checked)
                     {
                         dataGridView_ClusterList.Columns[cWorked].Visible = true;
@@ -406,9 +406,9 @@ namespace ClusterViewControl
                     dataGridView_ClusterList.Columns[cDxcc].DisplayIndex = I++;
                     dataGridView_ClusterList.Columns[cDxcc].Width = Storage.TheUserConfiguration.ClusterConfig.GetWidth(cDxcc, dataGridView_ClusterList.Columns[cDxcc].Width);
 
-                    DataGridViewCheckBoxColumn cColumn2 = new DataGridViewCheckBoxColumn();
-                    cColumn2.Name = cStationWorked;
-                    dataGridView_ClusterList.Columns.Add(cColumn2);
+                    DataGridViewCheckBoxColumn stationWorkedColumn = new DataGridViewCheckBoxColumn();
+                    stationWorkedColumn.Name = cStationWorked;
+                    dataGridView_ClusterList.Columns.Add(stationWorkedColumn);
                     // Columns created with Visible false exist only to carry values that the
                     // colouring loop and the click handlers read back.
                     dataGridView_ClusterList.Columns[cStationWorked].Visible = false;
@@ -428,9 +428,9 @@ namespace ClusterViewControl
                     dataGridView_ClusterList.Columns[cContinent].DisplayIndex = I++;
                     dataGridView_ClusterList.Columns[cContinent].Width = Storage.TheUserConfiguration.ClusterConfig.GetWidth(cContinent, dataGridView_ClusterList.Columns[cContinent].Width);
 
-                    DataGridViewCheckBoxColumn cColumn3 = new DataGridViewCheckBoxColumn();
-                    cColumn3.Name = cHighlight;
-                    dataGridView_ClusterList.Columns.Add(cColumn3);
+                    DataGridViewCheckBoxColumn highlightColumn = new DataGridViewCheckBoxColumn();
+                    highlightColumn.Name = cHighlight;
+                    dataGridView_ClusterList.Columns.Add(highlightColumn);
                     dataGridView_ClusterList.Columns[cHighlight].Visible = false;
                     dataGridView_ClusterList.Columns[cHighlight].HeaderText = cHighlight;
                     dataGridView_ClusterList.Columns[cHighlight].DisplayIndex = I++;
@@ -460,9 +460,9 @@ namespace ClusterViewControl
                     dataGridView_ClusterList.Columns[cReceiverLocator].DisplayIndex = I++;
                     dataGridView_ClusterList.Columns[cReceiverLocator].Width = Storage.TheUserConfiguration.ClusterConfig.GetWidth(cReceiverLocator, dataGridView_ClusterList.Columns[cReceiverLocator].Width);
 
-                    DataGridViewCheckBoxColumn cColumn4 = new DataGridViewCheckBoxColumn();
-                    cColumn4.Name = cCountryBandWorked;
-                    dataGridView_ClusterList.Columns.Add(cColumn4);
+                    DataGridViewCheckBoxColumn countryBandWorkedColumn = new DataGridViewCheckBoxColumn();
+                    countryBandWorkedColumn.Name = cCountryBandWorked;
+                    dataGridView_ClusterList.Columns.Add(countryBandWorkedColumn);
                     // The log-status columns are shown only when checkBox_LogVisualization is
                     // checked at the time the columns are built.
                     dataGridView_ClusterList.Columns[cCountryBandWorked].Visible = checkBox_LogVisualization.Checked;
@@ -470,121 +470,121 @@ namespace ClusterViewControl
                     dataGridView_ClusterList.Columns[cCountryBandWorked].DisplayIndex = I++;
                     dataGridView_ClusterList.Columns[cCountryBandWorked].Width = Storage.TheUserConfiguration.ClusterConfig.GetWidth(cCountryBandWorked, dataGridView_ClusterList.Columns[cCountryBandWorked].Width);
 
-                    DataGridViewCheckBoxColumn cColumn5 = new DataGridViewCheckBoxColumn();
-                    cColumn5.Name = cCountryModeWorked;
-                    dataGridView_ClusterList.Columns.Add(cColumn5);
+                    DataGridViewCheckBoxColumn countryModeWorkedColumn = new DataGridViewCheckBoxColumn();
+                    countryModeWorkedColumn.Name = cCountryModeWorked;
+                    dataGridView_ClusterList.Columns.Add(countryModeWorkedColumn);
                     dataGridView_ClusterList.Columns[cCountryModeWorked].Visible = checkBox_LogVisualization.Checked;
                     dataGridView_ClusterList.Columns[cCountryModeWorked].HeaderText = cCountryModeWorked;
                     dataGridView_ClusterList.Columns[cCountryModeWorked].DisplayIndex = I++;
                     dataGridView_ClusterList.Columns[cCountryModeWorked].Width = Storage.TheUserConfiguration.ClusterConfig.GetWidth(cCountryModeWorked, dataGridView_ClusterList.Columns[cCountryModeWorked].Width);
 
-                    DataGridViewCheckBoxColumn cColumn6 = new DataGridViewCheckBoxColumn();
-                    cColumn6.Name = cCountryModeOnBandWorked;
-                    dataGridView_ClusterList.Columns.Add(cColumn6);
+                    DataGridViewCheckBoxColumn countryModeOnBandWorkedColumn = new DataGridViewCheckBoxColumn();
+                    countryModeOnBandWorkedColumn.Name = cCountryModeOnBandWorked;
+                    dataGridView_ClusterList.Columns.Add(countryModeOnBandWorkedColumn);
                     dataGridView_ClusterList.Columns[cCountryModeOnBandWorked].Visible = checkBox_LogVisualization.Checked;
                     dataGridView_ClusterList.Columns[cCountryModeOnBandWorked].HeaderText = cCountryModeOnBandWorked;
                     dataGridView_ClusterList.Columns[cCountryModeOnBandWorked].DisplayIndex = I++;
                     dataGridView_ClusterList.Columns[cCountryModeOnBandWorked].Width = Storage.TheUserConfiguration.ClusterConfig.GetWidth(cCountryModeOnBandWorked, dataGridView_ClusterList.Columns[cCountryModeOnBandWorked].Width);
 
-                    DataGridViewCheckBoxColumn cColumn7 = new DataGridViewCheckBoxColumn();
-                    cColumn7.Name = cLotwUser;
-                    dataGridView_ClusterList.Columns.Add(cColumn7);
+                    DataGridViewCheckBoxColumn lotwUserColumn = new DataGridViewCheckBoxColumn();
+                    lotwUserColumn.Name = cLotwUser;
+                    dataGridView_ClusterList.Columns.Add(lotwUserColumn);
                     dataGridView_ClusterList.Columns[cLotwUser].Visible = false;
                     dataGridView_ClusterList.Columns[cLotwUser].HeaderText = cLotwUser;
                     dataGridView_ClusterList.Columns[cLotwUser].DisplayIndex = I++;
                     dataGridView_ClusterList.Columns[cLotwUser].Width = Storage.TheUserConfiguration.ClusterConfig.GetWidth(cLotwUser, dataGridView_ClusterList.Columns[cLotwUser].Width);
 
-                    DataGridViewCheckBoxColumn cColumn8 = new DataGridViewCheckBoxColumn();
-                    cColumn8.Name = cQslConfirmed;
-                    dataGridView_ClusterList.Columns.Add(cColumn8);
+                    DataGridViewCheckBoxColumn qslConfirmedColumn = new DataGridViewCheckBoxColumn();
+                    qslConfirmedColumn.Name = cQslConfirmed;
+                    dataGridView_ClusterList.Columns.Add(qslConfirmedColumn);
                     dataGridView_ClusterList.Columns[cQslConfirmed].Visible = checkBox_LogVisualization.Checked;
                     dataGridView_ClusterList.Columns[cQslConfirmed].HeaderText = cQslConfirmed;
                     dataGridView_ClusterList.Columns[cQslConfirmed].DisplayIndex = I++;
                     dataGridView_ClusterList.Columns[cQslConfirmed].Width = Storage.TheUserConfiguration.ClusterConfig.GetWidth(cQslConfirmed, dataGridView_ClusterList.Columns[cQslConfirmed].Width);
 
-                    DataGridViewCheckBoxColumn cColumn9 = new DataGridViewCheckBoxColumn();
-                    cColumn9.Name = cEqslConfirmed;
-                    dataGridView_ClusterList.Columns.Add(cColumn9);
+                    DataGridViewCheckBoxColumn eqslConfirmedColumn = new DataGridViewCheckBoxColumn();
+                    eqslConfirmedColumn.Name = cEqslConfirmed;
+                    dataGridView_ClusterList.Columns.Add(eqslConfirmedColumn);
                     dataGridView_ClusterList.Columns[cEqslConfirmed].Visible = checkBox_LogVisualization.Checked;
                     dataGridView_ClusterList.Columns[cEqslConfirmed].HeaderText = cEqslConfirmed;
                     dataGridView_ClusterList.Columns[cEqslConfirmed].DisplayIndex = I++;
                     dataGridView_ClusterList.Columns[cEqslConfirmed].Width = Storage.TheUserConfiguration.ClusterConfig.GetWidth(cEqslConfirmed, dataGridView_ClusterList.Columns[cEqslConfirmed].Width);
 
-                    DataGridViewCheckBoxColumn cColumn10 = new DataGridViewCheckBoxColumn();
-                    cColumn10.Name = cLotwConfirmed;
-                    dataGridView_ClusterList.Columns.Add(cColumn10);
+                    DataGridViewCheckBoxColumn lotwConfirmedColumn = new DataGridViewCheckBoxColumn();
+                    lotwConfirmedColumn.Name = cLotwConfirmed;
+                    dataGridView_ClusterList.Columns.Add(lotwConfirmedColumn);
                     dataGridView_ClusterList.Columns[cLotwConfirmed].Visible = checkBox_LogVisualization.Checked;
                     dataGridView_ClusterList.Columns[cLotwConfirmed].HeaderText = cLotwConfirmed;
                     dataGridView_ClusterList.Columns[cLotwConfirmed].DisplayIndex = I++;
                     dataGridView_ClusterList.Columns[cLotwConfirmed].Width = Storage.TheUserConfiguration.ClusterConfig.GetWidth(cLotwConfirmed, dataGridView_ClusterList.Columns[cLotwConfirmed].Width);
 
-                    DataGridViewCheckBoxColumn cColumn11 = new DataGridViewCheckBoxColumn();
-                    cColumn11.Name = cQslConfirmedOnBand;
-                    dataGridView_ClusterList.Columns.Add(cColumn11);
+                    DataGridViewCheckBoxColumn qslConfirmedOnBandColumn = new DataGridViewCheckBoxColumn();
+                    qslConfirmedOnBandColumn.Name = cQslConfirmedOnBand;
+                    dataGridView_ClusterList.Columns.Add(qslConfirmedOnBandColumn);
                     dataGridView_ClusterList.Columns[cQslConfirmedOnBand].Visible = checkBox_LogVisualization.Checked;
                     dataGridView_ClusterList.Columns[cQslConfirmedOnBand].HeaderText = cQslConfirmedOnBand;
                     dataGridView_ClusterList.Columns[cQslConfirmedOnBand].DisplayIndex = I++;
                     dataGridView_ClusterList.Columns[cQslConfirmedOnBand].Width = Storage.TheUserConfiguration.ClusterConfig.GetWidth(cQslConfirmedOnBand, dataGridView_ClusterList.Columns[cQslConfirmedOnBand].Width);
 
-                    DataGridViewCheckBoxColumn cColumn12 = new DataGridViewCheckBoxColumn();
-                    cColumn12.Name = cEqslConfirmedOnBand;
-                    dataGridView_ClusterList.Columns.Add(cColumn12);
+                    DataGridViewCheckBoxColumn eqslConfirmedOnBandColumn = new DataGridViewCheckBoxColumn();
+                    eqslConfirmedOnBandColumn.Name = cEqslConfirmedOnBand;
+                    dataGridView_ClusterList.Columns.Add(eqslConfirmedOnBandColumn);
                     dataGridView_ClusterList.Columns[cEqslConfirmedOnBand].Visible = checkBox_LogVisualization.Checked;
                     dataGridView_ClusterList.Columns[cEqslConfirmedOnBand].HeaderText = cEqslConfirmedOnBand;
                     dataGridView_ClusterList.Columns[cEqslConfirmedOnBand].DisplayIndex = I++;
                     dataGridView_ClusterList.Columns[cEqslConfirmedOnBand].Width = Storage.TheUserConfiguration.ClusterConfig.GetWidth(cEqslConfirmedOnBand, dataGridView_ClusterList.Columns[cEqslConfirmedOnBand].Width);
 
-                    DataGridViewCheckBoxColumn cColumn13 = new DataGridViewCheckBoxColumn();
-                    cColumn13.Name = cLotwConfirmedOnBand;
-                    dataGridView_ClusterList.Columns.Add(cColumn13);
+                    DataGridViewCheckBoxColumn lotwConfirmedOnBandColumn = new DataGridViewCheckBoxColumn();
+                    lotwConfirmedOnBandColumn.Name = cLotwConfirmedOnBand;
+                    dataGridView_ClusterList.Columns.Add(lotwConfirmedOnBandColumn);
                     dataGridView_ClusterList.Columns[cLotwConfirmedOnBand].Visible = checkBox_LogVisualization.Checked;
                     dataGridView_ClusterList.Columns[cLotwConfirmedOnBand].HeaderText = cLotwConfirmedOnBand;
                     dataGridView_ClusterList.Columns[cLotwConfirmedOnBand].DisplayIndex = I++;
                     dataGridView_ClusterList.Columns[cLotwConfirmedOnBand].Width = Storage.TheUserConfiguration.ClusterConfig.GetWidth(cLotwConfirmedOnBand, dataGridView_ClusterList.Columns[cLotwConfirmedOnBand].Width);
 
-                    DataGridViewCheckBoxColumn cColumn14 = new DataGridViewCheckBoxColumn();
-                    cColumn14.Name = cQslConfirmedOnMode;
-                    dataGridView_ClusterList.Columns.Add(cColumn14);
+                    DataGridViewCheckBoxColumn qslConfirmedOnModeColumn = new DataGridViewCheckBoxColumn();
+                    qslConfirmedOnModeColumn.Name = cQslConfirmedOnMode;
+                    dataGridView_ClusterList.Columns.Add(qslConfirmedOnModeColumn);
                     dataGridView_ClusterList.Columns[cQslConfirmedOnMode].Visible = checkBox_LogVisualization.Checked;
                     dataGridView_ClusterList.Columns[cQslConfirmedOnMode].HeaderText = cQslConfirmedOnMode;
                     dataGridView_ClusterList.Columns[cQslConfirmedOnMode].DisplayIndex = I++;
                     dataGridView_ClusterList.Columns[cQslConfirmedOnMode].Width = Storage.TheUserConfiguration.ClusterConfig.GetWidth(cQslConfirmedOnMode, dataGridView_ClusterList.Columns[cQslConfirmedOnMode].Width);
 
-                    DataGridViewCheckBoxColumn cColumn15 = new DataGridViewCheckBoxColumn();
-                    cColumn15.Name = cEqslConfirmedOnMode;
-                    dataGridView_ClusterList.Columns.Add(cColumn15);
+                    DataGridViewCheckBoxColumn eqslConfirmedOnModeColumn = new DataGridViewCheckBoxColumn();
+                    eqslConfirmedOnModeColumn.Name = cEqslConfirmedOnMode;
+                    dataGridView_ClusterList.Columns.Add(eqslConfirmedOnModeColumn);
                     dataGridView_ClusterList.Columns[cEqslConfirmedOnMode].Visible = checkBox_LogVisualization.Checked;
                     dataGridView_ClusterList.Columns[cEqslConfirmedOnMode].HeaderText = cEqslConfirmedOnMode;
                     dataGridView_ClusterList.Columns[cEqslConfirmedOnMode].DisplayIndex = I++;
                     dataGridView_ClusterList.Columns[cEqslConfirmedOnMode].Width = Storage.TheUserConfiguration.ClusterConfig.GetWidth(cEqslConfirmedOnMode, dataGridView_ClusterList.Columns[cEqslConfirmedOnMode].Width);
 
-                    DataGridViewCheckBoxColumn cColumn16 = new DataGridViewCheckBoxColumn();
-                    cColumn16.Name = cLotwConfirmedOnMode;
-                    dataGridView_ClusterList.Columns.Add(cColumn16);
+                    DataGridViewCheckBoxColumn lotwConfirmedOnModeColumn = new DataGridViewCheckBoxColumn();
+                    lotwConfirmedOnModeColumn.Name = cLotwConfirmedOnMode;
+                    dataGridView_ClusterList.Columns.Add(lotwConfirmedOnModeColumn);
                     dataGridView_ClusterList.Columns[cLotwConfirmedOnMode].Visible = checkBox_LogVisualization.Checked;
                     dataGridView_ClusterList.Columns[cLotwConfirmedOnMode].HeaderText = cLotwConfirmedOnMode;
                     dataGridView_ClusterList.Columns[cLotwConfirmedOnMode].DisplayIndex = I++;
                     dataGridView_ClusterList.Columns[cLotwConfirmedOnMode].Width = Storage.TheUserConfiguration.ClusterConfig.GetWidth(cLotwConfirmedOnMode, dataGridView_ClusterList.Columns[cLotwConfirmedOnMode].Width);
 
-                    DataGridViewCheckBoxColumn cColumn17 = new DataGridViewCheckBoxColumn();
-                    cColumn17.Name = cQslConfirmedModeOnBand;
-                    dataGridView_ClusterList.Columns.Add(cColumn17);
+                    DataGridViewCheckBoxColumn qslConfirmedModeOnBandColumn = new DataGridViewCheckBoxColumn();
+                    qslConfirmedModeOnBandColumn.Name = cQslConfirmedModeOnBand;
+                    dataGridView_ClusterList.Columns.Add(qslConfirmedModeOnBandColumn);
                     dataGridView_ClusterList.Columns[cQslConfirmedModeOnBand].Visible = checkBox_LogVisualization.Checked;
                     dataGridView_ClusterList.Columns[cQslConfirmedModeOnBand].HeaderText = cQslConfirmedModeOnBand;
                     dataGridView_ClusterList.Columns[cQslConfirmedModeOnBand].DisplayIndex = I++;
                     dataGridView_ClusterList.Columns[cQslConfirmedModeOnBand].Width = Storage.TheUserConfiguration.ClusterConfig.GetWidth(cQslConfirmedModeOnBand, dataGridView_ClusterList.Columns[cQslConfirmedModeOnBand].Width);
 
-                    DataGridViewCheckBoxColumn cColumn18 = new DataGridViewCheckBoxColumn();
-                    cColumn18.Name = cEqslConfirmedModeOnBand;
-                    dataGridView_ClusterList.Columns.Add(cColumn18);
+                    DataGridViewCheckBoxColumn eqslConfirmedModeOnBandColumn = new DataGridViewCheckBoxColumn();
+                    eqslConfirmedModeOnBandColumn.Name = cEqslConfirmedModeOnBand;
+                    dataGridView_ClusterList.Columns.Add(eqslConfirmedModeOnBandColumn);
                     dataGridView_ClusterList.Columns[cEqslConfirmedModeOnBand].Visible = checkBox_LogVisualization.Checked;
                     dataGridView_ClusterList.Columns[cEqslConfirmedModeOnBand].HeaderText = cEqslConfirmedModeOnBand;
                     dataGridView_ClusterList.Columns[cEqslConfirmedModeOnBand].DisplayIndex = I++;
                     dataGridView_ClusterList.Columns[cEqslConfirmedModeOnBand].Width = Storage.TheUserConfiguration.ClusterConfig.GetWidth(cEqslConfirmedModeOnBand, dataGridView_ClusterList.Columns[cEqslConfirmedModeOnBand].Width);
 
-                    DataGridViewCheckBoxColumn cColumn19 = new DataGridViewCheckBoxColumn();
-                    cColumn19.Name = cLotwConfirmedModeOnBand;
-                    dataGridView_ClusterList.Columns.Add(cColumn19);
+                    DataGridViewCheckBoxColumn lotwConfirmedModeOnBandColumn = new DataGridViewCheckBoxColumn();
+                    lotwConfirmedModeOnBandColumn.Name = cLotwConfirmedModeOnBand;
+                    dataGridView_ClusterList.Columns.Add(lotwConfirmedModeOnBandColumn);
                     dataGridView_ClusterList.Columns[cLotwConfirmedModeOnBand].Visible = checkBox_LogVisualization.Checked;
                     dataGridView_ClusterList.Columns[cLotwConfirmedModeOnBand].HeaderText = cLotwConfirmedModeOnBand;
                     dataGridView_ClusterList.Columns[cLotwConfirmedModeOnBand].DisplayIndex = I++;
