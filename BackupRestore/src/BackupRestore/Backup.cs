@@ -203,11 +203,11 @@ namespace BackupRestore
             if (string.IsNullOrWhiteSpace(sPathQSLImage))
                 sPathQSLImage = sPathBB + "\\QslImage";
 
-            string s2 = LeggeFileIniBBLogger("MainConfiguration", "Language");
-            if (string.IsNullOrWhiteSpace(s2))
+            string iniValue = LeggeFileIniBBLogger("MainConfiguration", "Language");
+            if (string.IsNullOrWhiteSpace(iniValue))
                 MyLanguage = Lingua.ENGLISH;
             else
-                MyLanguage = (Lingua)int.Parse(s2);
+                MyLanguage = (Lingua)int.Parse(iniValue);
 
             optOttimizzaDB.Text = Localizza("Backup7");
             labelPath.Text = Localizza("Backup8");
@@ -235,24 +235,24 @@ namespace BackupRestore
             optQslImage.Checked = false;
             // Copying card images defaults to off. Compacting defaults to on. The keep count
             // defaults to 0, which means keep all.
-            s2 = LeggeFileIniBBLogger("MainConfiguration", "BackUpQSLImage");
-            if (string.IsNullOrWhiteSpace(s2))
-                s2 = "0";
-            if (s2 != "0")
+            iniValue = LeggeFileIniBBLogger("MainConfiguration", "BackUpQSLImage");
+            if (string.IsNullOrWhiteSpace(iniValue))
+                iniValue = "0";
+            if (iniValue != "0")
                 optQslImage.Checked = true;
 
             optOttimizzaDB.Checked = true;
-            s2 = LeggeFileIniBBLogger("MainConfiguration", "BackUpOptimize");
-            if (string.IsNullOrWhiteSpace(s2))
-                s2 = "1";
-            if (s2 == "0")
+            iniValue = LeggeFileIniBBLogger("MainConfiguration", "BackUpOptimize");
+            if (string.IsNullOrWhiteSpace(iniValue))
+                iniValue = "1";
+            if (iniValue == "0")
                 optOttimizzaDB.Checked = false;
 
-            s2 = LeggeFileIniBBLogger("MainConfiguration", "BackupTieniUltimi");
-            if(string.IsNullOrWhiteSpace(s2))
-                s2 = "0";
+            iniValue = LeggeFileIniBBLogger("MainConfiguration", "BackupTieniUltimi");
+            if(string.IsNullOrWhiteSpace(iniValue))
+                iniValue = "0";
 
-            txtTieniBackup.Text = s2;
+            txtTieniBackup.Text = iniValue;
         }
 
         /// <summary>
