@@ -12,7 +12,6 @@ Imports BBlogger.FormGrid
 
 Partial Public Class FormCluster
     Inherits WeifenLuo.WinFormsUI.Docking.DockContent
-    ' Fields moved here from FormCluster.Fields.vb (left out of the build: it repeats this class)
     Private components As System.ComponentModel.IContainer
     Private nText As String
     Private ComPort As String
