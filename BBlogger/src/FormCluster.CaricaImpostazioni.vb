@@ -328,7 +328,7 @@ Partial Public Class FormCluster
                 ' The widths are stored as "w0;w1;...;" with a trailing separator, so the last
                 ' split element is skipped. For example, "80;60;" sets columns 0 and 1. An empty
                 ' value sets nothing.
-                Dim size As String = LeggeFileIniBBLogger("MainConfiguration", "ClusterWidthColumns").ToString
+                Dim size As String = LeggeFileIniBBLogger("MainConfiguration", "ClusterWidthColumns")
                 Dim sizeC() As String = size.Split(CChar(";"))
                 For j As Short = 0 To sizeC.Length - 2
                     .Columns(j).Width = CInt(sizeC(j))
@@ -372,7 +372,7 @@ Partial Public Class FormCluster
                 .ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
                 .ColumnHeadersDefaultCellStyle.Font = New Font(.Font, FontStyle.Bold)
 
-                Dim size As String = LeggeFileIniBBLogger("MainConfiguration", "ClusterWidthColumns").ToString
+                Dim size As String = LeggeFileIniBBLogger("MainConfiguration", "ClusterWidthColumns")
                 Dim sizeC() As String = size.Split(CChar(";"))
                 For j As Short = 0 To sizeC.Length - 2
                     .Columns(j).Width = CInt(sizeC(j))
