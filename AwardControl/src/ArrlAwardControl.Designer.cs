@@ -349,7 +349,7 @@ namespace AwardControl
             {
                 try
                 {
-                    var tempString1 = string.Empty;
+                    var modeFiltered = string.Empty;
                     if (gridLog.Rows[e.RowIndex].Cells[e.ColumnIndex].Value == null || string.IsNullOrEmpty(gridLog.Rows[e.RowIndex].Cells[e.ColumnIndex].Value.ToString())) return;
                     var currentCell = ((DataGridView)s).Rows[e.RowIndex].Cells[e.ColumnIndex];
 
@@ -391,19 +391,19 @@ namespace AwardControl
                                 {
                                     case "PHONE":
                                         tempAwardParameter.AddPhoneSearch();
-                                        tempString1 = "Phone";
+                                        modeFiltered = "Phone";
                                         break;
                                     case "CW":
                                         tempAwardParameter.AddCWSearch();
-                                        tempString1 = "CW";
+                                        modeFiltered = "CW";
                                         break;
                                     case "DIGITAL":
                                         tempAwardParameter.AddDigitalSearch(Storage.TheModeList);
-                                        tempString1 = "Digital";
+                                        modeFiltered = "Digital";
                                         break;
                                 }
 
-                                var formAcceptedSubmissions = new SubmissionForm(tempAwardParameter, tempStatistics, tempString1, string.Empty);
+                                var formAcceptedSubmissions = new SubmissionForm(tempAwardParameter, tempStatistics, modeFiltered, string.Empty);
                                 formAcceptedSubmissions.ContextMenuClickEvent += ContextMenuClickLocal;
                                 formAcceptedSubmissions.ShowDialog();
                                 DatabaseManagement.CurrentDatabase.RecalculateStatistics();
@@ -422,15 +422,15 @@ namespace AwardControl
                                 {
                                     case "PHONE":
                                         tempAwardParameter.AddPhoneSearch();
-                                        tempString1 = "Phone";
+                                        modeFiltered = "Phone";
                                         break;
                                     case "CW":
                                         tempAwardParameter.AddCWSearch();
-                                        tempString1 = "CW";
+                                        modeFiltered = "CW";
                                         break;
                                     case "DIGITAL":
                                         tempAwardParameter.AddDigitalSearch(Storage.TheModeList);
-                                        tempString1 = "Digital";
+                                        modeFiltered = "Digital";
                                         break;
                                 }
 
@@ -712,9 +712,9 @@ namespace AwardControl
                         tempLog.Add((QSO)r.Cells["gColQsoObject"].Tag);
                     }
 
-                    foreach (var t1 in tempLog)
+                    foreach (var tempQso in tempLog)
                     {
-                        UnSubmittedQso(t1);
+                        UnSubmittedQso(tempQso);
                     }
 
                     DatabaseManagement.CurrentDatabase.SaveLog(tempLog);
@@ -873,12 +873,11 @@ namespace AwardControl
             // cbTp
             // 
             this.cbTp.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
-            var objectArray1 = new object[] {
+            this.cbTp.Items.AddRange(new object[] {
             resources.GetString("cbTp.Items"),
             resources.GetString("cbTp.Items1"),
             resources.GetString("cbTp.Items2"),
-            resources.GetString("cbTp.Items3")};
-            this.cbTp.Items.AddRange(objectArray1);
+            resources.GetString("cbTp.Items3")});
             this.cbTp.Name = "cbTp";
             resources.ApplyResources(this.cbTp, "cbTp");
             // 

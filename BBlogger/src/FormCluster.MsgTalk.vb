@@ -7,7 +7,7 @@ Imports System.Data.OleDb
 Imports BBlogger.ClassBBlogger
 
 Partial Public Class FormCluster
-    Inherits UiExtender.Docking.DockContent
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
     Private Sub ToolDIROWN_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolDIROWN.Click
         Try
@@ -333,8 +333,7 @@ Partial Public Class FormCluster
         Try
             ' Lines containing "SH/" are the echo of the command itself and are skipped.
             If szInfo = "" Or szInfo.Contains("SH/") Then Exit Sub
-            Dim Stringa As String = szInfo
-            TextInfoCallSeek.Text += Stringa
+            TextInfoCallSeek.Text += szInfo
             Dim found As String = ""
             Dim localstring As String = CurrentNodePacket.UsrLogin & " de " & CurrentNodePacket.Name
             ' The prompt "login de node" marks the end of the reply. Text from its first

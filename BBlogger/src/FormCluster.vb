@@ -11,8 +11,7 @@ Imports BBlogger.FormGrid
 #End Region
 
 Partial Public Class FormCluster
-    Inherits UiExtender.Docking.DockContent
-    ' Fields moved here from FormCluster.Fields.vb (left out of the build: it repeats this class)
+    Inherits WeifenLuo.WinFormsUI.Docking.DockContent
     Private components As System.ComponentModel.IContainer
     Private nText As String
     Private ComPort As String

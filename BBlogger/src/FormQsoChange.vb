@@ -177,10 +177,10 @@ Public Class FormQsoChange
         Me.CmbProp.SelectedIndex = 0
 
         ' The sent list also has "O", matching the extra item CmbQslS holds in the designer.
-        Dim stringa1 As String = "Y= qsl via Bureau" & Chr(13) & Chr(10) & "D= qsl direct" & Chr(13) & Chr(10)
-        stringa1 &= "N= qsl not received" & Chr(13) & Chr(10) & "I= qsl rejected/invalid"
-        Dim stringa2 As String = "Y= qsl via Bureau" & Chr(13) & Chr(10) & "D= qsl direct" & Chr(13) & Chr(10)
-        stringa2 &= "I= qsl not to send" & Chr(13) & Chr(10) & "N= qsl not yet sent" & Chr(13) & Chr(10) & "O= OQRS On-line QSL Request"
+        Dim stringa1 As String = "Y= qsl via Bureau" & vbCrLf & "D= qsl direct" & vbCrLf
+        stringa1 &= "N= qsl not received" & vbCrLf & "I= qsl rejected/invalid"
+        Dim stringa2 As String = "Y= qsl via Bureau" & vbCrLf & "D= qsl direct" & vbCrLf
+        stringa2 &= "I= qsl not to send" & vbCrLf & "N= qsl not yet sent" & vbCrLf & "O= OQRS On-line QSL Request"
         ToolTip1.SetToolTip(CmbQslS, stringa2)
         ToolTip1.SetToolTip(CmbQslR, stringa1)
 
@@ -205,16 +205,16 @@ Public Class FormQsoChange
     Sub settacalendarioqsls()
 
         Dim FontQsls1900 As New Font("Tahoma", 1, FontStyle.Strikeout)
-        Dim Font1 As New Font("Tahoma", 8, FontStyle.Bold)
+        Dim fontShow As New Font("Tahoma", 8, FontStyle.Bold)
         If CmbQslS.Text = "Y" Or CmbQslS.Text = "D" Or CmbQslS.Text = "O" Then
             DataQsls.Enabled = True
             OptDatQsls.Enabled = True
-            DataQsls.Font = Font1
+            DataQsls.Font = fontShow
             FontQsls1900.Dispose()
         Else
             DataQsls.Enabled = False
             DataQsls.Font = FontQsls1900
-            Font1.Dispose()
+            fontShow.Dispose()
             OptDatQsls.Enabled = False
             OptDatQsls.Font = New Font(OptDatQsls.Font, FontStyle.Regular)
             OptDatQsls.BackColor = Color.White
@@ -240,16 +240,16 @@ Public Class FormQsoChange
     Sub settacalendarioqslr()
 
         Dim FontQslr1900 As New Font("Tahoma", 1, FontStyle.Strikeout)
-        Dim Font1 As New Font("Tahoma", 8, FontStyle.Bold)
+        Dim fontShow As New Font("Tahoma", 8, FontStyle.Bold)
         If CmbQslR.Text = "Y" Or CmbQslR.Text = "D" Then
             DataQslr.Enabled = True
             OptDatQslr.Enabled = True
-            DataQslr.Font = Font1
+            DataQslr.Font = fontShow
             FontQslr1900.Dispose()
         Else
             DataQslr.Enabled = False
             DataQslr.Font = FontQslr1900
-            Font1.Dispose()
+            fontShow.Dispose()
             OptDatQslr.Enabled = False
             OptDatQslr.Font = New Font(OptDatQslr.Font, FontStyle.Regular)
             OptDatQslr.BackColor = Color.White

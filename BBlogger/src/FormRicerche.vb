@@ -363,11 +363,11 @@ Public Class FormRicerche
                 Exit Sub
             End If
 
-            For Each dictionaryEntryVariable2 As DictionaryEntry In dictionaryLogName
-                If dictionaryEntryVariable2.Value = (VistaLogOM.LOGNAME) Then
-                    CheckLog.Items.Add(dictionaryEntryVariable2.Value, True)
+            For Each logEntry As DictionaryEntry In dictionaryLogName
+                If logEntry.Value = (VistaLogOM.LOGNAME) Then
+                    CheckLog.Items.Add(logEntry.Value, True)
                 Else
-                    CheckLog.Items.Add(dictionaryEntryVariable2.Value)
+                    CheckLog.Items.Add(logEntry.Value)
                 End If
             Next
 
@@ -461,8 +461,7 @@ Public Class FormRicerche
                 sql = sql + " AND (" & WHERE_LOG.Substring(0, WHERE_LOG.Length - 2).Trim & ")"
             End If
 
-            Dim I1 = CmbFind.SelectedIndex
-            If I1 = 0 Then
+            If CmbFind.SelectedIndex = 0 Then
                 sql = sql & " order by callsign asc"
             Else
                 sql = sql & " order by datautc desc"
@@ -569,7 +568,7 @@ Public Class FormRicerche
                 'setta la grandezza della colonne se modo 1
                 If LeggeFileIniBBLogger("MainConfiguration", "SearchWidthColumns") <> "" And ModoColumn = 1 Then
                     .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
-                    Dim SavedWidth As String() = LeggeFileIniBBLogger("MainConfiguration", "SearchWidthColumns").ToString().Split(New Char() {";"c})
+                    Dim SavedWidth As String() = LeggeFileIniBBLogger("MainConfiguration", "SearchWidthColumns").Split(New Char() {";"c})
                     For K As Short = 0 To SavedWidth.Length - 2
                         .Columns(K).Width = SavedWidth(K)
                     Next

@@ -414,7 +414,6 @@ Partial Public Class FormSwl
 
     Private Sub Textqrb_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Textqrb.KeyPress
         ' solo Numeri
-        Dim ks As Char = e.KeyChar.ToString
         If Char.IsDigit(e.KeyChar) = False And e.KeyChar <> vbBack Then e.Handled = True
     End Sub
 
@@ -501,8 +500,8 @@ Partial Public Class FormSwl
         If TextCall.Text <> "" Then
             Try
                 Cursor = Cursors.WaitCursor
-                Dim stringider As String = BBL.GetOwnCallforCallbook(TextCall.Text)
-                Process.Start("https://www.hamqth.com/" & stringider)
+                Dim callSearch As String = BBL.GetOwnCallforCallbook(TextCall.Text)
+                Process.Start("https://www.hamqth.com/" & callSearch)
             Catch ex As Exception
             End Try
             Cursor = Cursors.Default
@@ -513,14 +512,14 @@ Partial Public Class FormSwl
         If TextCall.Text <> "" Then
             Try
                 Cursor = Cursors.WaitCursor
-                Dim variabile As String = BBL.GetOwnCallforCallbook(TextCall.Text)
-                Dim variab As String = ""
-                variab = LeggeFileIniBBLogger("MainConfiguration", "LinkToQRZ")
-                If variab = "" Then
-                    variab = "https://www.qrz.com/db/"
-                    ScriviFileIniBBlogger("MainConfiguration", "LinkToQRZ", variab)
+                Dim callSearch As String = BBL.GetOwnCallforCallbook(TextCall.Text)
+                Dim qrzLink As String = ""
+                qrzLink = LeggeFileIniBBLogger("MainConfiguration", "LinkToQRZ")
+                If qrzLink = "" Then
+                    qrzLink = "https://www.qrz.com/db/"
+                    ScriviFileIniBBlogger("MainConfiguration", "LinkToQRZ", qrzLink)
                 End If
-                Process.Start(variab & variabile)
+                Process.Start(qrzLink & callSearch)
             Catch ex As Exception
             End Try
             Cursor = Cursors.Default

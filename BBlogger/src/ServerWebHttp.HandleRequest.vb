@@ -24,20 +24,20 @@ Partial Public Class ServerWebHttp
             'Richiesta logo bblogger
             Dim requestPath As String = request.Url.AbsolutePath.ToLower()
             If requestPath.EndsWith("/bblogger-logo.png") Then
-                Dim logoPath = LeggiRisorsaEmbeddedBytes("BBlogger.bblogger-logo.png")
-                If logoPath IsNot Nothing Then
+                Dim logoBytes = LeggiRisorsaEmbeddedBytes("BBlogger.bblogger-logo.png")
+                If logoBytes IsNot Nothing Then
                     response.ContentType = "image/png"
-                    WriteResponseBytes(response, logoPath, "image/png")
+                    WriteResponseBytes(response, logoBytes, "image/png")
                 Else
                     response.StatusCode = 404
                     WriteResponse(response, "Image not found", "text/plain")
                 End If
                 Return
             ElseIf requestPath.EndsWith("/favicon.ico") Then
-                Dim iconPath = LeggiRisorsaEmbeddedBytes("BBlogger.favicon.ico")
-                If iconPath IsNot Nothing Then
+                Dim iconBytes = LeggiRisorsaEmbeddedBytes("BBlogger.favicon.ico")
+                If iconBytes IsNot Nothing Then
                     response.ContentType = "image/x-icon"
-                    WriteResponseBytes(response, iconPath, "image/x-icon")
+                    WriteResponseBytes(response, iconBytes, "image/x-icon")
                 Else
                     response.StatusCode = 404
                     WriteResponse(response, "", "text/plain")
@@ -313,10 +313,8 @@ Partial Public Class ServerWebHttp
 #Region "Autenticazione Login Challenge Hash"
                 Case "/login"
                     ' Login, GET: generate random challenge e clientId
-                    Dim g1 As Guid = Guid.NewGuid()
-                    Dim clientId = g1.ToString()
-                    g1 = Guid.NewGuid()
-                    Dim challenge = g1.ToString("N")
+                    Dim clientId = Guid.NewGuid().ToString()
+                    Dim challenge = Guid.NewGuid().ToString("N")
                     SyncLock challengeDictionary
                         challengeDictionary(clientId) = challenge
                     End SyncLock
@@ -355,8 +353,7 @@ Partial Public Class ServerWebHttp
                         'Verifica se l'hash fornito dal client corrisponde a quello calcolato qua con la stessa password in ram aggiungendo anche la challenge appena usata.
                         Dim serverHash = Sha256Hex(challenge & AuthPassword)
                         If clientHash = serverHash Then
-                            Dim sessionGuid As Guid = Guid.NewGuid()
-                            Dim token = sessionGuid.ToString()
+                            Dim token = Guid.NewGuid().ToString()
                             SyncLock validSessions
                                 validSessions.Add(token)
                             End SyncLock
@@ -408,7 +405,7 @@ Partial Public Class ServerWebHttp
                                 'Estrae i dati dal Database
                                 Dim q As ClassBBlogger.QSOLOG = ModuleGlobal.BBL.GetDataQSo(qsoId, 0)
                                 'scrive il qso in una forma da poter trasmettere il json
-                                Dim qsoObj = QsoToDictionary((q))
+                                Dim qsoObj = QsoToDictionary(q)
                                 Dim json = JsonConvert.SerializeObject(qsoObj)
                                 WriteResponse(response, json, "application/json")
                             Else
@@ -736,7 +733,7 @@ Partial Public Class ServerWebHttp
                             If Integer.TryParse(qsoId, qsoIdInt) Then
                                 Dim q As ClassBBlogger.QSOLOG = BBL.GetDataQSo(qsoIdInt, 0)
                                 'scrive il qso in una forma da poter trasmettere il json
-                                Dim qsoObj = QsoToDictionary((q))
+                                Dim qsoObj = QsoToDictionary(q)
                                 ' Get QSL email note from INI file
                                 Try
                                     Dim qslNote As String = ModuleGlobal.LeggeFileIniBBLogger("QSLEmail", "BodyNotes")
@@ -957,7 +954,7 @@ Partial Public Class ServerWebHttp
                         Dim rawValue As String = value.ToString()
                         Dim qsoId As Integer
                         'verifico valore vuoto e se riesco a passare QSOID a integer, poi guardo nomi campi possibili e cerco di salvare.
-                        If Integer.TryParse(qsoIdStr.ToString, qsoId) And rawValue <> "-" And Not String.IsNullOrWhiteSpace(rawValue) Then
+                        If Integer.TryParse(qsoIdStr, qsoId) And rawValue <> "-" And Not String.IsNullOrWhiteSpace(rawValue) Then
                             Select Case fieldName.ToLower()
                                 Case "qsls"
                                     resultsFinal = "QSL Sent"
@@ -1158,8 +1155,7 @@ Partial Public Class ServerWebHttp
                         keys.Add(item.Replace("_", ""))
                     Next
 
-                    Dim m = JsonConvert.SerializeObject(keys)
-                    WriteResponse(response, m, "application/json")
+                    WriteResponse(response, JsonConvert.SerializeObject(keys), "application/json")
 
 
                 Case "/satnames"
@@ -1175,8 +1171,7 @@ Partial Public Class ServerWebHttp
                         keyssat.Add(item.Replace("_", ""))
                     Next
 
-                    Dim m = JsonConvert.SerializeObject(keyssat)
-                    WriteResponse(response, m, "application/json")
+                    WriteResponse(response, JsonConvert.SerializeObject(keyssat), "application/json")
 
 
                 Case "/userdefaults"

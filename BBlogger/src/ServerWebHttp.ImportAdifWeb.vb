@@ -31,16 +31,16 @@ Partial Public Class ServerWebHttp
             Dim SqlRes As ClassBBlogger.SqlState = ClassBBlogger.SqlState.ExecSqlOK
             Dim dxccrec As ClassDXCC.DXCC
             Dim numQso As Integer = 0
-            Dim statoSte As String = String.Empty
-            Dim SATtemp As String = String.Empty
+            Dim qslRcvdVia As String = String.Empty
+            Dim qslSentVia As String = String.Empty
             Dim rec As New ClassBBlogger.QSOLOG
-            Dim adifDllCallback As New ClassAward
-            Dim DateQsoOff As String = String.Empty
+            Dim awardLookup As New ClassAward
+            Dim timeOff As String = String.Empty
             Dim dayOn As String = String.Empty
-            Dim dayOff As String = String.Empty
+            Dim timeOn As String = String.Empty
             Dim SubMode As String = String.Empty
             Dim TheyAreSwl As Boolean = False
-            Dim listaqrz As New List(Of ClassDXCC.DXCC)
+            Dim dxccMatches As New List(Of ClassDXCC.DXCC)
 
             'File ADI lettura
             Dim objread As StreamReader
@@ -144,10 +144,10 @@ Partial Public Class ServerWebHttp
                 ' and in the lines that follow.
                 BBL.ClearQSO(rec, ParLog)
                 dayOn = String.Empty
-                dayOff = String.Empty
-                DateQsoOff = String.Empty
-                SATtemp = String.Empty
-                statoSte = String.Empty
+                timeOn = String.Empty
+                timeOff = String.Empty
+                qslSentVia = String.Empty
+                qslRcvdVia = String.Empty
                 ' Records with fewer than five tags are ignored, including the whitespace left
                 ' after the last <EOR>.
                 If SplAdif.Length > 4 Then
@@ -183,9 +183,9 @@ Partial Public Class ServerWebHttp
                                 If ErrMsgTemp.Length < 6 Then
                                     ErrMsgTemp &= New [String]("0"c, 6 - ErrMsgTemp.Length)
                                 End If
-                                ' dayOff receives the start time; it is joined with dayOn when
+                                ' timeOn receives the start time; it is joined with dayOn when
                                 ' DATAUTC_ON is built.
-                                dayOff = ErrMsgTemp
+                                timeOn = ErrMsgTemp
                             End If
                         End If
                         If SplAdif(ixAdif).StartsWith("TIME_OFF:") Then
@@ -201,7 +201,7 @@ Partial Public Class ServerWebHttp
                                 If ErrMsgTemp.Length < 6 Then
                                     ErrMsgTemp &= New [String]("0"c, 6 - ErrMsgTemp.Length)
                                 End If
-                                DateQsoOff = ErrMsgTemp
+                                timeOff = ErrMsgTemp
                             End If
                         End If
                         If SplAdif(ixAdif).StartsWith("MODE:") Then rec.MODO = BBL.TraslateModeImport(BBL.GetInfoTagAdif(SplAdif(ixAdif)))
@@ -248,8 +248,8 @@ Partial Public Class ServerWebHttp
                                     rec.QSLr = "N"
                             End Select
                         End If
-                        If SplAdif(ixAdif).StartsWith("QSL_RCVD_VIA:") Then statoSte = BBL.GetInfoTagAdif(SplAdif(ixAdif))
-                        If SplAdif(ixAdif).StartsWith("QSL_SENT_VIA:") Then SATtemp = BBL.GetInfoTagAdif(SplAdif(ixAdif))
+                        If SplAdif(ixAdif).StartsWith("QSL_RCVD_VIA:") Then qslRcvdVia = BBL.GetInfoTagAdif(SplAdif(ixAdif))
+                        If SplAdif(ixAdif).StartsWith("QSL_SENT_VIA:") Then qslSentVia = BBL.GetInfoTagAdif(SplAdif(ixAdif))
                         If SplAdif(ixAdif).StartsWith("QSL_VIA:") Then
                             rec.QSL_MANAGER = BBL.GetInfoTagAdif(SplAdif(ixAdif))
                             ' Values longer than 20 characters are cut to 20.
@@ -378,8 +378,8 @@ Partial Public Class ServerWebHttp
                         ' The VIA fields can appear before or after QSL_RCVD/QSL_SENT in a record,
                         ' so they are applied only after all tags are read. They change nothing
                         ' unless the card is already marked Y, and "M" leaves the record as it is.
-                        If statoSte <> "" And rec.QSLr = "Y" Then
-                            Select Case statoSte
+                        If qslRcvdVia <> "" And rec.QSLr = "Y" Then
+                            Select Case qslRcvdVia
                                 Case "B"
 
                                     rec.QSLr = "Y"
@@ -392,8 +392,8 @@ Partial Public Class ServerWebHttp
 
                             End Select
                         End If
-                        If SATtemp <> "" And rec.QSLs = "Y" Then
-                            Select Case SATtemp
+                        If qslSentVia <> "" And rec.QSLs = "Y" Then
+                            Select Case qslSentVia
                                 Case "B"
 
                                     rec.QSLs = "Y"
@@ -414,15 +414,15 @@ Partial Public Class ServerWebHttp
                         ' A record needs both an 8-digit QSO_DATE and a usable TIME_ON, otherwise
                         ' it is reported and skipped. Non-digits or an impossible date such as
                         ' month 13 throw into the Catch below.
-                        If dayOn.Length = 8 And dayOff.Length = 6 Then
+                        If dayOn.Length = 8 And timeOn.Length = 6 Then
                             Try
-                                rec.DATAUTC_ON = New Date(CInt(dayOn.Substring(0, 4)), CInt(dayOn.Substring(4, 2)), CInt(dayOn.Substring(6, 2)), CInt(dayOff.Substring(0, 2)), CInt(dayOff.Substring(2, 2)), CInt(dayOff.Substring(4, 2)))
-                                If DateQsoOff.Length = 6 Then
+                                rec.DATAUTC_ON = New Date(CInt(dayOn.Substring(0, 4)), CInt(dayOn.Substring(4, 2)), CInt(dayOn.Substring(6, 2)), CInt(timeOn.Substring(0, 2)), CInt(timeOn.Substring(2, 2)), CInt(timeOn.Substring(4, 2)))
+                                If timeOff.Length = 6 Then
                                     ' The end time always uses the start date. If it falls
                                     ' earlier, as when the contact crosses midnight, it becomes
                                     ' start + 1 minute: ON 235800 with OFF 000500 gives OFF
                                     ' 23:59:00.
-                                    rec.DATAUTC_OFF = New Date(CInt(dayOn.Substring(0, 4)), CInt(dayOn.Substring(4, 2)), CInt(dayOn.Substring(6, 2)), CInt(DateQsoOff.Substring(0, 2)), CInt(DateQsoOff.Substring(2, 2)), CInt(DateQsoOff.Substring(4, 2)))
+                                    rec.DATAUTC_OFF = New Date(CInt(dayOn.Substring(0, 4)), CInt(dayOn.Substring(4, 2)), CInt(dayOn.Substring(6, 2)), CInt(timeOff.Substring(0, 2)), CInt(timeOff.Substring(2, 2)), CInt(timeOff.Substring(4, 2)))
                                     If DateDiff(DateInterval.Minute, rec.DATAUTC_ON, rec.DATAUTC_OFF) < 0 Then rec.DATAUTC_OFF = rec.DATAUTC_ON.AddMinutes(1)
                                 Else
                                     ' Without TIME_OFF the end is start + 1 minute.
@@ -447,7 +447,7 @@ Partial Public Class ServerWebHttp
                         Continue For
                     End Try
                     ErrMsgTemp = ""
-                    listaqrz.Clear()
+                    dxccMatches.Clear()
                     ' A record with a callsign and a valid date but no mode or band is dropped
                     ' without any message. Only an empty callsign is reported.
                     If rec.CALLSIGN <> "" And ImportQsoQsl And rec.MODO <> "" And rec.BANDA <> "" Then
@@ -463,26 +463,26 @@ Partial Public Class ServerWebHttp
                         rec.WPX = BBL.GetOwnCallForDxccWpx(rec.CALLSIGN).HisWPX
 
                         If rec.CODEDXCC = 0 Then
-                            listaqrz = BBL.ObjDxcc.GetDXCC_Info(rec.CALLSIGN, rec.DATAUTC_ON.Date)
+                            dxccMatches = BBL.ObjDxcc.GetDXCC_Info(rec.CALLSIGN, rec.DATAUTC_ON.Date)
                         Else
-                            listaqrz = BBL.ObjDxcc.GetDXCC_Diretto("", rec.DATAUTC_ON.Date, "", rec.CODEDXCC)
+                            dxccMatches = BBL.ObjDxcc.GetDXCC_Diretto("", rec.DATAUTC_ON.Date, "", rec.CODEDXCC)
                             ' When the given DXCC code matches nothing, the lookup falls back to
                             ' the callsign.
-                            If listaqrz.Count = 0 Then listaqrz = BBL.ObjDxcc.GetDXCC_Info(rec.CALLSIGN, rec.DATAUTC_ON.Date)
+                            If dxccMatches.Count = 0 Then dxccMatches = BBL.ObjDxcc.GetDXCC_Info(rec.CALLSIGN, rec.DATAUTC_ON.Date)
                         End If
                         ' When the lookup is ambiguous and ParCheckDxcc is set, the record is
                         ' reported and not written. Otherwise the first match is used silently.
-                        If listaqrz.Count > 1 Then
+                        If dxccMatches.Count > 1 Then
                             If ParCheckDxcc Then
-                                dxccrec = listaqrz(0)
+                                dxccrec = dxccMatches(0)
                                 ErrMsgTemp = "Country DXCC ambiguous Call = " & rec.CALLSIGN & " " & rec.DATAUTC_ON
                                 ErrorMessages.Add(ErrMsgTemp)
                                 ImportQsoQsl = False
                             Else
-                                dxccrec = listaqrz(0)
+                                dxccrec = dxccMatches(0)
                             End If
-                        ElseIf listaqrz.Count = 1 Then
-                            dxccrec = listaqrz(0)
+                        ElseIf dxccMatches.Count = 1 Then
+                            dxccrec = dxccMatches(0)
                         End If
                         ' With no match, dxccrec stays the fresh instance created above, and the
                         ' Else branch reports an invalid callsign. A rejected ambiguous record has
@@ -533,7 +533,7 @@ Partial Public Class ServerWebHttp
                             ' running otherwise. A non-empty return only adds a message: the
                             ' record is still written below, because the write does not test
                             ' ImportQsoQsl.
-                            If (ParAggiornaDaCallbook Or ParForzaAggDaCallbook) And ((Not ParSkipDupe) Or (ParSkipDupe And Not SkipDuped)) AndAlso Not String.IsNullOrWhiteSpace(adifDllCallback.GetAllReferenceOfThisCall(rec, Not ParCheckDxcc, Nothing, False, False, UsaQRZ, UsaHamQth)) Then
+                            If (ParAggiornaDaCallbook Or ParForzaAggDaCallbook) And ((Not ParSkipDupe) Or (ParSkipDupe And Not SkipDuped)) AndAlso Not String.IsNullOrWhiteSpace(awardLookup.GetAllReferenceOfThisCall(rec, Not ParCheckDxcc, Nothing, False, False, UsaQRZ, UsaHamQth)) Then
 
                                 ErrMsgTemp = "QSO imported but references need to be checked = " & rec.CALLSIGN & " " & rec.DATAUTC_ON
                                 ErrorMessages.Add(ErrMsgTemp)
@@ -587,7 +587,7 @@ Partial Public Class ServerWebHttp
                 dxccrec = New ClassDXCC.DXCC
                 ErrMsgTemp = String.Empty
             Next
-            adifDllCallback = Nothing
+            awardLookup = Nothing
 
             dxccrec = New ClassDXCC.DXCC
             objread.Close()

@@ -211,17 +211,16 @@ Partial Public Class UCbbterm
             LoadFontRxwindow()
             LoadComboBand()
             Load_MMVARI_Setting()
-            Dim pp As String = BBL.GetResource("String156") & " Rx buffer in file txt"
-            ToolTip1.SetToolTip(CheckSaverx, pp)
+            ToolTip1.SetToolTip(CheckSaverx, BBL.GetResource("String156") & " Rx buffer in file txt")
             CentraFrequenza()
             OffsetFq.Value = 0
             Rxwindow.Select()
-            Dim tt As String = "Y= qsl via Bureau" & vbCrLf
-            tt += "D= qsl direct" & vbCrLf
-            tt += "I= qsl not to send" & vbCrLf
-            tt += "N= qsl not yet sent" & vbCrLf
-            tt += "O= OQRS On-line QSL Request"
-            ToolTip1.SetToolTip(CmbQslS, tt)
+            Dim qslSentTip As String = "Y= qsl via Bureau" & vbCrLf
+            qslSentTip += "D= qsl direct" & vbCrLf
+            qslSentTip += "I= qsl not to send" & vbCrLf
+            qslSentTip += "N= qsl not yet sent" & vbCrLf
+            qslSentTip += "O= OQRS On-line QSL Request"
+            ToolTip1.SetToolTip(CmbQslS, qslSentTip)
 
             ListaCanali = New List(Of FormSubChannel)
             BtnWT.Enabled = False
@@ -531,14 +530,14 @@ Partial Public Class UCbbterm
     Private Sub Load_MMVARI_Setting()
         Try
             Dim pttline As Byte
-            Dim tt1 As String = "", tt2 As String = ""
+            Dim pttPort As String = ""
             ' An empty or missing entry reads as 0, so the port is treated as not always open and
             ' the settings after this line are still applied.
             ComAlwaysOpen = CShort(Val(LeggeFileIniBBTerm("MainConfiguration", "ComPortOpen")))
             If ComAlwaysOpen = 1 Then
-                tt1 = LeggeFileIniBBTerm("MainConfiguration", "Comport")
-                If tt1 <> "" Then
-                    MMVARI.strPTTPort = tt1
+                pttPort = LeggeFileIniBBTerm("MainConfiguration", "Comport")
+                If pttPort <> "" Then
+                    MMVARI.strPTTPort = pttPort
                 End If
             Else
                 MMVARI.strPTTPort = "NONE"

@@ -424,27 +424,27 @@ Partial Public Class UCcluster
                             DIni = True
                         ElseIf linea.EndsWith(">") And DIni = True Then
                             Dim words As MatchCollection = Regex.Matches(linea, "\S+")
-                            Dim str As New List(Of String)
+                            Dim fields As New List(Of String)
                             ' A line with fewer than four words throws here. The Catch then ends
                             ' the whole pass, so sFileP is not deleted.
                             For i As Integer = 0 To 3
-                                str.Add(words(i).Value.Trim)
+                                fields.Add(words(i).Value.Trim)
                             Next
                             Dim ini As Integer = linea.IndexOf("<"c)
-                            Dim ist As Integer = linea.IndexOf(str(3)) + str(3).Length
+                            Dim ist As Integer = linea.IndexOf(fields(3)) + fields(3).Length
                             Dim mid As String = linea.Substring(ist, ini - ist).Trim
-                            str.Add(mid)
+                            fields.Add(mid)
                             Dim last As String = Regex.Match(linea, "<(\S+)>").Groups(1).Value.Trim
-                            str.Add(last)
+                            fields.Add(last)
                             ' The fields are placed so that ElaborazioneSpot reads them back. The
                             ' bracketed text goes before "DX de ...:" as the spotter, word 1 is
                             ' the frequency and word 2 the callsign. The text between word 4 and
                             ' "<" is the note, and word 4 goes last so it is found as the time.
-                            spotter = str(0).ToString
-                            szF = str(1).ToString
-                            pNote = str(3).ToString
-                            pMode = str(4).ToString
-                            pUTC = str(5).ToString
+                            spotter = fields(0)
+                            szF = fields(1)
+                            pNote = fields(3)
+                            pMode = fields(4)
+                            pUTC = fields(5)
                             pbuffer = "DX de " & pUTC.Trim & ": "
                             ' Pads so the next field ends at column 24. For example a 7-char field
                             ' pads the prefix to 17. PadRight never truncates a longer prefix.
@@ -562,24 +562,24 @@ jump1:
                     ' to GridLogSpot. Other node types need all filters to pass and a DXCC match.
                     If CurrentNodePacket.typeN <> "CW_SKIMMER" Then
                         If FiltroBanda(Val(Frequenza)) And FiltroModo(Val(Frequenza)) Then
-                            Dim dx0 As List(Of ClassDXCC.DXCC) = BBL.ObjDxcc.GetDXCC_Info(call_, Now.Date)
-                            If dx0.Count > 0 Then
+                            Dim dxccFound As List(Of ClassDXCC.DXCC) = BBL.ObjDxcc.GetDXCC_Info(call_, Now.Date)
+                            If dxccFound.Count > 0 Then
                                 If FiltroWac(spo) Then
                                     sfreq(0) = Frequenza
                                     sfreq(1) = call_
                                     sfreq(2) = Nota
                                     sfreq(3) = Zulu
                                     sfreq(4) = spo
-                                    sfreq(5) = dx0.Item(0).COUNTRY
+                                    sfreq(5) = dxccFound.Item(0).COUNTRY
                                     LabelSpot.Text = call_
-                                    LblCountry.Text = "DXCC  :   " & dx0.Item(0).COUNTRY
+                                    LblCountry.Text = "DXCC  :   " & dxccFound.Item(0).COUNTRY
                                     LblFREQ.Text = "Freq. :   " & Frequenza & " Mhz"
                                     LblNote.Text = "Note  : " & Nota
                                     LblUTC.Text = "UTC   :   " & Zulu
-                                    Dim res2 As ClassGeo.DIST_AZIMUTH = BBL.LocatorToBearingShort(dx0.Item(0).LOCATOR, "")
-                                    LblbearingShort.Text = "QRB > " & CStr(res2.Dist) & " km - Short : " & CStr(res2.ShortAz) & "° Long : " & CStr(res2.LongAz) & "°"
-                                    sfreq(6) = res2.ShortAz & "°"
-                                    sfreq(7) = res2.LongAz & "°"
+                                    Dim bearing As ClassGeo.DIST_AZIMUTH = BBL.LocatorToBearingShort(dxccFound.Item(0).LOCATOR, "")
+                                    LblbearingShort.Text = "QRB > " & CStr(bearing.Dist) & " km - Short : " & CStr(bearing.ShortAz) & "° Long : " & CStr(bearing.LongAz) & "°"
+                                    sfreq(6) = bearing.ShortAz & "°"
+                                    sfreq(7) = bearing.LongAz & "°"
                                     sfreq(8) = FreqToBandShow(Val(Frequenza))
                                     ' The new row's index is the count read before Rows.Add.
                                     Dim cRow As Integer = GridLogSpot.RowCount
@@ -587,40 +587,40 @@ jump1:
                                         .Rows.Add()
                                         .Rows(cRow).Cells("coldate").Value = Now
                                         .Rows(cRow).Cells("colfreq").Value = Frequenza
-                                        .Rows(cRow).Cells("coldxcc").Value = dx0.Item(0).CODEDXCC.ToString
+                                        .Rows(cRow).Cells("coldxcc").Value = dxccFound.Item(0).CODEDXCC.ToString
                                         .Rows(cRow).Cells("colprefix").Value = call_
-                                        UpdateStandings(dx0.Item(0).CODEDXCC, Frequenza)
-                                        UpdateGridSpot(sfreq, dx0.Item(0), "DX de" & tmp(it))
+                                        UpdateStandings(dxccFound.Item(0).CODEDXCC, Frequenza)
+                                        UpdateGridSpot(sfreq, dxccFound.Item(0), "DX de" & tmp(it))
                                     End With
-                                    res2 = Nothing
+                                    bearing = Nothing
                                 End If
-                                dx0 = Nothing
+                                dxccFound = Nothing
                             End If
                         End If
                     Else
-                        Dim dx0 As List(Of ClassDXCC.DXCC) = BBL.ObjDxcc.GetDXCC_Info(call_, Now.Date)
-                        If dx0.Count > 0 Then
+                        Dim dxccFound As List(Of ClassDXCC.DXCC) = BBL.ObjDxcc.GetDXCC_Info(call_, Now.Date)
+                        If dxccFound.Count > 0 Then
                             sfreq(0) = Frequenza
                             sfreq(1) = call_
                             sfreq(2) = Nota
                             sfreq(3) = Zulu
                             sfreq(4) = spo
-                            sfreq(5) = dx0.Item(0).COUNTRY
+                            sfreq(5) = dxccFound.Item(0).COUNTRY
                             LabelSpot.Text = call_
-                            LblCountry.Text = "DXCC  :   " & dx0.Item(0).COUNTRY
+                            LblCountry.Text = "DXCC  :   " & dxccFound.Item(0).COUNTRY
                             LblFREQ.Text = "Freq. :   " & Frequenza & " Mhz"
                             LblNote.Text = "Note  :   " & Nota
                             LblUTC.Text = "UTC   :   " & Zulu
-                            Dim res2 As ClassGeo.DIST_AZIMUTH = BBL.LocatorToBearingShort(dx0.Item(0).LOCATOR, "")
-                            LblbearingShort.Text = "QRB > " & CStr(res2.Dist) & " km - Short : " & CStr(res2.ShortAz) & "° Long : " & CStr(res2.LongAz) & "°"
-                            sfreq(6) = res2.ShortAz & "°"
-                            sfreq(7) = res2.LongAz & "°"
+                            Dim bearing As ClassGeo.DIST_AZIMUTH = BBL.LocatorToBearingShort(dxccFound.Item(0).LOCATOR, "")
+                            LblbearingShort.Text = "QRB > " & CStr(bearing.Dist) & " km - Short : " & CStr(bearing.ShortAz) & "° Long : " & CStr(bearing.LongAz) & "°"
+                            sfreq(6) = bearing.ShortAz & "°"
+                            sfreq(7) = bearing.LongAz & "°"
                             sfreq(8) = FreqToBandShow(Val(Frequenza))
-                            res2 = Nothing
-                            UpdateStandings(dx0.Item(0).CODEDXCC, Frequenza)
-                            UpdateGridSpot(sfreq, dx0.Item(0), "DX de" & tmp(it))
+                            bearing = Nothing
+                            UpdateStandings(dxccFound.Item(0).CODEDXCC, Frequenza)
+                            UpdateGridSpot(sfreq, dxccFound.Item(0), "DX de" & tmp(it))
                         End If
-                        dx0 = Nothing
+                        dxccFound = Nothing
                     End If
 
                 End If

@@ -9,8 +9,8 @@ Partial Public Class UCcluster
         Try
             ' The saved value is one "1"/"0" flag per item, separated by ";", in the order bands,
             ' continents, modes, matching what SalvaConfig writes.
-            Dim tmp As String = LeggeFileIniBBLogger("ClusterConfiguration", "LastFilterUsed")
-            Dim App() As String = tmp.Split(";")
+            Dim filterFlags As String = LeggeFileIniBBLogger("ClusterConfiguration", "LastFilterUsed")
+            Dim App() As String = filterFlags.Split(";")
 
             ' Items 0 to 29 are bands, 30 to 36 continents and 37 to 40 modes, so reordering or
             ' adding list items shifts every later flag.
@@ -89,8 +89,7 @@ Partial Public Class UCcluster
                 GridSeekcalls.RowCount = 20
                 ' SalvaConfig writes one entry per grid row, each followed by ";", so 20 rows come
                 ' back as 21 segments, the last one empty.
-                Dim tm As String = LeggeFileIniBBLogger("ClusterConfiguration", "Seekcallsigns").ToString
-                Dim Seg() As String = tm.Split(";")
+                Dim Seg() As String = LeggeFileIniBBLogger("ClusterConfiguration", "Seekcallsigns").Split(";")
                 If Seg.Length >= 11 Then
                     For I As Int16 = 0 To 19
                         GridSeekcalls.Rows(I).Cells(0).Value = If(I < Seg.Length, Seg(I), "")
@@ -108,8 +107,7 @@ Partial Public Class UCcluster
             Try
                 ' The comment list uses the same 20-row layout as the callsign list.
                 GridSeekcomment.RowCount = 20
-                Dim Tmo As String = LeggeFileIniBBLogger("ClusterConfiguration", "Seekcomment").ToString
-                Dim segmen() As String = Tmo.Split(";")
+                Dim segmen() As String = LeggeFileIniBBLogger("ClusterConfiguration", "Seekcomment").Split(";")
                 If segmen.Length >= 11 Then
                     For S As Int16 = 0 To 19
                         GridSeekcomment.Rows(S).Cells(0).Value = If(S < segmen.Length, segmen(S), "")
@@ -161,12 +159,12 @@ Partial Public Class UCcluster
             FlowBands.Refresh()
             ' The saved band is matched against button text. If that band is no longer checked, no
             ' button is highlighted and varTextBand keeps its earlier value.
-            Dim Test1 As String = LeggeFileIniBBLogger("ClusterConfiguration", "LastBandShow")
+            Dim lastBandShown As String = LeggeFileIniBBLogger("ClusterConfiguration", "LastBandShow")
             ' Handlers are attached only here, after all buttons exist, so each button gets
             ' exactly one per rebuild.
             For Each aButton As Button In FlowBands.Controls
                 AddHandler aButton.Click, AddressOf ButtonBandsClick
-                If Test1 = aButton.Text Then
+                If lastBandShown = aButton.Text Then
                     aButton.Font = New Font("Tahoma", 8, System.Drawing.FontStyle.Bold)
                     aButton.ForeColor = Color.Red
                     varTextBand = aButton.Text
@@ -281,18 +279,18 @@ Partial Public Class UCcluster
             ' as "1;0;1;...;". Every flag ends with ";".
             ScriviFileIniBBlogger("ClusterConfiguration", "AutoClearNumber", numAutoClear)
             'BAND FILTER
-            Dim tmp As String = String.Empty
+            Dim filterFlags As String = String.Empty
 
             For I As Int16 = 0 To CheckBandFilter.Items.Count - 1
-                tmp &= IIf(CheckBandFilter.GetItemChecked(I) = True, "1", "0") & ";"
+                filterFlags &= IIf(CheckBandFilter.GetItemChecked(I) = True, "1", "0") & ";"
             Next
             For I As Int16 = 0 To CheckWacFilter.Items.Count - 1
-                tmp &= IIf(CheckWacFilter.GetItemChecked(I) = True, "1", "0") & ";"
+                filterFlags &= IIf(CheckWacFilter.GetItemChecked(I) = True, "1", "0") & ";"
             Next
             For I As Int16 = 0 To CheckModeFilter.Items.Count - 1
-                tmp &= IIf(CheckModeFilter.GetItemChecked(I) = True, "1", "0") & ";"
+                filterFlags &= IIf(CheckModeFilter.GetItemChecked(I) = True, "1", "0") & ";"
             Next
-            ScriviFileIniBBlogger("ClusterConfiguration", "LastFilterUsed", tmp)
+            ScriviFileIniBBlogger("ClusterConfiguration", "LastFilterUsed", filterFlags)
 
             ' If neither option is checked, Radioenable keeps its previous value.
             If OptRadio.Checked = True Then
@@ -316,18 +314,18 @@ Partial Public Class UCcluster
             ScriviFileIniBBlogger("MainConfiguration", "SplitterCluster", SplitContainer1.SplitterDistance)
 
             'salva larghezza colonne
-            Dim tmx As String = String.Empty
+            Dim columnWidths As String = String.Empty
             ' Widths are written in column index order with a trailing ";", for example
             ' "50;80;120;".
             For I As Int16 = 0 To Gridspot.ColumnCount - 1
-                tmx &= Gridspot.Columns(I).Width & ";"
+                columnWidths &= Gridspot.Columns(I).Width & ";"
             Next
-            ScriviFileIniBBlogger("MainConfiguration", "ClusterWidthColumns", tmx)
-            tmx = ""
+            ScriviFileIniBBlogger("MainConfiguration", "ClusterWidthColumns", columnWidths)
+            columnWidths = ""
             For I As Integer = 0 To ListDIR.Columns.Count - 1
-                tmx &= ListDIR.Columns(I).Width & ";"
+                columnWidths &= ListDIR.Columns(I).Width & ";"
             Next
-            ScriviFileIniBBlogger("ClusterConfiguration", "ClusterListDir", tmx)
+            ScriviFileIniBBlogger("ClusterConfiguration", "ClusterListDir", columnWidths)
         Catch ex As Exception
 
         End Try
@@ -441,16 +439,16 @@ Partial Public Class UCcluster
         F.Dispose()
         GetAllPacketNode()
 
-        Dim F1 As New FormWaiting
-        F1.Show()
+        Dim waitForm As New FormWaiting
+        waitForm.Show()
         ' There are five one-second sleeps, about 5 s in total. DoEvents keeps the window and the
         ' waiting form painting between them.
         For I As Integer = 1 To 5
             Application.DoEvents()
             Threading.Thread.Sleep(1000)
         Next
-        F1.Close()
-        F1.Dispose()
+        waitForm.Close()
+        waitForm.Dispose()
         GetAllPacketNode()
     End Sub
 

@@ -90,7 +90,7 @@ Public Class FormAutoDownload
 
                             If iDB > iAB Then
                                 df.IsUpgrade = True
-                                df.fileName = "File BBLogger <" & CLng(iDB) & "> " & BBLupgrade.GetResource("StringFileavl") & " : " & nomeFile
+                                df.fileName = "File BBLogger <" & iDB & "> " & BBLupgrade.GetResource("StringFileavl") & " : " & nomeFile
                             End If
                         Else
                             df.IsUpgrade = True
@@ -192,7 +192,7 @@ Public Class FormAutoDownload
 
         If ReteDisponibile() Then
             Dim dataList, DataFile As String
-            dataList = BBLupgrade.UploadInfo()
+            dataList = BBLupgrade.DownloadInfo()
 
             Dim s As Int16
             Dim datalistArray() As String

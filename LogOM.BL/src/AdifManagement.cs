@@ -717,15 +717,15 @@ namespace LogOM.BL
         /// <returns></returns>
         private string AddHeaderElement(string header, List<string> element)
         {
-            string temp;
+            string elementValue;
             try
             {
                 // List items are joined with ';' and any tag characters are removed. The tag is
                 // written even when the list is empty, with length 0.
-                temp = Functions.ListToString(element, ';');
-                temp = temp.Trim().Replace(Constants.ADIFV_SEP_CHAR, string.Empty).Replace(Constants.ADIF_SEP_CHAR_CLOSE, string.Empty);
-                return Constants.ADIFV_SEP_TAG + header.ToUpper().Trim() + Constants.ADIFV_SEPARATOR + temp.Length.ToString() +
-                       Constants.ADIF_SEP_CHAR_CLOSE + temp + Constants.ADIFV_RECORD_SEPARATOR;
+                elementValue = Functions.ListToString(element, ';');
+                elementValue = elementValue.Trim().Replace(Constants.ADIFV_SEP_CHAR, string.Empty).Replace(Constants.ADIF_SEP_CHAR_CLOSE, string.Empty);
+                return Constants.ADIFV_SEP_TAG + header.ToUpper().Trim() + Constants.ADIFV_SEPARATOR + elementValue.Length.ToString() +
+                       Constants.ADIF_SEP_CHAR_CLOSE + elementValue + Constants.ADIFV_RECORD_SEPARATOR;
             }
             catch
             {
@@ -828,7 +828,7 @@ namespace LogOM.BL
         /// <returns></returns>
         private string AddHeaderCreditSubmitted(string header, string element)
         {
-            List<string> temp;
+            List<string> awardCodes;
             Award award;
             try
             {
@@ -839,19 +839,19 @@ namespace LogOM.BL
 
                 string etrimmed = element.Trim().ToUpper();
                 List<string> awards = etrimmed.Split(',').ToList();
-                temp = new List<string>();
+                awardCodes = new List<string>();
 
                 foreach (var currentAward in awards)
                 {
                     award = Storage.Storage.AwardsList.GetByAwardCode(currentAward);
-                    if ((award.Valid) && (!temp.Contains(award.AwardCode.ToUpper().Trim())))
+                    if ((award.Valid) && (!awardCodes.Contains(award.AwardCode.ToUpper().Trim())))
                     {
-                        temp.Add(award.AwardCode.ToUpper().Trim());
+                        awardCodes.Add(award.AwardCode.ToUpper().Trim());
                     }
                 }
 
                 element = string.Empty;
-                foreach (string tempAward in temp)
+                foreach (string tempAward in awardCodes)
                 {
                     if (element.Length > 0)
                     {
@@ -2347,18 +2347,18 @@ namespace LogOM.BL
                 }
 
                 string stringTemp = Awards.Trim().ToUpper();
-                List<string> a = stringTemp.Split(';').ToList();
-                List<string> b = new List<string>();
+                List<string> splitCodes = stringTemp.Split(';').ToList();
+                List<string> awardCodes = new List<string>();
 
-                foreach (var item in a)
+                foreach (var item in splitCodes)
                 {
                     if (!string.IsNullOrEmpty(item))
                     {
-                        b.Add(item);
+                        awardCodes.Add(item);
                     }
                 }
 
-                return b;
+                return awardCodes;
             }
             catch
             {

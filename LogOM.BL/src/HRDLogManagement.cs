@@ -628,9 +628,9 @@ namespace LogOM.BL
             }
 
             string BandName = string.Empty;
-            BandPlanEmissionTypeEnum emissionType = 0;
+            BandPlanEmissionTypeEnum emissionType = BandPlanEmissionTypeEnum.UNDEFINED;
             BandPlanModulationTypeEnum modulationType;
-            modulationType = 0;
+            modulationType = BandPlanModulationTypeEnum.UNDEFINED;
             // A frequency outside the band plan presumably leaves the band empty and the emission
             // type 0. The default branch below then marks everything unworked.
             LogOM.Storage.Storage.TheBandPlan.GetBandFullInfo(newItem.Frequency, out BandName, out modulationType, out emissionType);
@@ -736,11 +736,11 @@ namespace LogOM.BL
                   newItem.Locator = MaidenheadLocator.LatLongToLocator(MaidenheadLocator.ObtainCoordinatesFromCountry(LogOM.Storage.Storage.TheCountries.GetByCountryName(newItem.Country)));
                 }
 
-                double TempBear = MaidenheadLocator.Azimuth(LogOM.Storage.Storage.TheUserConfiguration.My_gridsquare, newItem.Locator);
+                double azimuth = MaidenheadLocator.Azimuth(LogOM.Storage.Storage.TheUserConfiguration.My_gridsquare, newItem.Locator);
                 // The integer casts truncate, so 45.9° becomes 45. The long path comes from the
                 // short-path azimuth.
-                newItem.BearingShortPath = (int)TempBear;
-                newItem.BearingLongPath = (int)MaidenheadLocator.ReverseAzimuth(TempBear);
+                newItem.BearingShortPath = (int)azimuth;
+                newItem.BearingLongPath = (int)MaidenheadLocator.ReverseAzimuth(azimuth);
               }
               catch
               {

@@ -245,17 +245,17 @@ namespace LogOM.BL
             }
         }
 
-        public Image MergeImage(Image image, Image image2)
+        public Image MergeImage(Image image, Image overlayImage)
         {
             try
             {
                 var mergeImage = new Bitmap(image);
 
-                var clusterImage = RedrawImage(image2, image.Size);
+                var resizedOverlay = RedrawImage(overlayImage, image.Size);
 
                 using (Graphics imageGraphics = Graphics.FromImage(mergeImage))
                 {
-                    imageGraphics.DrawImage(clusterImage, 0, 0);
+                    imageGraphics.DrawImage(resizedOverlay, 0, 0);
                 }
                 return mergeImage;
             }
@@ -998,8 +998,6 @@ namespace LogOM.BL
                     return originalImage;
                 }
 
-                var changed = originalImage;
-
                 // The clone is edited, so the caller's image keeps its original alpha.
                 var processedImage = (Bitmap)originalImage.Clone();
 
@@ -1045,9 +1043,8 @@ namespace LogOM.BL
                 Marshal.Copy(bmpBytes, 0, scan0, bytes);
 
                 processedImage.UnlockBits(bmpData);
-                changed = processedImage;
 
-                return changed;
+                return processedImage;
             }
             catch (Exception exp)
             {
