@@ -1242,6 +1242,11 @@ Partial Public Class ServerWebHttp
 
 #Region "Funzioni di invio di QSL e Lettura e scrittura dati modificabili nel form Stampa QSL"
                 Case "/send-qsl"
+                    If Not IsSessionValid(request) Then
+                        response.StatusCode = 401
+                        WriteResponse(response, "{""error"":""Unauthorized""}", "application/json")
+                        Return
+                    End If
                     'post
                     If request.HttpMethod = "POST" Then
                         Try
