@@ -83,7 +83,7 @@ Public Class UCapplied
 
     Private Sub LinkLabel1_LinkClicked_1(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         Try
-            Dim sUrl As String = "https://lotw.arrl.org/lotwuser/default?login=" & VistaLogOM.LOTWUSER & "&password=" & VistaLogOM.LOTWPSW
+            Dim sUrl As String = "https://lotw.arrl.org/lotwuser/default?login=" & Uri.EscapeDataString(VistaLogOM.LOTWUSER) & "&password=" & Uri.EscapeDataString(VistaLogOM.LOTWPSW)
             Process.Start(sUrl)
         Catch ex As Exception
         End Try
