@@ -65,6 +65,7 @@ Partial Public Class ServerWebHttp
             ModuleGlobal.ScriviFileIniBBlogger("ImportAdif", "AggiornaDaCallBookForza", forceUpdate.ToString())
             ModuleGlobal.ScriviFileIniBBlogger("ImportAdif", "NonAggiornareDupe", skipExisting.ToString())
             ModuleGlobal.ScriviFileIniBBlogger("ImportAdif", "MinutiDupe", doubleMinutes.ToString())
+            ModuleGlobal.ScriviFileIniBBlogger("ImportAdif", "CheckDxcc", checkDxcc.ToString())
         Catch ex As Exception
         End Try
     End Sub

@@ -173,7 +173,8 @@ Partial Public Class ServerWebHttp
                         {"updateMissing", GetBooleanSetting("AggiornaDaCallBook", False)},
                         {"forceUpdate", GetBooleanSetting("AggiornaDaCallBookForza", False)},
                         {"skipExisting", GetBooleanSetting("NonAggiornareDupe", False)},
-                        {"doubleMinutes", GetIntegerSetting("MinutiDupe", 0)}
+                        {"doubleMinutes", GetIntegerSetting("MinutiDupe", 0)},
+                        {"checkDxcc", GetBooleanSetting("CheckDxcc", False)}
                     }
 
                         Dim json As String = JsonConvert.SerializeObject(settings)

@@ -46,12 +46,38 @@ Partial Public Class QsoTests
         End Using
     End Function
 
+    ' The login page's steps: the challenge, then the hash of challenge and password.
+    Private Shared Function Entra(ByVal base As String) As CookieContainer
+        Dim cookies As New CookieContainer()
+        Dim sfida = Chiedi(base & "/login", cookies).Item2
+        Dim campo = Function(n As String) RegularExpressions.Regex.Match(sfida, """" & n & """:""([^""]*)""").Groups(1).Value
+        Dim hash As String
+        Using sha = Global.System.Security.Cryptography.SHA256.Create()
+            hash = String.Concat(sha.ComputeHash(Encoding.UTF8.GetBytes(campo("challenge") & "webpass")).Select(Function(x) x.ToString("x2")))
+        End Using
+        Assert.Equal(200, Chiedi(base & "/verify", cookies, "POST", "{""clientId"":""" & campo("clientId") & """,""user"":""IZ0TST"",""hash"":""" & hash & """}").Item1)
+        Return cookies
+    End Function
+
     <Fact>
     Public Sub WebServerRefusesToSendQslMailWithoutLogin()
         Using l As New LogAperto()
             ConServerWeb(Sub(base)
                              Dim qsl = "{""id"":""1"",""email"":""k1abc@example.org""}"
                              Assert.Equal(401, Chiedi(base & "/send-qsl", New CookieContainer(), "POST", qsl).Item1)
+                         End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WebImportsDxccCheckIsReadBackWithItsOtherSettings()
+        Using l As New LogAperto()
+            ConServerWeb(Sub(base)
+                             Dim cookies = Entra(base)
+                             Dim corpo = String.Join(vbCrLf, {"--b", "Content-Disposition: form-data; name=""checkDxcc""", "", "true",
+                                                              "--b", "Content-Disposition: form-data; name=""adifFile""; filename=""log.adi""", "Content-Type: text/plain", "", "<EOH>", "--b--", ""})
+                             Assert.Equal(200, Chiedi(base & "/import-adif", cookies, "POST", corpo, "multipart/form-data; boundary=b").Item1)
+                             Assert.Contains("""checkDxcc"":true", Chiedi(base & "/import-adif-settings", cookies).Item2)
                          End Sub)
         End Using
     End Sub
