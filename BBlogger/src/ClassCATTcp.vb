@@ -65,9 +65,11 @@ Public Class ClassCATTcp
             Dim bytes As Byte() = New Byte(1024) {}
             While isClientConnected AndAlso Not token.IsCancellationRequested
                 ' Polling DataAvailable with a 10 ms sleep keeps the loop checking the token; a
-                ' blocking Read would not notice cancellation.
-                If stream.DataAvailable Then
+                ' blocking Read would not notice cancellation. A socket that polls readable with
+                ' no data was closed by the server: its Read returns 0 and ends the loop.
+                If stream.DataAvailable OrElse client.Client.Poll(0, SelectMode.SelectRead) Then
                     Dim bytesRead As Integer = stream.Read(bytes, 0, bytes.Length)
+                    If bytesRead = 0 Then Exit While
                     If bytesRead > 0 Then
                         Dim receivedData As String = System.Text.Encoding.ASCII.GetString(bytes, 0, bytesRead)
                         RaiseEvent MessageReceived(receivedData)
