@@ -85,6 +85,7 @@ Partial Public Class FormEtichette
                         .LblVia.Visible = False
                         .LblData1.Text = CDate(GridQsl.Rows(row).Cells("datautc").Value).ToString("dd-MM-yy")
                         .LblUtc1.Text = CDate(GridQsl.Rows(row).Cells("datautc").Value).ToString("HH:mm")
+                        .LblUtc1.Tag = Idqso
                         .lblModo1.Text = GridQsl.Rows(row).Cells("modo").Value
                         .LblBand1.Text = GridQsl.Rows(row).Cells("banda").Value
                         .Lblrst1.Text = GridQsl.Rows(row).Cells("rst").Value
@@ -236,6 +237,7 @@ Partial Public Class FormEtichette
 
                         .LblData1.Text = CDate(GridQsl.Rows(cnt).Cells("datautc").Value).ToString("dd-MM-yy")
                         .LblUtc1.Text = CDate(GridQsl.Rows(cnt).Cells("datautc").Value).ToString("HH:mm")
+                        .LblUtc1.Tag = Idqso
                         .lblModo1.Text = GridQsl.Rows(cnt).Cells("modo").Value
                         .LblBand1.Text = GridQsl.Rows(cnt).Cells("banda").Value
                         .Lblrst1.Text = GridQsl.Rows(cnt).Cells("rst").Value

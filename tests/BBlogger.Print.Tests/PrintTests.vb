@@ -152,7 +152,7 @@ Public Class PrintTests
     End Sub
 
     <Fact>
-    Public Sub EconomyLabelSheetOfAnSwlLogHoldsALabelForEachSelectedQso()
+    Public Sub EconomyLabelSheetOfAnSwlLogHoldsALabelForEachSelectedQsoAndMarksItsQslSent()
         Dim vista As ClassBBlogger.VISTALOG = bbl.GetMyVistaData("TESTLOG")
         vista.TIPOLOG = ClassBBlogger.TipoLOG.SWL
         Globale.GetField("VistaLogOM").SetValue(Nothing, vista)
@@ -173,6 +173,45 @@ Public Class PrintTests
         Dim foglio As ClassLabelcustom = Assert.IsType(Of ClassLabelcustom)(anteprima)
         Assert.Equal(3, foglio.Etichette.Count)
         Assert.True(pixelPagina > 20)
+        ' the three labels fill the whole sheet, so economy keeps all three QSOs ticked and marks them sent
+        For Each id As Integer In ids
+            Assert.Equal("Y", bbl.GetDataQSo(id).QSLs)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub EconomyLabelSheetWithAListenerRequestConfirmsTheListener()
+        ' a listener asks for a card of a QSO whose own card is already sent
+        Dim q As New ClassBBlogger.QSOLOG
+        bbl.ClearQSO(q, bbl.GetMyVistaData("TESTLOG"))
+        q.CALLSIGN = "G4AAA" : q.DATAUTC_ON = Date.Parse("2024-05-04 09:00") : q.DATAUTC_OFF = q.DATAUTC_ON.AddMinutes(1)
+        q.BANDA = "20M" : q.MODO = "CW" : q.RSTs = "599" : q.RSTr = "599" : q.QSLs = "Y" : q.QSLr = "N"
+        Assert.Equal(ClassBBlogger.SqlState.ExecSqlOK, bbl.WriteNewQso(q, False, False))
+        q.QSL_MANAGER = "ONL4321"
+        bbl.WriteIntoQSLbuffer(q, ClassBBlogger.TipoOM.SWL)
+        Risponditore.Start()
+        Using f As New FormEtichette()
+            f.Show()
+            Dim grid As DataGridView = Parte(Of DataGridView)(f, "GridQsl")
+            Attendi(Function() grid.RowCount = 4)
+            Parte(Of ToolStripButton)(f, "BtnSelAll").PerformClick()
+            Attendi(Function() Parte(Of ToolStripLabel)(f, "LblQsoSelected").Text.EndsWith(": 4"))
+            Parte(Of TabControl)(f, "TabControl1").SelectedIndex = 1
+            ' one sheet of three labels: DL1ABC's two QSOs, F5XYZ and the listener
+            Parte(Of NumericUpDown)(f, "NumCols").Value = 1
+            Parte(Of NumericUpDown)(f, "NumRows").Value = 3
+            Parte(Of CheckBox)(f, "CheckMulticall").Checked = True
+            Parte(Of CheckBox)(f, "CheckEconomy").Checked = True
+            Parte(Of Button)(f, "Btnprint").PerformClick()
+        End Using
+        Assert.Equal(3, Assert.IsType(Of ClassLabelcustom)(anteprima).Etichette.Count)
+        ' the printed listener card leaves the buffer
+        Using c As New SqliteConnection("Data Source=" & Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb"))
+            c.Open()
+            Using k As New SqliteCommand("SELECT COUNT(*) FROM qslbuffer WHERE swl='ONL4321'", c)
+                Assert.Equal(0L, CLng(k.ExecuteScalar()))
+            End Using
+        End Using
     End Sub
 
     <Fact>
