@@ -78,13 +78,9 @@ namespace LogOM.BE
 				                // Found the band so we find the mode 
 				                foreach(Mode itemMode in item.TheModes)
 				                {
-					                // The mode's WorkedStatus is replaced with the band's own
-					                // object, not a copy. From here on the mode and the band share
-					                // one status, so the merges below write into both at once.
 					                if(itemMode.RadioModeName == newMode)
 					                {
 						                // Merge in whatever status we have for this mode. 
-						                itemMode.WorkedStatus = item.WorkedStatus;
 	
                                         // A mode can be phone, CW and digital at the same time,
                                         // and each true flag merges into its own category.
@@ -116,8 +112,7 @@ namespace LogOM.BE
 				                Mode createMode = new Mode(newMode);
 
                                 // A newly created mode keeps the status object made by its own
-                                // constructor, so unlike an existing mode it does not share the
-                                // band's status.
+                                // constructor and does not share the band's status.
                                 if (createMode.IsPhone)
                                 {
                                     MergeStatus(qslRcvd, eqslRcvd, lotwRcvd, qslSent, eqslSent, lotwSent, qslSubmissionStatus, createMode.WorkedStatus.Phone);
@@ -191,9 +186,6 @@ namespace LogOM.BE
 				
 				    Mode newMode2 = new Mode();
 				    newMode2.RadioModeName = newMode;
-				    // As with existing modes, the new mode shares the band's status object, so
-				    // updating one also updates the other.
-				    newMode2.WorkedStatus = newBand2.WorkedStatus;
 					
                     if (newMode2.IsPhone)
                     {

@@ -1,0 +1,23 @@
+using LogOM.BE;
+using Xunit;
+
+namespace LogOM.BE.Tests
+{
+    public class StatisticsTests
+    {
+        [Fact]
+        public void CountryModeKeepsItsOwnStatusOnASharedBand()
+        {
+            var countries = new Countries();
+            countries.CountryList.Add(new Country { CountryName = "Italy", Dxcc = "248" });
+            var stats = new CountryStatistics(countries);
+            stats.AddCountryBand("20m", "CW", "Y", "", "", "", "", "", "248", SubmissionStatusEnum.None, countries);
+            stats.AddCountryBand("20m", "SSB", "N", "", "", "", "", "", "248", SubmissionStatusEnum.None, countries);
+            stats.AddCountryBand("20m", "SSB", "N", "", "", "", "", "", "248", SubmissionStatusEnum.None, countries);
+            Band band = stats.GetCountryByDxcc("248").GetBand("20m");
+            Assert.Equal(ReceivedStatusEnum.Unworked, band.GetMode("SSB").WorkedStatus.Cw.QslRcvdStatus);
+            Assert.Equal(ReceivedStatusEnum.Worked, band.GetMode("SSB").WorkedStatus.Phone.QslRcvdStatus);
+            Assert.Equal(ReceivedStatusEnum.Confirmed, band.WorkedStatus.Cw.QslRcvdStatus);
+        }
+    }
+}
