@@ -65,9 +65,6 @@ namespace LogOM.BE
               {
                 if (m.RadioModeName == newMode)
                 {
-                  // The mode takes the band's status object before it is updated, then merges it
-                  // back into the band.
-                  m.WorkedStatus = band.WorkedStatus;
                   if (m.IsPhone)
                     SetStatus(qslRcvd, qslSent, submissionStatus, m.WorkedStatus.Phone);
                   if (m.IsCW)

@@ -19,5 +19,20 @@ namespace LogOM.BE.Tests
             Assert.Equal(ReceivedStatusEnum.Worked, band.GetMode("SSB").WorkedStatus.Phone.QslRcvdStatus);
             Assert.Equal(ReceivedStatusEnum.Confirmed, band.WorkedStatus.Cw.QslRcvdStatus);
         }
+
+        [Fact]
+        public void IotaModeKeepsItsOwnStatusOnASharedBand()
+        {
+            var iotaDb = new IotaDatabase();
+            iotaDb.Groups.Add(new IotaGroup { GrpRef = "EU-025" });
+            var stats = new IotaStatistics(iotaDb);
+            stats.AddIotaBand("20m", "CW", "Y", "", "EU-025", "", SubmissionStatusEnum.None, iotaDb);
+            stats.AddIotaBand("20m", "SSB", "", "", "EU-025", "", SubmissionStatusEnum.None, iotaDb);
+            stats.AddIotaBand("20m", "SSB", "", "", "EU-025", "", SubmissionStatusEnum.None, iotaDb);
+            Band band = stats.GetIotaStatistic("EU-025").GetBand("20m");
+            Assert.Equal(ReceivedStatusEnum.Unworked, band.GetMode("SSB").WorkedStatus.Cw.QslRcvdStatus);
+            Assert.Equal(ReceivedStatusEnum.Worked, band.GetMode("SSB").WorkedStatus.Phone.QslRcvdStatus);
+            Assert.Equal(ReceivedStatusEnum.Verified, band.WorkedStatus.Cw.QslRcvdStatus);
+        }
     }
 }
