@@ -236,10 +236,6 @@ namespace LogOM.BE
                                 {
                                     if (modex.RadioModeName == newMode)
                                     {
-                                        // The mode gets the band's WorkedStatus object itself, not
-                                        // a copy, so SetStatus below changes the band's status
-                                        // directly.
-                                        modex.WorkedStatus = band.WorkedStatus;
                                         if (modex.IsPhone)
                                         {
                                             // A mode can count in more than one category; each

@@ -34,5 +34,20 @@ namespace LogOM.BE.Tests
             Assert.Equal(ReceivedStatusEnum.Worked, band.GetMode("SSB").WorkedStatus.Phone.QslRcvdStatus);
             Assert.Equal(ReceivedStatusEnum.Verified, band.WorkedStatus.Cw.QslRcvdStatus);
         }
+
+        [Fact]
+        public void SotaModeKeepsItsOwnStatusOnASharedBand()
+        {
+            var sotaDb = new SotaDatabase();
+            sotaDb.Add(new Summit { SummitCode = "I/LO-001" });
+            var stats = new SotaStatistics(sotaDb);
+            stats.AddSotaBand("20m", "CW", "Y", "", "I/LO-001", "", SubmissionStatusEnum.None, sotaDb, SotaStatEnum.Chaser);
+            stats.AddSotaBand("20m", "SSB", "", "", "I/LO-001", "", SubmissionStatusEnum.None, sotaDb, SotaStatEnum.Chaser);
+            stats.AddSotaBand("20m", "SSB", "", "", "I/LO-001", "", SubmissionStatusEnum.None, sotaDb, SotaStatEnum.Chaser);
+            Band band = stats.GetSotaStatistic("I/LO-001").GetBand("20m");
+            Assert.Equal(ReceivedStatusEnum.Unworked, band.GetMode("SSB").WorkedStatus.Cw.QslRcvdStatus);
+            Assert.Equal(ReceivedStatusEnum.Worked, band.GetMode("SSB").WorkedStatus.Phone.QslRcvdStatus);
+            Assert.Equal(ReceivedStatusEnum.Verified, band.WorkedStatus.Cw.QslRcvdStatus);
+        }
     }
 }
