@@ -57,12 +57,14 @@ namespace LogOM.BE
         { }
 
         /// <summary>
-        /// Shallow copy: the clone shares the same WkMacros list, so editing macros on one changes
-        /// the other.
+        /// The clone gets its own copy of the WkMacros list, so editing macros on one leaves the
+        /// other alone.
         /// </summary>
         public object Clone()
         {
-            return this.MemberwiseClone();
+            WinKeyerConfiguration cloned = (WinKeyerConfiguration)this.MemberwiseClone();
+            cloned.wkMacros = this.wkMacros == null ? null : new List<string>(this.wkMacros);
+            return cloned;
         }
 
         /// <summary>
