@@ -470,9 +470,9 @@ namespace LogOM.BL
                             dtp = DateTime.MinValue;
                             if (DateTime.TryParseExact(Values[4].Trim(), "HHmm", CultureInfo.InvariantCulture, DateTimeStyles.None, out dtp))
                             {
-                                // A trailing zero is appended to the six-digit time. For example,
-                                // "1432" becomes "143200" and then "1432000".
-                                Time = dtp.ToString("HHmmss") + "0";
+                                // The time is read to six digits. For example, "1432" becomes
+                                // "143200".
+                                Time = dtp.ToString("HHmmss");
                             }
                             // A field that is already a known band name is kept as it is.
                             // Otherwise it is read as a value in MHz and mapped through the band
@@ -521,9 +521,10 @@ namespace LogOM.BL
                             Descr = Values[9].ToString().ToUpper().Trim();
                         }
 
-                        // The imported reference in field 7 is matched against STATION_CALLSIGN,
-                        // and field 1 is matched against CALL. The two time conditions bracket the
-                        // contact at minus and plus thirty minutes.
+                        // The other call in field 7 is matched against CALL, and the own call in
+                        // field 1 against STATION_CALLSIGN. The two time conditions bracket the
+                        // contact at minus and plus thirty minutes, date and time joined on both
+                        // sides as the database joins them.
                         QueryParameters queryParameters = new QueryParameters()
                         {
                             new QueryParameter()
@@ -531,24 +532,24 @@ namespace LogOM.BL
                                 TableColumn = "CALL",
                                 ParamName = "@C",
                                 ParamOperator = "=",
-                                ParamValue = Call
+                                ParamValue = Ref
                             },
                             new QueryParameter()
                             {
                                 TableColumn = "STATION_CALLSIGN",
                                 ParamName = "@SC",
                                 ParamOperator = "like",
-                                ParamValue = Ref
+                                ParamValue = Call
                             },
                             new QueryParameter()
                             {
-                                Query = "(DATE_TIME_ON between " + DatabaseManagement.CurrentDatabase.ConcatenateFields("@DTN", "30") + " and " +
-                                        Functions.ConvertDateTime(Date + Time).AddMinutes(-30).ToString("yyyyMMdd HH:mm:ss") + ")"
+                                Query = "(" + DatabaseManagement.CurrentDatabase.ConcatenateFields("QSO_DATE", "TIME_ON") + " >= " +
+                                        DatabaseManagement.CurrentDatabase.ConcatenateFields(Functions.ConvertDateTime(Date + Time).AddMinutes(-30).ToString("\\'yyyyMMdd\\'"), Functions.ConvertDateTime(Date + Time).AddMinutes(-30).ToString("\\'HHmmss\\'")) + ")"
                             },
                             new QueryParameter()
                             {
-                                Query = "(DATE_TIME_ON between " + DatabaseManagement.CurrentDatabase.ConcatenateFields("@DTN", "30") + " and " +
-                                        Functions.ConvertDateTime(Date + Time).AddMinutes(30).ToString("yyyyMMdd HH:mm:ss") + ")"
+                                Query = "(" + DatabaseManagement.CurrentDatabase.ConcatenateFields("QSO_DATE", "TIME_ON") + " <= " +
+                                        DatabaseManagement.CurrentDatabase.ConcatenateFields(Functions.ConvertDateTime(Date + Time).AddMinutes(30).ToString("\\'yyyyMMdd\\'"), Functions.ConvertDateTime(Date + Time).AddMinutes(30).ToString("\\'HHmmss\\'")) + ")"
                             }
                         };
 
