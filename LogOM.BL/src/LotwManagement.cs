@@ -185,25 +185,21 @@ namespace LogOM.BL
 
                                     //qso_date previous
                                     parameter = new QueryParameter();
-                                    parameter.Query = "qso_date || time_on >= ";
-                                    parameter.Query += DatabaseManagement.CurrentDatabase.ConcatenateFields(Constants.FIELD_QSODATETIME, Constants.FIELD_TIME_ON);
-                                    parameter.Query += " AND qso_date || time_on <= ";
-                                    // The upper bound is the contact time minus 30 minutes, e.g.
-                                    // 12:30 gives 12:00. Both date parameters are compared as
-                                    // concatenated date and time text in yyyyMMddHHmmss form.
-                                    parameter.Query += Functions.ConvertDateTime(adif.QsoDate + adif.TimeOn).AddMinutes(-30).ToString("yyyyMMddHHmmss");
-                                    parameter.Query += "\"";
+                                    parameter.Query = DatabaseManagement.CurrentDatabase.ConcatenateFields(Constants.FIELD_QSODATETIME, Constants.FIELD_TIME_ON);
+                                    parameter.Query += " >= ";
+                                    // The lower bound is the contact time minus 30 minutes, e.g.
+                                    // 12:30 gives 12:00. Both bounds are compared as date
+                                    // (yyyyMMdd) and time (HHmmss) text, joined as the columns are.
+                                    parameter.Query += DatabaseManagement.CurrentDatabase.ConcatenateFields(Functions.ConvertDateTime(adif.QsoDate + adif.TimeOn).AddMinutes(-30).ToString("\\'yyyyMMdd\\'"), Functions.ConvertDateTime(adif.QsoDate + adif.TimeOn).AddMinutes(-30).ToString("\\'HHmmss\\'"));
                                     parameters.Add(parameter);
 
                                     //qso_date next               
                                     parameter = new QueryParameter();
-                                    parameter.Query = "qso_date || time_on >= ";
-                                    parameter.Query += DatabaseManagement.CurrentDatabase.ConcatenateFields(Constants.FIELD_QSODATETIME, Constants.FIELD_TIME_ON);
-                                    parameter.Query += " AND qso_date || time_on <= ";
-                                    // Same shape as the previous filter, with 30 minutes added,
-                                    // e.g. 12:30 gives 13:00.
-                                    parameter.Query += Functions.ConvertDateTime(adif.QsoDate + adif.TimeOn).AddMinutes(30).ToString("yyyyMMddHHmmss");
-                                    parameter.Query += "\"";
+                                    parameter.Query = DatabaseManagement.CurrentDatabase.ConcatenateFields(Constants.FIELD_QSODATETIME, Constants.FIELD_TIME_ON);
+                                    parameter.Query += " <= ";
+                                    // The upper bound is the contact time plus 30 minutes, e.g.
+                                    // 12:30 gives 13:00.
+                                    parameter.Query += DatabaseManagement.CurrentDatabase.ConcatenateFields(Functions.ConvertDateTime(adif.QsoDate + adif.TimeOn).AddMinutes(30).ToString("\\'yyyyMMdd\\'"), Functions.ConvertDateTime(adif.QsoDate + adif.TimeOn).AddMinutes(30).ToString("\\'HHmmss\\'"));
                                     parameters.Add(parameter);
 
                                     // Frequency

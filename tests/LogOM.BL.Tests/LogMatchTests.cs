@@ -3,7 +3,11 @@ using System.Collections.Generic;
 using System.Data.SQLite;
 using System.IO;
 using System.Linq;
+using System.Net;
+using System.Net.Sockets;
 using System.Reflection;
+using System.Text;
+using System.Threading;
 using LogOM.BE;
 using LogOM.BL;
 using Xunit;
@@ -11,7 +15,7 @@ using Xunit;
 namespace LogOMBLTests
 {
     /// <summary>
-    /// The SOTA file import, matching its records to the QSO K1ABC worked by IZ0TST
+    /// The SOTA file import and the LoTW download, each matching its records to the QSO K1ABC worked by IZ0TST
     /// on 2024-03-15 at 14:32 on 20m FT8, in a SQLite log with the columns the log queries read.
     /// </summary>
     [Collection("LogOM.BL storage")]
@@ -39,6 +43,50 @@ namespace LogOMBLTests
                 LogOM.Storage.Storage.TheBandPlan = bandPlan;
                 File.Delete(fileName);
             }
+        }
+
+        [Fact]
+        public void LotwDownloadConfirmsTheQsoLoggedWithinHalfAnHourOnly()
+        {
+            var listener = new TcpListener(IPAddress.Loopback, 0);
+            listener.Start();
+            string url = "http://127.0.0.1:" + ((IPEndPoint)listener.LocalEndpoint).Port + "/";
+            listener.Stop();
+            var server = new HttpListener();
+            server.Prefixes.Add(url);
+            server.Start();
+            server.BeginGetContext(r =>
+            {
+                HttpListenerContext context = server.EndGetContext(r);
+                byte[] adif = Encoding.ASCII.GetBytes("<eoh>\n"
+                    + Record("144500") + Record("170000"));
+                context.Response.OutputStream.Write(adif, 0, adif.Length);
+                context.Response.Close();
+            }, null);
+            try
+            {
+                List<QSO> saved = WithLog(() =>
+                {
+                    var lotw = new LotwManagement();
+                    var done = new ManualResetEvent(false);
+                    lotw.QsoDownloadCompleteEvent += ok => done.Set();
+                    lotw.ReceiveLog("IZ0TST", "lotwpass", url, "IZ0TST");
+                    Assert.True(done.WaitOne(15000));
+                });
+
+                QSO qso = Assert.Single(saved);
+                Assert.Equal("Y", qso.LotwQslRcvd);
+                Assert.Equal("143200", qso.TimeOn);
+            }
+            finally
+            {
+                server.Close();
+            }
+        }
+
+        private static string Record(string time)
+        {
+            return "<CALL:5>K1ABC<BAND:3>20m<MODE:3>FT8<QSO_DATE:8>20240315<TIME_ON:6>" + time + "<QSL_RCVD:1>Y<QSLRDATE:8>20240320<EOR>\n";
         }
 
         /// <summary>Keeps the QSOs saved to it.</summary>
