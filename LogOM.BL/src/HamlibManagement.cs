@@ -193,7 +193,8 @@ namespace LogOM.BL
             {
                 temporaryFrequency += "000";
             }
-            _hamlibAction.Add(temporaryFrequency);
+            lock (_objectSyncLock)
+                _hamlibAction.Add(temporaryFrequency);
         }
 
 
@@ -207,7 +208,8 @@ namespace LogOM.BL
 
             string temporaryMode = @"M " + mode.Trim() + @" 0";
 
-            _hamlibAction.Add(temporaryMode);
+            lock (_objectSyncLock)
+                _hamlibAction.Add(temporaryMode);
         }
 
         public static void SetPTT(bool on)
@@ -217,12 +219,14 @@ namespace LogOM.BL
                 LogWriter.Write("PTT ON", LogWriter.Log4OmLogLevel.Verbose);
                 // PTT commands are queued like any other command and go out at the next flush
                 // inside the polling loop. Without an active poll they are not sent.
-                _hamlibAction.Add("T 1");
+                lock (_objectSyncLock)
+                    _hamlibAction.Add("T 1");
             }
             else
             {
                 LogWriter.Write("PTT OFF", LogWriter.Log4OmLogLevel.Verbose);
-                _hamlibAction.Add("T 0");
+                lock (_objectSyncLock)
+                    _hamlibAction.Add("T 0");
             }
         }
 
@@ -230,7 +234,8 @@ namespace LogOM.BL
         {
             LogWriter.Write("Send Custom Message " + message, LogWriter.Log4OmLogLevel.Verbose);
             // The message is sent as given with a newline appended, and its reply is not parsed.
-            _hamlibAction.Add(message);
+            lock (_objectSyncLock)
+                _hamlibAction.Add(message);
         }
 
         public static void DaemonStart(string parameters, string applicationPath)

@@ -5,6 +5,7 @@ using System.IO;
 using System.Linq;
 using System.Net;
 using System.Net.Sockets;
+using System.Reflection;
 using System.Threading;
 using System.Xml.Linq;
 using LogOM.BE;
@@ -62,6 +63,28 @@ namespace LogOMBLTests
                 HamlibManagement.CatInformationsUpdatedEvent -= onUpdate;
                 HamlibManagement.CommConnectedEvent -= onConnected;
                 if (!rigctld.HasExited) rigctld.Kill();
+            }
+        }
+
+        [Fact]
+        public void HamlibCommandQueuedWhileThePollingThreadTakesTheQueueWaitsForIt()
+        {
+            object queueLock = typeof(HamlibManagement).GetField("_objectSyncLock", BindingFlags.Static | BindingFlags.NonPublic).GetValue(null);
+            var queued = new Thread(() => HamlibManagement.SetPTT(false));
+            try
+            {
+                // The polling thread holds this lock while it copies and clears the queue.
+                lock (queueLock)
+                {
+                    queued.Start();
+                    Assert.False(queued.Join(500));
+                }
+                Assert.True(queued.Join(5000));
+            }
+            finally
+            {
+                queued.Join(5000);
+                typeof(HamlibManagement).GetField("_hamlibAction", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, new List<string>());
             }
         }
 
