@@ -224,9 +224,9 @@ namespace AwardControl
                                 };
                                 queryParameters.Add(summitParameter);
                             }
-                            // The selected countries are added as an IN condition on the RSTSENT
+                            // The selected countries are added as an IN condition on the DXCC
                             // column.
-                            queryParameters.Add(new QueryParameter(Functions.ListToInQuery(values, "RSTSENT")));
+                            queryParameters.Add(new QueryParameter(Functions.ListToInQuery(values, "DXCC")));
                             FormShowQsl formShowQsl = new FormShowQsl(queryParameters);
                             try
                             {
@@ -278,7 +278,7 @@ namespace AwardControl
                                 TableColumn = "BANDDX"
                             };
                             queryParameters.Add(bandParameter);
-                            queryParameters.Add(new QueryParameter(Functions.ListToInQuery(values, "RSTSENT")));
+                            queryParameters.Add(new QueryParameter(Functions.ListToInQuery(values, "DXCC")));
                             FormShowSOTAQsl formShowSotaQsl = new FormShowSOTAQsl(queryParameters);
                             try
                             {

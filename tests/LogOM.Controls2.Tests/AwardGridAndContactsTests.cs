@@ -83,6 +83,46 @@ namespace LogOM.Controls2.Tests
             }
         }
 
+        // A summit clicked with a country ticked lists that country's contacts: the query asks for its DXCC.
+        [Fact]
+        public void SummitClickedWithACountryTickedAsksForThatCountrysContacts()
+        {
+            Folder();
+            var asked = new List<string>();
+            LogOM.BL.DatabaseManagement.CurrentDatabase = new AskedDatabase { Asked = asked };
+            LogOM.Storage.Storage.TheCountries = new Countries();
+            LogOM.Storage.Storage.TheCountries.CountryList.Add(new Country { CountryName = "Italy", Dxcc = "248", Active = true });
+            LogOM.Storage.Storage.TheSotaDatabase = new SotaDatabase { new Summit { SummitCode = "I/LO-001", AssociationName = "I", RegionName = "LO", Dxcc = new List<int> { 248 } } };
+            using (var host = new Form())
+            using (var sota = new AwardControl.SotaAwardControl())
+            using (var timer = new Timer { Interval = 50 })
+            {
+                host.Controls.Add(sota);
+                host.Show();
+                Find.First<DXCCControl.DXCCComboControl>(sota).SetValues(new List<string> { "248" });
+                var matrix = (DataGridView)sota.Controls.Find("dataGridViewMatrix", true)[0];
+                matrix.Columns.Add("SummitCode", "SummitCode");
+                matrix.Rows.Add("I/LO-001");
+                int ticks = 0;
+                timer.Tick += (s, e) => { if (asked.Count > 0 || ++ticks > 100) foreach (var f in Application.OpenForms.OfType<AwardControl.FormShowQsl>().ToList()) f.Close(); };
+                timer.Start();
+                typeof(DataGridView).GetMethod("OnCellMouseDown", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance)
+                    .Invoke(matrix, new object[] { new DataGridViewCellMouseEventArgs(0, 0, 0, 0, new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)) });
+                Assert.Contains("DXCC IN ('248'", asked.Single());
+            }
+        }
+
+        internal class AskedDatabase : LogOM.BL.SQLiteDatabaseManagement
+        {
+            public List<string> Asked;
+            public override Log GetLog(QueryParameters parameters)
+            {
+                lock (Asked) Asked.Add(string.Join(" ", parameters.Cast<QueryParameter>().Select(p => p.Query)));
+                return new Log();
+            }
+            public override Log GetLog(QueryParameters parameters, int items) { return GetLog(parameters); }
+        }
+
         // The state list and the continent list are read from the program folder.
         [Fact]
         public void WasAndWacChartsListTheStatesAndContinentsOfTheirFilesInTheProgramFolder()
