@@ -692,7 +692,7 @@ namespace DataGridViewCustom
             {
                 // Stop edit handling while rows are cleared and refilled, so loading values is not
                 // treated as user edits. It is re-attached in RunWorkerCompleted after the load,
-                // or in the catch block if starting the load fails.
+                // when no database is open, or in the catch block if starting the load fails.
                 dataGridViewMain.CellValueChanged -= new DataGridViewCellEventHandler(DataGridTag_Validating);
                 backgroundWorker = new BackgroundWorker();
                 backgroundWorker.WorkerReportsProgress = true;
@@ -711,6 +711,7 @@ namespace DataGridViewCustom
                 if (DatabaseManagement.CurrentDatabase == null)
                 {
                     dataGridViewMain.ResumeLayout();
+                    dataGridViewMain.CellValueChanged += new DataGridViewCellEventHandler(DataGridTag_Validating);
                     Busy(false);
                     return;
                 }
