@@ -77,11 +77,6 @@ namespace LogOM.BE
                                 {
                                     if (itemMode.RadioModeName == qso.Mode)
                                     {
-                                        // The mode's status is replaced by the band's status
-                                        // object, so the following updates write straight into the
-                                        // band's status, and the Merge below then merges that
-                                        // object with itself.
-                                        itemMode.WorkedStatus = band.WorkedStatus;
                                         // A mode can match more than one of the phone, CW and
                                         // digital groups, and each matching group is updated
                                         // independently.
@@ -191,9 +186,6 @@ namespace LogOM.BE
 
                     mode = new Mode();
                     mode.RadioModeName = qso.Mode;
-                    // As with an existing mode, the new mode shares the band's status object, so
-                    // the later Merge merges that object with itself.
-                    mode.WorkedStatus = b.WorkedStatus;
 
                     if (mode.IsPhone)
                     {

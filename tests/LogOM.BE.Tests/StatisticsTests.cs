@@ -49,5 +49,19 @@ namespace LogOM.BE.Tests
             Assert.Equal(ReceivedStatusEnum.Worked, band.GetMode("SSB").WorkedStatus.Phone.QslRcvdStatus);
             Assert.Equal(ReceivedStatusEnum.Verified, band.WorkedStatus.Cw.QslRcvdStatus);
         }
+
+        [Fact]
+        public void ActivationModeKeepsItsOwnStatusOnASharedBand()
+        {
+            var program = new QsoActivationProgram();
+            program.QsoActivationItems.Add(new QsoActivation { ActivationCode = "IFF-0001" });
+            var stats = new ActivationStatistics(program);
+            stats.AddReference(new QSO { Band = "20m", Mode = "CW", QslRcvd = "Y" }, "IFF-0001");
+            stats.AddReference(new QSO { Band = "20m", Mode = "SSB" }, "IFF-0001");
+            stats.AddReference(new QSO { Band = "20m", Mode = "SSB" }, "IFF-0001");
+            Band band = stats.GetReference("IFF-0001").GetBand("20m");
+            Assert.Equal(ReceivedStatusEnum.Unworked, band.GetMode("SSB").WorkedStatus.Cw.QslRcvdStatus);
+            Assert.NotEqual(ReceivedStatusEnum.Unworked, band.WorkedStatus.Cw.QslRcvdStatus);
+        }
     }
 }
