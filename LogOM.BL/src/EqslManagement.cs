@@ -598,13 +598,14 @@ namespace LogOM.BL
                         primaryParameter = new QueryParameter();
                         // A log entry matches when its QSO_DATE plus TIME_ON falls within 30
                         // minutes either side of the downloaded time. For example, a contact at
-                        // 12:00 matches log entries from 11:30 to 12:30. The bounds are compared
+                        // 12:00 matches log entries from 11:30 to 12:30. The bounds are date
+                        // (yyyyMMdd) and time (HHmmss) text joined as the columns are, compared
                         // as text, so the result depends on that format sorting in time order.
-                        primaryParameter.Query = @"(" + DatabaseManagement.CurrentDatabase.ConcatenateFields("QSO_DATE", "TIME_ON") + @" >= '" + LogOM.Common.Functions.ConvertDateTime(qso.QsoDate + qso.TimeOn).AddMinutes(-30).ToString(Globalization.DateTimeFormat.CaseInsensitivePowerlogDateTimeFormat) + @"')";
+                        primaryParameter.Query = @"(" + DatabaseManagement.CurrentDatabase.ConcatenateFields("QSO_DATE", "TIME_ON") + @" >= " + DatabaseManagement.CurrentDatabase.ConcatenateFields(LogOM.Common.Functions.ConvertDateTime(qso.QsoDate + qso.TimeOn).AddMinutes(-30).ToString("\\'yyyyMMdd\\'"), LogOM.Common.Functions.ConvertDateTime(qso.QsoDate + qso.TimeOn).AddMinutes(-30).ToString("\\'HHmmss\\'")) + @")";
                         parameters.Add(primaryParameter);
 
                         primaryParameter = new QueryParameter();
-                        primaryParameter.Query = @"(" + DatabaseManagement.CurrentDatabase.ConcatenateFields("QSO_DATE", "TIME_ON") + @" <= '" + LogOM.Common.Functions.ConvertDateTime(qso.QsoDate + qso.TimeOn).AddMinutes(30).ToString(Globalization.DateTimeFormat.CaseInsensitivePowerlogDateTimeFormat) + @"')";
+                        primaryParameter.Query = @"(" + DatabaseManagement.CurrentDatabase.ConcatenateFields("QSO_DATE", "TIME_ON") + @" <= " + DatabaseManagement.CurrentDatabase.ConcatenateFields(LogOM.Common.Functions.ConvertDateTime(qso.QsoDate + qso.TimeOn).AddMinutes(30).ToString("\\'yyyyMMdd\\'"), LogOM.Common.Functions.ConvertDateTime(qso.QsoDate + qso.TimeOn).AddMinutes(30).ToString("\\'HHmmss\\'")) + @")";
                         parameters.Add(primaryParameter);
 
                         primaryParameter = new QueryParameter();

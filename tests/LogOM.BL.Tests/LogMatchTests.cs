@@ -15,7 +15,7 @@ using Xunit;
 namespace LogOMBLTests
 {
     /// <summary>
-    /// The SOTA file import and the LoTW download, each matching its records to the QSO K1ABC worked by IZ0TST
+    /// The SOTA file import and the LoTW and eQSL downloads, each matching its records to the QSO K1ABC worked by IZ0TST
     /// on 2024-03-15 at 14:32 on 20m FT8, in a SQLite log with the columns the log queries read.
     /// </summary>
     [Collection("LogOM.BL storage")]
@@ -77,6 +77,49 @@ namespace LogOMBLTests
                 QSO qso = Assert.Single(saved);
                 Assert.Equal("Y", qso.LotwQslRcvd);
                 Assert.Equal("143200", qso.TimeOn);
+            }
+            finally
+            {
+                server.Close();
+            }
+        }
+
+        [Fact]
+        public void EqslDownloadConfirmsTheQsoLoggedMinutesApart()
+        {
+            var listener = new TcpListener(IPAddress.Loopback, 0);
+            listener.Start();
+            string url = "http://127.0.0.1:" + ((IPEndPoint)listener.LocalEndpoint).Port + "/";
+            listener.Stop();
+            var server = new HttpListener();
+            server.Prefixes.Add(url);
+            server.Start();
+            // The inbox page's link, then the file it names.
+            var answers = new Queue<string>(new[] { "<A url=target>", "<eoh>\n" + Record("144500") });
+            AsyncCallback answer = null;
+            answer = r =>
+            {
+                HttpListenerContext context = server.EndGetContext(r);
+                if (answers.Count > 1) server.BeginGetContext(answer, null);
+                byte[] text = Encoding.ASCII.GetBytes(answers.Dequeue());
+                context.Response.OutputStream.Write(text, 0, text.Length);
+                context.Response.Close();
+            };
+            server.BeginGetContext(answer, null);
+            var messages = new List<string>();
+            try
+            {
+                WithLog(() =>
+                {
+                    var eqsl = new EqslManagement();
+                    var done = new ManualResetEvent(false);
+                    eqsl.SendMessageEvent += m => messages.Add(m);
+                    eqsl.QsoDownloadCompleteEvent += ok => done.Set();
+                    eqsl.ReceiveLog("IZ0TST", "eqslpass", "IZ0TST", url + "inbox", url + "?", DateTime.MinValue, DateTime.MinValue);
+                    Assert.True(done.WaitOne(15000));
+                });
+
+                Assert.Contains("eQSL received for QSO: K1ABC - 144500 - 20240315 - 20m - FT8", messages);
             }
             finally
             {
