@@ -173,7 +173,8 @@ Partial Public Class ServerWebHttp
                         {"updateMissing", GetBooleanSetting("AggiornaDaCallBook", False)},
                         {"forceUpdate", GetBooleanSetting("AggiornaDaCallBookForza", False)},
                         {"skipExisting", GetBooleanSetting("NonAggiornareDupe", False)},
-                        {"doubleMinutes", GetIntegerSetting("MinutiDupe", 0)}
+                        {"doubleMinutes", GetIntegerSetting("MinutiDupe", 0)},
+                        {"checkDxcc", GetBooleanSetting("CheckDxcc", False)}
                     }
 
                         Dim json As String = JsonConvert.SerializeObject(settings)
@@ -1242,6 +1243,11 @@ Partial Public Class ServerWebHttp
 
 #Region "Funzioni di invio di QSL e Lettura e scrittura dati modificabili nel form Stampa QSL"
                 Case "/send-qsl"
+                    If Not IsSessionValid(request) Then
+                        response.StatusCode = 401
+                        WriteResponse(response, "{""error"":""Unauthorized""}", "application/json")
+                        Return
+                    End If
                     'post
                     If request.HttpMethod = "POST" Then
                         Try
