@@ -48,21 +48,8 @@ namespace LogOMBLTests
         [Fact]
         public void LotwDownloadConfirmsTheQsoLoggedWithinHalfAnHourOnly()
         {
-            var listener = new TcpListener(IPAddress.Loopback, 0);
-            listener.Start();
-            string url = "http://127.0.0.1:" + ((IPEndPoint)listener.LocalEndpoint).Port + "/";
-            listener.Stop();
-            var server = new HttpListener();
-            server.Prefixes.Add(url);
-            server.Start();
-            server.BeginGetContext(r =>
-            {
-                HttpListenerContext context = server.EndGetContext(r);
-                byte[] adif = Encoding.ASCII.GetBytes("<eoh>\n"
-                    + Record("144500") + Record("170000"));
-                context.Response.OutputStream.Write(adif, 0, adif.Length);
-                context.Response.Close();
-            }, null);
+            string url;
+            HttpListener server = Serve(out url, "<eoh>\n" + Record("144500") + Record("170000"));
             try
             {
                 List<QSO> saved = WithLog(() =>
@@ -87,25 +74,9 @@ namespace LogOMBLTests
         [Fact]
         public void EqslDownloadConfirmsTheQsoLoggedMinutesApart()
         {
-            var listener = new TcpListener(IPAddress.Loopback, 0);
-            listener.Start();
-            string url = "http://127.0.0.1:" + ((IPEndPoint)listener.LocalEndpoint).Port + "/";
-            listener.Stop();
-            var server = new HttpListener();
-            server.Prefixes.Add(url);
-            server.Start();
             // The inbox page's link, then the file it names.
-            var answers = new Queue<string>(new[] { "<A url=target>", "<eoh>\n" + Record("144500") });
-            AsyncCallback answer = null;
-            answer = r =>
-            {
-                HttpListenerContext context = server.EndGetContext(r);
-                if (answers.Count > 1) server.BeginGetContext(answer, null);
-                byte[] text = Encoding.ASCII.GetBytes(answers.Dequeue());
-                context.Response.OutputStream.Write(text, 0, text.Length);
-                context.Response.Close();
-            };
-            server.BeginGetContext(answer, null);
+            string url;
+            HttpListener server = Serve(out url, "<A url=target>", "<eoh>\n" + Record("144500"));
             var messages = new List<string>();
             try
             {
@@ -125,6 +96,30 @@ namespace LogOMBLTests
             {
                 server.Close();
             }
+        }
+
+        /// <summary>An HTTP server on a free port of 127.0.0.1 that gives the answers in turn, one a request.</summary>
+        private static HttpListener Serve(out string url, params string[] answers)
+        {
+            var listener = new TcpListener(IPAddress.Loopback, 0);
+            listener.Start();
+            url = "http://127.0.0.1:" + ((IPEndPoint)listener.LocalEndpoint).Port + "/";
+            listener.Stop();
+            var server = new HttpListener();
+            server.Prefixes.Add(url);
+            server.Start();
+            var queue = new Queue<string>(answers);
+            AsyncCallback answer = null;
+            answer = r =>
+            {
+                HttpListenerContext context = server.EndGetContext(r);
+                if (queue.Count > 1) server.BeginGetContext(answer, null);
+                byte[] text = Encoding.ASCII.GetBytes(queue.Dequeue());
+                context.Response.OutputStream.Write(text, 0, text.Length);
+                context.Response.Close();
+            };
+            server.BeginGetContext(answer, null);
+            return server;
         }
 
         private static string Record(string time)
