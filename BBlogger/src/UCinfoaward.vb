@@ -1668,7 +1668,7 @@ Public Class UCinfoaward
                         Case ClassAward.tipoAward.DMHP
                             dtAward = awardDB.GetDataTableMultiPortugal(0, ClassAward.CUSTOMERaward.DMHP)
                         Case ClassAward.tipoAward.IDES
-                            dtAward = awardDB.GetDataTableMultiPortugal(0, ClassAward.CUSTOMERaward.ASC_AWARD)
+                            dtAward = awardDB.GetDataTableMultiPortugal(0, ClassAward.CUSTOMERaward.IDES)
                         Case ClassAward.tipoAward.ASC_AWARD
                             dtAward = awardDB.GetDataTableASC()
                         Case ClassAward.tipoAward.LDK

@@ -205,6 +205,29 @@ Public Class AwardsTests
     End Sub
 
     <Fact>
+    Public Sub PortugueseAwardListsItsOwnReferencesNotCollected()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Dim ccc As String = Path.Combine(cartella, "FilesAward", "CCC.mdb")
+                Riga(ccc, "CT_CU_CAST", "CODE,IDES,NAME", 149, "IDES-01", "ANGRA")
+                Riga(ccc, "CT_CU_CAST", "CODE,IDES,NAME", 149, "IDES-02", "HORTA")
+                Riga(Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb"), "mylog", Qso & ",IDES", "I1TEST", "MAINLOG", "CU3AA", New DateTime(2024, 3, 7, 10, 0, 0), "20m", "SSB", 149, "AZORES", "Y", "Y", 14, 36, "EU", "CU3", 0, "", "", "IDES-01")
+                Using f As New FormGestioneAward With {.SHOWAWARD = 4}
+                    f.Show()
+                    Application.DoEvents()
+                    Parte(Of ToolStripComboBox)(f, "CmbAward").Text = "IDES"
+                    Parte(Of ToolStripButton)(f, "BtnCalcola").PerformClick()
+                    ' the IDES references not worked: only the second one
+                    Dim mancanti As UCinfoaward = Parte(Of FlowLayoutPanel)(f, "FlowAward").Controls.OfType(Of UCinfoaward)().First(Function(u) Parte(Of Label)(u, "Lbl").Text.StartsWith(bbl.GetResource("Str_RefNonCollegate")))
+                    Using t As Timer = RispondiSi()
+                        Parte(Of Button)(mancanti, "BtnInfoAW").PerformClick()
+                    End Using
+                    Assert.Equal(New String() {"IDES-02"}, Parte(Of ListView)(f, "ListDetails").Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray())
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DxccListShowsTheCountriesAndFiltersOne()
         ConIlLog(
             Sub(bbl, cartella)
