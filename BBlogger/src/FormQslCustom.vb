@@ -571,8 +571,9 @@ Public Class FormQslCustom
 
     ''' <summary>
     ''' Writes the template as XML: a QSL root, a Size element in millimetres, one element per
-    ''' control named after that control, and an ImageBackground flag. OpenTemplateOM reads these
-    ''' same element and attribute names, so both must change together.
+    ''' control named after that control (XML-encoded, so "SWL CALLSIGN" keeps its space), and an
+    ''' ImageBackground flag. OpenTemplateOM reads these same element and attribute names, so both
+    ''' must change together.
     ''' </summary>
     Private Sub SaveTemplateOM()
         Try
@@ -609,7 +610,7 @@ Public Class FormQslCustom
                 For Each Controllo As Object In qslTemplate.PanelQsl.Controls()
                     Select Case Controllo.GetType.ToString
                         Case "System.Windows.Forms.Label", "System.Windows.Forms.RichTextBox"
-                            XmlElem = Doc.CreateElement(Controllo.Name)
+                            XmlElem = Doc.CreateElement(XmlConvert.EncodeName(Controllo.Name))
                             XmlAttrib = Doc.CreateAttribute("LocationX")
                             XmlAttrib.Value = Controllo.Location.X
                             XmlElem.Attributes.Append(XmlAttrib)
@@ -696,6 +697,7 @@ Public Class FormQslCustom
                 End If
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
@@ -718,12 +720,12 @@ Public Class FormQslCustom
             Dim root As XmlElement
             root = Doc.DocumentElement
             For Each xno As XmlNode In root.ChildNodes
-                Dim Name As String = xno.Name
+                Dim Name As String = XmlConvert.DecodeName(xno.Name)
                 Select Case Name
                     Case "MYCALL", "MYNAME", "CALLSIGN", "SWL CALLSIGN", "OPERATOR", "DD", "MM", "YY", "YYYY", "UTC", "MODE", "BAND", "RIG", "PSE_TNX", "ANTENNA", _
                          "COMMENT", "PW", "RST", "MHZ", "MANAGER", "DD_MM_YY__UTC", "DD_MM_YYYY__UTC", "HIS_LOCATOR", "MY_LOCATOR"
                         Dim Item As New ObjProperty
-                        Item.Name = xno.Name
+                        Item.Name = Name
                         For Each a As XmlAttribute In xno.Attributes
                             Select Case a.Name
                                 Case "LocationX"

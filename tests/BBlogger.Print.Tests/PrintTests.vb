@@ -261,6 +261,26 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Public Sub CustomQslTemplateOfAnSwlLogKeepsTheSwlCallField()
+        bbl.ExecSqlParametri("INSERT INTO viste (mycall, logname, tipolog, awd_enum, custommodes) VALUES (?, ?, ?, '0;0', 'FT8;')", "IK0SWL", "SWLLOG", CInt(ClassBBlogger.TipoLOG.SWL))
+        Globale.GetField("VistaLogOM").SetValue(Nothing, bbl.GetMyVistaData("SWLLOG"))
+        Risponditore.Start()
+        Using f As New FormQslCustom()
+            f.Show()
+            Parte(Of ListBox)(f, "ListControls").SelectedItem = "SWL CALLSIGN"
+            f.GetType().GetMethod("ListControls_DoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {Nothing, EventArgs.Empty})
+            Parte(Of TabControl)(f, "TabControl1").SelectedIndex = 1
+            Parte(Of Button)(f, "BtnSaveTemplate").PerformClick()
+        End Using
+        Assert.True(File.Exists(Path.Combine(cartella, "QslTemplate", "CustomQsl.qslc")))
+        ' the saved template is the one the form opens with, its field included
+        Using f As New FormQslCustom()
+            f.Show()
+            Assert.NotNull(Parte(Of Panel)(Parte(Of UCqslCustom)(f, "qslTemplate"), "PanelQsl").Controls("SWL CALLSIGN"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub QslPictureOfAQsoIsShownFromTheQslImageFolder()
         Risponditore.Start()
         Using bmp As New Bitmap(40, 20)
