@@ -65,4 +65,22 @@ Public Class AdifSlipsTests
             Assert.Equal({"DL1AB"}, p.BBL.TabellaParametri("SELECT m.callsign FROM mylog m INNER JOIN eqsl e ON e.eid = m.id WHERE e.lotwqslr = ?", "Y").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ErrorFileImportListsTheRecordsPastAnImpossibleQslDate()
+        Using p As New Programma
+            Dim adif = Path.Combine(p.Cartella, "FilesAdif", "errori.adi")
+            File.WriteAllText(adif, "BBLogger Error ADIF exporting file" & vbCrLf & "File format <adif_ver:4>1.00 <EOH>" & vbCrLf &
+                "<CALL:5>DL1AB <QSO_DATE:8>20230115 <TIME_ON:4>1230 <BAND:3>20m <MODE:3>SSB <QSLRDATE:8>20231345 <EOR>" & vbCrLf &
+                "<CALL:5>F5XYZ <QSO_DATE:8>20230116 <TIME_ON:4>0830 <BAND:3>40m <MODE:2>CW <QSLSDATE:8>2023ABCD <EOR>" & vbCrLf &
+                "<CALL:6>JA1XYZ <QSO_DATE:8>20230117 <TIME_ON:4>0700 <BAND:3>15m <MODE:2>CW <EOR>" & vbCrLf)
+            Using f As New FormFile
+                f.Show()
+                Programma.Parte(Of TextBox)(f, "TextPathImport").Text = adif
+                Programma.Parte(Of Button)(f, "BtnImportAdif").PerformClick()
+                Dim righe = Programma.Parte(Of DataGridView)(f, "DgNotImported").Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow)
+                Assert.Equal({"DL1AB", "F5XYZ", "JA1XYZ"}, righe.Select(Function(r) CStr(r.Cells(0).Value)))
+            End Using
+        End Using
+    End Sub
 End Class
