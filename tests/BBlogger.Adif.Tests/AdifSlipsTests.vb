@@ -83,4 +83,14 @@ Public Class AdifSlipsTests
             End Using
         End Using
     End Sub
+
+    <Fact>
+    Public Sub QrzLogExportIntoAMissingFolderTellsTheError()
+        Using p As New Programma
+            p.Importa().Dispose()
+            Dim file = Path.Combine(p.Cartella, "manca", "qrzlog.adi")
+            p.BBL.ExportLogAdifEnzoLog("", p.BBL.GetMyVistaData("MAINLOG"), file, ClassBBlogger.EsportAdif.ALLQSO, Nothing)
+            Assert.Contains(p.Testi, Function(t) t.Contains(file) AndAlso Not t.Contains(p.BBL.GetResource("MsgExportSuccess")))
+        End Using
+    End Sub
 End Class
