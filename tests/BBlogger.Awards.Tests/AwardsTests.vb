@@ -83,11 +83,13 @@ Public Class AwardsTests
         End Using
     End Function
 
-    ' Answers every message box of the program with its first button (Yes or OK) as soon as it shows, while the timer lives.
-    Private Shared Function RispondiSi() As Timer
+    ' Answers every message box of the program with its first button (Yes or OK) as soon as it shows, while the timer lives;
+    ' their texts go to testi when given.
+    Private Shared Function RispondiSi(Optional ByVal testi As List(Of String) = Nothing) As Timer
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
                                For Each m As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToList()
+                                   If testi IsNot Nothing Then testi.Add(CStr(m.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(m)))
                                    m.Controls.OfType(Of Button)().First().PerformClick()
                                Next
                            End Sub
