@@ -25,4 +25,19 @@ Partial Public Class AwardsTests
                 Assert.Contains("Rows not processed: 1", testi)
             End Sub)
     End Sub
+
+    <Fact>
+    Public Sub WabDxTellsOfAQsoWithNoCountry()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Riga(Path.Combine(cartella, "FilesAward", "LoTW.mdb"), "WABHOLDERS", "BOOK,CALLSIGN", 1, "G3XYZ")
+                ' a confirmed QSO with a book holder, its country name left empty
+                Riga(Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb"), "mylog", "MYCALL,LOGNAME,CALLSIGN,BANDA,MODO,CODEDXCC,QSLR,TIPO_LOG", "I1TEST", "MAINLOG", "G3XYZ", "20m", "SSB", 223, "Y", 0)
+                Dim testi As New List(Of String)
+                Using t As Timer = RispondiSi(testi)
+                    Calcolato(1, "WAB_DX", "OptOnlyQsl").Dispose()
+                End Using
+                Assert.NotEmpty(testi)
+            End Sub)
+    End Sub
 End Class
