@@ -40,4 +40,19 @@ Partial Public Class AwardsTests
                 Assert.NotEmpty(testi)
             End Sub)
     End Sub
+
+    <Fact>
+    Public Sub IaruAwardTellsOfAQsoWithNoDate()
+        ConIlLog(
+            Sub(bbl, cartella)
+                Riga(Path.Combine(cartella, "FilesAward", "CCC.mdb"), "IARU_R1", "CODE,COUNTRY,PREFIX", 248, "ITALY", "I")
+                ' a confirmed QSO of Italy with no date
+                Riga(Path.Combine(cartella, "FilesDataBase", "DB_LOG.mdb"), "mylog", "MYCALL,LOGNAME,CALLSIGN,BANDA,MODO,CODEDXCC,QSLR,WAC,TIPO_LOG", "I1TEST", "MAINLOG", "I5CCC", "20m", "SSB", 248, "Y", "EU", 0)
+                Dim testi As New List(Of String)
+                Using t As Timer = RispondiSi(testi)
+                    Calcola(1, "IARU_R1_ALL_BANDS")
+                End Using
+                Assert.NotEmpty(testi)
+            End Sub)
+    End Sub
 End Class
