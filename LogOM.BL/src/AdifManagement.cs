@@ -1012,13 +1012,10 @@ namespace LogOM.BL
 
                                     if (q != null)
                                     {
-                                        // Each stored record moves the clock one millisecond past
-                                        // the UTC start time. The id format keeps hundredths only,
-                                        // so up to ten consecutive records can produce the same
-                                        // QsoId value. For example, start + 1 ms through start + 9
-                                        // ms all format to the same hundredth when the start falls
-                                        // on a hundredth boundary.
-                                        tempDateTime = tempDateTime.AddMilliseconds(1);
+                                        // Each stored record moves the clock one hundredth of a
+                                        // second past the UTC start time, the step the id format
+                                        // keeps, so consecutive records get distinct QsoId values.
+                                        tempDateTime = tempDateTime.AddMilliseconds(10);
                                         q.QsoId = Int64.Parse(tempDateTime.ToString("yyyyMMddHHmmssff"));
                                         // Imported calls are marked validated and dirty so that
                                         // later stages treat them as accepted and as needing to be

@@ -31,6 +31,16 @@ namespace LogOMBLTests
         }
 
         [Fact]
+        public void ImportAdif_GivesEachRecordItsOwnId()
+        {
+            string adif = "<EOH>\n" + string.Concat(Enumerable.Range(0, 11).Select(i => "<CALL:4>K1A" + (char)('A' + i) + " <QSO_DATE:8>20240315 <TIME_ON:4>1432 <EOR>\n"));
+
+            Log log = new AdifManagement().ImportAdif(adif, false, false, false);
+
+            Assert.Equal(11, log.Select(q => q.QsoId).Distinct().Count());
+        }
+
+        [Fact]
         public void WriteToAdif_WritesTaggedFieldsAndEndOfRecord()
         {
             var qso = new QSO { Call = "IK2ABC", QsoDate = "20240315", TimeOn = "143200", Band = "20m", Freq = "14074", Mode = "FT8" };
