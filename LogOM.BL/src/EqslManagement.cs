@@ -413,7 +413,7 @@ namespace LogOM.BL
         }
 
         /// <summary>
-        /// Downloads confirmations uploaded since latestCheck. The finally block of the worker then
+        /// Downloads confirmations uploaded since latestCheck. A download that completes then
         /// stores the current UTC time as the new latest check.
         /// </summary>
         public void ReceiveLog(string userId, string password, string home, string URL, string UrlDownload, DateTime latestCheck)
@@ -654,6 +654,13 @@ namespace LogOM.BL
                     }
                 }
 
+                // In since mode, the latest check time moves only once the download has been read
+                // and matched.
+                if (sinceLastDownload)
+                {
+                    Storage.Storage.TheUserConfiguration.EqslLastDownload = DateTime.UtcNow;
+                }
+
                 // Give feedback to user
                 if (QsoDownloadCompleteEvent != null)
                 {
@@ -680,11 +687,10 @@ namespace LogOM.BL
             }
 	        finally
             {
-                // The finally block also runs after the early returns and after failures. In since
-                // mode, the latest check time is updated even when nothing was downloaded.
+                // The finally block also runs after the early returns and after failures, which
+                // leave the latest check time as it was.
                 if (sinceLastDownload)
                 {
-                    Storage.Storage.TheUserConfiguration.EqslLastDownload = DateTime.UtcNow;
                     Storage.Storage.TheUserConfiguration.EqslGetFromLastDownload = true;
                 }
                 else

@@ -98,6 +98,35 @@ namespace LogOMBLTests
             }
         }
 
+        [Fact]
+        public void EqslDownloadSinceTheLatestCheckMovesItOnlyWhenTheDownloadCompletes()
+        {
+            string url;
+            HttpListener server = Serve(out url, "no link", "<A url=target>", "<eoh>\n" + Record("144500"));
+            var latest = new DateTime(2024, 3, 1);
+            LogOM.Storage.Storage.TheUserConfiguration.EqslLastDownload = latest;
+            try
+            {
+                WithLog(() =>
+                {
+                    foreach (bool completes in new[] { false, true })
+                    {
+                        var eqsl = new EqslManagement();
+                        var done = new ManualResetEvent(false);
+                        eqsl.QsoDownloadCompleteEvent += ok => done.Set();
+                        eqsl.ReceiveLog("IZ0TST", "eqslpass", "IZ0TST", url + "inbox", url + "?", latest);
+                        Assert.True(done.WaitOne(15000));
+                        Thread.Sleep(500); // the worker's finally block runs after the event
+                        Assert.Equal(completes, LogOM.Storage.Storage.TheUserConfiguration.EqslLastDownload > latest);
+                    }
+                });
+            }
+            finally
+            {
+                server.Close();
+            }
+        }
+
         /// <summary>An HTTP server on a free port of 127.0.0.1 that gives the answers in turn, one a request.</summary>
         private static HttpListener Serve(out string url, params string[] answers)
         {
