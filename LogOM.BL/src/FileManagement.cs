@@ -2453,12 +2453,14 @@ namespace LogOM.BL
                         }
                         while (mString.IndexOf('"', index) > 0);
 
+                        // The quoted fields are cleared last to first, so a removal never moves
+                        // the indexes of a field still to be cleared.
                         mLine = mString;
-                        foreach (KeyValuePair<int, int> myIndex in myIndexes)
+                        foreach (KeyValuePair<int, int> myIndex in myIndexes.OrderByDescending(i => i.Key))
                         {
                             for (int j = myIndex.Value; mLine.Substring(myIndex.Key, j - myIndex.Key).Contains(","); j--)
                             {
-                                mLine = mLine.Remove(mString.IndexOf(",", myIndex.Key), 1);
+                                mLine = mLine.Remove(mLine.IndexOf(",", myIndex.Key), 1);
                             }
                         }
 

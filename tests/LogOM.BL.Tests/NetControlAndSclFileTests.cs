@@ -47,5 +47,24 @@ namespace LogOMBLTests
             Assert.Contains(tx5a, calls);
             Assert.Contains(y0j, calls);
         }
+
+        [Fact]
+        public void SummitListKeepsQuotedFieldsWithCommas()
+        {
+            Directory.CreateDirectory(Constants.Log4OMFolder);
+            string file = Constants.Log4OMFolder + "\\SotaSummitList.csv", kept = File.Exists(file) ? File.ReadAllText(file) : null;
+            File.WriteAllText(file, "I/LO-001,\"Italy, Lombardy\",LO,\"Monte Rosa, Punta, Gnifetti\",4554,14941,7.87,45.92,7.87,45.92,10,3,01/01/2010,31/12/2099,5,01/01/2024,IZ0TST,1\n");
+            try
+            {
+                Summit summit = Assert.Single(new FileManagement().LoadSotaDatabase());
+                Assert.Equal("Italy Lombardy", summit.AssociationName);
+                Assert.Equal("Monte Rosa Punta Gnifetti", summit.SummitName);
+                Assert.Equal(4554, summit.Altitude);
+            }
+            finally
+            {
+                if (kept == null) File.Delete(file); else File.WriteAllText(file, kept);
+            }
+        }
     }
 }
