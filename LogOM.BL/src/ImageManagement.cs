@@ -209,6 +209,7 @@ namespace LogOM.BL
                     {
                         bw = new BackgroundWorker();
                         bw.DoWork += bw_DoWork;
+                        bw.RunWorkerCompleted += bw_RunWorkerCompleted;
                         bw.RunWorkerAsync(bandLink);
 
                         lastUpdate = "n/a";

@@ -1,5 +1,6 @@
 using System;
 using System.Drawing;
+using System.Threading;
 using LogOM.BE;
 using LogOM.BL;
 using Xunit;
@@ -20,6 +21,27 @@ namespace LogOMBLTests
             // JN45 is drawn at (315, 74); the halo reaches 8 pixels round it.
             Assert.NotEqual(Color.White.ToArgb(), map.GetPixel(320, 74).ToArgb());
             Assert.Equal(Color.White.ToArgb(), map.GetPixel(330, 74).ToArgb());
+        }
+
+        [Fact]
+        public void MergeImage_ReportsTheRefreshOfAStaleOverlay()
+        {
+            string locator = "JN45" + Guid.NewGuid().ToString("N"), address = ImageManagement.LiveMapAddress;
+            LogOM.Storage.Storage.TheImageCache.Add(new ImageCache { Band = "20m", Locator = locator, LastUpdate = DateTime.Now.AddMinutes(-20) });
+            ImageManagement.LiveMapAddress = "http://127.0.0.1:1";
+            try
+            {
+                var images = new ImageManagement();
+                var updated = new ManualResetEvent(false);
+                images.MapUpdatedEvent += () => updated.Set();
+                string lastUpdate;
+                images.MergeImage(new Bitmap(60, 30), locator, "20m", "", out lastUpdate);
+                Assert.True(updated.WaitOne(10000));
+            }
+            finally
+            {
+                ImageManagement.LiveMapAddress = address;
+            }
         }
     }
 }
