@@ -279,8 +279,8 @@ namespace LogOM.TCPServer
                     if (item.ProcessName == "LogOM.Communicator")
                     {
                         LogWriter.Write("TCPService - Closing process", LogOM.Common.LogWriter.Log4OmLogLevel.Info);
-                        CommunicatorProcess.CloseMainWindow();
-                        CommunicatorProcess.Dispose();
+                        item.CloseMainWindow();
+                        item.Dispose();
                     }
 
                 }

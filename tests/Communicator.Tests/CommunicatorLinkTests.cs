@@ -98,6 +98,28 @@ public class CommunicatorLinkTests
         }
     }
 
+    // A LogOM.Communicator process that this server did not start is closed too.
+    [Fact]
+    public void StopServicesClosesACommunicatorItDidNotStart()
+    {
+        string program = Path.Combine(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName, "LogOM.Communicator");
+        File.Copy("/bin/sleep", program);
+        typeof(TCPServer).GetField("CommunicatorProcess", BindingFlags.NonPublic | BindingFlags.Static).SetValue(null, null);
+        using (var other = Process.Start(program, "60"))
+        {
+            try
+            {
+                TCPServer.StopServices();
+                Assert.True(other.WaitForExit(5000));
+            }
+            finally
+            {
+                if (!other.HasExited) other.Kill();
+                Directory.Delete(Path.GetDirectoryName(program), true);
+            }
+        }
+    }
+
     // The fldigi poll reads the frequency through the XML-RPC proxy (in Hz, given in kHz).
     [Fact]
     public void FldigiFrequencyIsReadOverXmlRpc()
